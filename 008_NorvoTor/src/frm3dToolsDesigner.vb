@@ -1,0 +1,4 @@
+Partial Class frm3dTools
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,67 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents ToolStripSplitButton1 As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ZToolsRoadmapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents txtReadme As System.Windows.Forms.TextBox
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents radReadmeUpdates As System.Windows.Forms.RadioButton
+    Friend WithEvents radReadmeFree As System.Windows.Forms.RadioButton
+    Friend WithEvents radReadmeCredits As System.Windows.Forms.RadioButton
+    Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents radLicenseStandalone As System.Windows.Forms.RadioButton
+    Friend WithEvents radLicenseCloud As System.Windows.Forms.RadioButton
+    Friend WithEvents txtLicenseName As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents txtLicenseCode As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtLicenseCust As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents butRegister As System.Windows.Forms.Button
+    Friend WithEvents butClearReg As System.Windows.Forms.Button
+    Friend WithEvents butDeedRunner As System.Windows.Forms.ToolStripButton
+    Friend WithEvents labelUpdateAvailable As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents txtManagement As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkIsTrial As System.Windows.Forms.CheckBox
+    Friend WithEvents radEULA As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents cboHotSpots As System.Windows.Forms.ComboBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtArcGISService As System.Windows.Forms.ComboBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents cboReferenceLayer As System.Windows.Forms.ComboBox
+    Friend WithEvents TabPage7 As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents lsvUserGrid As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ToolStrip3 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripLabel2 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents butRefreshUserFolder As System.Windows.Forms.ToolStripButton
+    Friend WithEvents lsvDownload As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ToolStrip4 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripLabel3 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents butRefreshDownload As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents butDeployDownload As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents txtMaxZoom As System.Windows.Forms.TextBox
+    Friend WithEvents butSignin As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents radDalneRexCloudDeploy As System.Windows.Forms.RadioButton
+    Friend WithEvents txtDalneRexCloudDeploy As System.Windows.Forms.TextBox
+    Friend WithEvents butDeploy As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmPublisher
+    Inherits System.Windows.Forms.Form
+
+End Class
