@@ -1,0 +1,43 @@
+#!/usr/bin/env bash
+# Installs what a new machine lacks, builds the whole suite and runs every test assembly in one run under Mono.
+# Usage: bash run-tests.sh        (the README's one command; .ci/run calls it)
+set -euo pipefail
+cd "$(dirname "$0")"
+ROOT="$PWD"
+
+# 1. What a new machine lacks: Debian's Mono, Xvfb, SQLite and its ODBC driver; Azurite (the local storage server) from npm.
+APT_PKGS="mono-complete xvfb xauth libsqlite3-0 unixodbc libsqliteodbc"
+missing=""
+for p in $APT_PKGS; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
+if [ -n "$missing" ]; then
+  export DEBIAN_FRONTEND=noninteractive
+  apt-get update -qq
+  apt-get install -y -qq $missing >/dev/null
+fi
+
+# 2. Build everything the solution lists.
+dotnet build GsGo.sln -c Debug -nologo -v:q
+
+# 3. Services the tests need.
+if [ -x stubs/azurite/start.sh ]; then
+  bash stubs/azurite/start.sh
+  trap 'bash stubs/azurite/stop.sh || true' EXIT
+fi
+
+# 4. All test assemblies in one run of the net48 console runner, under Mono and Xvfb.
+RUNNER="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: *//')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+mapfile -t DLLS < <(ls tests/*/bin/Debug/net48/*.Tests.dll 2>/dev/null || true)
+if [ ${#DLLS[@]} -eq 0 ]; then echo "no test assemblies"; exit 1; fi
+export MONO_IOMAP=all LANG=C.UTF-8
+rc=0
+xvfb-run -a -s "-screen 0 1280x1024x24" mono "$RUNNER" "${DLLS[@]}" -noshadow -xml "$ROOT/tests/results.xml" || rc=$?
+python3 - "$ROOT/tests/results.xml" <<'PY' || true
+import sys, xml.etree.ElementTree as ET
+try:
+    a = ET.parse(sys.argv[1]).getroot().findall("assembly")
+except Exception:
+    sys.exit(0)
+t = lambda k: sum(int(x.get(k, 0)) for x in a)
+print(f"{t('passed')} passed, {t('failed') + t('errors')} failed, {t('skipped')} skipped")
+PY
+exit $rc
