@@ -1395,11 +1395,12 @@ done:
 
     ''' <summary>
     ''' Returns everything after the first colon, so later colons stay in the value. An empty value
-    ''' returns Nothing, and a line without a colon comes back whole.
+    ''' returns an empty string, and a line without a colon comes back whole.
     ''' </summary>
     Private Function GetReadValue(ByRef TSTR As String) As String
 
         Dim y As Short
+        GetReadValue = ""
 
         y = InStr(1, TSTR, ":", CompareMethod.Text)
         If Len(TSTR) > y Then GetReadValue = Mid(TSTR, y + 1)
@@ -1605,9 +1606,11 @@ done:
             .Bearing_Deg = .Deg + (t_dum / 60)
             .Bearing_Rad = .Bearing_Deg * 3.1415926536 / 180
             .Bearing_Str = Left(t_str, 13)
-            ' IsCurve is reset each time, so re-parsing edited text that lost its "C" drops the
-            ' curve flag.
+            ' IsCurve, CurveDirection and CurveBulge are reset each time, so re-parsing edited text
+            ' that lost its "C" makes the call a line again.
             .IsCurve = False
+            .CurveDirection = Nothing
+            .CurveBulge = 0
             If Len(.DeedRunCall) > 24 And Mid(.DeedRunCall, 25, 1) = "C" Then
                 .IsCurve = True
                 .CurveDirection = Mid(t_str, 27, 1)
