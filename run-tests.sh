@@ -14,12 +14,13 @@ if [ -n "$missing" ]; then
   apt-get update -qq
   apt-get install -y -qq $missing >/dev/null
 fi
+command -v azurite-blob >/dev/null || npm install -g --silent azurite@3.37 >/dev/null
 
 # 2. Build everything the solution lists.
 dotnet build GsGo.sln -c Debug -nologo -v:q
 
 # 3. Services the tests need.
-if [ -x stubs/azurite/start.sh ]; then
+if [ -f stubs/azurite/start.sh ]; then
   bash stubs/azurite/start.sh
   trap 'bash stubs/azurite/stop.sh || true' EXIT
 fi
