@@ -6,7 +6,7 @@ cd "$(dirname "$0")"
 ROOT="$PWD"
 
 # 1. What a new machine lacks: Debian's Mono, Xvfb, SQLite and its ODBC driver; Azurite (the local storage server) from npm.
-APT_PKGS="mono-complete xvfb xauth libsqlite3-0 unixodbc libsqliteodbc libproj25"
+APT_PKGS="mono-complete xvfb xauth libsqlite3-0 unixodbc libsqliteodbc libproj25 unzip"
 missing=""
 for p in $APT_PKGS; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
 if [ -n "$missing" ]; then
@@ -27,7 +27,7 @@ fi
 
 # 4. All test assemblies in one run of the net48 console runner, under Mono and Xvfb.
 RUNNER="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: *//')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-mapfile -t DLLS < <(ls tests/*/bin/Debug/net48/*.Tests.dll 2>/dev/null || true)
+mapfile -t DLLS < <(ls tests/*/bin/Debug/net48/*.Tests.dll tests/*/bin/Debug/net48/*.Tests.exe 2>/dev/null || true)
 if [ ${#DLLS[@]} -eq 0 ]; then echo "no test assemblies"; exit 1; fi
 export MONO_IOMAP=all LANG=C.UTF-8
 rc=0

@@ -9,7 +9,7 @@ Namespace Shared5
 Public Class clsUpdate
     Private Const MODULE_NAME As String = "clsUpdate."
 
-    Private gvarErr As New dotNetDataConnection5.clsdnErr5
+    Private gvarErr As New clsdnErr5
     Private mvarFileSave As System.Windows.Forms.SaveFileDialog
 
     Public Function CheckForUpdate(GUID As String) As Boolean
