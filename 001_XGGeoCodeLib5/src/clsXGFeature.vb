@@ -3,6 +3,15 @@
 ''' It holds no logic and does no validation.
 ''' </summary>
 Public Class clsXGFeature
+    ' Values of Type: 002 reads 0 as an address point, 2 as a road and 3 as an intersection; place and perpendicular
+    ' point take the free values.
+    Public Enum FeatureType
+        XGFAddress = 0
+        XGPlace = 1
+        XGFRoad = 2
+        XGFIntersection = 3
+        XGFPointPerp = 4
+    End Enum
     Private m_x1 As Double
     Private m_y1 As Double
 

@@ -20,7 +20,7 @@ Partial Public Class frm3dTools
         Dim strURL As String
         Dim strURLWeb As String
         strURLWeb = Me.txtBaseURL.Text
-        Dim pblobs As List(Of NorvoTor.GalveRio.GoCloudBlob)
+        Dim pblobs As List(Of GoCloudBlob)
         If chkUseLocalWebServer.Checked Then
             strURLWeb = Me.txtLocalWebURL.Text.TrimEnd("/"c) & "/" & modGsGOAM.g_Blob.GoUID & "-3d/3dviewer/" & m_FolderName.ToLower & ".html"
         End If
@@ -97,7 +97,7 @@ Partial Public Class frm3dTools
 
             Catch ex As Exception
                 ' A failed launch is only logged.
-                AddValreRenErr("frmMap", "ListView2_MouseDoubleClick", ex.Message)
+                AddGsGOErr("frmMap", "ListView2_MouseDoubleClick", ex.Message)
             End Try
         Else
             Call OpenGSViewer(strURLWeb)

@@ -12,7 +12,7 @@ Partial Public Class frm3dTools
 
     '-------------- Process Jobs Thread ---------------------------------
 
-    Private Sub m_workeruploadjob_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub m_workeruploadjob_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles m_workeruploadjob.ProgressChanged
 
         ' Setting Value outside the bar's Minimum..Maximum throws; such updates are dropped.
         Try
@@ -23,7 +23,7 @@ Partial Public Class frm3dTools
         End Try
     End Sub
 
-    Private Sub m_workeruploadjob_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_workeruploadjob_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workeruploadjob.RunWorkerCompleted
         'when done with a thread
 
         'get the uid of the point cloud

@@ -159,22 +159,21 @@ Partial Public Class frm3dTools
     Public m_gscliVersion As String = "20181128"
 
     '********** work vars for the potree deployment for a selected job.
-    Public m_workerpotree As New BackgroundWorker
-    Public m_worker3dpulish As New BackgroundWorker
-    Public m_worker3dpulishjob As New BackgroundWorker
-    Public m_worker3dpublishserverjob As New BackgroundWorker
-    Public m_workertools As New BackgroundWorker
-    Public m_workeruploads As New BackgroundWorker
-    Public m_workerdelete As New BackgroundWorker
-    Public m_workeruploadjob As New BackgroundWorker
-    Public m_workerarchivejob As New BackgroundWorker
-    Public m_workerdownload As New BackgroundWorker
-    Public m_workerdownloadshare As New BackgroundWorker
-    Public m_workerPackageUpdates As New BackgroundWorker
+    Public WithEvents m_worker3dpulish As New BackgroundWorker
+    Public WithEvents m_worker3dpulishjob As New BackgroundWorker
+    Public WithEvents m_worker3dpublishserverjob As New BackgroundWorker
+    Public WithEvents m_workertools As New BackgroundWorker
+    Public WithEvents m_workeruploads As New BackgroundWorker
+    Public WithEvents m_workerdelete As New BackgroundWorker
+    Public WithEvents m_workeruploadjob As New BackgroundWorker
+    Public WithEvents m_workerarchivejob As New BackgroundWorker
+    Public WithEvents m_workerdownload As New BackgroundWorker
+    Public WithEvents m_workerdownloadshare As New BackgroundWorker
+    Public WithEvents m_workerPackageUpdates As New BackgroundWorker
 
     '********** Work variables for publishing a project. Does not look like any of these are used
 
-    Public m_workerdeletelocal As New BackgroundWorker
+    Public WithEvents m_workerdeletelocal As New BackgroundWorker
     Public m_DeleteIsBusy As Boolean = False
 
     Public m_IsDragDropLas As Boolean = False
@@ -191,7 +190,6 @@ Partial Public Class frm3dTools
     Public m_Job As String = ""
 
 
-    Public m_workerHearBeat As New BackgroundWorker
 
     '*********** Scan Upload
 
@@ -525,7 +523,7 @@ Partial Public Class frm3dTools
 
         ' Only blobs under 3dviewer/archive/<folder>/source are listed. Any result marks the
         ' archive as found.
-        Dim lst3dBlobFiles As List(Of GalveRio.GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/archive/" & argFolder & "/source")
+        Dim lst3dBlobFiles As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/archive/" & argFolder & "/source")
         lsvSources.Items.Clear()
 
         If lst3dBlobFiles.Count > 0 Then chkArchiveFnd.Checked = True

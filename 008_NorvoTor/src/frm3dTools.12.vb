@@ -5,7 +5,6 @@ Partial Public Class frm3dTools
 
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents m_workertools As System.ComponentModel.BackgroundWorker
     Private WithEvents m_frmStartProgress As frmStarting3dTools
     Private WithEvents m_HeartBeatTimer As System.Windows.Forms.Timer
 
@@ -416,7 +415,7 @@ Partial Public Class frm3dTools
         g_Blob = New GalveRio.GsGoBlobService
 
         Dim toks() As String
-        Dim actFile As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO\Manager\_GoTools\GoTools.cfg"
+        Dim actFile As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync GO\Manager\_GoTools\GoTools.cfg"
         If System.IO.File.Exists(actFile) Then
             ' The decrypted config is split on "|". Field 0 must match this computer's name (any
             ' case), field 2 is the account id, field 3 must convert to a Date, and field 5 is the

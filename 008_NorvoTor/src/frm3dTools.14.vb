@@ -370,7 +370,7 @@ Partial Public Class frm3dTools
 
     End Sub
 
-    Private Sub m_HeartBeatTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub m_HeartBeatTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_HeartBeatTimer.Tick
         Try
             ' RunWorkerAsync throws while the previous heartbeat is still busy. Catching it means
             ' that tick is simply skipped.
@@ -379,7 +379,7 @@ Partial Public Class frm3dTools
         End Try
     End Sub
 
-    Private Sub m_workerHearBeat_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_workerHearBeat_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_workerHearBeat.DoWork
         If m_3dUser Is Nothing = False Then
             If m_3dUser = "" Then Exit Sub
             If g_Blob.GoUser Is Nothing = False Then
@@ -396,13 +396,13 @@ Partial Public Class frm3dTools
         End If
     End Sub
 
-    Private Sub m_workerHearBeat_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_workerHearBeat_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workerHearBeat.RunWorkerCompleted
         ' The text boxes are set here and not in DoWork, which runs off the UI thread.
         txtPBUser.Text = m_3dProUser
         txtZTUser.Text = m_ZTUser
     End Sub
 
-    Private Sub frm3dTools_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frm3dTools_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' If the user declines, the close is cancelled before any settings are saved or heartbeats
         ' are changed.
         If m_JobRunning = True Or statusRunning.ForeColor = Color.Red Then
@@ -413,11 +413,11 @@ Partial Public Class frm3dTools
             End If
         End If
 
-        SaveSetting("DalneRex GO", "AM Tools", "OSGeo", txtOSGEO.Text)
-        SaveSetting("DalneRex GO", "AM Tools", "UseBrowser", chkUseDefaultBrowser.Checked.ToString)
-        SaveSetting("DalneRex GO", "AM Tools", "LocalWebServerPath", txtLocalWebPath.Text)
+        SaveSetting("GeoSync GO", "AM Tools", "OSGEO", txtOSGEO.Text)
+        SaveSetting("GeoSync GO", "AM Tools", "UseBrowser", chkUseDefaultBrowser.Checked.ToString)
+        SaveSetting("GeoSync GO", "AM Tools", "LocalWebServerPath", txtLocalWebPath.Text)
 
-        SaveSetting("DalneRex GO", "AM Tools", "PotreeVersion", g_PotreeVersion)
+        SaveSetting("GeoSync GO", "AM Tools", "PotreeVersion", g_PotreeVersion)
 
 
         If m_frmStorage Is Nothing = False Then

@@ -9,13 +9,6 @@ Partial Public Class frm3dTools
 
 #Region "Declaration"
 
-    Private WithEvents m_worker3dpulishjob As System.ComponentModel.BackgroundWorker
-    Private WithEvents m_worker3dpublishserverjob As System.ComponentModel.BackgroundWorker
-    Private WithEvents m_workerdelete As System.ComponentModel.BackgroundWorker
-    Private WithEvents m_workeruploadjob As System.ComponentModel.BackgroundWorker
-    Private WithEvents m_workerarchivejob As System.ComponentModel.BackgroundWorker
-    Private WithEvents m_workerdownload As System.ComponentModel.BackgroundWorker
-    Private WithEvents m_workerdownloadshare As System.ComponentModel.BackgroundWorker
     Private WithEvents m_PublishTiles As clsCacheTiles
 
 #End Region
@@ -39,7 +32,7 @@ Partial Public Class frm3dTools
             End If
 
         Catch ex As Exception
-            AddValreRenErr("frmMap", "ListView2_MouseDoubleClick", ex.Message)
+            AddGsGOErr("frmMap", "ListView2_MouseDoubleClick", ex.Message)
         End Try
 
     End Sub
@@ -106,7 +99,7 @@ Partial Public Class frm3dTools
 
     End Sub
 
-    Private Sub m_worker3dpulishjob_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_worker3dpulishjob_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_worker3dpulishjob.DoWork
         ' The argument is "folder|value", built from sub-items 2 and 6 of the job row. A value of
         ' "true" in any case marks the upload as 3D points. Only the exact lowercase
         ' "localwebserver" sends the job to the local server instead of the cloud.
@@ -264,7 +257,7 @@ Partial Public Class frm3dTools
 
     End Sub
 
-    Private Sub m_worker3dpulishjob_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub m_worker3dpulishjob_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles m_worker3dpulishjob.ProgressChanged
 
         ' Progress updates are best-effort; any failure to update the bar is ignored.
         Try
@@ -277,7 +270,7 @@ Partial Public Class frm3dTools
 
     End Sub
 
-    Private Sub m_worker3dpulishjob_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_worker3dpulishjob_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_worker3dpulishjob.RunWorkerCompleted
 
         Dim objW As String
         Dim item As System.Windows.Forms.ListViewItem
@@ -382,7 +375,7 @@ Partial Public Class frm3dTools
 
     End Sub
 
-    Private Sub m_JobTimer_Tick(sender As System.Object, e As System.EventArgs)
+    Private Sub m_JobTimer_Tick(sender As System.Object, e As System.EventArgs) Handles m_JobTimer.Tick
         Dim item As System.Windows.Forms.ListViewItem
 
         If m_JobRunning = True Then Exit Sub

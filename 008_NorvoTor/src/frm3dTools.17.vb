@@ -26,7 +26,7 @@ Partial Public Class frm3dTools
     ''' Expects "folder|mode". "entire cloud folder" sets both branches and "point cloud only" sets
     ''' only the cloud branch. Any other mode matches neither case and the worker deletes nothing.
     ''' </summary>
-    Private Sub m_workerdelete_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_workerdelete_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_workerdelete.DoWork
         Dim sArgument As String = e.Argument.ToString()
         ' A missing "|" makes arArg(1) throw, and the worker then ends with e.Error set.
         Dim arArg() As String = sArgument.Split("|")
@@ -44,7 +44,7 @@ Partial Public Class frm3dTools
 
         If doCloud Then
             Try
-                Dim coll As List(Of GalveRio.GoCloudBlob) = g_Blob.QueryBlobsPnts("pointclouds/" + folder)
+                Dim coll As List(Of GoCloudBlob) = g_Blob.QueryBlobsPnts("pointclouds/" + folder)
                 For Each blob In coll
                     blob.Blob.Delete()
                 Next
@@ -77,7 +77,7 @@ Partial Public Class frm3dTools
                     Dim colFold As List(Of String) = g_Blob.QueryBlobsFolders3dPnts("pointclouds/" + folder + "/data/r/" + levels)
                     For Each blob In colFold
                         coll = g_Blob.QueryBlobsPnts("pointclouds/" + folder + "/data/r/" + levels + "/" + blob)
-                        For Each data In coll
+                        For Each data As GoCloudBlob In coll
                             data.Blob.Delete()
                         Next
                     Next
@@ -98,7 +98,7 @@ Partial Public Class frm3dTools
         End If
         If doLocal Then
             Try
-                Dim coll As List(Of GalveRio.GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/xml/" + folder)
+                Dim coll As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/xml/" + folder)
                 For Each blob In coll
                     blob.Blob.Delete()
                 Next
@@ -107,7 +107,7 @@ Partial Public Class frm3dTools
             End Try
 
             Try
-                Dim coll As List(Of GalveRio.GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" + folder + "/source/")
+                Dim coll As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" + folder + "/source/")
                 For Each blob In coll
                     blob.Blob.Delete()
                 Next
@@ -115,7 +115,7 @@ Partial Public Class frm3dTools
                 'If we get error, most likely don't have folder in the cloud
             End Try
             Try
-                Dim coll As List(Of GalveRio.GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer")
+                Dim coll As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer")
                 For Each blob In coll
                     ' This is a substring match anywhere in the blob name, not a path prefix
                     ' match.
@@ -130,11 +130,11 @@ Partial Public Class frm3dTools
         End If
     End Sub
 
-    Private Sub m_workerdeletelocal_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_workerdeletelocal_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workerdeletelocal.RunWorkerCompleted
         m_DeleteIsBusy = False
     End Sub
 
-    Private Sub m_workerdeletelocal_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_workerdeletelocal_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_workerdeletelocal.DoWork
         ' Set on the worker thread and cleared in RunWorkerCompleted.
         m_DeleteIsBusy = True
         Dim arrDirs As String() = System.IO.Directory.GetDirectories(m_LocalPath)
@@ -154,7 +154,7 @@ Partial Public Class frm3dTools
         Next
     End Sub
 
-    Private Sub m_workerdelete_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub m_workerdelete_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles m_workerdelete.ProgressChanged
         Try
             ' ProgressBar.Value throws outside Minimum..Maximum, and that exception is swallowed
             ' here.
@@ -164,7 +164,7 @@ Partial Public Class frm3dTools
         End Try
     End Sub
 
-    Private Sub m_workerdelete_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_workerdelete_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workerdelete.RunWorkerCompleted
 
         For Each LstItem As ListViewItem In lsvJobs.Items
             If LstItem.Name = m_Job Then
@@ -323,7 +323,7 @@ Partial Public Class frm3dTools
     ''' Two fields, "folder|files,", copy the chosen sources into the local share folder. Three
     ''' fields, "folder|file|target", take one file from the archive instead.
     ''' </summary>
-    Private Sub m_workerdownload_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_workerdownload_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_workerdownload.DoWork
         Dim sArgument As String = e.Argument.ToString()
         Dim arArg() As String = sArgument.Split("|")
         ' This is the same path as sLProject. The share folder is created beneath it.
@@ -354,7 +354,7 @@ Partial Public Class frm3dTools
         'If CopySource then copy source from cloud.
         Dim sFiles As String = arArg(1)
         If arArg.Length = 2 Then
-            Dim coll As List(Of GalveRio.GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" + arArg(0) + "/source")
+            Dim coll As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" + arArg(0) + "/source")
             For Each blob In coll
                 If sFiles.ToLower().Contains(blob.Name.ToLower() + ",") Then
                     ' Blobs are downloaded into _temp first and then copied. Copy failures are
@@ -368,7 +368,7 @@ Partial Public Class frm3dTools
                 End If
             Next
         Else
-            Dim coll As List(Of GalveRio.GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/archive/" + arArg(0) + "/source")
+            Dim coll As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/archive/" + arArg(0) + "/source")
             For Each blob In coll
                 ' Only the argument is lower-cased, so a blob name with upper-case letters never
                 ' matches.
@@ -416,7 +416,7 @@ Partial Public Class frm3dTools
     End Sub
 
 
-    Private Sub m_workerdownload_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_workerdownload_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workerdownload.RunWorkerCompleted
         pbar.Visible = False
         Dim LasPc As String
         Dim LstItem As ListViewItem
@@ -494,7 +494,7 @@ Partial Public Class frm3dTools
                 Continue For
             End If
             'delete files in pointclouds path
-            Dim coll As List(Of GalveRio.GoCloudBlob) = g_Blob.QueryBlobsPnts("pointclouds/" & project)
+            Dim coll As List(Of GoCloudBlob) = g_Blob.QueryBlobsPnts("pointclouds/" & project)
             ' There is no Try in this loop, so one failed delete ends the whole loop.
             For Each blob In coll
                 blob.Blob.Delete()

@@ -457,10 +457,10 @@ Partial Public Class frm3dTools
 
     End Sub
     Private Sub Button15_Click(sender As System.Object, e As System.EventArgs) Handles Button15.Click
-        Dim aList As List(Of NorvoTor.GalveRio.GoCloudBlob)
-        Dim aItem As GalveRio.GoCloudBlob
+        Dim aList As List(Of GoCloudBlob)
+        Dim aItem As GoCloudBlob
         Dim aFolder As String
-        Dim aItem2 As GalveRio.GoCloudBlob
+        Dim aItem2 As GoCloudBlob
         Dim bRet As Boolean
         Dim bFileFound As Boolean
         Dim sKey As String

@@ -76,13 +76,13 @@ Partial Public Class frm3dTools
             'update version
             Select Case argPackage.ToLower
                 Case "cloudcompare"
-                    SaveSetting("DalneRex GO", "AM Tools", "CloudCompareVersion", lastestVersion)
+                    SaveSetting("GeoSync GO", "AM Tools", "CloudCompareVersion", lastestVersion)
                 Case "gsviewer"
-                    SaveSetting("DalneRex GO", "AM Tools", "gsviewerversion", lastestVersion)
+                    SaveSetting("GeoSync GO", "AM Tools", "gsviewerVersion", lastestVersion)
                 Case "gscli"
-                    SaveSetting("DalneRex GO", "AM Tools", "gscliversion", lastestVersion)
+                    SaveSetting("GeoSync GO", "AM Tools", "gscliVersion", lastestVersion)
                 Case "server"
-                    SaveSetting("DalneRex GO", "AM Tools", "serverVersion", lastestVersion)
+                    SaveSetting("GeoSync GO", "AM Tools", "serverVersion", lastestVersion)
             End Select
 
         End If
@@ -227,7 +227,7 @@ Partial Public Class frm3dTools
         myFolderDialog.Dispose()
         myFolderDialog = Nothing
 
-        SaveSetting("DalneRex GO", "3DPub", "DataPath", txtLocalLASPath.Text)
+        SaveSetting("GeoSync GO", "3dPub", "DataPath", txtLocalLASPath.Text)
     End Sub
 
     Private Sub chkOverwrite_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkOverwrite.CheckedChanged

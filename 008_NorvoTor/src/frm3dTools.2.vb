@@ -7,6 +7,6 @@ Partial Class frm3dTools
     ''' that is still running no longer raises events into this form. Being Private, only this
     ''' class's partial files can assign it.
     ''' </summary>
-    Private WithEvents m_workerpotree As System.ComponentModel.BackgroundWorker
+    Private WithEvents m_workerpotree As New System.ComponentModel.BackgroundWorker
 
 End Class

@@ -85,7 +85,7 @@ Partial Public Class frm3dTools
             If CanImportPackage = True Then
 
 
-                Dim GoBlob As New NorvoTor.GalveRio.ValreRenBlobService
+                Dim GoBlob As New NorvoTor.GalveRio.GsGoBlobService
                 If GoBlob.ConnecttoAzure = True Then
                     GoBlob.QueryGoUser(m_PackageWebID, m_PackageGOUID)
 
@@ -109,7 +109,7 @@ Partial Public Class frm3dTools
                                 txtPackageName2.Text = terms(4)
                                 txtPackageFolder2.Text = terms(3)
 
-                                Dim blobs As List(Of NorvoTor.GalveRio.GoCloudBlob) = GoBlob.QueryBlobs3d("3dviewer/pointclouds/" & shareFolder & "/source")
+                                Dim blobs As List(Of GoCloudBlob) = GoBlob.QueryBlobs3d("3dviewer/pointclouds/" & shareFolder & "/source")
                                 Dim strList As String = ""
                                 For Each blob In blobs
                                     strList = strList & blob.Name & ","
@@ -133,7 +133,7 @@ Partial Public Class frm3dTools
     End Sub
 
 
-    Private Sub m_workerdownloadshare_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_workerdownloadshare_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_workerdownloadshare.DoWork
 
 
         Dim Args As String = e.Argument.ToString
@@ -164,12 +164,12 @@ Partial Public Class frm3dTools
 
         modGsGOAM.CreateFolder(tmpDownloadPath)
 
-        Dim GoBlob As New NorvoTor.GalveRio.ValreRenBlobService
+        Dim GoBlob As New NorvoTor.GalveRio.GsGoBlobService
         If GoBlob.ConnecttoAzure = True Then
             GoBlob.QueryGoUser(user(0), user(1))
             GoBlob.Create3dContainer()
 
-            Dim blobs As List(Of NorvoTor.GalveRio.GoCloudBlob) = GoBlob.QueryBlobs3d("3dviewer/pointclouds/" & term(0) & "/source")
+            Dim blobs As List(Of GoCloudBlob) = GoBlob.QueryBlobs3d("3dviewer/pointclouds/" & term(0) & "/source")
             For Each blob In blobs
                 If Not IsPathInside(tmpDownloadPath, tmpDownloadPath & "\" & blob.Name) OrElse Not IsPathInside(MapFolder, MapFolder & "\" & blob.Name) Then Continue For
 
@@ -214,7 +214,7 @@ Partial Public Class frm3dTools
     End Function
 
 
-    Private Sub m_workerdownloadshare_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_workerdownloadshare_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workerdownloadshare.RunWorkerCompleted
         pbar.Visible = False
 
         Dim Group As String = ""
@@ -453,7 +453,7 @@ Partial Public Class frm3dTools
         Browser.Dispose()
         Browser = Nothing
 
-        SaveSetting("DalneRex GO", "3DPub", "SourcePath", txtLocalSourcePth.Text)
+        SaveSetting("GeoSync GO", "3dPub", "SourcePath", txtLocalSourcePth.Text)
         g_LocalSourcePath = txtLocalSourcePth.Text
 
 

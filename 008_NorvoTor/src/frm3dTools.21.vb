@@ -241,7 +241,7 @@ Partial Public Class frm3dTools
 
     End Sub
 
-    Private Sub m_workerarchivejob_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_workerarchivejob_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_workerarchivejob.DoWork
 
         Dim argArg As Object = e.Argument
         ' The argument is either "folder|file1,file2,..." or a single file path with no "|". In
@@ -317,7 +317,7 @@ Partial Public Class frm3dTools
     End Sub
 
 
-    Private Sub m_workerarchivejob_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub m_workerarchivejob_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles m_workerarchivejob.ProgressChanged
         Try
             ' Setting a value outside the bar's Minimum–Maximum range throws. The exception is
             ' swallowed.
@@ -327,7 +327,7 @@ Partial Public Class frm3dTools
         End Try
     End Sub
 
-    Private Sub m_workerarchivejob_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_workerarchivejob_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workerarchivejob.RunWorkerCompleted
         For Each lvi As ListViewItem In lsvJobs.Items
             ' Only the row whose key matches the running job is marked completed, and the running
             ' flag is cleared there.
@@ -469,7 +469,7 @@ Partial Public Class frm3dTools
         m_frmStorage.Focus()
     End Sub
 
-    Private Sub m_frmStorage_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub m_frmStorage_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles m_frmStorage.FormClosed
         Try
             ' A disposed form cannot be shown again, so the reference is cleared for the next
             ' click to create a new one.
@@ -498,7 +498,7 @@ Partial Public Class frm3dTools
                 System.Diagnostics.Process.Start(startinf)
             End If
         Catch ex As Exception
-            AddValreRenErr("frmMap", "ListView2_MouseDoubleClick", ex.Message)
+            AddGsGOErr("frmMap", "ListView2_MouseDoubleClick", ex.Message)
         End Try
 
     End Sub
@@ -596,7 +596,7 @@ Partial Public Class frm3dTools
 
     End Sub
 
-    Private Sub m_Map_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub m_Map_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles m_Map.FormClosed
         Try
             If m_Map Is Nothing = False Then
                 m_Map.Dispose()
@@ -607,7 +607,7 @@ Partial Public Class frm3dTools
         End Try
     End Sub
 
-    Private Sub m_Map_MakeFolderActive(argFolder As String)
+    Private Sub m_Map_MakeFolderActive(argFolder As String) Handles m_Map.MakeFolderActive
         If treeGroup.Enabled = True Then
             ' Find matches node keys (Name), not display text, and searches all levels. Requests
             ' are ignored while the tree is disabled.

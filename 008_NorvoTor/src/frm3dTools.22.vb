@@ -27,7 +27,7 @@ Partial Public Class frm3dTools
 
         ' The path is persisted so the next session starts with it, and mirrored into
         ' g_NetSourcePath for use elsewhere.
-        SaveSetting("DalneRex GO", "3DPub", "NetSourcePath", txtNetSource.Text)
+        SaveSetting("GeoSync GO", "3dPub", "NetSourcePath", txtNetSource.Text)
         g_NetSourcePath = txtNetSource.Text
 
     End Sub

@@ -12,7 +12,6 @@ Imports System.Data.SqlClient
 Partial Public Class frm3dTools
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents m_workerPackageUpdates As System.ComponentModel.BackgroundWorker
     Private Sub butLSVJpgRefresh_Click(sender As Object, e As EventArgs) Handles butLSVJpgRefresh.Click
 
         Dim strGroup As String
@@ -534,7 +533,7 @@ Partial Public Class frm3dTools
     ''' remove the staged copy. Each package has its own Try, so one failure does not stop the
     ''' others.
     ''' </summary>
-    Private Sub m_workerPackageUpdates_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_workerPackageUpdates_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_workerPackageUpdates.DoWork
 
 
         Dim strFolder As String
@@ -610,7 +609,7 @@ Partial Public Class frm3dTools
     ''' <summary>
     ''' The worker is disposed and cleared here, so each instance runs only once.
     ''' </summary>
-    Private Sub m_workerPackageUpdates_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_workerPackageUpdates_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workerPackageUpdates.RunWorkerCompleted
 
         m_workerPackageUpdates.Dispose()
         m_workerPackageUpdates = Nothing

@@ -235,7 +235,7 @@ Partial Public Class frm3dTools
 
     End Sub
 
-    Private Sub m_worker3dpublishserverjob_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_worker3dpublishserverjob_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_worker3dpublishserverjob.DoWork
         Dim strList As List(Of String)
         Dim strDirList As List(Of String)
         Dim strItemList As List(Of GoCloudBlob)
@@ -353,7 +353,7 @@ Partial Public Class frm3dTools
 
     End Sub
 
-    Private Sub m_worker3dpublishserverjob_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub m_worker3dpublishserverjob_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles m_worker3dpublishserverjob.ProgressChanged
         Try
             ' A value outside the bar's range throws, and that exception is swallowed so the
             ' worker keeps running.
@@ -364,7 +364,7 @@ Partial Public Class frm3dTools
         End Try
 
     End Sub
-    Private Sub m_worker3dpublishserverjob_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_worker3dpublishserverjob_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_worker3dpublishserverjob.RunWorkerCompleted
         ' The job row is found by Name matching m_Job. Sub-items 1, 2 and 5 (status, folder, time)
         ' must exist.
         For Each item As ListViewItem In lsvJobs.Items()

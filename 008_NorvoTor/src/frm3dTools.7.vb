@@ -441,7 +441,7 @@ Partial Public Class frm3dTools
             End If
             Try
                 config3ddata.Tables(0).Rows(0)("latitude") = m_SelRow("latitude")
-                config3ddata.Tables(0).Rows(0)("longitude") = m_SelRow("longtitude")
+                config3ddata.Tables(0).Rows(0)("longitude") = m_SelRow("longitude")
             Catch ex As Exception
 
             End Try

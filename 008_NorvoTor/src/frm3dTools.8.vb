@@ -6,7 +6,6 @@ Imports Newtonsoft
 Partial Public Class frm3dTools
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents m_worker3dpulish As System.ComponentModel.BackgroundWorker
     Private WithEvents m_JobTimer As Timer
 
 
@@ -86,7 +85,7 @@ Partial Public Class frm3dTools
             ' were.
             Try
                 xmlDat.Tables(0).Rows(0).Item("latitude") = m_SelRow.Item("latitude")
-                xmlDat.Tables(0).Rows(0).Item("longitude") = m_SelRow.Item("longtitude")
+                xmlDat.Tables(0).Rows(0).Item("longitude") = m_SelRow.Item("longitude")
             Catch ex As Exception
 
             End Try

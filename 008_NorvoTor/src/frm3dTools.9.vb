@@ -165,7 +165,7 @@ Partial Public Class frm3dTools
     ''' Quick scan mode skips every count and download, but e.Result is still set so the completion
     ''' handler runs the count branch.
     ''' </summary>
-    Private Sub m_workertools_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_workertools_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_workertools.DoWork
         Dim a As String = e.Argument
         Select Case a.ToLower
             Case "countpoints"
@@ -187,7 +187,7 @@ Partial Public Class frm3dTools
             Case Else
         End Select
     End Sub
-    Private Sub m_workertools_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_workertools_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workertools.RunWorkerCompleted
         Me.Cursor = Cursors.Default
         ' The colorize and offsetcloud jobs leave e.Result empty, so they skip this block but
         ' still refresh the point totals below. In quick mode nothing is counted, so the previous
@@ -459,7 +459,7 @@ Partial Public Class frm3dTools
     ''' m_UploadFiles must be filled before this worker starts. The content type comes from the
     ''' extension.
     ''' </summary>
-    Private Sub m_workeruploads_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_workeruploads_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_workeruploads.DoWork
         Dim FileNameNoPath, fnnp As String
         For Each FileName As String In m_UploadFiles
             GetFileName(FileName, FileNameNoPath, fnnp)
@@ -482,7 +482,7 @@ Partial Public Class frm3dTools
             End If
         Next
     End Sub
-    Private Sub m_workeruploads_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_workeruploads_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workeruploads.RunWorkerCompleted
         butCloudUpload.Enabled = True
         butMediaDownload.Enabled = True
         Me.Cursor = Cursors.Default
@@ -503,7 +503,7 @@ Partial Public Class frm3dTools
     ''' in m_FolderName. Any third part sends the files to the 3dshare pub container instead of the
     ''' project's source folder.
     ''' </summary>
-    Private Sub m_workeruploadjob_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_workeruploadjob_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_workeruploadjob.DoWork
         Dim arg As String() = e.Argument.split("|")
         Dim fName As String = ""
         Dim fFolder As String = ""

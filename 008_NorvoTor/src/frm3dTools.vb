@@ -142,16 +142,14 @@ Partial Public Class frm3dTools
     Friend WithEvents pan360 As Panel
     Friend WithEvents Button25 As Button
 
-    Friend WithEvents m_workeruploads As System.ComponentModel.BackgroundWorker
     Friend WithEvents m_frmStorage As frmStorageReport
     Friend WithEvents m_Map As frmZMap
-    Friend WithEvents m_workerdeletelocal As System.ComponentModel.BackgroundWorker
     Friend WithEvents m_ZTools As GalbeVel.frmMain
     ''' <summary>
     ''' Handlers bind to this field by its exact name through Handles clauses, so renaming it means
     ''' renaming it in every Handles clause too.
     ''' </summary>
-    Friend WithEvents m_workerHearBeat As System.ComponentModel.BackgroundWorker
+    Friend WithEvents m_workerHearBeat As New System.ComponentModel.BackgroundWorker
     ''' <summary>
     ''' Array fields start as Nothing, not as empty arrays. Code reading them must handle Nothing
     ''' before taking Length or looping.

@@ -62,10 +62,10 @@ Public Class frmStorageReport
         Dim mSize As Double
         rCnt = 0
 
-        Dim blobs As List(Of GalveRio.GoCloudBlob) = g_Blob.QueryBlobs3d(qPath)
+        Dim blobs As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d(qPath)
         rCnt = blobs.Count
         mSize = 0
-        For Each cBlob As GalveRio.GoCloudBlob In blobs
+        For Each cBlob As GoCloudBlob In blobs
             Try
                 cBlob.Blob.FetchAttributes()
                 mSize += cBlob.Blob.Attributes.Properties.Length
@@ -188,8 +188,8 @@ Public Class frmStorageReport
                 nRow("active") = "NO"
 
                 Dim cDoNot As String = ""
-                Dim doNOtOpen As List(Of GalveRio.GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/archive/" & fldr & "/source")
-                For Each dnoBlob As GalveRio.GoCloudBlob In doNOtOpen
+                Dim doNOtOpen As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/archive/" & fldr & "/source")
+                For Each dnoBlob As GoCloudBlob In doNOtOpen
                     ' The name is matched without regard to case, and only the first matching
                     ' marker is read.
                     If dnoBlob.Name.ToLower = "do_not_open.gsgo" Then

@@ -74,7 +74,7 @@ Public Class frmLASVersion
                 Dim max As String = ""
                 s = s.Replace(vbLf, "")
                 Dim arr = s.Split(vbCr)
-                For Each str In arr
+                For Each str As String In arr
                     Dim arr2 = str.ToLower.Trim.Split(":")
 
                     ' Only the text before the first colon is the key, and the value stops at the
@@ -298,7 +298,7 @@ Public Class frmLASVersion
             ' deletes each .las once its .laz is written.
             If CheckBox1.Checked = True Then
                 Dim fst = System.IO.Directory.GetFiles(txtOut.Text)
-                For Each str In fst
+                For Each str As String In fst
                     If str.ToLower.EndsWith(".las") Then
                         'compress
                         process1.StartInfo.FileName = LAZIP
@@ -375,7 +375,7 @@ Public Class frmLASVersion
 
         If System.IO.File.Exists(argProj4def) = True Then
             Dim fst = System.IO.File.ReadAllLines(argProj4def)
-            For Each str In fst
+            For Each str As String In fst
                 If str.Trim <> "" Then
                     cboProj4.Items.Add(str)
                 End If

@@ -13,7 +13,7 @@ Partial Public Class frmMain
     Private WithEvents m_ImageTiles As frmTileCache
     Private WithEvents m_Deed As DeedRunner10.frmDeedRunner
     Private WithEvents m_WorkerDownload As System.ComponentModel.BackgroundWorker
-    Private WithEvents m_Login As DalnerexLoginForm1
+    Private WithEvents m_Login As GeosyncLoginForm1
     Private WithEvents m_Deploy As frmCloudManager
     Private WithEvents m_Videos As frmVideos
     Private WithEvents m_workerPackageUpdates As System.ComponentModel.BackgroundWorker

@@ -9,7 +9,7 @@ Public Class frmPlane
 
         Dim xmlDIR As String = g_rootProjects & "\" & g_Project & "\xml"
         Dim xArray As String() = IO.Directory.GetFiles(xmlDIR, "*.xml")
-        For Each print In xArray
+        For Each print As String In xArray
             GetFileName(print, tmpNM, tmpFold)
             ' A .qgis.xml file is converted only when its geometry type fits the current mode. The
             ' converted copy is written as .shp.gse.xml with its schema, and the source is

@@ -1,7 +1,7 @@
 ' ADODB stand-in (see ADODB.vbproj): Connection over a SQLite file. The connection string is the one an Access file
 ' is opened with ("Provider=...;Data Source=<file>;Jet OLEDB:Database Password=..."); the SQLite files of this build
-' carry no password, so the password is not used. Windows paths (c:\..., backslashes) are mapped to this machine's
-' file system the way MONO_IOMAP=all maps them for managed code, since libsqlite3 opens the file itself.
+' carry no password, so the password is not used. libsqlite3 opens the file itself, so its Windows path is mapped
+' here (see LocalPath).
 Imports System.IO
 Imports Mono.Data.Sqlite
 
@@ -72,13 +72,14 @@ Public Class Connection
         Return rs
     End Function
 
-    ''' <summary>c:\a\B.gse becomes /a/b.gse (each part matched without regard to case) where the OS uses "/".</summary>
+    ''' <summary>A Windows path with "/" for "\" where the OS uses "/", as MONO_IOMAP=all maps it for managed code (a
+    ''' drive such as "c:" stays, a folder of the working folder as for managed code); a name that is not there as
+    ''' written is matched without regard to case, as Windows finds it.</summary>
     Friend Shared Function LocalPath(ByVal p As String) As String
         If Path.DirectorySeparatorChar = "\"c OrElse p = "" Then Return p
         p = p.Replace("\"c, "/"c)
-        If p.Length >= 2 AndAlso p(1) = ":"c AndAlso Char.IsLetter(p(0)) Then p = p.Substring(2)
-        If IO.File.Exists(p) OrElse Not p.StartsWith("/") Then Return p
-        Dim cur As String = "/"
+        If IO.File.Exists(p) Then Return p
+        Dim cur As String = If(p.StartsWith("/"), "/", Environment.CurrentDirectory)
         For Each seg As String In p.Split(New Char() {"/"c}, StringSplitOptions.RemoveEmptyEntries)
             Dim nxt As String = Path.Combine(cur, seg)
             If Not IO.File.Exists(nxt) AndAlso Not Directory.Exists(nxt) AndAlso Directory.Exists(cur) Then

@@ -92,6 +92,13 @@ Public Class Recordset
         End Get
     End Property
 
+    ''' <summary>rs("name") is rs.Fields("name"), as in ADO.</summary>
+    Default Public ReadOnly Property Item(ByVal Index As Object) As Field
+        Get
+            Return m_Fields(Index)
+        End Get
+    End Property
+
     Public ReadOnly Property EOF As Boolean
         Get
             Return m_Pos >= m_Rows.Count
@@ -141,6 +148,20 @@ Public Class Recordset
         m_Rows.Add(row)
         m_Pos = m_Rows.Count - 1
         m_New = True
+        m_Changed.Clear()
+    End Sub
+
+    ''' <summary>Deletes the current row from its table; the recordset stays on it until it moves.</summary>
+    Public Sub Delete()
+        If m_Pos < 0 OrElse m_Pos >= m_Rows.Count Then Throw New InvalidOperationException("Either BOF or EOF is True, or the current record has been deleted.")
+        If m_Table = "" Then Throw New InvalidOperationException("The recordset is not updatable.")
+        If Not m_New Then
+            Using cmd As New SqliteCommand("DELETE FROM [" & m_Table & "] WHERE rowid = @r", m_Conn.Native)
+                cmd.Parameters.AddWithValue("@r", m_Rows(m_Pos)(m_RowIdCol))
+                cmd.ExecuteNonQuery()
+            End Using
+        End If
+        m_New = False
         m_Changed.Clear()
     End Sub
 

@@ -86,11 +86,10 @@ Partial Friend Class GsGoBlobService
 
     Private WithEvents m_WorkerDownload As BackgroundWorker
     ''' <summary>
-    ''' DoWork has no Handles clause, so it runs only if attached to the worker with AddHandler. It
-    ''' runs on the worker thread; any exception ends the loop, leaves later blobs undone and is
+    ''' Runs on the worker thread; any exception ends the loop, leaves later blobs undone and is
     ''' kept in m_LastErrorEx.
     ''' </summary>
-    Private Sub m_WorkerDownload_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_WorkerDownload_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_WorkerDownload.DoWork
         Try
 
             For Each BlobName As String In m_BlobNames
@@ -140,7 +139,7 @@ Partial Friend Class GsGoBlobService
     Private m_ProjectFolder As String = ""
     Private m_BlobName As String = ""
     Private m_BlobNames As List(Of String)
-    Private Sub m_WorkerUpload_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_WorkerUpload_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_WorkerUpload.DoWork
         Try
 
             Dim BlobName As String = ""

@@ -38,6 +38,19 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        '''<summary>The storage account of GalveRio.GsGoBlobService (blobs and tables); by default the development storage of this machine.</summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("UseDevelopmentStorage=true")>  _
+        Public Property StorageConnectionString() As String
+            Get
+                Return CType(Me("StorageConnectionString"),String)
+            End Get
+            Set
+                Me("StorageConnectionString") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

@@ -1,0 +1,74 @@
+Option Strict On
+Option Explicit On
+
+Namespace My
+
+    ''' <summary>
+    ''' The user settings of the standalone registration: customer id, registration code and date.
+    ''' </summary>
+    Partial Friend NotInheritable Class MySettings
+        Inherits Global.System.Configuration.ApplicationSettingsBase
+
+        Private Shared defaultInstance As MySettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New MySettings()), MySettings)
+
+        Public Shared ReadOnly Property [Default]() As MySettings
+            Get
+                Return defaultInstance
+            End Get
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property CustomerID() As String
+            Get
+                Return CType(Me("CustomerID"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("CustomerID") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property RegCode() As String
+            Get
+                Return CType(Me("RegCode"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("RegCode") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("2000-01-01")> _
+        Public Property RegDate() As Date
+            Get
+                Return CType(Me("RegDate"), Date)
+            End Get
+            Set(ByVal value As Date)
+                Me("RegDate") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("UseDevelopmentStorage=true")> _
+        Public Property StorageConnectionString() As String
+            Get
+                Return CType(Me("StorageConnectionString"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("StorageConnectionString") = value
+            End Set
+        End Property
+    End Class
+End Namespace
+
+Namespace My
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")> _
+        Friend ReadOnly Property Settings() As Global.GalbeVel.My.MySettings
+            Get
+                Return Global.GalbeVel.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace

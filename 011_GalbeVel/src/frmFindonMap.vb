@@ -1,0 +1,14 @@
+''' <summary>A position to find on the map: latitude (TextBox1) and longitude (TextBox2).</summary>
+Public Class frmFindonMap
+    Friend Cancel As Boolean = True
+
+    Private Sub butOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butOK.Click
+        Cancel = False
+        Me.Close()
+    End Sub
+
+    Private Sub butCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butCancel.Click
+        Cancel = True
+        Me.Close()
+    End Sub
+End Class

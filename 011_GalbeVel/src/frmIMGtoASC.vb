@@ -1,0 +1,68 @@
+''' <summary>Conversion Tools tool, hosted in frmMain through its Panel1.</summary>
+Public Class frmIMGtoASC
+
+    Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        txtFolder.Text = g_rootProjects & "\" & g_Project & "\z_tools\tile_downloads"
+        txtOut.Text = g_rootProjects & "\" & g_Project & "\z_tools\output_las\asc"
+        ListFiles()
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Dim frm As FolderBrowserDialog = New FolderBrowserDialog With {.SelectedPath = txtFolder.Text}
+        If frm.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
+            txtFolder.Text = frm.SelectedPath
+            ListFiles()
+        End If
+        frm.Dispose()
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        ListFiles()
+    End Sub
+
+    Private Sub ListFiles()
+        ListView1.Items.Clear()
+        If Not IO.Directory.Exists(txtFolder.Text) Then Exit Sub
+        Dim fname As String = ""
+        Dim path As String = ""
+        For Each file As String In IO.Directory.GetFiles(txtFolder.Text)
+            GetFileName(file, fname, path)
+            If fname.ToLower.EndsWith(".img") Or fname.ToLower.EndsWith(".tif") Or fname.ToLower.EndsWith(".tiff") Then ListView1.Items.Add(fname)
+        Next
+    End Sub
+
+    Private Sub RunStart()
+        butGetFeatures.Enabled = False
+        Cursor = Cursors.WaitCursor
+        labRunning.Text = "Running..."
+        labRunning.ForeColor = Color.Red
+        CreateFolder(txtOut.Text)
+        Application.DoEvents()
+    End Sub
+
+    Private Sub RunEnd()
+        butGetFeatures.Enabled = True
+        Cursor = Cursors.Default
+        labRunning.Text = "Waiting..."
+        labRunning.ForeColor = Color.Black
+    End Sub
+
+    ''' <summary>Each checked raster (IMG or GeoTIFF) becomes an ESRI ASCII grid &lt;output&gt;\&lt;name&gt;.asc (gdal_translate).</summary>
+    Private Sub butGetFeatures_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butGetFeatures.Click
+        RunStart()
+        For Each item As ListViewItem In ListView1.CheckedItems
+            Dim p As New Process
+            Try
+                p.StartInfo.FileName = g_PDALPath & "\gdal_translate.exe"
+                p.StartInfo.Arguments = "-of AAIGrid """ & txtFolder.Text & "\" & item.Text & """ """ & txtOut.Text & "\" & IO.Path.GetFileNameWithoutExtension(item.Text) & ".asc"""
+                p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+                p.Start()
+                p.WaitForExit()
+            Catch ex As Exception
+                labRunning.Text = ex.Message
+            End Try
+            p.Dispose()
+        Next
+        RunEnd()
+    End Sub
+End Class

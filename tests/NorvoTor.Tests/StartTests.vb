@@ -1,0 +1,25 @@
+Imports System.IO
+Imports Xunit
+
+' The start of the 3D publisher: the main form as My.Application makes it, behind its licence check.
+Public Class StartTests
+
+    <Fact>
+    Public Sub MainFormStartsWithTabsDisabledWithoutConfigFile()
+        ' No sign-in was ever made on this machine: there is no licence file.
+        Dim docs As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+        Assert.False(File.Exists(Path.Combine(docs, "GeoSync GO", "Manager", "_GoTools", "GoTools.cfg")))
+
+        Dim frm As NorvoTor.frm3dTools = NorvoTor.My.MyProject.Forms.frm3dTools
+        frm.Show()
+        Application.DoEvents()
+
+        Assert.True(frm.Visible)
+        Assert.StartsWith("DalneRex GO 3D Publisher", frm.Text)
+        Assert.False(frm.TabControl1.Enabled)
+        Assert.Equal("Not Activated", frm.labelActivated.Text)
+        Assert.False(NorvoTor.modGsGOAM.g_Connected)
+        frm.Close()
+    End Sub
+
+End Class
