@@ -6,7 +6,7 @@ cd "$(dirname "$0")"
 ROOT="$PWD"
 
 # 1. What a new machine lacks: Debian's Mono, Xvfb, SQLite and its ODBC driver; Azurite (the local storage server) from npm.
-APT_PKGS="mono-complete xvfb xauth libsqlite3-0 unixodbc libsqliteodbc libproj25 unzip"
+APT_PKGS="mono-complete xvfb xauth libsqlite3-0 unixodbc odbcinst libsqliteodbc libproj25 unzip"
 missing=""
 for p in $APT_PKGS; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
 if [ -n "$missing" ]; then
@@ -14,6 +14,7 @@ if [ -n "$missing" ]; then
   apt-get update -qq
   apt-get install -y -qq $missing >/dev/null
 fi
+bash stubs/ADODB/register-odbc.sh   # SQLite's ODBC driver under the Access driver's name the code uses
 command -v azurite-blob >/dev/null || npm install -g --silent azurite@3.37 >/dev/null
 
 # 2. Build everything the solution lists.

@@ -1,6 +1,7 @@
-' ADODB stand-in (see ADODB.vbproj): Recordset over the rows of one SQLite query, read at Open. A query on one table
-' (a bare table name or SELECT ... FROM table [WHERE/ORDER BY ...]) is updatable: AddNew / Fields(..).Value = / Update
-' write the row back to that table, keyed by SQLite's rowid; moving off a changed row saves it, as ADO does.
+' ADODB stand-in (see ADODB.vbproj): Recordset over the rows of one SQLite query, read at Open; rs("name") is
+' rs.Fields("name"). A query on one table (a bare table name or SELECT ... FROM table [WHERE/ORDER BY ...]) is updatable:
+' AddNew / Fields(..).Value = / Update / Delete write to that table, keyed by SQLite's rowid; moving off a changed row
+' saves it, as ADO does.
 Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
