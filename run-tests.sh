@@ -32,6 +32,7 @@ mapfile -t DLLS < <(ls tests/*/bin/Debug/net48/*.Tests.dll tests/*/bin/Debug/net
 if [ ${#DLLS[@]} -eq 0 ]; then echo "no test assemblies"; exit 1; fi
 export MONO_IOMAP=all LANG=C.UTF-8
 rc=0
+rm -f "$ROOT/tests/results.xml"
 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$RUNNER" "${DLLS[@]}" -noshadow -xml "$ROOT/tests/results.xml" || rc=$?
 python3 - "$ROOT/tests/results.xml" <<'PY' || true
 import sys, xml.etree.ElementTree as ET
