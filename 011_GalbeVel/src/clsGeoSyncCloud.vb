@@ -38,7 +38,8 @@ Public Class clsGeoSyncCloud
 
     Friend Function QueryGeoSyncUsers(ByVal argAccount As String) As List(Of User)
         Try
-            Return (From u In Context.CreateQuery(Of User)("users") Where u.PartitionKey = argAccount.ToLower Select u).ToList
+            Dim key As String = argAccount.ToLower
+            Return (From u In Context.CreateQuery(Of User)("users") Where u.PartitionKey = key Select u).ToList
         Catch ex As Exception
             Return New List(Of User)
         End Try
@@ -71,7 +72,8 @@ Public Class clsGeoSyncCloud
 
     Friend Function QueryGeoSyncPointclouds(ByVal argAccount As String) As List(Of PointCloud)
         Try
-            Return (From p In Context.CreateQuery(Of PointCloud)("pointclouds") Where p.PartitionKey = argAccount.ToLower Select p).ToList
+            Dim key As String = argAccount.ToLower
+            Return (From p In Context.CreateQuery(Of PointCloud)("pointclouds") Where p.PartitionKey = key Select p).ToList
         Catch ex As Exception
             Return New List(Of PointCloud)
         End Try
@@ -79,7 +81,9 @@ Public Class clsGeoSyncCloud
 
     Friend Function QueryGeoSyncPointcloud(ByVal argAccount As String, ByVal argName As String) As PointCloud
         Try
-            Return (From p In Context.CreateQuery(Of PointCloud)("pointclouds") Where p.PartitionKey = argAccount.ToLower And p.RowKey = argName.ToLower Select p).FirstOrDefault
+            Dim key As String = argAccount.ToLower
+            Dim row As String = argName.ToLower
+            Return (From p In Context.CreateQuery(Of PointCloud)("pointclouds") Where p.PartitionKey = key And p.RowKey = row Select p).FirstOrDefault
         Catch ex As Exception
             Return Nothing
         End Try

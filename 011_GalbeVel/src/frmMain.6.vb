@@ -415,9 +415,9 @@ Partial Public Class frmMain
 
     Private Sub butDeedRunner_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butDeedRunner.Click
         CreateFolder(g_rootProjects & "\" & g_Project & "\DeedRunner")
-        Dim deedForm As New DeedRunner10.frmDeedRunner
-        deedForm.StartApplication(g_rootProjects & "\" & g_Project & "\DeedRunner|" & txtOSGEO.Text)
-        deedForm.Show()
+        m_Deed = New DeedRunner10.frmDeedRunner
+        m_Deed.StartApplication(g_rootProjects & "\" & g_Project & "\DeedRunner|" & txtOSGEO.Text)
+        m_Deed.Show()
 
     End Sub
 

@@ -23,6 +23,7 @@ Partial Public Class frmMain
 
     ''' <summary>Opens the project folder browser on argFolder (the "Folder" links of the tools).</summary>
     Friend Sub LinkFolderClick(ByVal argFolder As String)
+        If Not IO.Directory.Exists(argFolder) Then Exit Sub
         Dim fm As New frmProjectFolders
         fm.FillDirs(argFolder)
         fm.ShowDialog()
@@ -62,11 +63,11 @@ Partial Public Class frmMain
         CreateFolder(CheckforSlash(g_rootData) + "_temp\packages")
 
         Dim webClient As New WebClient()
-        webClient.DownloadFile(g_DownloadRoot & m_tempFile2, m_tempPackage)
+        webClient.DownloadFile(My.Settings.PackageRoot & m_tempFile2, m_tempPackage)
         Dim lastestVersion As String = System.IO.File.ReadAllText(m_tempPackage).Trim
         If lastestVersion > m_checkver Then
             DeleteFile2(m_webPackage)
-            webClient.DownloadFile(g_DownloadRoot & m_web2File, m_webPackage)
+            webClient.DownloadFile(My.Settings.PackageRoot & m_web2File, m_webPackage)
             ExtractZipFile(m_webPackage, "", CheckforSlash(g_rootData) + "_temp\packages")
             Select Case argPackage.ToLower
                 Case "cloudcompare" : SaveSetting("GeoSync GO", "AM Tools", "CloudCompareVersion", lastestVersion)
@@ -81,10 +82,10 @@ Partial Public Class frmMain
     ''' <summary>Standalone installs: shows labelUpdateAvailable when the download site names a newer version.</summary>
     Private Sub GetUpdates()
         Try
-            Dim m_tempPackage As String = CheckforSlash(g_rootData) + "_temp\SetupZTools.msi.2.txt"
+            Dim m_tempPackage As String = CheckforSlash(g_rootData) + "_temp\SetupAM.msi.2.txt"
             CreateFolder(CheckforSlash(g_rootData) + "_temp")
             Dim webClient As New WebClient()
-            webClient.DownloadFile(g_DownloadRoot & "SetupZTools.msi.2.txt", m_tempPackage)
+            webClient.DownloadFile(My.Settings.PackageRoot & "SetupGsGOAM.msi.2.txt", m_tempPackage)
             webClient.Dispose()
             Dim webVersion As String = System.IO.File.ReadAllText(m_tempPackage).Split("|"c)(0).Replace("1.0.", "")
             Dim m_appversion As String = Application.ProductVersion.Replace("1.0.", "")

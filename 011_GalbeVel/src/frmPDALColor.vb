@@ -593,7 +593,7 @@ Public Class frmPDALColor
         labRunning.Text = "Waiting..."
         labRunning.ForeColor = Color.Black
     End Sub
-    Private Sub chkSingleRaster_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkSingleRaster_CheckedChanged(sender As Object, e As EventArgs) Handles chkSingleRaster.CheckedChanged
         cboRaster.Items.Clear()
         cboRaster.Enabled = chkSingleRaster.Checked
     End Sub

@@ -38,15 +38,24 @@ Partial Public Class frmPublisher
             tbl.Columns.Add(c)
         Next
         Dim row As DataRow = tbl.Rows.Add()
-        Dim defaults As String() = {argFolder, argFolder, argDesc, "gradient", "ft", "1000000", "60", "true", "1.4", "1.4",
+        Dim defaults As String() = {argFolder, argFolder, argDesc, "gradient", "ft", "1*1000*1000", "60", "true", "1.4", "1.4",
             "RGB", "ADAPTIVE", "1", "100", "SPECTRAL", argMinZ, argMaxZ, "1", "0", "0", "1", "0", "0", "0", "65000",
-            "feet", "", "", ""}
+            "ft", "", "", ""}
         For i As Integer = 0 To m_SettingColumns.Length - 1
             row(i) = defaults(i)
         Next
+        NewAnnotationTable(ds)
         Dim xmlFile As String = argXMLPath
         If Not xmlFile.ToLower.EndsWith(".publish.xml") Then xmlFile &= ".publish.xml"
         ds.WriteXml(xmlFile, XmlWriteMode.WriteSchema)
+    End Sub
+
+    ''' <summary>Adds the empty "annotations" table (one row per annotation of the page) to a publish XML dataset.</summary>
+    Private Shared Sub NewAnnotationTable(ByVal argDS As DataSet)
+        Dim anno As DataTable = argDS.Tables.Add("annotations")
+        For Each c As String In New String() {"title", "xyz", "description", "cameraposition", "cameratarget", "hyperlink"}
+            anno.Columns.Add(c)
+        Next
     End Sub
 
     ''' <summary>The publish settings control of a column, or Nothing.</summary>
@@ -89,7 +98,9 @@ Partial Public Class frmPublisher
         Dim ds As New DataSet
         ds.ReadXml(argXML, XmlReadMode.ReadSchema)
         Dim row As DataRow = ds.Tables(0).Rows(0)
-        cboPointCloud.Text = argFolder
+        cboPointCloud.Items.Clear()
+        cboPointCloud.Items.Add(argFolder)
+        cboPointCloud.SelectedIndex = 0
         For Each c As String In m_SettingColumns
             If Not DataTableColumnExists(ds.Tables(0), c) Then Continue For
             Dim ctl As Control = SettingControl(c)
@@ -104,10 +115,12 @@ Partial Public Class frmPublisher
                 ctl.Text = v
             End If
         Next
+        If ds.Tables("annotations") Is Nothing Then NewAnnotationTable(ds)
+        DataGridView1.DataSource = ds.Tables("annotations")
         FillPointCloudList()
     End Sub
 
-    ''' <summary>Writes the settings controls back into the publish XML argXML.</summary>
+    ''' <summary>Writes the settings controls and the annotation grid back into the publish XML argXML.</summary>
     Private Sub SaveHTMLSettings(ByVal argXML As String)
         If argXML = "" OrElse Not File.Exists(argXML) Then Exit Sub
         Dim ds As New DataSet
@@ -125,12 +138,19 @@ Partial Public Class frmPublisher
                 row(c) = ctl.Text
             End If
         Next
+        Dim anno As DataTable = TryCast(DataGridView1.DataSource, DataTable)
+        If anno IsNot Nothing Then
+            If ds.Tables("annotations") IsNot Nothing Then ds.Tables.Remove("annotations")
+            Dim copy As DataTable = anno.Copy
+            copy.TableName = "annotations"
+            ds.Tables.Add(copy)
+        End If
         ds.WriteXml(argXML, XmlWriteMode.WriteSchema)
     End Sub
 
     ''' <summary>
     ''' Publish: the point cloud of the chosen publish XML (3dviewer\&lt;pointcloud&gt;) is written as a potree
-    ''' cloud into server\pointclouds\&lt;pointcloud&gt; by the potree converter (potree\PotreeConverter.exe),
+    ''' cloud into server\pointclouds\&lt;pointcloud&gt; by the potree converter (potree\PotreeConverter.exe, -o server -p &lt;pointcloud&gt;),
     ''' then the settings are saved and the local page is built.
     ''' </summary>
     Private Sub butGetFeatures_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butGetFeatures.Click
@@ -138,7 +158,7 @@ Partial Public Class frmPublisher
         Dim l_Path As String = ""
         Dim l_File As String = ""
         GetFileName(g_rootProjects, l_Path, l_File)
-        Dim outFolder As String = l_File & "server\pointclouds\" & m_Folder
+        Dim outFolder As String = l_File & "server"
         Dim srcFolder As String = txtFolder.Text & "\" & m_Folder
         labRunning.Text = "Running..."
         labRunning.ForeColor = Color.Red
@@ -147,7 +167,7 @@ Partial Public Class frmPublisher
             CreateFolder(outFolder)
             Dim p As New Process
             p.StartInfo.FileName = Application.StartupPath & "\potree\PotreeConverter.exe"
-            p.StartInfo.Arguments = """" & srcFolder & """ -o """ & outFolder & """"
+            p.StartInfo.Arguments = """" & srcFolder & """ -o """ & outFolder & """ -p " & m_Folder
             p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             p.Start()
             p.WaitForExit()
@@ -171,7 +191,12 @@ Partial Public Class frmPublisher
         Next
     End Sub
 
-    Private Sub cboInFile_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboInFile.SelectedIndexChanged
+    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+        g_Form.LinkFolderClick(txtFolder.Text)
+    End Sub
 
+    ''' <summary>Mono raises no TextChanged when the selection of a drop-down list changes: the selection loads the file the same way.</summary>
+    Private Sub cboInFile_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboInFile.SelectedIndexChanged
+        cboInFile_TextChanged(sender, e)
     End Sub
 End Class

@@ -40,8 +40,6 @@ Module modFeaturestoPointCloud
     Friend Const g_MapImagery As String = "https://services.arcgisonline.com/arcgis/rest/services/World_Imagery/MapServer"
     Friend Const g_MapKyBaseMap As String = "https://kygisserver.ky.gov/arcgis/rest/services/WGS84WM_Services/Ky_Imagery_Phase3_3IN_WGS84WM/MapServer"
     Friend Const g_MapTnImagery As String = "https://tnmap.tn.gov/arcgis/rest/services/BASEMAPS/IMAGERY_WEB_MERCATOR/MapServer"
-    ''' <summary>Where the index files and packages are downloaded from.</summary>
-    Friend g_DownloadRoot As String = "http://downloads.example/$root/"
 
     Friend g_Form As frmMain
     Friend g_rootProjects As String = ""
@@ -1091,7 +1089,7 @@ out1:
         Dim tmpFile As String = folder & "\" & argName & ".tmp"
         Dim webClient As New WebClient()
         Try
-            webClient.DownloadFile(g_DownloadRoot & argName, tmpFile)
+            webClient.DownloadFile(My.Settings.DownloadRoot & argName, tmpFile)
             File.Copy(tmpFile, folder & "\" & argName, True)
         Finally
             webClient.Dispose()

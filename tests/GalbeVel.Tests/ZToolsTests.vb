@@ -13,6 +13,11 @@ Public Class ZToolsTests
 
     Private m_Host As Form
 
+    Public Sub New()
+        ' Layer coordinates and CSV numbers are written with the current culture.
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If m_Host IsNot Nothing Then m_Host.Dispose()
         Try
@@ -34,7 +39,7 @@ Public Class ZToolsTests
             Assert.DoesNotContain("Exception", err)
         End Using
         ' The gate ends the program before the data folders are made.
-        Assert.False(Directory.Exists(Path.Combine(m_Root, "Documents", "GeoSync Go")))
+        Assert.Empty(Directory.GetDirectories(m_Root, "GeoSync Go", SearchOption.AllDirectories))
     End Sub
 
     ''' <summary>frmMain with what Load sets behind the gate, and the project "Site1" holding one layer.</summary>
@@ -132,6 +137,93 @@ Public Class ZToolsTests
             Dim text As String = File.ReadAllText(csv)
             Assert.Contains("Oak St", text)
             Assert.Contains("LINESTRING (-84.4 38.1, -84.3 38.2)", text.ToUpper)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub TXTtoGIS_MakesALayerFromATextFileOfPoints()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            ' ogr2ogr is called from the OSGeo4W64 bin folder the main window names: there it is Debian's,
+            ' given the Windows paths with "/".
+            Dim bin As String = Path.Combine(m_Root, "OSGeo4W64", "bin")
+            Directory.CreateDirectory(bin)
+            File.WriteAllText(Path.Combine(bin, "ogr2ogr.exe"), "#!/bin/sh" & vbLf &
+                "for a in ""$@""; do set -- ""$@"" ""$(printf '%s' ""$a"" | tr '\\' '/')""; shift; done" & vbLf & "exec ogr2ogr ""$@""" & vbLf)
+            Process.Start("chmod", "+x """ & Path.Combine(bin, "ogr2ogr.exe") & """").WaitForExit()
+            Dim text As String = Path.Combine(m_Root, "Projects", "Site1", "text")
+            Directory.CreateDirectory(text)
+            File.WriteAllText(Path.Combine(text, "shots.txt"), "x y z" & vbLf & "-84.50 38.00 250.5" & vbLf & "-84.40 38.10 251.0" & vbLf & "-84.30 38.20 252.5" & vbLf)
+            LoadToolTree(frm)
+            frm.TreeView1.SelectedNode = frm.TreeView1.Nodes("txt_to_gis...")
+            Dim tool As Panel = CType(frm.pantool.Controls(0), Panel)
+            tool.Controls.Find("cboProj4", True)(0).Text = "Geographic(4326) | +proj=longlat +datum=WGS84 +no_defs"
+            tool.Controls.Find("ListView1", True).OfType(Of ListView).First.Items(0).Checked = True
+            tool.Controls.Find("butGetFeatures", True).OfType(Of Button).First.PerformClick()
+            Dim layer As String = Path.Combine(m_Root, "Projects", "Site1", "xml", "shots.shp.gse.xml")
+            Assert.True(File.Exists(layer))
+            Dim ds As New DataSet
+            ds.ReadXml(layer, XmlReadMode.ReadSchema)
+            Assert.Equal(3, ds.Tables(0).Rows.Count)
+            Assert.Equal("point", ds.Tables(1).Rows(0)("geometrytype").ToString.ToLower)
+        End Using
+    End Sub
+    ''' <summary>Sign-in against the local storage server (Azurite): the test puts the user row there itself.</summary>
+    <Fact>
+    Public Sub SignIn_NeedsAnEnabledUserWithThatPassword()
+        Dim account As String = "acct" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim acct = Microsoft.WindowsAzure.CloudStorageAccount.Parse("UseDevelopmentStorage=true")
+        Dim tc = acct.CreateCloudTableClient
+        tc.CreateTableIfNotExist("users")
+        Dim ctx = tc.GetDataServiceContext
+        For Each u In {New With {.Name = "ann", .Enabled = True}, New With {.Name = "bob", .Enabled = False}}
+            Dim row As New GalbeVel.User(account, u.Name)
+            row.PasswordSalt = "s1"
+            row.PasswordHash = GalbeVel.GeosyncLoginForm1.HashPassword("s1", "pw")
+            row.Enabled = u.Enabled
+            ctx.AddObject("users", row)
+        Next
+        ctx.SaveChangesWithRetries()
+
+        Using login As New GalbeVel.GeosyncLoginForm1
+            login.Show()
+            login.txtAccount.Text = account
+            login.txtUser.Text = "ann"
+            login.txtPassword.Text = "wrong"
+            login.butSignIn.PerformClick()
+            Assert.Null(login.SignedInUser)
+            login.txtUser.Text = "bob"
+            login.txtPassword.Text = "pw"
+            login.butSignIn.PerformClick()
+            Assert.Null(login.SignedInUser)
+            login.txtUser.Text = "ann"
+            login.butSignIn.PerformClick()
+            Assert.Equal("ann", login.SignedInUser.RowKey)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub Publisher_SavesSettingsAndBuildsTheLocalPage()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            LoadToolTree(frm)
+            frm.TreeView1.SelectedNode = frm.TreeView1.Nodes("standard_publisher...")
+            Dim pub As GalbeVel.frmPublisher = CType(GetType(GalbeVel.frmMain).GetProperty("m_frmPublisher", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), GalbeVel.frmPublisher)
+            Dim viewer As String = Path.Combine(m_Root, "Projects", "Site1", "3dviewer")
+            ' The settings file an import writes for the point cloud folder "site".
+            GetType(GalbeVel.frmPublisher).GetMethod("Create3dXML", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pub, New Object() {"site", viewer & "\site", "100", "200", "Test cloud"})
+            ' Opening the list fills it from the 3dviewer folder; choosing the file loads its settings.
+            GetType(GalbeVel.frmPublisher).GetMethod("cboInFile_DropDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pub, New Object() {pub.cboInFile, EventArgs.Empty})
+            pub.cboInFile.SelectedItem = "site.publish.xml"
+            Assert.Equal("Test cloud", pub.txtDocDesc.Text)
+            pub.NumericUpDown1.Value = 55
+            pub.butSave.PerformClick()
+            Dim ds As New DataSet
+            ds.ReadXml(Path.Combine(viewer, "site.publish.xml"), XmlReadMode.ReadSchema)
+            Assert.Equal("55", ds.Tables(0).Rows(0)("fov").ToString)
+
+            ' Publish: no potree converter here, so only the page is built from the saved settings.
+            pub.butGetFeatures.PerformClick()
+            Dim page As String = File.ReadAllText(Path.Combine(m_Root, "server", "site-local.html"))
+            Assert.Contains("viewer.setFOV(55);", page)
+            Assert.Contains("pointclouds/site/cloud.js", page)
+            Assert.DoesNotContain("<FOV>", page)
         End Using
     End Sub
 End Class

@@ -56,6 +56,26 @@ Namespace My
                 Me("StorageConnectionString") = value
             End Set
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("http://downloads.example/$root/")> _
+        Public Property DownloadRoot() As String
+            Get
+                Return CType(Me("DownloadRoot"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("DownloadRoot") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("http://storage.example/$root/")> _
+        Public Property PackageRoot() As String
+            Get
+                Return CType(Me("PackageRoot"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("PackageRoot") = value
+            End Set
+        End Property
     End Class
 End Namespace
 
