@@ -173,7 +173,7 @@ Module Module1
                 _authDate = CType(tokens(3), Date)
                 retMonth = Month(_authDate)
                 retYear = Year(_authDate)
-                retDay = Day(_authDate)
+                retDay = DateAndTime.Day(_authDate)
                 If Date.Compare(DateTime.Now, CDate(retMonth & "/" & retDay & "/" & retYear)) < 0 Then
                     g_IsLicensed = True
                     AddtoLog("Successful Authorization")

@@ -277,7 +277,7 @@ Public Class frmGeoSearch
 
     End Sub
 
-    Private Sub m_Map_AfterDraw(ByVal Display As ESRI.ArcGIS.Display.IDisplay, ByVal phase As ESRI.ArcGIS.Carto.esriViewDrawPhase)
+    Private Sub m_Map_AfterDraw(ByVal Display As ESRI.ArcGIS.Display.IDisplay, ByVal phase As ESRI.ArcGIS.Carto.esriViewDrawPhase) Handles m_Map.AfterDraw
         Try
             ' The marker is drawn only in the foreground phase, on top of the map layers.
             If phase = esriViewDrawPhase.esriViewForeground Then

@@ -21,6 +21,8 @@ Module modXGConstant
     '3.0.8
     Public gvarIM2flag As Boolean
     Public gvarGoldDate As Date
+    Public gvarGold As Boolean = False
+    Public gvarGeoSearch As Boolean = False
     Public gvarPublisherDate As Date
     Public gvarTrial As Boolean
     Public g_XGSettings As IxtaVik.Shared5.clsXGSettings
@@ -39,6 +41,23 @@ Module modXGConstant
     Public g_MXDFile As String = ""
 
     Public g_XGRegister10 As New IxtaVik.Shared5.clsRegister10
+
+    ''' <summary>
+    ''' Root folder of the GeoSearch files, as clsXGGs last found it.
+    ''' </summary>
+    Public g_Rootpath As String = ""
+
+    ''' <summary>
+    ''' Opens a help page (an address) in the browser; an empty topic opens nothing.
+    ''' </summary>
+    Public Sub ShowHelpTopic(ByVal argTopic As String)
+        If argTopic = "" Then Exit Sub
+        Try
+            Process.Start(argTopic)
+        Catch ex As Exception
+            MsgBox("Cannot open help: " & argTopic, MsgBoxStyle.Information, "GeoSync XG")
+        End Try
+    End Sub
 
 #Region "GeoSearch"
 
