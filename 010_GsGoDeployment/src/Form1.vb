@@ -117,13 +117,14 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Splits at the last backslash. For "C:\a\b.txt" it gives name "b.txt" and path "C:\a\",
-    ''' keeping the trailing backslash. With no backslash, both ByRef values are left unchanged.
+    ''' Splits at the last backslash (or slash, which Mono puts between a folder and the names it lists).
+    ''' For "C:\a\b.txt" it gives name "b.txt" and path "C:\a\", keeping the trailing backslash. With
+    ''' no backslash, both ByRef values are left unchanged.
     ''' </summary>
     Friend Sub GetFileName(ByVal fName As String, ByRef ReturnName As String, ByRef ReturnPath As String)
         Try
             For n As Integer = Len(fName) To 1 Step -1
-                If Mid(fName, n, 1) = "\" Then
+                If Mid(fName, n, 1) = "\" Or Mid(fName, n, 1) = "/" Then
                     ReturnName = Mid(fName, n + 1)
                     ReturnPath = fName.Substring(0, n)
                     Exit For

@@ -1,0 +1,95 @@
+Imports Xunit
+
+''' <summary>Job 1: the main window signs in against the user table and saves and deploys a deployment template.</summary>
+Public Class Form1Tests
+
+    Private Shared ReadOnly m_Root As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync Go"
+
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        Storage.LowerCaseFolders()
+    End Sub
+
+    <Fact>
+    Public Sub SignIn_RefusesWrongPassword_AcceptsRightOne_RemembersWebID()
+        Dim usr() As String = Storage.AddUser("right-pw")
+        Using f As New Form1
+            f.Show()
+            f.txtWebID.Text = usr(0)
+            f.txtPwd.Text = "wrong-pw"
+            Storage.CloseOtherWindowsSoon(f)
+            f.butConnect.PerformClick()
+            Assert.False(f.TabControl1.Enabled)
+            Assert.Equal("", f.txtGoUID.Text)
+
+            f.txtPwd.Text = "right-pw"
+            f.butConnect.PerformClick()
+            Assert.True(f.TabControl1.Enabled)
+            Assert.Equal(usr(1), f.txtGoUID.Text)
+            f.Close()
+        End Using
+        ' The WebID (never the password) is remembered for the next start.
+        Using f As New Form1
+            f.Show()
+            Assert.Equal(usr(0), f.txtWebID.Text)
+            Assert.Equal("", f.txtPwd.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveAndDeploy_UploadsTemplateListAndFiles()
+        Dim usr() As String = Storage.AddUser("pw")
+        Dim sData As String = "/tmp/gsgo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Directory.CreateDirectory(sData & "/folder1")
+        File.WriteAllText(sData & "/a.txt", "file row")
+        File.WriteAllText(sData & "/folder1/b.txt", "folder row")
+        Dim sName As String = "t" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim sTemplate As String = m_Root & "\Deployments\" & sName & ".deploy.xml"
+        WriteTemplate(sTemplate, sData)
+        Try
+            Using f As New Form1
+                f.Show()
+                f.txtWebID.Text = usr(0)
+                f.txtPwd.Text = "pw"
+                f.butConnect.PerformClick()
+                f.ComboBox1.SelectedItem = sName & ".deploy.xml"
+                Assert.Equal(2, f.ListView1.Items.Count)
+                Assert.Equal(Color.LightGreen, f.ListView1.Items(0).BackColor)
+
+                f.Button2.PerformClick()
+
+                Dim blobs As List(Of String) = Storage.BlobNames(usr(1))
+                Assert.Contains("templates/" & sName & ".deploy.xml", blobs)
+                Assert.Contains("list/deploylist.txt", blobs)
+                Assert.Contains("muid-file/a.txt", blobs)
+                Assert.Contains("muid-folder/b.txt", blobs)
+                ' The save wrote the folder row's file list as a table named after its muid_g.
+                Dim ds As New DataSet
+                ds.ReadXml(sTemplate, XmlReadMode.ReadSchema)
+                Assert.Equal("b.txt", ds.Tables("muid-folder").Rows(0)(0))
+            End Using
+        Finally
+            File.Delete(sTemplate)
+        End Try
+    End Sub
+
+    ''' <summary>A template as the main window writes it: table deploy (one file row, one folder row) and settings.</summary>
+    Private Shared Sub WriteTemplate(ByVal argPath As String, ByVal argData As String)
+        Dim ds As New DataSet
+        Dim dt As DataTable = ds.Tables.Add("deploy")
+        dt.Columns.Add("type", GetType(String))
+        dt.Columns.Add("name", GetType(String))
+        dt.Columns.Add("date", GetType(DateTime))
+        dt.Columns.Add("size", GetType(Double))
+        dt.Columns.Add("path", GetType(String))
+        dt.Columns.Add("muid_g", GetType(String))
+        dt.Rows.Add("File", "a.txt", Date.Now, 0, argData & "/a.txt", "muid-file")
+        dt.Rows.Add("Folder", "folder1", Date.Now, 0, argData & "/folder1", "muid-folder")
+        Dim st As DataTable = ds.Tables.Add("settings")
+        st.Columns.Add("version", GetType(String))
+        st.Columns.Add("relative", GetType(String))
+        st.Rows.Add(Guid.NewGuid.ToString, "")
+        ds.WriteXml(argPath, XmlWriteMode.WriteSchema)
+    End Sub
+
+End Class

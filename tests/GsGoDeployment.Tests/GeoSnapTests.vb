@@ -1,0 +1,91 @@
+Imports Microsoft.WindowsAzure.StorageClient
+Imports Xunit
+
+''' <summary>Job 4: the snaps window ("geosnap") lists a project's posts and lines, edits a line, exports them and deletes a post.</summary>
+Public Class GeoSnapTests
+
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        Storage.ForgetRememberedUser()
+    End Sub
+
+    <Fact>
+    Public Sub SignIn_ListsSnaps_EditsLine_ExportsCsv_DeletesPost()
+        Dim usr() As String = Storage.AddUser("pw")
+        Dim sPrj As String = "p" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Storage.AddProject(usr(1), sPrj, "Roads")
+        Dim post As New GoPostEntity(sPrj, "msg-point")
+        post.Subject = "Pothole"
+        post.Latitude = 38.5
+        post.Longitude = -84.5
+        post.MessageDate = New Date(2024, 5, 1)
+        Storage.AddRow("goposts", post)
+        Dim line As New GoLineEntity(sPrj, "msg-line")
+        line.Subject = "Crack"
+        line.Geometry = "-84.5 38.5,-84.4 38.6"
+        line.MessageDate = New Date(2024, 5, 2)
+        Storage.AddRow("golines", line)
+        Dim sOut As String = "/tmp/gsgo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Directory.CreateDirectory(sOut)
+
+        Dim ctx As TableServiceContext
+        Using f As New frmGeoSnap
+            f.Show()
+            f.txtWebID.Text = usr(0)
+            f.txtPwd.Text = "pw"
+            f.butConnect.PerformClick()
+            Dim dt As DataTable = CType(f.DataGridView2.DataSource, DataTable)
+            Assert.Equal({"msg-point|point|Pothole", "msg-line|line|Crack"}, dt.Rows.Cast(Of DataRow).Select(Function(r) r("muid_g") & "|" & r("snaptype") & "|" & r("subject")))
+
+            f.ExportCSV(sOut, "snaps", dt, False)
+            Dim csv() As String = File.ReadAllLines(sOut & "/snaps.csv")
+            Assert.Equal(3, csv.Length)
+            Assert.StartsWith("SnapDate,SnapType,HasMedia,Sender,Subject", csv(0))
+            Assert.DoesNotContain("Geometry", csv(0))
+
+            Dim lineRow As DataGridViewRow = f.DataGridView2.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("muid_g").Value = "msg-line")
+            f.DataGridView2.CurrentCell = lineRow.Cells("muid_g")
+            Storage.AnswerDialogsSoon(f, "Save")
+            f.butEdit.PerformClick()
+            ctx = Storage.Account.CreateCloudTableClient.GetDataServiceContext
+            Dim saved As GoLineEntity = (From l In ctx.CreateQuery(Of GoLineEntity)("golines") Where l.PartitionKey = sPrj Select l).First
+            Assert.Equal("xg-" & My.Computer.Name.ToLower, saved.SenderID)
+            Assert.Equal("-84.5 38.5,-84.4 38.6", saved.Geometry)
+
+            Dim pointRow As DataGridViewRow = f.DataGridView2.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("muid_g").Value = "msg-point")
+            f.DataGridView2.CurrentCell = pointRow.Cells("muid_g")
+            f.butDeleteMedia.PerformClick()
+            Assert.Equal(1, CType(f.DataGridView2.DataSource, DataTable).Rows.Count)
+        End Using
+        ctx = Storage.Account.CreateCloudTableClient.GetDataServiceContext
+        Assert.Empty((From p In ctx.CreateQuery(Of GoPostEntity)("goposts") Where p.PartitionKey = sPrj Select p).ToList)
+    End Sub
+
+    <Fact>
+    Public Sub SyncMdb_CopiesTheListedSnapsIntoTheProjectMdb()
+        Dim usr() As String = Storage.AddUser("pw")
+        Dim sPrj As String = "p" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Storage.AddProject(usr(1), sPrj, "Roads")
+        Storage.AddRow("goposts", New GoPostEntity(sPrj, "msg-a") With {.Subject = "A"})
+        Storage.AddRow("goposts", New GoPostEntity(sPrj, "msg-b") With {.Subject = "B"})
+        ' The blank snap database ships beside the program (GeoSnap\geosnap.mdb.blank); the window copies it from there.
+        Dim sMdb As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/GeoSnap/GeoSnap-" & sPrj & "-Roads.mdb"
+        Directory.CreateDirectory(Path.GetDirectoryName(sMdb))
+        File.Copy(Path.GetDirectoryName(GetType(Storage).Assembly.Location) & "/GeoSnap/geosnap.mdb.blank", sMdb)
+        Using f As New frmGeoSnap
+            f.Show()
+            f.txtWebID.Text = usr(0)
+            f.txtPwd.Text = "pw"
+            f.butConnect.PerformClick()
+            Storage.AnswerDialogsSoon(f, "OK")
+            f.butSyncMdb.PerformClick()
+        End Using
+        Using cn As New Odbc.OdbcConnection("DRIVER={Microsoft Access Driver (*.mdb)};DBQ=" & sMdb & ";")
+            Dim da As New Odbc.OdbcDataAdapter("select muid_g, subject from geosnap order by muid_g", cn)
+            Dim dt As New DataTable
+            da.Fill(dt)
+            Assert.Equal({"msg-a|A", "msg-b|B"}, dt.Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & r(1)))
+        End Using
+    End Sub
+
+End Class

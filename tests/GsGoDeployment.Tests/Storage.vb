@@ -1,0 +1,96 @@
+Imports Microsoft.WindowsAzure
+Imports Microsoft.WindowsAzure.StorageClient
+
+' The windows share the registry values, the storage server and the UI thread: one test at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>What the tests put into and read from the local storage server (Azurite, development storage).</summary>
+Friend Module Storage
+
+    Friend ReadOnly Account As CloudStorageAccount = CloudStorageAccount.DevelopmentStorageAccount
+
+    ''' <summary>Puts a new account row (WebID, GoUID, password) into the user table; returns its WebID and GoUID.</summary>
+    Friend Function AddUser(ByVal argPassword As String, Optional ByVal argStorage As Double = 1000000000.0, Optional ByVal argUsed As Double = 0) As String()
+        Dim sWebID As String = "web" & Guid.NewGuid.ToString("N").Substring(0, 10)
+        Dim sGoUID As String = "go" & Guid.NewGuid.ToString("N").Substring(0, 10)
+        Dim client As CloudTableClient = Account.CreateCloudTableClient
+        client.CreateTableIfNotExist("gocontainers")
+        Dim ctx As TableServiceContext = client.GetDataServiceContext
+        Dim usr As New GoContainerEntity(sWebID, sGoUID)
+        usr.Password = argPassword
+        usr.Description = "Test account"
+        usr.Storage = argStorage
+        usr.UsedStorage = argUsed
+        ctx.AddObject("gocontainers", usr)
+        ctx.SaveChangesWithRetries()
+        Return New String() {sWebID, sGoUID}
+    End Function
+
+    Friend Function AddRow(ByVal argTable As String, ByVal argRow As TableServiceEntity) As Boolean
+        Dim client As CloudTableClient = Account.CreateCloudTableClient
+        client.CreateTableIfNotExist(argTable)
+        Dim ctx As TableServiceContext = client.GetDataServiceContext
+        ctx.AddObject(argTable, argRow)
+        ctx.SaveChangesWithRetries()
+        Return True
+    End Function
+
+    ''' <summary>Forgets the account a window remembers (the windows sign in with it when they open).</summary>
+    Friend Sub ForgetRememberedUser()
+        SaveSetting("GalveRioPublish", "Startup", "BeldaTiaUser", "")
+        SaveSetting("GalveRioPublish", "Startup", "BeldaTia2", "")
+    End Sub
+
+    ''' <summary>
+    ''' Some jobs open lower-cased paths (a case-blind Windows disk finds them): on this case-sensitive disk, gives
+    ''' the folders MyDocuments\GeoSync Go\{Deployments,GsGo} their lower-case names too (symbolic links).
+    ''' </summary>
+    Friend Sub LowerCaseFolders()
+        Dim sRoot As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go"
+        Directory.CreateDirectory(sRoot & "/Deployments")
+        Directory.CreateDirectory(sRoot & "/GsGo")
+        For Each sLink As String In {sRoot, sRoot & "/Deployments", sRoot & "/GsGo"}
+            Dim sLower As String = Path.GetDirectoryName(sLink) & "/" & Path.GetFileName(sLink).ToLower
+            If Not Directory.Exists(sLower) Then Process.Start("ln", "-s """ & Path.GetFileName(sLink) & """ """ & sLower & """").WaitForExit()
+        Next
+    End Sub
+
+    ''' <summary>Puts a project row (partition = the account's GoUID) into the project table.</summary>
+    Friend Sub AddProject(ByVal argGoUID As String, ByVal argProjectID As String, ByVal argDescription As String)
+        Dim prj As New GoProjectEntity(argGoUID, argProjectID)
+        prj.GoProjectID = argProjectID
+        prj.Description = argDescription
+        AddRow("goprojects", prj)
+    End Sub
+
+    ''' <summary>Full names of the blobs of container argContainer.</summary>
+    Friend Function BlobNames(ByVal argContainer As String) As List(Of String)
+        Dim opts As New BlobRequestOptions With {.UseFlatBlobListing = True}
+        Return Account.CreateCloudBlobClient.GetContainerReference(argContainer).ListBlobs(opts).OfType(Of CloudBlob).Select(Function(b) b.Name).ToList
+    End Function
+
+    ''' <summary>
+    ''' Answers, one after another, the dialogs a job shows (modal windows other than argKeep): the n-th one gets a
+    ''' click on its button named argButtons(n), or is closed when it has none.
+    ''' </summary>
+    Friend Sub AnswerDialogsSoon(ByVal argKeep As Form, ByVal ParamArray argButtons() As String)
+        Dim n As Integer = 0
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                   If f Is argKeep OrElse Not f.Modal Then Continue For
+                                   Dim b As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "") = argButtons(n))
+                                   If b IsNot Nothing Then b.PerformClick() Else f.Close()
+                                   n += 1
+                                   If n = argButtons.Length Then t.Stop()
+                                   Exit For
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Friend Sub CloseOtherWindowsSoon(ByVal argKeep As Form)
+        AnswerDialogsSoon(argKeep, "OK")
+    End Sub
+
+End Module
