@@ -33,7 +33,10 @@ if [ ${#DLLS[@]} -eq 0 ]; then echo "no test assemblies"; exit 1; fi
 export MONO_IOMAP=all LANG=C.UTF-8
 rc=0
 rm -f "$ROOT/tests/results.xml"
-xvfb-run -a -s "-screen 0 1280x1024x24" mono "$RUNNER" "${DLLS[@]}" -noshadow -xml "$ROOT/tests/results.xml" || rc=$?
+# a fresh HOME: the tests' documents folders and Mono's registry start empty and leave the user's alone
+TEST_HOME="$(mktemp -d)"
+HOME="$TEST_HOME" timeout 45m xvfb-run -a -s "-screen 0 1280x1024x24" mono "$RUNNER" "${DLLS[@]}" -noshadow -xml "$ROOT/tests/results.xml" || rc=$?
+rm -rf "$TEST_HOME"
 python3 - "$ROOT/tests/results.xml" <<'PY' || true
 import sys, xml.etree.ElementTree as ET
 try:
