@@ -6,7 +6,7 @@ cd "$(dirname "$0")"
 ROOT="$PWD"
 
 # 1. What a new machine lacks: Debian's Mono, Xvfb, SQLite and its ODBC driver; Azurite (the local storage server) from npm.
-APT_PKGS="mono-complete xvfb xauth libsqlite3-0 unixodbc unixodbc-dev odbcinst libsqliteodbc gcc libproj25 unzip gdal-bin"
+APT_PKGS="mono-complete xvfb xauth libsqlite3-0 unixodbc unixodbc-dev odbcinst libsqliteodbc gcc libproj25 unzip gdal-bin python3"
 missing=""
 for p in $APT_PKGS; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
 if [ -n "$missing" ]; then

@@ -37,8 +37,8 @@ Partial Public Class frm3dTools
                 m_checkver = m_serverVersion
         End Select
 
-        downLoadwebGO3DUrl = "http://storage.example/$root/" & m_tempFile2
-        downloadwebPackageUrl = "http://storage.example/$root/" & m_web2File
+        downLoadwebGO3DUrl = My.Settings.UpdatesBaseUrl & m_tempFile2
+        downloadwebPackageUrl = My.Settings.UpdatesBaseUrl & m_web2File
 
         m_tempPackage = CheckforSlash(g_RootData) + "_temp\" + m_tempFile2
         m_webPackage = CheckforSlash(g_RootData) + "_temp\" + m_web2File.Replace(".zip.2", ".zip")
@@ -146,8 +146,8 @@ Partial Public Class frm3dTools
             Dim m_tempPackage As String
             Dim m_tempSetup As String
 
-            downLoadwebGO3DUrl = "http://storage.example/$root/" & "SetupGsGOAM.msi.2.txt"
-            downloadwebPackageUrl = "http://storage.example/$root/" + "SetupGsGOAM.msi.2"
+            downLoadwebGO3DUrl = My.Settings.UpdatesBaseUrl & "SetupGsGOAM.msi.2.txt"
+            downloadwebPackageUrl = My.Settings.UpdatesBaseUrl + "SetupGsGOAM.msi.2"
 
             m_tempPackage = CheckforSlash(g_RootData) + "_temp\SetupAM.msi.2.txt"
             m_tempSetup = CheckforSlash(g_RootData) + "_temp\SetupAM.msi"

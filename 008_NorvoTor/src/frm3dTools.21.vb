@@ -480,7 +480,7 @@ Partial Public Class frm3dTools
         End Try
     End Sub
 
-    Private Sub frm3dTools_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub frm3dTools_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
 
     End Sub
 
@@ -567,7 +567,7 @@ Partial Public Class frm3dTools
     End Sub
 
 
-    Private Sub frm3dTools_LostFocus(sender As Object, e As EventArgs)
+    Private Sub frm3dTools_LostFocus(sender As Object, e As EventArgs) Handles Me.LostFocus
     End Sub
 
 

@@ -72,24 +72,30 @@ Partial Public Class frm3dTools
         Return sVol
     End Function
 
-    ''' <summary>Makes the local working folder of a cloud folder and fills it with the folder's xml files from the cloud.</summary>
+    ''' <summary>
+    ''' Makes the local working folder of a cloud folder and fills its xml folder (<folder>\3dviewer\xml\<folder>, as
+    ''' m_XMLFolder) with the folder's xml files from the cloud.
+    ''' </summary>
     Private Sub AddLocalFolder(ByVal argFolder As String)
-        Dim sFolder As String = m_LocalPath & "\" & argFolder
+        Dim sFolder As String = m_LocalPath & "\" & argFolder & "\3dviewer\xml\" & argFolder
         CreateFolder(sFolder)
         For Each xmlName As String In New String() {"3d_data.xml", "3d_settings.xml", "3d_annotations.xml"}
             g_Blob.Download3DTo("3dviewer/xml/" & argFolder, xmlName, sFolder, "")
         Next
     End Sub
 
-    ''' <summary>Builds the catalogue m_Data from the local working folders (each folder's 3d_data.xml).</summary>
+    ''' <summary>Builds the catalogue m_Data from the local working folders (each folder's 3dviewer\xml\<folder>\3d_data.xml).</summary>
     Private Sub RefreshLocal()
         If Not Directory.Exists(m_LocalPath) Then Exit Sub
         m_Data = Nothing
+        Dim sName, sParent As String
         For Each sFolder As String In Directory.GetDirectories(m_LocalPath)
-            If Not File.Exists(sFolder & "\3d_data.xml") Then Continue For
+            GetFileName(sFolder, sName, sParent)
+            Dim sXML As String = sFolder & "\3dviewer\xml\" & sName & "\3d_data.xml"
+            If Not File.Exists(sXML) Then Continue For
             Try
                 Dim ds As New DataSet
-                ds.ReadXml(sFolder & "\3d_data.xml", XmlReadMode.ReadSchema)
+                ds.ReadXml(sXML, XmlReadMode.ReadSchema)
                 If ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then Addto3dData(ds)
             Catch ex As Exception
                 AddGsGOErr("frm3dTools", "RefreshLocal", ex.Message)
@@ -121,7 +127,8 @@ Partial Public Class frm3dTools
 
     ''' <summary>
     ''' Adds a new 3D folder: frmAdd3dFolder in add mode (named after a dropped LAS file), then the folder's working
-    ''' directory with a new 3d_data.xml, settings and annotations, and its catalogue row.
+    ''' directory with a new 3d_data.xml, its catalogue row and its node in the folder tree; a dropped point cloud is
+    ''' then published into it.
     ''' </summary>
     Private Sub AddNewFolder()
         Dim mFrm As New frmAdd3dFolder
@@ -131,7 +138,7 @@ Partial Public Class frm3dTools
         mFrm.ShowDialog()
         If mFrm.Cancel Then Exit Sub
         m_FolderName = mFrm.txtFolder.Text
-        Dim sFolder As String = m_LocalPath & "\" & m_FolderName
+        Dim sFolder As String = m_LocalPath & "\" & m_FolderName & "\3dviewer\xml\" & m_FolderName
         Create3d_DataXML(sFolder, mFrm.txtName.Text)
         Dim ds As New DataSet
         ds.ReadXml(sFolder & "\3d_data.xml", XmlReadMode.ReadSchema)
@@ -146,13 +153,21 @@ Partial Public Class frm3dTools
         End With
         ds.WriteXml(sFolder & "\3d_data.xml", XmlWriteMode.WriteSchema)
         Addto3dData(ds)
-        FillTreeGroup()
+        treeGroup.Nodes.Clear()
+        If cboView.SelectedIndex = 0 Then
+            FillTreeGroupList()
+        Else
+            FillTreeGroup()
+        End If
+        ' a dropped point cloud is published into the new folder
+        If m_IsDragDropLas And m_DragDropLASFile <> "" Then Publish_Button(m_DragDropLASFile)
         m_IsDragDropLas = False
     End Sub
 
     ''' <summary>
-    ''' Converts a LAS/LAZ file or a "points" folder (argPath) to a potree point cloud in the local web server's
-    ''' pointclouds folder (m_workerpotree), then queues the "Publish Server" job that uploads it.
+    ''' Converts a LAS/LAZ file or a "points" folder (argPath) to a potree point cloud in the account's local web
+    ''' server folder (m_LocalWebServerPath\pointclouds, m_workerpotree), then queues the "Publish Server" job that
+    ''' uploads it.
     ''' </summary>
     Private Sub Publish_Button(ByVal argPath As String)
         If m_workerpotree.IsBusy Then Exit Sub
@@ -164,7 +179,7 @@ Partial Public Class frm3dTools
     End Sub
 
     Private Sub m_workerpotree_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_workerpotree.DoWork
-        Dim sOut As String = txtLocalWebPath.Text & "\pointclouds"
+        Dim sOut As String = m_LocalWebServerPath & "\pointclouds"
         CreateFolder(sOut)
         Dim sArgs As String = """" & m_LASFile & """ -o """ & sOut & """ -p " & e.Argument
         If m_Proj4 <> "" Then sArgs &= " --projection """ & m_Proj4 & """"
@@ -187,7 +202,7 @@ Partial Public Class frm3dTools
         Dim lvi As ListViewItem = lsvJobs.Items.Add("Publish Server")
         lvi.SubItems.Add("Waiting...")
         lvi.SubItems.Add(e.Result.ToString)
-        lvi.SubItems.Add(m_SelRow("name"))
+        lvi.SubItems.Add(GetRowbyFolder(e.Result.ToString)("name"))
         lvi.SubItems.Add("")
         lvi.SubItems.Add("")
         lvi.SubItems.Add(m_Overwrite.ToString)
@@ -197,6 +212,45 @@ Partial Public Class frm3dTools
             m_JobTimer.Interval = 5000
             m_JobTimer.Start()
         End If
+    End Sub
+
+    ''' <summary>The Publish tab's "Publish": the chosen LAS file (or folder, with "List Folders") of the data folder.</summary>
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        If cboLasFiles.Text = "" Then Exit Sub
+        Publish_Button(txtLocalLASPath.Text & "\" & cboLasFiles.Text)
+    End Sub
+
+    Private Sub ListView1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView1.SelectedIndexChanged
+
+    End Sub
+
+    Private Sub cboLasFiles_DropDown(sender As Object, e As EventArgs) Handles cboLasFiles.DropDown
+        'get las files, or the folders of las files with "List Folders"
+        cboLasFiles.Items.Clear()
+        Dim nlocid, pid As String
+        If chkFolder.Checked Then
+            For Each nFolder In Directory.GetDirectories(txtLocalLASPath.Text)
+                GetFileName(nFolder, nlocid, pid)
+                cboLasFiles.Items.Add(nlocid)
+            Next
+            Exit Sub
+        End If
+        For Each nfile In Directory.GetFiles(txtLocalLASPath.Text)
+            If nfile.ToLower.EndsWith(".las") Or nfile.ToLower.EndsWith(".laz") Or nfile.ToLower.EndsWith(".ply") Then
+                GetFileName(nfile, nlocid, pid)
+                cboLasFiles.Items.Add(nlocid)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>LAS Info: the header of the chosen file (lasinfo) line by line.</summary>
+    Private Sub cboLasFiles_TextChanged(sender As Object, e As EventArgs) Handles cboLasFiles.TextChanged
+        ListBox1.Items.Clear()
+        Dim sLAS As String = txtLocalLASPath.Text & "\" & cboLasFiles.Text
+        If Not File.Exists(sLAS) Then Exit Sub
+        For Each l_line As String In ReadLASHeader(sLAS).Replace(vbLf, "").Split(vbCr)
+            If l_line.Trim <> "" Then ListBox1.Items.Add(l_line.Trim)
+        Next
     End Sub
 
 End Class

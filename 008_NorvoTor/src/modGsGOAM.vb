@@ -1291,7 +1291,7 @@ Module modGsGOAM
 
             For i = Len(fName) To 1 Step -1
 
-                If Mid(fName, i, 1) = "\" Then
+                If Mid(fName, i, 1) = "\" OrElse Mid(fName, i, 1) = "/" Then
 
                     ReturnName = Mid(fName, i + 1)
 

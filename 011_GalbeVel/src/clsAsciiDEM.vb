@@ -8,7 +8,7 @@ Public Class clsAsciiDEM
     Friend dx As Double
     Friend dy As Double
     Friend dSize As Double
-    Friend nSize As Integer
+    Friend nSize As Double
     Friend nCols As Integer
     Friend nRows As Integer
     Friend NoData As Double = -9999
@@ -31,7 +31,7 @@ Public Class clsAsciiDEM
                     Case "yllcorner" : lly = v
                     Case "xllcenter" : llx = v : isCenter = True
                     Case "yllcenter" : lly = v : isCenter = True
-                    Case "cellsize" : dSize = v : dx = v : dy = v : nSize = 1
+                    Case "cellsize" : dSize = v : dx = v : dy = v : nSize = v
                     Case "dx" : dx = v
                     Case "dy" : dy = v
                     Case "nodata_value" : NoData = v

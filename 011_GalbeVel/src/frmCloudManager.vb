@@ -81,7 +81,8 @@ Public Class frmCloudManager
     End Sub
 
     Private Sub cboWorkspace_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboWorkspace.SelectedIndexChanged
-
+        ' Mono raises no TextChanged when a list pick changes the text.
+        cboWorkspace_TextChanged(sender, e)
     End Sub
 
     Private Sub cboWorkspace_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboWorkspace.TextChanged
@@ -112,7 +113,8 @@ Public Class frmCloudManager
     End Sub
 
     Private Sub cboProject_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboProject.SelectedIndexChanged
-
+        ' Mono raises no TextChanged when a list pick changes the text.
+        cboProject_TextChanged(sender, e)
     End Sub
 
     Private Sub cboProject_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboProject.TextChanged
@@ -157,7 +159,7 @@ Public Class frmCloudManager
             ' "pointclouds/pc1/r/0".
             Dim shortdir As String = dirname.ToLower.Replace(argFolder.ToLower, "")
 
-            shortdir = shortdir.TrimStart("\")
+            shortdir = shortdir.TrimStart("\"c, "/"c)
 
             d = IO.Directory.GetFiles(dirname)
             For Each filename As String In d
@@ -212,7 +214,10 @@ Public Class frmCloudManager
     End Sub
 
     Private Sub frmCloudManager_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-
+        ' One root per local project (Name: its folder); AfterSelect lists its 3dviewer publish files.
+        For Each folder As String In IO.Directory.GetDirectories(g_rootProjects)
+            TreeView1.Nodes.Add(folder, IO.Path.GetFileName(folder))
+        Next
     End Sub
 
     Private Sub tlRefreshPointClouds_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tlRefreshPointClouds.Click

@@ -153,7 +153,7 @@ Friend Class frmDiagnostics
         'Download and Install Data from Server
         Dim strDownloadURL As String
 
-        strDownloadURL = "http://storage.example/$root/grids.zip"
+        strDownloadURL = My.Settings.PackageRoot & "grids.zip"
 
 
 
@@ -208,7 +208,7 @@ Friend Class frmDiagnostics
         'Download and Install Data from Server
         Dim strDownloadURL As String
 
-        strDownloadURL = "http://storage.example/$root/grids.zip"
+        strDownloadURL = My.Settings.PackageRoot & "grids.zip"
 
 
 

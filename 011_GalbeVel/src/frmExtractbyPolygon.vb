@@ -45,7 +45,7 @@ Public Class frmExtractbyPolygon
         Dim datStart As DateTime = DateTime.Now
         Dim strStart As String = datStart.ToString
 
-        Dim dirO As String = txtOut.Text
+        Dim dirO As String = g_rootProjects & "\" & txtOut.Text
 
         Dim strtype2 As String = ""
         CreateFolder(dirO)
@@ -486,7 +486,7 @@ Public Class frmExtractbyPolygon
         Dim datStart As DateTime = DateTime.Now
         Dim strStart As String = datStart.ToString
 
-        Dim dirO As String = txtOut.Text
+        Dim dirO As String = g_rootProjects & "\" & txtOut.Text
         Dim strtype As String = ""
         Dim strtype2 As String
         Dim strFolder As String
@@ -1233,7 +1233,7 @@ Public Class frmExtractbyPolygon
         Dim datStart As DateTime = DateTime.Now
         Dim strStart As String = datStart.ToString
 
-        Dim dirO As String = txtOut.Text
+        Dim dirO As String = g_rootProjects & "\" & txtOut.Text
         Dim strtype As String = ""
         Dim strtype2 As String
         CreateFolder(dirO)

@@ -306,7 +306,8 @@ Public Class frmHotspotTool
     End Sub
 
     Private Sub cboInFile_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboInFile.SelectedIndexChanged
-
+        ' Mono raises no TextChanged when the pick of a drop-down list changes: the pick loads the image the same way.
+        cboInFile_TextChanged(sender, e)
     End Sub
 
     Private Sub tlStripViewImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tlStripViewImage.Click

@@ -188,7 +188,7 @@ Partial Public Class frmMain
         Dim myStringWebResource As String
 
         Try
-            myStringWebResource = "http://downloads.example/$root/OSGeo4W64.zip"
+            myStringWebResource = My.Settings.DownloadRoot & "OSGeo4W64.zip"
 
             folderPath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
             folderPath = txtOSGEO.Text
@@ -287,7 +287,7 @@ Partial Public Class frmMain
         Dim myStringWebResource As String
 
         Try
-            myStringWebResource = "http://downloads.example/$root/LojicTile.shp.gse.xml"
+            myStringWebResource = My.Settings.DownloadRoot & "LojicTile.shp.gse.xml"
 
             folderPath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
             folderPath = txtLocalPath.Text + "\grids"
@@ -321,10 +321,10 @@ Partial Public Class frmMain
         Dim webClient As WebClient
         Dim myStringWebResource As String
 
-        myStringWebResource = "http://downloads.example/$root/KYAPED_Dems.shp.gse.xml"
-        Dim myStringWebResource2 As String = "http://downloads.example/$root/KYAPED_6IN_Aerial.shp.gse.xml"
-        Dim myStringWebResource2a As String = "http://downloads.example/$root/KYAPED_1FT_Aerial.shp.gse.xml"
-        Dim myStringWebResource2b As String = "http://downloads.example/$root/Kentucky_10K_NAIP.shp.gse.xml"
+        myStringWebResource = My.Settings.DownloadRoot & "KYAPED_Dems.shp.gse.xml"
+        Dim myStringWebResource2 As String = My.Settings.DownloadRoot & "KYAPED_6IN_Aerial.shp.gse.xml"
+        Dim myStringWebResource2a As String = My.Settings.DownloadRoot & "KYAPED_1FT_Aerial.shp.gse.xml"
+        Dim myStringWebResource2b As String = My.Settings.DownloadRoot & "Kentucky_10K_NAIP.shp.gse.xml"
 
         Try
             folderPath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)

@@ -165,4 +165,9 @@ Partial Public Class frmMain
         f.ShowDialog()
         f.Dispose()
     End Sub
+
+    ''' <summary>Mono raises no TextChanged when a project is picked from the list: the pick reads the project the same way.</summary>
+    Private Sub cboProject_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboProject.SelectedIndexChanged
+        cboProject_TextChanged(sender, e)
+    End Sub
 End Class

@@ -239,7 +239,7 @@ Public Class frmPDALColor
                             ' Index 0 is the national server. Any other entry is inserted as a
                             ' folder path into the state service address.
                             If cboState.SelectedIndex = 0 Then
-                                sURL = "https://services.nationalmap.gov/arcgis/rest/services/USGSNAIPImagery/ImageServer/exportImage?"
+                                sURL = My.Settings.USGSServicesRoot & "USGSNAIPImagery/ImageServer/exportImage?"
                             End If
                             ' A user entry has the form "label|address". Without a "|" the address
                             ' is empty and the download fails into the empty Catch below.

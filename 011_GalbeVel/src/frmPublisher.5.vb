@@ -58,6 +58,14 @@ Partial Public Class frmPublisher
         Next
     End Sub
 
+    ''' <summary>The "metadata" table of a publish XML (Metadata tab; read by the cloud manager and the USB deploy): column, control.</summary>
+    Private Function MetadataControls() As Dictionary(Of String, Control)
+        Return New Dictionary(Of String, Control) From {{"count", txtPoints}, {"metadate", metaDateTime}, {"metasource", cboSource},
+            {"metadescription", txtDescription}, {"metaprojection", txtProjection}, {"metalatitude", txtLatitude},
+            {"metalongitude", txtLongitude}, {"metavert", txtVert}, {"metahor", txtHor}, {"metadetails", txtDetails},
+            {"metamethod", cboMetaMethod}, {"metaby", cboMetaBy}}
+    End Function
+
     ''' <summary>The publish settings control of a column, or Nothing.</summary>
     Private Function SettingControl(ByVal argColumn As String) As Control
         Select Case argColumn
@@ -115,6 +123,11 @@ Partial Public Class frmPublisher
                 ctl.Text = v
             End If
         Next
+        If ds.Tables("metadata") IsNot Nothing AndAlso ds.Tables("metadata").Rows.Count > 0 Then
+            For Each kv In MetadataControls()
+                If DataTableColumnExists(ds.Tables("metadata"), kv.Key) Then kv.Value.Text = ds.Tables("metadata").Rows(0)(kv.Key).ToString
+            Next
+        End If
         If ds.Tables("annotations") Is Nothing Then NewAnnotationTable(ds)
         DataGridView1.DataSource = ds.Tables("annotations")
         FillPointCloudList()
@@ -145,12 +158,20 @@ Partial Public Class frmPublisher
             copy.TableName = "annotations"
             ds.Tables.Add(copy)
         End If
+        If ds.Tables("metadata") IsNot Nothing Then ds.Tables.Remove("metadata")
+        Dim meta As DataTable = ds.Tables.Add("metadata")
+        Dim metaRow As DataRow = meta.NewRow
+        For Each kv In MetadataControls()
+            meta.Columns.Add(kv.Key)
+            metaRow(kv.Key) = kv.Value.Text
+        Next
+        meta.Rows.Add(metaRow)
         ds.WriteXml(argXML, XmlWriteMode.WriteSchema)
     End Sub
 
     ''' <summary>
     ''' Publish: the point cloud of the chosen publish XML (3dviewer\&lt;pointcloud&gt;) is written as a potree
-    ''' cloud into server\pointclouds\&lt;pointcloud&gt; by the potree converter (potree\PotreeConverter.exe, -o server -p &lt;pointcloud&gt;),
+    ''' cloud into server\pointclouds\&lt;pointcloud&gt; by the potree converter (potree\PotreeConverter.exe, -o server\pointclouds -p &lt;pointcloud&gt;),
     ''' then the settings are saved and the local page is built.
     ''' </summary>
     Private Sub butGetFeatures_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butGetFeatures.Click
@@ -158,7 +179,7 @@ Partial Public Class frmPublisher
         Dim l_Path As String = ""
         Dim l_File As String = ""
         GetFileName(g_rootProjects, l_Path, l_File)
-        Dim outFolder As String = l_File & "server"
+        Dim outFolder As String = l_File & "server\pointclouds"
         Dim srcFolder As String = txtFolder.Text & "\" & m_Folder
         labRunning.Text = "Running..."
         labRunning.ForeColor = Color.Red

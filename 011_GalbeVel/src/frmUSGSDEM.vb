@@ -284,8 +284,8 @@ Public Class frmUSGSDEM
         Dim sRestIn2 As String
         Dim sIOF As String
 
-        sSource1 = "https://elevation.nationalmap.gov/arcgis/rest/services/3DEPElevation/ImageServer/exportImage?"
-        sSource2 = "https://services.nationalmap.gov/arcgis/rest/services/USGSNAIPImagery/ImageServer/exportImage?"
+        sSource1 = My.Settings.USGSElevationRoot & "3DEPElevation/ImageServer/exportImage?"
+        sSource2 = My.Settings.USGSServicesRoot & "USGSNAIPImagery/ImageServer/exportImage?"
 
         sIOF = "f=image&bbox=<XMIN>,<YMIN>,<XMAX>,<YMAX>&imageSR=<OUTPRJ>&bboxSR=4326&size=<WIDTH>,<HEIGHT>&format=tiff"
 
@@ -663,7 +663,7 @@ Public Class frmUSGSDEM
         Dim response As HttpWebResponse = Nothing
         ' The first query asks only for the IDs of rasters intersecting the extent. Each ID is
         ' then queried for its fields.
-        sSource = "https://elevation.nationalmap.gov/arcgis/rest/services/3DEPElevation/ImageServer/query?where=&objectIds=&time=&geometry=+<ENV>&geometryType=esriGeometryEnvelope&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=*&returnGeometry=false&outSR=&returnIdsOnly=true&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
+        sSource = My.Settings.USGSElevationRoot & "3DEPElevation/ImageServer/query?where=&objectIds=&time=&geometry=+<ENV>&geometryType=esriGeometryEnvelope&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=*&returnGeometry=false&outSR=&returnIdsOnly=true&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
         sSource = sSource.Replace("<ENV>", sExtent)
 
         request = CType(WebRequest.Create(sSource), HttpWebRequest)
@@ -682,7 +682,7 @@ Public Class frmUSGSDEM
 
         For Each s As String In cOID
 
-            sSource = "https://elevation.nationalmap.gov/arcgis/rest/services/3DEPElevation/ImageServer/query?where=&objectIds=<OID>&time=&geometry=+<ENV>&geometryType=esriGeometryEnvelope&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=name,productname,url,centerx,centery,resolution_x,acquisitiondate,metadata&returnGeometry=false&outSR=&returnIdsOnly=false&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
+            sSource = My.Settings.USGSElevationRoot & "3DEPElevation/ImageServer/query?where=&objectIds=<OID>&time=&geometry=+<ENV>&geometryType=esriGeometryEnvelope&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=name,productname,url,centerx,centery,resolution_x,acquisitiondate,metadata&returnGeometry=false&outSR=&returnIdsOnly=false&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
 
             sSource = sSource.Replace("<ENV>", sExtent)
             sSource = sSource.Replace("<OID>", s)

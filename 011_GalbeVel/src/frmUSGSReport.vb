@@ -51,7 +51,7 @@ Friend Class frmUSGSReport
 
 
         Dim url As String
-        url = "https://index.nationalmap.gov/arcgis/rest/services/3DEPElevationIndex/MapServer/8/query?where=&objectIds=&time=&geometry=+<ENV>&geometryType=esriGeometryPoint&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=*&returnGeometry=false&outSR=&returnIdsOnly=true&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
+        url = My.Settings.USGSIndexRoot & "3DEPElevationIndex/MapServer/8/query?where=&objectIds=&time=&geometry=+<ENV>&geometryType=esriGeometryPoint&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=*&returnGeometry=false&outSR=&returnIdsOnly=true&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
         ' Point geometry is given as "long,lat" in inSR 4326, longitude first. The text boxes are
         ' inserted as typed, without parsing.
         url = url.Replace("<ENV>", argLong & "," & argLat)
@@ -77,7 +77,7 @@ Friend Class frmUSGSReport
 
         For Each objectID In objectIDs
 
-            url = "https://index.nationalmap.gov/arcgis/rest/services/3DEPElevationIndex/MapServer/8/query?where=&objectIds=<OID>&time=&geometry=+<ENV>&geometryType=esriGeometryPoint&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=project_id,refsys,quality,state,e_date&returnGeometry=false&outSR=&returnIdsOnly=false&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
+            url = My.Settings.USGSIndexRoot & "3DEPElevationIndex/MapServer/8/query?where=&objectIds=<OID>&time=&geometry=+<ENV>&geometryType=esriGeometryPoint&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=project_id,refsys,quality,state,e_date&returnGeometry=false&outSR=&returnIdsOnly=false&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
             url = url.Replace("<ENV>", argLong & "," & argLat)
             ' Splitting on ',' leaves the spaces and line breaks of the indented pjson around each
             ' id.
@@ -170,7 +170,7 @@ Friend Class frmUSGSReport
         m_env = ""
 
         Dim url As String
-        url = "https://elevation.nationalmap.gov/arcgis/rest/services/3DEPElevation/ImageServer/query?where=&objectIds=&time=&geometry=+<ENV>&geometryType=esriGeometryPoint&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=*&returnGeometry=false&outSR=&returnIdsOnly=true&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
+        url = My.Settings.USGSElevationRoot & "3DEPElevation/ImageServer/query?where=&objectIds=&time=&geometry=+<ENV>&geometryType=esriGeometryPoint&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=*&returnGeometry=false&outSR=&returnIdsOnly=true&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
         url = url.Replace("<ENV>", argLong & "," & argLat)
 
         ' Create the web request  
@@ -190,7 +190,7 @@ Friend Class frmUSGSReport
         objectIDs = objectIDs(0).Split(",")
 
         For Each objectID In objectIDs
-            url = "https://elevation.nationalmap.gov/arcgis/rest/services/3DEPElevation/ImageServer/query?where=&objectIds=<OID>&time=&geometry=+<ENV>&geometryType=esriGeometryPoint&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=name,productname,url,centerx,centery,resolution_x,acquisitiondate,metadata&returnGeometry=false&outSR=&returnIdsOnly=false&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
+            url = My.Settings.USGSElevationRoot & "3DEPElevation/ImageServer/query?where=&objectIds=<OID>&time=&geometry=+<ENV>&geometryType=esriGeometryPoint&inSR=4326&spatialRel=esriSpatialRelIntersects&relationParam=&outFields=name,productname,url,centerx,centery,resolution_x,acquisitiondate,metadata&returnGeometry=false&outSR=&returnIdsOnly=false&returnCountOnly=false&pixelSize=&orderByFields=&groupByFieldsForStatistics=&outStatistics=&returnDistinctValues=false&multidimensionalDefinition=&returnTrueCurves=false&maxAllowableOffset=&geometryPrecision=&f=pjson"
 
             url = url.Replace("<ENV>", argLong & "," & argLat)
             url = url.Replace("<OID>", objectID)

@@ -548,7 +548,7 @@ out1:
 
         Try
             response = Nothing
-            tmp = "https://kyraster.ky.gov/arcgis/rest/services/ElevationServices/Ky_DEM_KYAPED_5FT/ImageServer/identify?" & _
+            tmp = My.Settings.KYElevationRoot & "Ky_DEM_KYAPED_5FT/ImageServer/identify?" & _
             "geometry=%7B%0D%0A%22x%22+%3A+[XLONG]%2C+%22y%22+%3A+[YLAT]%2C+%22spatialReference%22+%3A+%7B%22wkid%22+%3A+4326%7D%0D%0A%7D&" & _
             "geometryType=esriGeometryPoint&mosaicRule=&renderingRule=&pixelSize=&time=&returnGeometry=false&returnCatalogItems=false&f=pjson"
             tmp = tmp.Replace("[XLONG]", argLong)

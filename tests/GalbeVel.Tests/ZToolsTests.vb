@@ -6,7 +6,7 @@ Imports Xunit
 ''' Z-Tools as the program joins it: the start (launch key gate) and, behind the gate, the main window's
 ''' tool tree built from project folders and a tool hosted the way ProcessTool hosts it.
 ''' </summary>
-Public Class ZToolsTests
+Partial Public Class ZToolsTests
     Implements IDisposable
 
     Private ReadOnly m_Root As String = Path.Combine(Path.GetTempPath(), "ztools_" & Guid.NewGuid.ToString("N"))
@@ -46,6 +46,7 @@ Public Class ZToolsTests
     Private Function NewMainBehindGate() As GalbeVel.frmMain
         Directory.CreateDirectory(Path.Combine(m_Root, "Projects", "Site1", "xml"))
         Directory.CreateDirectory(Path.Combine(m_Root, "data", "common", "preferences"))
+        Directory.CreateDirectory(Path.Combine(m_Root, "data", "_temp"))
         WriteLayer(Path.Combine(m_Root, "Projects", "Site1", "xml", "roads.shp.gse.xml"))
         Dim frm As New GalbeVel.frmMain
         GalbeVel.modFeaturestoPointCloud.g_Form = frm
@@ -93,8 +94,11 @@ Public Class ZToolsTests
     <Fact>
     Public Sub ToolTree_LeavesOutInactiveTools()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
-            File.WriteAllText(Path.Combine(m_Root, "Projects", "InactiveTool.lst"), "z-tools_map...|")
             LoadToolTree(frm)
+            ' Tools > checked list: the map is switched off, the list saved and the tree rebuilt.
+            frm.chkToolList.SetItemChecked(frm.chkToolList.Items.IndexOf("z-tools_map..."), True)
+            Raise(frm, "linkSaveUpdateTools_LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+            Assert.Equal("z-tools_map...|", File.ReadAllText(Path.Combine(m_Root, "Projects", "InactiveTool.lst")))
             Assert.True(frm.TreeView1.Nodes.ContainsKey("manage_layers_(xml)..."))
             Assert.True(frm.TreeView1.Nodes.ContainsKey("unzip_files..."))
             Assert.False(frm.TreeView1.Nodes.ContainsKey("z-tools_map..."))
@@ -166,22 +170,27 @@ Public Class ZToolsTests
             Assert.Equal("point", ds.Tables(1).Rows(0)("geometrytype").ToString.ToLower)
         End Using
     End Sub
+    ''' <summary>
+    ''' A user row of the account in the local storage server (password "pw"), put there the way the account's
+    ''' manager would; InsertOrReplace, so that a retried request cannot conflict.
+    ''' </summary>
+    Private Shared Sub PutUser(ByVal argAccount As String, ByVal argUser As String, ByVal argEnabled As Boolean, ByVal argWorkspaces As String)
+        Dim users = Microsoft.WindowsAzure.Storage.CloudStorageAccount.DevelopmentStorageAccount.CreateCloudTableClient.GetTableReference("users")
+        users.CreateIfNotExists()
+        Dim row As New Microsoft.WindowsAzure.Storage.Table.DynamicTableEntity(argAccount, argUser)
+        row.Properties("PasswordSalt") = New Microsoft.WindowsAzure.Storage.Table.EntityProperty("s1")
+        row.Properties("PasswordHash") = New Microsoft.WindowsAzure.Storage.Table.EntityProperty(GalbeVel.GeosyncLoginForm1.HashPassword("s1", "pw"))
+        row.Properties("Enabled") = New Microsoft.WindowsAzure.Storage.Table.EntityProperty(argEnabled)
+        row.Properties("Workspaces") = New Microsoft.WindowsAzure.Storage.Table.EntityProperty(argWorkspaces)
+        users.Execute(Microsoft.WindowsAzure.Storage.Table.TableOperation.InsertOrReplace(row))
+    End Sub
+
     ''' <summary>Sign-in against the local storage server (Azurite): the test puts the user row there itself.</summary>
     <Fact>
     Public Sub SignIn_NeedsAnEnabledUserWithThatPassword()
         Dim account As String = "acct" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Dim acct = Microsoft.WindowsAzure.CloudStorageAccount.Parse("UseDevelopmentStorage=true")
-        Dim tc = acct.CreateCloudTableClient
-        tc.CreateTableIfNotExist("users")
-        Dim ctx = tc.GetDataServiceContext
-        For Each u In {New With {.Name = "ann", .Enabled = True}, New With {.Name = "bob", .Enabled = False}}
-            Dim row As New GalbeVel.User(account, u.Name)
-            row.PasswordSalt = "s1"
-            row.PasswordHash = GalbeVel.GeosyncLoginForm1.HashPassword("s1", "pw")
-            row.Enabled = u.Enabled
-            ctx.AddObject("users", row)
-        Next
-        ctx.SaveChangesWithRetries()
+        PutUser(account, "ann", True, "")
+        PutUser(account, "bob", False, "")
 
         Using login As New GalbeVel.GeosyncLoginForm1
             login.Show()
@@ -200,30 +209,40 @@ Public Class ZToolsTests
         End Using
     End Sub
     <Fact>
-    Public Sub Publisher_SavesSettingsAndBuildsTheLocalPage()
+    Public Sub Publisher_ImportsSavesAndPublishesAPointCloud()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            PlacePotreeTools()
+            Dim las As String = WriteLas(Path.Combine(m_Root, "survey", "site.las"), 20)
             LoadToolTree(frm)
             frm.TreeView1.SelectedNode = frm.TreeView1.Nodes("standard_publisher...")
-            Dim pub As GalbeVel.frmPublisher = CType(GetType(GalbeVel.frmMain).GetProperty("m_frmPublisher", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), GalbeVel.frmPublisher)
+            Dim pub As GalbeVel.frmPublisher = ToolForm(Of GalbeVel.frmPublisher)(frm)
             Dim viewer As String = Path.Combine(m_Root, "Projects", "Site1", "3dviewer")
-            ' The settings file an import writes for the point cloud folder "site".
-            GetType(GalbeVel.frmPublisher).GetMethod("Create3dXML", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pub, New Object() {"site", viewer & "\site", "100", "200", "Test cloud"})
+            ' Import: the LAS file dropped on the import panel, then Create (settings file and a copy in 3dviewer).
+            Dim drop As New DataObject(DataFormats.FileDrop, New String() {las})
+            GetType(GalbeVel.frmPublisher).GetMethod("Label3_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pub, New Object() {pub.Label3, New DragEventArgs(drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+            Assert.Equal("site_las", pub.txtBoxName.Text)
+            Raise(pub, "butImportCreate_Click")
+            Dim xml As String = Path.GetFileName(Directory.GetFiles(viewer, "*.publish.xml").Single)
+            Dim cloud As String = xml.Replace(".publish.xml", "")
+            Assert.True(File.Exists(Path.Combine(viewer, cloud, "site.las")))
             ' Opening the list fills it from the 3dviewer folder; choosing the file loads its settings.
-            GetType(GalbeVel.frmPublisher).GetMethod("cboInFile_DropDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pub, New Object() {pub.cboInFile, EventArgs.Empty})
-            pub.cboInFile.SelectedItem = "site.publish.xml"
-            Assert.Equal("Test cloud", pub.txtDocDesc.Text)
+            Raise(pub, "cboInFile_DropDown")
+            pub.cboInFile.SelectedItem = xml
+            Assert.Equal("site_las", pub.txtDocDesc.Text)
             pub.NumericUpDown1.Value = 55
             pub.butSave.PerformClick()
             Dim ds As New DataSet
-            ds.ReadXml(Path.Combine(viewer, "site.publish.xml"), XmlReadMode.ReadSchema)
+            ds.ReadXml(Path.Combine(viewer, xml), XmlReadMode.ReadSchema)
             Assert.Equal("55", ds.Tables(0).Rows(0)("fov").ToString)
 
-            ' Publish: no potree converter here, so only the page is built from the saved settings.
+            ' Publish: the potree converter (stand-in) writes the cloud, then the page is built from the saved settings.
             pub.butGetFeatures.PerformClick()
-            Dim page As String = File.ReadAllText(Path.Combine(m_Root, "server", "site-local.html"))
+            Assert.Contains("""points"": 20", File.ReadAllText(Path.Combine(m_Root, "server", "pointclouds", cloud, "cloud.js")))
+            Dim page As String = File.ReadAllText(Path.Combine(m_Root, "server", cloud & "-local.html"))
             Assert.Contains("viewer.setFOV(55);", page)
-            Assert.Contains("pointclouds/site/cloud.js", page)
+            Assert.Contains("pointclouds/" & cloud & "/cloud.js", page)
             Assert.DoesNotContain("<FOV>", page)
+            Assert.True(pub.butPreview.Enabled)
         End Using
     End Sub
 End Class

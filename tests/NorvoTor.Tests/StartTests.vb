@@ -19,7 +19,7 @@ Public Class StartTests
         Assert.False(frm.TabControl1.Enabled)
         Assert.Equal("Not Activated", frm.labelActivated.Text)
         Assert.False(NorvoTor.modGsGOAM.g_Connected)
-        frm.Close()
+        CloseForm(frm)
     End Sub
 
 End Class

@@ -51,6 +51,19 @@ Namespace My
                 Me("StorageConnectionString") = value
             End Set
         End Property
+
+        '''<summary>The web folder the package updates (and the setup version file) are downloaded from.</summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://storage.example/$root/")>  _
+        Public Property UpdatesBaseUrl() As String
+            Get
+                Return CType(Me("UpdatesBaseUrl"),String)
+            End Get
+            Set
+                Me("UpdatesBaseUrl") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

@@ -57,6 +57,46 @@ Namespace My
             End Set
         End Property
 
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("https://kyraster.ky.gov/arcgis/rest/services/ElevationServices/")> _
+        Public Property KYElevationRoot() As String
+            Get
+                Return CType(Me("KYElevationRoot"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("KYElevationRoot") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("https://index.nationalmap.gov/arcgis/rest/services/")> _
+        Public Property USGSIndexRoot() As String
+            Get
+                Return CType(Me("USGSIndexRoot"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("USGSIndexRoot") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("https://elevation.nationalmap.gov/arcgis/rest/services/")> _
+        Public Property USGSElevationRoot() As String
+            Get
+                Return CType(Me("USGSElevationRoot"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("USGSElevationRoot") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("https://services.nationalmap.gov/arcgis/rest/services/")> _
+        Public Property USGSServicesRoot() As String
+            Get
+                Return CType(Me("USGSServicesRoot"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("USGSServicesRoot") = value
+            End Set
+        End Property
+
         <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("http://downloads.example/$root/")> _
         Public Property DownloadRoot() As String
             Get

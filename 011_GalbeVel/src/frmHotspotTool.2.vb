@@ -1,0 +1,6 @@
+Partial Public Class frmHotspotTool
+
+    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+        g_Form.LinkFolderClick(txtFolder.Text)
+    End Sub
+End Class

@@ -1,0 +1,68 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>Sign-in from the main window and the deploy of a published point cloud to the local storage server (Azurite).</summary>
+Partial Public Class ZToolsTests
+
+    <Fact>
+    Public Sub Deploy_UploadsThePublishedPointCloudOfTheSignedInUser()
+        Dim account As String = "acct" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        PutUser(account, "ann", True, "ws1")
+        Dim acct = Microsoft.WindowsAzure.CloudStorageAccount.Parse("UseDevelopmentStorage=true")
+        Dim tc = acct.CreateCloudTableClient
+
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            ' A published point cloud "site": its publish XML (saved by the publisher) and its potree folder.
+            HostTool(frm, "standard_publisher...")
+            Dim pub As GalbeVel.frmPublisher = ToolForm(Of GalbeVel.frmPublisher)(frm)
+            Dim viewer As String = Path.Combine(Site, "3dviewer")
+            GetType(GalbeVel.frmPublisher).GetMethod("Create3dXML", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pub, New Object() {"site", viewer & "\site", "100", "200", "Test cloud"})
+            Raise(pub, "cboInFile_DropDown")
+            pub.cboInFile.SelectedItem = "site.publish.xml"
+            pub.txtPoints.Text = "1.5"
+            pub.butSave.PerformClick()
+            Dim cloud As String = Path.Combine(m_Root, "server", "pointclouds", "site")
+            Directory.CreateDirectory(Path.Combine(cloud, "data", "r"))
+            File.WriteAllText(Path.Combine(cloud, "cloud.js"), "{}")
+            File.WriteAllText(Path.Combine(cloud, "data", "r", "r.bin"), "pts")
+
+            ' Sign in from the main window: the login dialog, then deploy opens the cloud manager.
+            AnswerDialog(Of GalbeVel.GeosyncLoginForm1)(Sub(login)
+                                                           login.txtAccount.Text = account
+                                                           login.txtUser.Text = "ann"
+                                                           login.txtPassword.Text = "pw"
+                                                           login.butSignIn.PerformClick()
+                                                       End Sub)
+            Raise(frm, "linkSignIn_LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+            Assert.True(frm.butDeploy.Enabled)
+            Raise(frm, "butDeploy_Click")
+            Dim cm As GalbeVel.frmCloudManager = Application.OpenForms.OfType(Of GalbeVel.frmCloudManager).First
+            Raise(cm, "cboWorkspace_DropDown")
+            cm.cboWorkspace.SelectedItem = "ws1"
+            Raise(cm, "cboProject_DropDown")
+            cm.cboProject.SelectedItem = "global"
+            cm.TreeView1.SelectedNode = cm.TreeView1.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Site1")
+            cm.TreeView1.SelectedNode = cm.TreeView1.SelectedNode.Nodes(0)
+            Raise(cm, "tlUploadPointClouds_Click")
+            Dim t0 As Date = Date.Now
+            While Not cm.tlUploadPointClouds.Enabled AndAlso (Date.Now - t0).TotalSeconds < 30
+                Application.DoEvents()
+            End While
+
+            Dim container = acct.CreateCloudBlobClient.GetContainerReference(account)
+            Assert.Equal("pts", container.GetBlobReference("pointclouds/site/data/r/r.bin").DownloadText)
+            Assert.Equal("{}", container.GetBlobReference("pointclouds/site/cloud.js").DownloadText)
+            Assert.Contains("Test cloud", container.GetBlobReference("pointclouds/site/site.publish.xml").DownloadText)
+            Dim row As GalbeVel.PointCloud = tc.GetDataServiceContext.CreateQuery(Of GalbeVel.PointCloud)("pointclouds").
+                Where(Function(p) p.PartitionKey = account).ToList.Single
+            Assert.Equal("ws1", row.Workspace)
+            Assert.Equal("global", row.Project)
+            Assert.Equal("1.5", row.Count)
+            cm.Close()
+
+            Raise(frm, "linkSignOut_LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+            Assert.False(frm.butDeploy.Enabled)
+        End Using
+    End Sub
+End Class

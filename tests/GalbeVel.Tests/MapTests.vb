@@ -1,0 +1,99 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>The map tool (frmZMap): points picked on the map with their KY elevation, drawn and saved as a layer.</summary>
+Partial Public Class ZToolsTests
+
+    <Fact>
+    Public Sub Map_PicksPointsWithTheirElevationAndSavesThePolygon()
+        ' The KY elevation service: its identify answer for any point.
+        Dim web As String = Path.Combine(m_Root, "web")
+        Directory.CreateDirectory(Path.Combine(web, "Ky_DEM_KYAPED_5FT", "ImageServer"))
+        File.WriteAllText(Path.Combine(web, "Ky_DEM_KYAPED_5FT", "ImageServer", "identify"), "{""objectId"":0,""name"":""Pixel"",""value"":""712.5""}")
+        Dim keep As String = GalbeVel.My.Settings.KYElevationRoot
+        GalbeVel.My.Settings.KYElevationRoot = ServeFolder(web)
+        Try
+            Using frm As GalbeVel.frmMain = NewMainBehindGate()
+                GalbeVel.modFeaturestoPointCloud.g_ZMapLat = 38.0
+                GalbeVel.modFeaturestoPointCloud.g_ZMapLng = -84.5
+                GalbeVel.modFeaturestoPointCloud.g_ZMapZoom = 12
+                Dim tool As Panel = HostTool(frm, "z-tools_map...")
+                Dim map As GalbeVel.frmZMap = ToolForm(Of GalbeVel.frmZMap)(frm)
+                Dim mainMap As Control = Find(Of Control)(tool, "MainMap")
+                Dim down As MethodInfo = GetType(GalbeVel.frmZMap).GetMethod("MainMap_MouseDown", BindingFlags.Instance Or BindingFlags.NonPublic)
+                ' Right click three spots of the map, adding each as a point.
+                For Each xy In {New Point(100, 100), New Point(200, 100), New Point(150, 200)}
+                    down.Invoke(map, New Object() {mainMap, New MouseEventArgs(MouseButtons.Right, 1, xy.X, xy.Y, 0)})
+                    Click(tool, "Button2")
+                Next
+                Dim list As ListView = Find(Of ListView)(tool, "ListView1")
+                Assert.Equal(3, list.Items.Count)
+                Assert.Equal("712.5", list.Items(0).SubItems(3).Text)
+                ' The picks lie around the map centre, the third below the first two.
+                Assert.True(Val(list.Items(2).SubItems(1).Text) < Val(list.Items(0).SubItems(1).Text))
+
+                AnswerDialog(Of GalbeVel.frmSettingValue)(Sub(dlg)
+                                                             dlg.TextBox1.Text = "site boundary"
+                                                             dlg.butOK.PerformClick()
+                                                         End Sub)
+                Click(tool, "Button7")
+                Dim ds As New DataSet
+                ds.ReadXml(Path.Combine(Site, "xml", "site_boundary.shp.gse.xml"), XmlReadMode.ReadSchema)
+                Assert.Equal("polygon", ds.Tables(0).Rows(0)("geometrytype").ToString.ToLower)
+                Dim ring() As GalbeVel.modFeaturestoPointCloud.PNT2D = GalbeVel.modFeaturestoPointCloud.GetPNTF(ds.Tables(0).Rows(0)("geometry").ToString)
+                Assert.Equal(4, ring.Length)
+                Assert.Equal(Val(list.Items(1).SubItems(2).Text), ring(1).X, 5)
+            End Using
+        Finally
+            GalbeVel.My.Settings.KYElevationRoot = keep
+        End Try
+    End Sub
+
+    ''' <summary>The map's Check for LiDAR: the elevation availability report from the USGS index and elevation services.</summary>
+    <Fact>
+    Public Sub Map_CheckForLidar_ReportsTheDEMAndLidarAtTheMapCentre()
+        ' Each service answers its id query and its record query with one pretty-printed reply.
+        Dim web As String = Path.Combine(m_Root, "web")
+        Directory.CreateDirectory(Path.Combine(web, "3DEPElevationIndex", "MapServer", "8"))
+        File.WriteAllText(Path.Combine(web, "3DEPElevationIndex", "MapServer", "8", "query"),
+            "{" & vbLf & " ""objectIds"": [7]," & vbLf & " ""features"": [{ ""attributes"": {" & vbLf & "  ""project_id"": ""KY_Statewide_2019""," & vbLf &
+            "  ""refsys"": ""6473""," & vbLf & "  ""quality"": ""QL2""," & vbLf & "  ""state"": ""KY""" & vbLf & " }}]" & vbLf & "}")
+        Directory.CreateDirectory(Path.Combine(web, "3DEPElevation", "ImageServer"))
+        File.WriteAllText(Path.Combine(web, "3DEPElevation", "ImageServer", "query"),
+            "{" & vbLf & " ""objectIds"": [3]," & vbLf & " ""features"": [{ ""attributes"": {" & vbLf & "  ""name"": ""USGS 1/3 arc-second n39w085""," & vbLf &
+            "  ""url"": ""https://tiles.example/n39w085.zip""," & vbLf & "  ""resolution_x"": 10," & vbLf & "  ""centerx"": -84.5," & vbLf & "  ""centery"": 38.5" & vbLf & " }}]" & vbLf & "}")
+        Dim server As String = ServeFolder(web)
+        Dim keep() As String = {GalbeVel.My.Settings.USGSIndexRoot, GalbeVel.My.Settings.USGSElevationRoot}
+        GalbeVel.My.Settings.USGSIndexRoot = server
+        GalbeVel.My.Settings.USGSElevationRoot = server
+        Try
+            Using frm As GalbeVel.frmMain = NewMainBehindGate()
+                GalbeVel.modFeaturestoPointCloud.g_ZMapLat = 38.0
+                GalbeVel.modFeaturestoPointCloud.g_ZMapLng = -84.5
+                GalbeVel.modFeaturestoPointCloud.g_ZMapZoom = 12
+                HostTool(frm, "z-tools_map...")
+                Dim dem As String = Nothing, lidar As String = Nothing, states As String = Nothing
+                AnswerDialog(Of GalbeVel.frmUSGSReport)(Sub(rpt)
+                                                           rpt.Button1.PerformClick()
+                                                           dem = String.Join(";", rpt.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.Name))
+                                                           lidar = String.Join(";", rpt.ListView2.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))))
+                                                           states = String.Join(";", rpt.ListView3.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(1).Text))
+                                                           rpt.Close()
+                                                       End Sub)
+                Raise(ToolForm(Of GalbeVel.frmZMap)(frm), "linkCheckforLidar_Click")
+                Assert.Equal("USGS 1/3 arc-second n39w085|https://tiles.example/n39w085.zip", dem)
+                ' Project, the map centre asked about, reference system, date, quality.
+                Dim row() As String = lidar.Split("|"c)
+                Assert.Equal("KY_Statewide_2019", row(0))
+                Assert.Equal(38.0, Val(row(1).Split(","c)(1)), 3)
+                Assert.Equal({"6473", "QL2"}, {row(2), row(4)})
+                ' The state sources list (LiDAR_Sources): one row per source.
+                Assert.Equal("Kentucky|https://kyfromabove.ky.gov;United States|https://apps.nationalmap.gov/downloader", states)
+            End Using
+        Finally
+            GalbeVel.My.Settings.USGSIndexRoot = keep(0)
+            GalbeVel.My.Settings.USGSElevationRoot = keep(1)
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,72 @@
+Imports System.IO
+Imports Xunit
+Imports NorvoTor
+Imports NorvoTor.GalveRio
+Imports NorvoTor.modGsGOAM
+Imports GalbeVel
+
+' Account tab and licence seats of a signed-in publisher.
+Public Class AccountTests
+
+    <Fact>
+    Public Sub PlanFillsTheAccountTabAndSeatsAreClaimedAndFreedOnClose()
+        Dim root As String = NewRoot()
+        ' two standard seats (zt2), 1.5 billion points, one pro publisher
+        Dim frm As frm3dTools = OpenSignedIn("gold-3d-zt2-pc1.5-3dp1", root)
+        Assert.Equal("Gold", frm.txtAcctPlan.Text)
+        Assert.Equal("1.5 Billion", frm.txtAcctMaxPoints.Text)
+        Assert.Equal("2", frm.txtAcctZToolsCnt.Text)
+        Assert.Equal("1", frm.txtAcctPublishers.Text)
+        Assert.False(g_Expired)
+
+        ' this publisher takes the first seat; with the second in use on another computer, no seat is left
+        Assert.True(Invoke(frm, "CheckUserAvailability2"))
+        Assert.Equal("sb001", Field(frm, "m_3dUser"))
+        Dim acct As String = g_Acct
+        Dim other As GoActiveUsers = g_Blob.QueryGoActiveUser(acct, "sb002")
+        other.Heartbeat = Date.Now.ToUniversalTime.ToString
+        g_Blob.UpdateGoActiveUser(other)
+        Assert.False(Invoke(frm, "CheckUserAvailability2"))
+
+        ' the heartbeat keeps the seat; closing frees it
+        frm.m_3dUser = "sb001"
+        Invoke(frm, "m_HeartBeatTimer_Tick", frm, EventArgs.Empty)
+        Assert.True(WaitFor(Function() Not frm.m_workerHearBeat.IsBusy))
+        Assert.Equal(My.Computer.Name, g_Blob.QueryGoActiveUser(acct, "sb001").ComputerName)
+        CloseForm(frm)
+        Assert.Equal("1/1/2000", g_Blob.QueryGoActiveUser(acct, "sb001").Heartbeat)
+    End Sub
+
+    <Fact>
+    Public Sub AuthorizeRefusesAWrongPassword()
+        Dim user As GoContainerEntity = NewUser("gold-3d-zt1")
+        g_Blob = New GsGoBlobService
+        Dim dlg As New frm3dAuthorize
+        dlg.Show()
+        dlg.txtWebID.Text = user.PartitionKey
+        dlg.txtPwd.Text = "wrong"
+        Invoke(dlg, "butConnect_Click", dlg, EventArgs.Empty)
+        Assert.Equal("Not Connected", dlg.Label2.Text)
+        Assert.False(g_Connected)
+        Assert.Null(g_Blob.GoUser)
+        Dim cfg As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync GO", "Manager", "_GoTools", "GoTools.cfg")
+        Assert.False(File.Exists(cfg))
+        dlg.Close()
+    End Sub
+
+    <Fact>
+    Public Sub StartTakesProAndZToolsSeatsOfTheirOwnAndCloseFreesThem()
+        Dim root As String = NewRoot()
+        ' one pro publisher and one Z Tools user: Pro is preselected
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1-3dp1", root)
+        Assert.Equal("Professional", frm.m_3dLicense)
+        Assert.Equal("pb001", frm.m_3dProUser)
+        Assert.Equal("zt001", frm.m_ZTUser)
+        Dim acct As String = g_Acct
+        CloseForm(frm)
+        For Each slot In {"sb001", "pb001", "zt001"}
+            Assert.Equal("1/1/2000", g_Blob.QueryGoActiveUser(acct, slot).Heartbeat)
+        Next
+    End Sub
+
+End Class

@@ -1,0 +1,241 @@
+Imports System.IO
+Imports Xunit
+Imports NorvoTor
+Imports NorvoTor.GalveRio
+Imports NorvoTor.modGsGOAM
+
+' The catalogue of 3D folders: start, add (button and LAS drop), publish of the point cloud through the job queue.
+Public Class FolderTests
+
+    ''' <summary>A folder published earlier: its 3d_data.xml and a point cloud of argPoints points in the cloud.</summary>
+    Private Shared Sub PublishedEarlier(frm As frm3dTools, root As String, folder As String, argPoints As Integer)
+        ' "folder:group" gives the folder a group
+        Dim group As String = If(folder.Contains(":"), folder.Split(":"c)(1), "Default")
+        folder = folder.Split(":"c)(0)
+        Dim dir As String = Path.Combine(root, "seed", folder)
+        Directory.CreateDirectory(dir)
+        Invoke(frm, "Create3d_DataXML", dir, "Site " & folder)
+        Dim ds As New DataSet
+        ds.ReadXml(Path.Combine(dir, "3d_data.xml"), XmlReadMode.ReadSchema)
+        ds.Tables(0).Rows(0)("folder") = folder
+        ds.Tables(0).Rows(0)("group") = group
+        ds.Tables(0).Rows(0)("latitude") = "38.05"
+        ds.Tables(0).Rows(0)("longitude") = "-84.5"
+        ds.WriteXml(Path.Combine(dir, "3d_data.xml"), XmlWriteMode.WriteSchema)
+        File.WriteAllText(Path.Combine(dir, "cloud.js"), "{""version"": ""1.7"", ""points"": " & argPoints & ", ""spacing"": 1}")
+        g_Blob.Create3dContainer()
+        g_Blob.Create3dPntsContainer()
+        Assert.True(g_Blob.UploadTo3d("3dviewer/xml/" & folder, Path.Combine(dir, "3d_data.xml"), "", "", ""))
+        Assert.True(g_Blob.UploadTo3d("3dviewer/pointclouds/" & folder, Path.Combine(dir, "cloud.js"), "", "", ""))
+    End Sub
+
+    Friend Shared Function Started(plan As String, root As String, ParamArray folders() As String) As frm3dTools
+        Dim frm As frm3dTools = OpenSignedIn(plan, root)
+        For Each f In folders
+            PublishedEarlier(frm, root, f, 1500)
+        Next
+        Invoke(frm, "butStart_Click", frm, EventArgs.Empty)
+        Assert.True(WaitFor(Function() frm.m_Started))
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub StartPublisherBuildsTheCatalogueFromTheCloud()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1", "site2")
+        Dim data As DataSet = Field(frm, "m_Data")
+        Assert.Equal({"site1", "site2"}, data.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("folder").ToString).OrderBy(Function(s) s).ToArray)
+        Assert.Equal(3000, frm.m_TotalPTs)
+        Assert.Equal("sb001", frm.m_3dUser)
+        Assert.True(File.Exists(Path.Combine(root, "working", "site1", "3dviewer", "xml", "site1", "3d_data.xml")))
+        ' the catalogue goes back to the cloud
+        Assert.Contains("3dviewer/Cloud_3d_db.xml", g_Blob.QueryBlobs3DList("3dviewer"))
+        Assert.NotEmpty(frm.treeGroup.Nodes.Find("site1", True))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub DroppedLasBecomesANewFolderWhosePointCloudIsPublishedByTheJobQueue()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root)
+        Dim las As String = WriteLas(Path.Combine(root, "scan.las"), 50)
+
+        WhenShown(Of frmAdd3dFolder)(Sub(dlg)
+                                         Assert.Equal("scan", dlg.txtName.Text)
+                                         dlg.cboGroup.Text = "Campus"
+                                         dlg.Button1.PerformClick()
+                                     End Sub)
+        DropFiles(frm, "panlasdrop_DragDrop", las)
+
+        Dim folder As String = frm.m_FolderName
+        Dim data As DataSet = Field(frm, "m_Data")
+        Dim row As DataRow = data.Tables(0).Select("folder = '" & folder & "'").Single
+        Assert.Equal("scan", row("name"))
+        Assert.Equal("Campus", row("group"))
+        Assert.True(File.Exists(Path.Combine(root, "working", folder, "3dviewer", "xml", folder, "3d_data.xml")))
+        Assert.Single(frm.treeGroup.Nodes.Find(folder, True))
+
+        ' the converter writes the cloud into the local web folder; the queued "Publish Server" job uploads it
+        Assert.True(WaitFor(Function() frm.lsvJobs.Items.Count = 1 AndAlso frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 40))
+        Assert.Equal("Publish Server", frm.lsvJobs.Items(0).Text)
+        Assert.Equal(folder, frm.lsvJobs.Items(0).SubItems(2).Text)
+        Dim dl As String = Path.Combine(root, "dl")
+        Directory.CreateDirectory(dl)
+        Assert.True(g_Blob.Download3DPntsTo("pointclouds/" & folder, "cloud.js", dl, ""))
+        Assert.Contains("""points"": 50", File.ReadAllText(Path.Combine(dl, "cloud.js")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub StandardLicenceRefusesADropOfMoreThan20MillionPoints()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root)
+        Assert.Equal("Standard", frm.m_3dLicense)
+        Dim las As String = WriteLas(Path.Combine(root, "big.las"), 1, 20000001UI)
+        Dim msg As String = ""
+        WhenShown(Of IxtaVik.frmMessage)(Sub(dlg)
+                                             msg = dlg.Label1.Text
+                                             dlg.Close()
+                                         End Sub)
+        DropFiles(frm, "panlasdrop_DragDrop", las)
+        Assert.Equal("Standard Publisher limited to 20 Million Points", msg)
+        Assert.Equal(0, CType(Field(frm, "m_Data"), DataSet).Tables(0).Rows.Count)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub MapOfFoldersMakesTheChosenFolderActive()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1", "site2")
+        ShowTabOf(frm.treeGroup)
+        Invoke(frm, "butMap_Click", frm, EventArgs.Empty)
+        Dim map As frmZMap = Field(frm, "m_Map")
+        Assert.True(map.Visible)
+        map.treeGroup.SelectedNode = map.treeGroup.Nodes.Find("site2", True).First
+        Application.DoEvents()
+        Assert.Equal("site2", frm.m_FolderName)
+        map.Close()
+        Assert.Null(Field(frm, "m_Map"))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub EditFolderSavesTheRowItsXmlAndTheCloudCatalogue()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        WhenShown(Of frmAdd3dFolder)(Sub(dlg)
+                                         Assert.Equal("Site site1", dlg.txtName.Text)
+                                         dlg.txtName.Text = "Library"
+                                         dlg.txtDescription.Text = "north wing"
+                                         dlg.Button1.PerformClick()
+                                     End Sub)
+        Invoke(frm, "butEdit_Click", frm, EventArgs.Empty)
+
+        Assert.Equal("Library", CType(Field(frm, "m_Data"), DataSet).Tables(0).Rows(0)("name"))
+        Dim xml As New DataSet
+        xml.ReadXml(Path.Combine(root, "working", "site1", "3dviewer", "xml", "site1", "3d_data.xml"), XmlReadMode.ReadSchema)
+        Assert.Equal("north wing", xml.Tables(0).Rows(0)("description"))
+        Dim dl As String = Path.Combine(root, "dl")
+        Directory.CreateDirectory(dl)
+        g_Blob.Download3DTo("3dviewer", "Cloud_3d_db.xml", dl, "")
+        Assert.Contains("Library", File.ReadAllText(Path.Combine(dl, "Cloud_3d_db.xml")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteFolderAsksFirstThenRemovesItEverywhere()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1", "site2")
+        ChooseFolder(frm, "site1")
+        ' "No" keeps it
+        WhenShown(Of IxtaVik.frmMessage)(Sub(dlg) dlg.Button1.PerformClick())
+        Invoke(frm, "butDeleteFolder_Click", frm, EventArgs.Empty)
+        Assert.Equal(2, CType(Field(frm, "m_Data"), DataSet).Tables(0).Rows.Count)
+
+        WhenShown(Of IxtaVik.frmMessage)(Sub(dlg) dlg.Button2.PerformClick())
+        Invoke(frm, "butDeleteFolder_Click", frm, EventArgs.Empty)
+        Dim data As DataSet = Field(frm, "m_Data")
+        Assert.Equal("site2", data.Tables(0).Rows.Cast(Of DataRow).Single()("folder"))
+        Assert.False(Directory.Exists(Path.Combine(root, "working", "site1")))
+        Assert.Empty(g_Blob.QueryBlobs3DList("3dviewer/xml/site1"))
+        Assert.Empty(g_Blob.QueryBlobs3DList("3dviewer/pointclouds/site1"))
+        Assert.NotEmpty(g_Blob.QueryBlobs3DList("3dviewer/xml/site2"))
+        Assert.Empty(frm.treeGroup.Nodes.Find("site1", True))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub RePublishConvertsThePointsFolderAndUploadsIt()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Dim pts As String = Path.Combine(root, "source", g_Acct, "site1", "points")
+        Directory.CreateDirectory(pts)
+        WriteLas(Path.Combine(pts, "a.las"), 10)
+        WriteLas(Path.Combine(pts, "b.las"), 20)
+        Dim listed As String() = Nothing
+        WhenShown(Of frmRePublish)(Sub(dlg)
+                                       ' the list is filled when the window is activated (Xvfb has no window manager to do it)
+                                       Invoke(dlg, "frmRePublish_Activated", dlg, EventArgs.Empty)
+                                       ' each file with its LAS version and point count (lasinfo)
+                                       listed = dlg.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.SubItems(2).Text).OrderBy(Function(t) t).ToArray
+                                       dlg.RadioButton1.Checked = True
+                                       dlg.Button2.PerformClick()
+                                   End Sub)
+        Invoke(frm, "butRePublish_Click", frm, EventArgs.Empty)
+        Assert.Equal({"a.las 1.2 10", "b.las 1.2 20"}, listed)
+
+        Assert.True(WaitFor(Function() frm.lsvJobs.Items.Count = 1 AndAlso frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 40))
+        Dim dl As String = Path.Combine(root, "dl")
+        Directory.CreateDirectory(dl)
+        Assert.True(g_Blob.Download3DPntsTo("pointclouds/site1", "cloud.js", dl, ""))
+        Assert.Contains("""points"": 30", File.ReadAllText(Path.Combine(dl, "cloud.js")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub CatalogueShowsAsListOrGroupTreeAndFiltersByGroup()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1:Campus", "site2:Farm", "site3:Campus")
+        ShowTabOf(frm.treeGroup)
+        Assert.Equal(3, frm.treeGroup.Nodes.Count)
+        Try
+            ' the tree: group, reference, folder; its first folder is chosen
+            frm.cboView.SelectedIndex = 1
+            Assert.Equal({"Campus", "Farm"}, frm.treeGroup.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t))
+            Assert.Equal(2, frm.treeGroup.Nodes.Find("Campus", False).Single.Nodes(0).Nodes.Count)
+            Assert.StartsWith("site", frm.m_FolderName)
+
+            WhenShown(Of frmGroupFilter)(Sub(dlg)
+                                             dlg.cboGroup.Text = "Farm"
+                                             CType(dlg.AcceptButton, Button).PerformClick()
+                                         End Sub)
+            Invoke(frm, "butSetFilter_Click", frm, EventArgs.Empty)
+            Assert.Equal("Farm", frm.txtFilter.Text)
+            Assert.Equal({"Farm"}, frm.treeGroup.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+            Assert.Equal("site2", frm.m_FolderName)
+        Finally
+            g_GroupFilter = "no filter"
+        End Try
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseGridMakesTheSelectedFolderActive()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1", "site2")
+        ShowTabOf(frm.treeGroup)
+        ShowTabOf(frm.DataGridView2)
+        Dim row As DataGridViewRow = frm.DataGridView2.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells("folder").Value.ToString = "site2")
+        frm.DataGridView2.ClearSelection()
+        row.Selected = True
+        Invoke(frm, "butMakeActive_Click", frm, EventArgs.Empty)
+        Assert.Equal("site2", frm.m_FolderName)
+        CloseForm(frm)
+    End Sub
+
+End Class

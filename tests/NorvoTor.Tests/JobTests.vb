@@ -1,0 +1,338 @@
+Imports System.IO
+Imports Xunit
+Imports NorvoTor
+Imports NorvoTor.GalveRio
+Imports NorvoTor.modGsGOAM
+
+' Jobs on the chosen folder of a started publisher.
+Public Class JobTests
+
+    <Fact>
+    Public Sub DeleteJobRemovesTheFolderFromTheCloud()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1", "site2")
+        File.WriteAllText(Path.Combine(root, "r.bin"), "points")
+        g_Blob.UploadTo3dPnts("pointclouds/site1/data/r", Path.Combine(root, "r.bin"), "", "", False)
+        ChooseFolder(frm, "site1")
+        Assert.Equal("site1", frm.txtDeleteFolder.Text)
+        frm.cboDeleteOption.Text = "Entire Cloud Folder"
+
+        Invoke(frm, "butDeleteFromCloud_Click", frm, EventArgs.Empty)
+        Assert.Equal("Waiting...", frm.lsvJobs.Items(0).SubItems(1).Text)
+        Assert.True(WaitFor(Function() frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 30))
+        Assert.Empty(g_Blob.QueryBlobsPnts("pointclouds/site1/data/r"))
+        Assert.Empty(g_Blob.QueryBlobs3d("3dviewer/xml/site1"))
+        Assert.Single(g_Blob.QueryBlobs3d("3dviewer/xml/site2"))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub ExportDatabaseWritesCsvGeoJsonAndShapefile()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1", "site2")
+        ChooseFolder(frm, "site1")
+        WhenShown(Of frmExportDatabase)(Sub(dlg)
+                                            dlg.DataGridView1.SelectAll()
+                                            CType(dlg.AcceptButton, Button).PerformClick()
+                                        End Sub)
+        Dim export As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex GO", "valreren3d", "mapexport", "custom")
+        If Directory.Exists(export) Then Directory.Delete(export, True)
+        Invoke(frm, "linkSaveCSV_LinkClicked", frm, Nothing)
+
+        Assert.Equal(3, File.ReadAllLines(Path.Combine(export, "valreren_db.csv")).Length)
+        Dim geo As String = File.ReadAllText(Path.Combine(export, "valreren_db.geojson"))
+        Assert.Contains("""folder"": ""site2""", geo)
+        Assert.Contains("[ -84.5, 38.05 ]", geo)
+        Assert.True(File.Exists(Path.Combine(export, "valreren_db.shp")))
+        Assert.Contains("Black_Pushpin", File.ReadAllText(Path.Combine(export, "plus_scenes.geojson")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub SaveDocumentPublishesTheViewerPageAndWritesTheScene()
+        Dim root As String = NewRoot()
+        PlaceTools()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Invoke(frm, "butSaveXML_Click", frm, EventArgs.Empty)
+
+        Assert.Contains("3dviewer/site1.html", g_Blob.QueryBlobs3DList("3dviewer"))
+        Dim dl As String = Path.Combine(root, "dl")
+        Directory.CreateDirectory(dl)
+        Assert.True(g_Blob.Download3DTo("3dviewer", "site1.html", dl, ""))
+        Assert.Contains("pointclouds/site1/cloud.js", File.ReadAllText(Path.Combine(dl, "site1.html")))
+        Dim scenes As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync GO", "gsgo3d", "mapexport", "scenes")
+        Assert.True(File.Exists(Path.Combine(scenes, "Site site1(site1).scene3d")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub DroppedTileCacheIsPublishedByTheXyzTilesJob()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        ' a cache of levels 2 and 3 (level\column\row.png); level 2 is chosen
+        For Each tile In {"2/3/1.png", "2/3/2.png", "3/6/2.png"}
+            Dim f As String = Path.Combine(root, "tiles", tile)
+            Directory.CreateDirectory(Path.GetDirectoryName(f))
+            File.WriteAllText(f, "png")
+        Next
+        WhenShown(Of frmPickLevels)(Sub(dlg)
+                                        Assert.Equal({"2", "3"}, dlg.CheckedListBox1.Items.Cast(Of String).OrderBy(Function(l) l))
+                                        dlg.CheckedListBox1.SetItemChecked(dlg.CheckedListBox1.Items.IndexOf("2"), True)
+                                        CType(dlg.AcceptButton, Button).PerformClick()
+                                    End Sub)
+        DropFiles(frm, "panDropXYZ_DragDrop", Path.Combine(root, "tiles"))
+        Assert.Equal("xyztiles", frm.lsvJobs.Items(0).Text)
+        Assert.True(WaitFor(Function() frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 30))
+        Assert.Equal({"3"}, g_Blob.QueryBlobsFoldersPub("tile/site1/2").ToArray)
+        Assert.Equal(2, g_Blob.QueryBlobsPub("tile/site1/2/3").Count)
+        Assert.Empty(g_Blob.QueryBlobsFoldersPub("tile/site1/3"))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub StorageReportSumsSourcesAndCloudBackupsPerFolder()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1", "site2")
+        Dim src As String = Path.Combine(root, "source", g_Acct, "site1")
+        Directory.CreateDirectory(Path.Combine(src, "points"))
+        File.WriteAllBytes(Path.Combine(src, "notes.txt"), New Byte(499) {})
+        File.WriteAllBytes(Path.Combine(src, "points", "a.las"), New Byte(1499) {})
+        File.WriteAllBytes(Path.Combine(root, "backup.zip"), New Byte(2999) {})
+        g_Blob.UploadTo3d("3dviewer/archive/site1/source", Path.Combine(root, "backup.zip"), "", "", "")
+        ' a backup of a folder no longer in the catalogue
+        g_Blob.UploadTo3d("3dviewer/archive/old1/source", Path.Combine(root, "backup.zip"), "", "", "")
+
+        Invoke(frm, "linkStorageReport_LinkClicked", frm, Nothing)
+        Dim report As frmStorageReport = Field(frm, "m_frmStorage")
+        Invoke(report, "butRun_Click", report, EventArgs.Empty)
+        Assert.True(WaitFor(Function() report.statusRunning.Text = "Waiting..."))
+        Dim rows = CType(report.DataGridView1.DataSource, DataTable).Rows.Cast(Of DataRow).ToDictionary(Function(r) r("folder").ToString)
+        Assert.Equal({"old1", "site1", "site2"}, rows.Keys.OrderBy(Function(k) k))
+        Assert.Equal("YES", rows("site1")("active"))
+        Assert.Equal(2, rows("site1")("files"))
+        Assert.Equal(0.002, rows("site1")("size"))
+        Assert.Equal("YES", rows("site1")("cloud"))
+        Assert.Equal(1, rows("site1")("count"))
+        Assert.Equal(0, rows("site2")("files"))
+        Assert.NotEqual("YES", rows("old1")("active"))
+        report.Close()
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub AnnotationsAreAddedDeletedSavedAndPublishedInTheViewerPage()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        For Each anno In {"Door|1,2,3", "Stair|4,5,6"}
+            ' frmAddAnno is GalbeVel's form (011): its controls are reached by name
+            WhenShown(Of GalbeVel.frmAddAnno)(Sub(dlg)
+                                                  CType(Field(dlg, "txtTitle"), TextBox).Text = anno.Split("|"c)(0)
+                                                  CType(Field(dlg, "txtXYZ"), TextBox).Text = anno.Split("|"c)(1)
+                                                  CType(Field(dlg, "Button1"), Button).PerformClick()
+                                              End Sub)
+            Invoke(frm, "butAddAnno_Click", frm, EventArgs.Empty)
+        Next
+        frm.DataGridView1.ClearSelection()
+        frm.DataGridView1.Rows(0).Selected = True
+        Invoke(frm, "butDeleteAnno_Click", frm, EventArgs.Empty)
+
+        Invoke(frm, "butSaveAnnotations_Click", frm, EventArgs.Empty)
+        Dim saved As New DataSet
+        saved.ReadXml(Path.Combine(root, "source", "annotations", "Site site1-site1.anno.xml"), XmlReadMode.ReadSchema)
+        Assert.Equal({"Stair"}, saved.Tables(0).Rows.Cast(Of DataRow).Where(Function(r) r.RowState <> DataRowState.Deleted).Select(Function(r) r("title").ToString))
+
+        Invoke(frm, "butSaveXML_Click", frm, EventArgs.Empty)
+        Dim dl As String = Path.Combine(root, "dl")
+        Directory.CreateDirectory(dl)
+        Assert.True(g_Blob.Download3DTo("3dviewer", "site1.html", dl, ""))
+        Dim page As String = File.ReadAllText(Path.Combine(dl, "site1.html"))
+        Assert.Contains("viewer.scene.addAnnotation([4,5,6], {", page)
+        Assert.Contains("""title"": ""Stair""", page)
+        Assert.DoesNotContain("Door", page)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub SharePackageIsWrittenAndRegisteredAndBlocksTheDeleteJob()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Dim name As String = frm.txtPackageName.Text
+        Assert.NotEqual("", name)
+        Invoke(frm, "butPackageCreate_Click", frm, EventArgs.Empty)
+
+        ' the package beside the working folder, readable only with its passcode
+        Dim pkg As String = File.ReadAllText(Path.Combine(root, "3DPackages", name, name & ".go3d"))
+        Assert.Contains("|" & g_Acct & "|" & g_GoUID & "|site1|", Decrypt(pkg, frm.txtPackagePasscode.Text))
+        Dim share As GalveRio.Go3DShare = g_Blob.QueryGo3DShare("site1", g_GoUID)
+        Assert.Equal(g_GoUID, share.Owner)
+        Assert.Equal(frm.txtOwnershipCode.Text, share.TransferCode)
+        Assert.True(share.DateExpires > Date.UtcNow.AddDays(2))
+        Dim xml As New DataSet
+        xml.ReadXml(Path.Combine(root, "working", "site1", "3dviewer", "xml", "site1", "3d_data.xml"), XmlReadMode.ReadSchema)
+        Assert.Equal("shared", xml.Tables(0).Rows(0)("user2"))
+
+        ' a folder shared by this account is not deleted from the cloud
+        Dim msg As String = ""
+        WhenShown(Of IxtaVik.frmMessage)(Sub(dlg)
+                                             msg = dlg.Label1.Text
+                                             dlg.Close()
+                                         End Sub)
+        Invoke(frm, "butDeleteFromCloud_Click", frm, EventArgs.Empty)
+        Assert.Equal("This folder is shared from another account. Job cannot be created", msg)
+        Assert.Empty(frm.lsvJobs.Items)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub SceneMapIsPublishedWithItsLayersAndMarksTheFolder()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Invoke(frm, "butPublishSceneMap_Click", frm, EventArgs.Empty)
+
+        Dim names = g_Blob.QueryBlobs3DList("3dviewer/xml/site1")
+        For Each f In {"map.json", "sources/tiles.json", "sources/scene3d.geojson", "sources/points.geojson", "sources/lines.geojson", "sources/fills.geojson"}
+            Assert.Contains("3dviewer/xml/site1/" & f, names)
+        Next
+        Assert.Equal(3, frm.lsvSceneLayers.Items.Count)
+        Assert.True(CType(Field(frm, "m_Data"), DataSet).Tables(0).Rows(0)("hasmap"))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub HistoryListsPublishedScenesAndOpensOneWithGsHandler()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = OpenSignedIn("gold-3d-zt1", root)
+        Dim scenes As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync GO", "gsgo3d", "mapexport", "scenes")
+        Directory.CreateDirectory(scenes)
+        Dim name As String = "Scene " & Guid.NewGuid.ToString("N").Substring(0, 6)
+        Dim scene As String = Path.Combine(scenes, name & "(f1).scene3d")
+        File.WriteAllText(scene, "https://viewer.example/f1")
+        ' the handler the code starts from the local web folder: here it notes what it was asked to open
+        Dim opened As String = NoteStarts(Path.Combine(root, "server", "gshandler.exe"))
+
+        Invoke(frm, "butRefreshHistory_Click", frm, EventArgs.Empty)
+        Dim item As ListViewItem = frm.lsvHistory.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = name)
+        Assert.Equal(".scene3d", item.SubItems(1).Text)
+        item.Selected = True
+        Invoke(frm, "lsvHistory_DoubleClick", frm, EventArgs.Empty)
+        Assert.True(WaitFor(Function() File.Exists(opened), 10))
+        Assert.Equal(scene, File.ReadAllText(opened).Trim)
+        File.Delete(scene)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub LocalSwitchSavesTheViewerPageToTheLocalWebServerInstead()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        frm.RadioButton1.Checked = True
+        Assert.True(frm.chkUseLocalWebServer.Checked)
+        Invoke(frm, "butSaveXML_Click", frm, EventArgs.Empty)
+
+        Dim page As String = Path.Combine(root, "server", g_GoUID & "-3d", "3dviewer", "site1.html")
+        Assert.Contains("pointclouds/site1/cloud.js", File.ReadAllText(page))
+        Assert.True(File.Exists(Path.Combine(root, "server", g_GoUID & "-3d", "3dviewer", "xml", "site1", "3d_settings.xml")))
+        Assert.DoesNotContain("3dviewer/site1.html", g_Blob.QueryBlobs3DList("3dviewer"))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub SceneLayerIsAddedToTheSceneMapSourcesAndDeleted()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Dim layer As String = Path.Combine(root, "Trees.geojson")
+        File.WriteAllText(layer, "{""type"": ""FeatureCollection"", ""features"": [{""type"": ""Feature"", ""properties"": {""name"": ""oak"", ""height"": 12}, ""geometry"": {""type"": ""Point"", ""coordinates"": [-84.5, 38.05]}}]}")
+        WhenFileDialogShown(layer)
+        WhenShown(Of frmPickLayerType)(Sub(dlg)
+                                           Assert.True(dlg.RadioButton1.Checked)
+                                           Assert.Equal("name", dlg.ComboBox1.Text)
+                                           CType(dlg.AcceptButton, Button).PerformClick()
+                                       End Sub)
+        Invoke(frm, "Button21_Click", frm, EventArgs.Empty)
+        ' named by its label field and type
+        Assert.Contains("3dviewer/xml/site1/sources/trees(name)_p.geojson", g_Blob.QueryBlobs3DList("3dviewer/xml/site1/sources"))
+        Dim item As ListViewItem = frm.lsvSceneLayers.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "trees(name)_p.geojson")
+
+        item.Checked = True
+        Invoke(frm, "Button22_Click", frm, EventArgs.Empty)
+        Assert.DoesNotContain("3dviewer/xml/site1/sources/trees(name)_p.geojson", g_Blob.QueryBlobs3DList("3dviewer/xml/site1/sources"))
+        Assert.DoesNotContain(item, frm.lsvSceneLayers.Items.Cast(Of ListViewItem))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub CameraPastedFromTheViewerGivesPositionTargetAndLink()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Clipboard.SetText("Camera Position: 101.5, 202.25, 30 Camera Target: 105, 200, 12.5")
+        Invoke(frm, "butPaste_Click", frm, EventArgs.Empty)
+        Assert.Equal("101.5,202.25,30", frm.txtCamPosition.Text)
+        Assert.Equal("105,200,12.5", frm.txtCamTarget.Text)
+        Assert.Equal((frm.txtURL.Text & "&o=101.5,202.25,30&t=105,200,12.5").Replace(" ", ""), frm.txtURLParameters.Text)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub CheckedPointCloudsOfOtherFoldersJoinTheScene()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1", "site2")
+        ' a folder is offered once its points are counted (when it was chosen)
+        ChooseFolder(frm, "site2")
+        ChooseFolder(frm, "site1")
+        frm.chkAllGroups.Checked = False
+        frm.chkAllGroups.Checked = True
+        Dim other As ListViewItem = frm.lsvPointClouds.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "site2")
+        Assert.Equal("Site site2", other.SubItems(1).Text)
+        other.Checked = True
+        Assert.Equal("site2", frm.txtPointCloudList.Text)
+
+        Invoke(frm, "butSaveXML_Click", frm, EventArgs.Empty)
+        Dim dl As String = Path.Combine(root, "dl")
+        Directory.CreateDirectory(dl)
+        Assert.True(g_Blob.Download3DTo("3dviewer", "site1.html", dl, ""))
+        Dim page As String = File.ReadAllText(Path.Combine(dl, "site1.html"))
+        Assert.Contains("pointclouds/site2/cloud.js"", ""Site site2""", page)
+        other.Checked = False
+        Assert.Equal("", frm.txtPointCloudList.Text)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub View3DSavesThePageAndOpensItsSignedLinkInTheViewer()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        g_GsViewerEXE = Path.Combine(root, "programs", "gsviewer", "gsviewer.exe")
+        Dim opened As String = NoteStarts(g_GsViewerEXE)
+        frm.chkUseDefaultBrowser.Checked = False
+        Try
+            Invoke(frm, "tlView3DDoc_Click", frm, EventArgs.Empty)
+            Assert.True(WaitFor(Function() File.Exists(opened), 10))
+            ' a read link of a few minutes to the page just published
+            Dim link As String = File.ReadAllText(opened).Trim
+            Assert.StartsWith("https://blobstore.example/" & g_GoUID & "-3d/3dviewer/site1.html?", link)
+            Assert.Contains("sp=r", link)
+            Assert.Contains("sig=", link)
+            Assert.Contains("3dviewer/site1.html", g_Blob.QueryBlobs3DList("3dviewer"))
+        Finally
+            g_GsViewerEXE = ""
+        End Try
+        CloseForm(frm)
+    End Sub
+
+End Class

@@ -1,0 +1,141 @@
+Imports System.IO
+Imports Xunit
+Imports NorvoTor
+Imports NorvoTor.modGsGOAM
+
+' The working sources of the chosen folder: added by drop, backed up to the cloud by the "Archive" job.
+Public Class SourceTests
+
+    <Fact>
+    Public Sub DroppedSourcesAreKeptAndBackedUpToTheCloud()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Dim drop As String = Path.Combine(root, "drop")
+        Directory.CreateDirectory(drop)
+        File.WriteAllText(Path.Combine(drop, "report.pdf"), "pdf")
+        WriteLas(Path.Combine(drop, "scan.las"), 10)
+
+        DropFiles(frm, "panSrcDrop_DragDrop", Path.Combine(drop, "report.pdf"), Path.Combine(drop, "scan.las"))
+        ' the sources of a folder are kept per account: <source>\<WebID>\<folder>, point clouds in "points"
+        Dim src As String = Path.Combine(root, "source", g_Acct, "site1")
+        Assert.True(File.Exists(Path.Combine(src, "points", "scan.las")))
+        Assert.Equal("pdf", File.ReadAllText(Path.Combine(src, "report.pdf")))
+        Assert.NotNull(frm.lsvSources.Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Text = "report.pdf"))
+
+        WhenShown(Of frmBackupLocation)(Sub(dlg) dlg.Button2.PerformClick())
+        WhenShown(Of frmManageFiles)(Sub(dlg)
+                                         For Each lvi As ListViewItem In dlg.ListView1.Items
+                                             lvi.Checked = True
+                                         Next
+                                         CType(dlg.AcceptButton, Button).PerformClick()
+                                     End Sub)
+        Invoke(frm, "butUploadSources_Click", frm, EventArgs.Empty)
+        Assert.Equal("Archive", frm.lsvJobs.Items(0).Text)
+        Assert.True(WaitFor(Function() frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 30))
+        Assert.Contains("3dviewer/archive/site1/source/report.pdf", g_Blob.QueryBlobs3DList("3dviewer/archive/site1/source"))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub CloudSourceIsDownloadedByTheDownloadJob()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        File.WriteAllText(Path.Combine(root, "notes.txt"), "survey notes")
+        g_Blob.UploadTo3d("3dviewer/archive/site1/source", Path.Combine(root, "notes.txt"), "", "", "")
+        ChooseFolder(frm, "site1")
+        frm.radCloud.Checked = True
+        Assert.Equal("notes.txt", frm.lsvSources.Items(0).Text)
+
+        WhenShown(Of frmBackupLocation)(Sub(dlg)
+                                            dlg.RadioButton1.Checked = True
+                                            dlg.Button2.PerformClick()
+                                        End Sub)
+        WhenShown(Of frmManageFiles)(Sub(dlg)
+                                         dlg.ListView1.Items(0).Checked = True
+                                         CType(dlg.AcceptButton, Button).PerformClick()
+                                     End Sub)
+        Invoke(frm, "butDownloadSources_Click", frm, EventArgs.Empty)
+        Assert.Equal("Download", frm.lsvJobs.Items(0).Text)
+        Assert.True(WaitFor(Function() frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 30))
+        Assert.Equal("survey notes", File.ReadAllText(Path.Combine(root, "source", g_Acct, "site1", "notes.txt")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub SharedSourcesAreListedDescribedLinkedAndDeleted()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        For Each f In {"plan.pdf", "notes.txt"}
+            File.WriteAllText(Path.Combine(root, f), f)
+            g_Blob.UploadTo3d("3dviewer/pointclouds/site1/source", Path.Combine(root, f), "", "", "")
+        Next
+        ChooseFolder(frm, "site1")
+        ShowTabOf(frm.lsvDownloads)
+        Invoke(frm, "butDownloadRefresh_Click", frm, EventArgs.Empty)
+        Dim item = Function(n As String) frm.lsvDownloads.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = n)
+
+        ' a description is kept with the file in the cloud
+        item("plan.pdf").Selected = True
+        frm.txtDownloadDesc.Text = "floor plan"
+        Invoke(frm, "butUpdateDownloads_Click", frm, EventArgs.Empty)
+        Invoke(frm, "butDownloadRefresh_Click", frm, EventArgs.Empty)
+        Assert.Equal("floor plan", item("plan.pdf").SubItems(2).Text)
+
+        ' the link list of the checked files
+        item("notes.txt").Checked = True
+        Dim links As String = ""
+        WhenShown(Of frmShowTextFile)(Sub(dlg)
+                                          links = dlg.TextBox1.Text
+                                          dlg.Close()
+                                      End Sub)
+        Invoke(frm, "linkGenerateLinkList_LinkClicked", frm, Nothing)
+        Assert.Equal("FILE" & vbTab & "LinkURL" & vbCrLf & "notes.txt" & vbTab & "https://media.example/view?/media?p=3d&s=site1&n=notes.txt&c=" & g_GoUID & vbCrLf, links)
+
+        ' deleting the checked files, once confirmed
+        WhenShown(Of IxtaVik.frmMessage)(Sub(dlg) dlg.Button2.PerformClick())
+        Invoke(frm, "butDeleteUpload_Click", frm, EventArgs.Empty)
+        Assert.Equal({"3dviewer/pointclouds/site1/source/plan.pdf"}, g_Blob.QueryBlobs3DList("3dviewer/pointclouds/site1/source").ToArray)
+        Assert.Equal({"plan.pdf"}, frm.lsvDownloads.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub UploadJobSharesAFileAndALasFileAsLaz()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Dim las As String = WriteLas(Path.Combine(root, "scan.las"), 10)
+        For Each f In {las, Path.Combine(root, "plan.pdf")}
+            If Not File.Exists(f) Then File.WriteAllText(f, "pdf")
+            WhenFileDialogShown(f)
+            Invoke(frm, "butCloudUpload_Click", frm, EventArgs.Empty)
+        Next
+        Assert.Equal({"Upload", "Upload"}, frm.lsvJobs.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        Assert.True(WaitFor(Function() frm.lsvJobs.Items.Cast(Of ListViewItem).All(Function(i) i.SubItems(1).Text = "Completed"), 40))
+        Assert.Equal({"plan.pdf", "scan_1.laz"}, g_Blob.QueryBlobs3DList("3dviewer/pointclouds/site1/source").Select(Function(n) n.Split("/"c).Last).OrderBy(Function(n) n))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub PanoramasAreFoundByTheirShapeAndRenamedAs360Images()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = OpenSignedIn("gold-3d-zt1", root)
+        Dim dir As String = Path.Combine(root, "images")
+        Directory.CreateDirectory(dir)
+        Using pano As New Bitmap(400, 200), photo As New Bitmap(400, 300)
+            pano.Save(Path.Combine(dir, "hall.jpg"), Imaging.ImageFormat.Jpeg)
+            photo.Save(Path.Combine(dir, "door.jpg"), Imaging.ImageFormat.Jpeg)
+        End Using
+        frm.txt360ImagePath.Text = dir
+        Invoke(frm, "butLSVJpgRefresh_Click", frm, EventArgs.Empty)
+        Assert.Equal({"door.jpg False", "hall.jpg True"}, frm.lsvJPGImages.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text).OrderBy(Function(t) t))
+
+        Invoke(frm, "butRename360Images_Click", frm, EventArgs.Empty)
+        Assert.Equal({"door.jpg", "hall.360.jpg", "images.csv"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+        Assert.Equal("360", frm.lsvJPGImages.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "hall.360.jpg").SubItems(2).Text)
+        CloseForm(frm)
+    End Sub
+
+End Class
