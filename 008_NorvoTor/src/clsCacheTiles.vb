@@ -135,7 +135,7 @@ Partial Public Class clsCacheTiles
             ' The trailing backslash is removed so the folder's own name is the last part of
             ' the path.
             argCacheFolder = argCacheFolder.TrimEnd("\")
-            modGsGOAM.GetFileName(argCacheFolder, prefix, suffix)
+            modFeaturestoPointCloud.GetFileName(argCacheFolder, prefix, suffix)
             Dim sName As String
             sName = prefix
 
@@ -409,14 +409,14 @@ Partial Public Class clsCacheTiles
                         End If
                         If lFile.ToLower.EndsWith(".png") = True Then
                             Dim prefix, suffix As String
-                            modGsGOAM.GetFileName(ldir, prefix, suffix)
+                            modFeaturestoPointCloud.GetFileName(ldir, prefix, suffix)
                             m_CurFile = lFile
                             ' With m_IsXYZ True, tiles go up as they are. With False, each row
                             ' is renumbered first.
                             If m_IsXYZ = False Then
                                 Dim z As Integer = sLevel
                                 Dim pre, suf As String
-                                modGsGOAM.GetFileName(lFile, pre, suf)
+                                modFeaturestoPointCloud.GetFileName(lFile, pre, suf)
                                 pre = pre.ToLower.Replace(".png", "")
                                 ' The file name without ".png" must be a whole number. Any
                                 ' other name throws, and the outer Catch ends the whole
@@ -430,13 +430,13 @@ Partial Public Class clsCacheTiles
                                 ' The upload takes a file path whose name carries the row, so
                                 ' the tile is copied to a temp file named by the flipped row.
                                 ' Overwrite is on because the same name recurs across columns.
-                                Dim path As String = modGsGOAM.g_RootData & "\_temp\" & v & ".png" 'convert filename
+                                Dim path As String = modFeaturestoPointCloud.g_RootData & "\_temp\" & v & ".png" 'convert filename
 
                                 File.Copy(lFile, path, True)
                                 ' CurSize is added to on the worker thread while the UI may
                                 ' read it.
                                 Me.m_CurSize += modGsGOAM.g_Blob.LoadTileToPub(m_CacheName, sLevel, prefix, path)
-                                modGsGOAM.DeleteFile2(path)     'UPDATE 12-20-2014
+                                modFeaturestoPointCloud.DeleteFile2(path)     'UPDATE 12-20-2014
                             Else
                                 Me.m_CurSize += modGsGOAM.g_Blob.LoadTileToPub(m_CacheName, sLevel, prefix, lFile) 'UPDATE 1-20-2015
                             End If

@@ -87,7 +87,7 @@ Partial Public Class frm3dTools
                     butStart.Enabled = True
                 Else
                     ' A different account must not reuse the previous account's cached cloud list.
-                    modGsGOAM.DeleteFile2(m_GOUIDPath + "\Cloud_3d_db.xml")
+                    modFeaturestoPointCloud.DeleteFile2(m_GOUIDPath + "\Cloud_3d_db.xml")
                     m_FolderName = ""
                     butAddFolder.Enabled = False
 
@@ -125,7 +125,7 @@ Partial Public Class frm3dTools
                         FillAccountTab()
                         ' The cache file is deleted again after StartUp3d and FillAccountTab have
                         ' run.
-                        modGsGOAM.DeleteFile2(m_GOUIDPath + "\Cloud_3d_db.xml")
+                        modFeaturestoPointCloud.DeleteFile2(m_GOUIDPath + "\Cloud_3d_db.xml")
                         ShowMessage("Please close the app and restart to reset to new account.", False)
                     End If
                 End If
@@ -306,18 +306,18 @@ Partial Public Class frm3dTools
         End Try
 
         myPath = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
-        modGsGOAM.CreateFolder(myPath)
+        modFeaturestoPointCloud.CreateFolder(myPath)
         myPath = myPath & "\GeoSync Go"
-        modGsGOAM.CreateFolder(myPath)
-        modGsGOAM.CreateFolder(myPath & "\Manager")
-        modGsGOAM.CreateFolder(myPath & "\Manager\common")
-        modGsGOAM.CreateFolder(myPath & "\Manager\common\preferences")
-        modGsGOAM.CreateFolder(myPath & "\gsgo3d")
-        modGsGOAM.CreateFolder(myPath & "\gsgo3d\working")
+        modFeaturestoPointCloud.CreateFolder(myPath)
+        modFeaturestoPointCloud.CreateFolder(myPath & "\Manager")
+        modFeaturestoPointCloud.CreateFolder(myPath & "\Manager\common")
+        modFeaturestoPointCloud.CreateFolder(myPath & "\Manager\common\preferences")
+        modFeaturestoPointCloud.CreateFolder(myPath & "\gsgo3d")
+        modFeaturestoPointCloud.CreateFolder(myPath & "\gsgo3d\working")
         txtLocalPath.Text = myPath & "\gsgo3d\working"
-        modGsGOAM.CreateFolder(myPath & "\gsgo3d\source")
+        modFeaturestoPointCloud.CreateFolder(myPath & "\gsgo3d\source")
         txtLocalSourcePth.Text = myPath & "\gsgo3d\source"
-        modGsGOAM.CreateFolder(myPath & "\gsgo3d\data")
+        modFeaturestoPointCloud.CreateFolder(myPath & "\gsgo3d\data")
         txtLocalLASPath.Text = myPath & "\gsgo3d\data"
 
         ' A saved data path wins only if that directory still exists. Otherwise the default folder
@@ -348,7 +348,7 @@ Partial Public Class frm3dTools
         Else
             ixtaVikPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
             ixtaVikPath = ixtaVikPath & "\IxtaVik"
-            modGsGOAM.CreateFolder(ixtaVikPath)
+            modFeaturestoPointCloud.CreateFolder(ixtaVikPath)
             localFolder = ""
             Try
                 localFolder = File.ReadAllText(ixtaVikPath & "\localfolder.txt")
@@ -366,7 +366,7 @@ Partial Public Class frm3dTools
         Try
             Dim osgeoName As String
             Dim osgeoParent As String
-            modGsGOAM.GetFileName(txtOSGEO.Text, osgeoName, osgeoParent)
+            modFeaturestoPointCloud.GetFileName(txtOSGEO.Text, osgeoName, osgeoParent)
             ' gsviewer is looked up relative to the OSGeo4W64 folder. The path is left empty when
             ' the exe is not there.
             g_GsViewerEXE = osgeoParent & "programs\gsviewer\gsviewer.exe"
@@ -384,7 +384,7 @@ Partial Public Class frm3dTools
             Dim sampleName As String
             Dim sampleFolder As String
             For Each sampleFile As String In sampleFiles
-                modGsGOAM.GetFileName(sampleFile, sampleName, sampleFolder)
+                modFeaturestoPointCloud.GetFileName(sampleFile, sampleName, sampleFolder)
                 File.Copy(sampleFile, txtLocalLASPath.Text & "\" & sampleName, True)
             Next
         Catch ex As Exception
@@ -392,7 +392,7 @@ Partial Public Class frm3dTools
         End Try
 
         myPath = myPath & "\GsGo"
-        modGsGOAM.CreateFolder(myPath)
+        modFeaturestoPointCloud.CreateFolder(myPath)
 
         m_ConvertedPath = txtLocalPath.Text
         m_LocalPath = txtLocalLASPath.Text
@@ -485,9 +485,9 @@ Partial Public Class frm3dTools
         Dim lsitem3d As ListViewItem
 
         ' The folders are created first so GetFiles does not fail on a first run.
-        modGsGOAM.CreateFolder(mFolder)
+        modFeaturestoPointCloud.CreateFolder(mFolder)
         mFolder = mFolder & "\scenes"
-        modGsGOAM.CreateFolder(mFolder)
+        modFeaturestoPointCloud.CreateFolder(mFolder)
         Dim dirInfo = New System.IO.DirectoryInfo(mFolder)
         Dim fileNames =
   From file In dirInfo.GetFiles()

@@ -89,53 +89,6 @@ Partial Public Class frm3dTools
 
 
     End Function
-    Friend Sub ExtractZipFile(ByVal archiveFilenameIn As String, ByVal password As String, ByVal outFolder As String)
-        Dim zf As ZipFile = Nothing
-        Try
-            Dim fs As FileStream = File.OpenRead(archiveFilenameIn)
-            zf = New ZipFile(fs)
-            Dim outFolderFull As String = Path.GetFullPath(If(String.IsNullOrEmpty(outFolder), ".", outFolder))
-            If Not outFolderFull.EndsWith(Path.DirectorySeparatorChar.ToString()) Then
-                outFolderFull &= Path.DirectorySeparatorChar
-            End If
-            If Not String.IsNullOrEmpty(password) Then
-                zf.Password = password     ' AES encrypted entries are handled automatically
-            End If
-            For Each zipEntry As ZipEntry In zf
-                If Not zipEntry.IsFile Then
-                    Continue For           ' Ignore directories
-                End If
-                Dim entryFileName As String = zipEntry.Name
-                ' Optionally match entrynames against a selection list here to skip as desired.
-                ' The unpacked length is available in the zipEntry.Size property.
-
-                Dim buffer As Byte() = New Byte(4095) {}    ' 4K is optimum
-
-                ' Manipulate the output filename here as desired.
-                Dim fullZipToPath As String = Path.GetFullPath(Path.Combine(outFolder, entryFileName))
-                If Not fullZipToPath.StartsWith(outFolderFull, StringComparison.OrdinalIgnoreCase) Then
-                    Continue For           ' Entry lies outside the output folder
-                End If
-                Dim zipStream As Stream = zf.GetInputStream(zipEntry)
-                Dim directoryName As String = Path.GetDirectoryName(fullZipToPath)
-                If directoryName.Length > 0 Then
-                    Directory.CreateDirectory(directoryName)
-                End If
-
-                ' Unzip file in buffered chunks. This is just as fast as unpacking
-                ' to a buffer the full size of the file, but does not waste memory.
-                ' The "Using" will close the stream even if an exception occurs.
-                Using streamWriter As FileStream = File.Create(fullZipToPath)
-                    StreamUtils.Copy(zipStream, streamWriter, buffer)
-                End Using
-            Next
-        Finally
-            If zf IsNot Nothing Then
-                zf.IsStreamOwner = True
-                zf.Close()
-            End If
-        End Try
-    End Sub
     Private Sub GetUpdates()
         Try
             Dim downLoadwebGO3DUrl As String

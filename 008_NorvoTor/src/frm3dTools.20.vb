@@ -22,7 +22,7 @@ Partial Public Class frm3dTools
             Dim strSalt As String = strDalneRexID.Substring(strDalneRexID.Length - 8)
 
             strDalneRexID = strDalneRexID.Substring(0, strDalneRexID.Length - 8)
-            strDalneRexID = modGsGOAM.Decrypt(strDalneRexID, strSalt)
+            strDalneRexID = modFeaturestoPointCloud.Decrypt(strDalneRexID, strSalt)
 
             Dim tokens As String() = strDalneRexID.Split("|")
             Dim PackageBlob As NorvoTor.GalveRio.Go3DShare = modGsGOAM.g_Blob.QueryGo3DShare(tokens(0), tokens(1))
@@ -33,7 +33,7 @@ Partial Public Class frm3dTools
 
             strPassword = strParts(2).Trim
             strPassword = strPassword.Substring(5)
-            strPassword = modGsGOAM.Decrypt(strPassword.Trim, "YOUR_DECRYPT_KEY")
+            strPassword = modFeaturestoPointCloud.Decrypt(strPassword.Trim, "YOUR_DECRYPT_KEY")
 
             strDalneRexID = strParts(3)
 
@@ -47,16 +47,16 @@ Partial Public Class frm3dTools
 
         Me.Cursor = Cursors.WaitCursor
 
-        Dim Folder As String = modGsGOAM.g_RootData & "\_temp"
-        modGsGOAM.CreateFolder(Folder)
+        Dim Folder As String = modFeaturestoPointCloud.g_RootData & "\_temp"
+        modFeaturestoPointCloud.CreateFolder(Folder)
         Folder = Folder & "\packages"
-        modGsGOAM.CreateFolder(Folder)
+        modFeaturestoPointCloud.CreateFolder(Folder)
         Folder = Folder & "\share"
-        modGsGOAM.CreateFolder(Folder)
+        modFeaturestoPointCloud.CreateFolder(Folder)
 
         Dim FilesCopied As Boolean = False
 
-        strDalneRexID = modGsGOAM.Decrypt(strDalneRexID, strPassword)
+        strDalneRexID = modFeaturestoPointCloud.Decrypt(strDalneRexID, strPassword)
         Dim terms As String() = strDalneRexID.Split("|")
 
         If terms.Length > 5 Then
@@ -97,7 +97,7 @@ Partial Public Class frm3dTools
                         Dim files As List(Of String) = GoBlob.QueryBlobsFolders3d("3dviewer/xml")
                         For Each shareFolder In files
                             If shareFolder = terms(3) AndAlso IsPathInside(Folder, Folder & "\" & shareFolder) Then
-                                modGsGOAM.CreateFolder(Folder & "\" & shareFolder)
+                                modFeaturestoPointCloud.CreateFolder(Folder & "\" & shareFolder)
                                 GoBlob.Download3DTo("3dviewer/pointclouds/" & shareFolder, "cloud.js", Folder & "\" & shareFolder, "")
                                 GoBlob.Download3DTo("3dviewer/xml/" & shareFolder, "3d_annotations.xml", Folder & "\" & shareFolder, "")
                                 GoBlob.Download3DTo("3dviewer/xml/" & shareFolder, "3d_settings.xml", Folder & "\" & shareFolder, "")
@@ -141,7 +141,7 @@ Partial Public Class frm3dTools
         Dim s As String = Args
         Dim term As String() = s.Split("|")
         s = term(1)
-        s = modGsGOAM.Decrypt(s, "YOUR_DECRYPT_KEY")
+        s = modFeaturestoPointCloud.Decrypt(s, "YOUR_DECRYPT_KEY")
         Dim user As String() = s.Split("|")
 
 
@@ -150,19 +150,19 @@ Partial Public Class frm3dTools
         If Not IsPathInside(modGsGOAM.g_RootMediaMapFolder, MapFolder) OrElse Not IsPathInside(modGsGOAM.GetLocalSourcPath, sourcePath) Then Exit Sub
 
 
-        modGsGOAM.CreateFolder(MapFolder)
+        modFeaturestoPointCloud.CreateFolder(MapFolder)
 
         Dim pointsPath As String = sourcePath & "\points"
 
 
-        modGsGOAM.CreateFolder(MapFolder)
-        modGsGOAM.CreateFolder(pointsPath)
+        modFeaturestoPointCloud.CreateFolder(MapFolder)
+        modFeaturestoPointCloud.CreateFolder(pointsPath)
 
 
-        Dim tmpDownloadPath As String = modGsGOAM.g_RootData & "\_temp"
+        Dim tmpDownloadPath As String = modFeaturestoPointCloud.g_RootData & "\_temp"
 
 
-        modGsGOAM.CreateFolder(tmpDownloadPath)
+        modFeaturestoPointCloud.CreateFolder(tmpDownloadPath)
 
         Dim GoBlob As New NorvoTor.GalveRio.GsGoBlobService
         If GoBlob.ConnecttoAzure = True Then
@@ -306,7 +306,7 @@ Partial Public Class frm3dTools
         m_DragDropLASFile = "c:\projects\garvitor_conf_room.laz"
         Dim folder As String = ""
         Dim fileName As String = ""
-        modGsGOAM.GetFileName(m_DragDropLASFile, folder, fileName)
+        modFeaturestoPointCloud.GetFileName(m_DragDropLASFile, folder, fileName)
         butAddFolder_Click(butAddFolder, New System.EventArgs())
     End Sub
 
@@ -334,7 +334,7 @@ Partial Public Class frm3dTools
             Dim b1, b2 As String
             For Each s As String In files
 
-                modGsGOAM.GetFileName(s, b1, b2)
+                modFeaturestoPointCloud.GetFileName(s, b1, b2)
                 If b1.ToLower.EndsWith(".las") Then
                     result = True
                     m_DragDropLASFile = s
@@ -371,7 +371,7 @@ Partial Public Class frm3dTools
                         result = True
                         For Each S2 As String In subs
                             If S2.ToLower.EndsWith(".laz") Or S2.ToLower.EndsWith(".las") Then
-                                result = modGsGOAM.IsLAS12(S2)
+                                result = modFeaturestoPointCloud.IsLAS12(S2)
 
                                 If m_3dLicense.ToLower = "standard" Then
                                     total = total + CountLASPoints(S2)
@@ -496,9 +496,9 @@ Partial Public Class frm3dTools
 
         Dim Path As String = modGsGOAM.GetLocalSourcPath()
         Dim pth As String = Path & "\" & m_FolderName
-        modGsGOAM.CreateFolder(pth)
+        modFeaturestoPointCloud.CreateFolder(pth)
         Dim lasFolder As String = pth & "\points"
-        modGsGOAM.CreateFolder(lasFolder)
+        modFeaturestoPointCloud.CreateFolder(lasFolder)
 
 
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
@@ -506,7 +506,7 @@ Partial Public Class frm3dTools
             Dim b1, b2 As String
 
             For Each s As String In files
-                modGsGOAM.GetFileName(s, b1, b2)
+                modFeaturestoPointCloud.GetFileName(s, b1, b2)
                 If b1.ToLower.EndsWith(".laz") Or b1.ToLower.EndsWith(".las") Then
                     System.IO.File.Copy(s, lasFolder & "\" & b1, True)
                 ElseIf b1.ToLower.EndsWith(".jpg") Then
@@ -595,7 +595,7 @@ Partial Public Class frm3dTools
         If treeGroup.Nodes.Count = 0 Then Exit Sub
         Dim s As String = modGsGOAM.GetLocalSourcPath & "\" & m_FolderName
         If radNetwork.Checked = True Then s = modGsGOAM.GetNetSourcPath & "\" & m_FolderName
-        modGsGOAM.CreateFolder(s)
+        modFeaturestoPointCloud.CreateFolder(s)
         Dim psi As New System.Diagnostics.ProcessStartInfo
         psi.UseShellExecute = True
         psi.FileName = s

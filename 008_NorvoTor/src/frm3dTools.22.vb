@@ -194,23 +194,23 @@ Partial Public Class frm3dTools
             Dim layerNo As Integer
             Dim colNo As Integer
             Dim TotColNbr As Integer
-            modGsGOAM.GetFileName(layer, myFolder, folder2)
+            modFeaturestoPointCloud.GetFileName(layer, myFolder, folder2)
             ' Level and column folder names must be plain integers; CInt throws on anything else
             ' and stops the whole pass.
             layerNo = CInt(myFolder)
             Dim subDirs2 = System.IO.Directory.GetDirectories(layer)
             For Each col As String In subDirs2
-                modGsGOAM.GetFileName(layer, myFolder, folder2)
+                modFeaturestoPointCloud.GetFileName(layer, myFolder, folder2)
                 colNo = CInt(myFolder)
                 Dim ImgFiles = System.IO.Directory.GetFiles(col)
                 For Each ImgFile In ImgFiles
 
                     ' .kml files beside the tiles are deleted, not renamed.
                     If ImgFile.EndsWith(".kml") Then
-                        modGsGOAM.DeleteFile2(ImgFile)
+                        modFeaturestoPointCloud.DeleteFile2(ImgFile)
                     End If
                     If ImgFile.EndsWith(".png") Then
-                        modGsGOAM.GetFileName(ImgFile, myFolder, folder2)
+                        modFeaturestoPointCloud.GetFileName(ImgFile, myFolder, folder2)
                         TotColNbr = CInt(myFolder.ToLower.Replace(".png", ""))
                         ' Mirrors the row number inside the level, which has 2^layerNo rows. At
                         ' level 3, 2.png becomes 8 - 2 - 1 = 5.png, and running it again gives
@@ -220,7 +220,7 @@ Partial Public Class frm3dTools
                         ' Copy with overwrite, then delete the source, so the new name replaces
                         ' any file already there.
                         System.IO.File.Copy(ImgFile, folder2 + myFolder, True)
-                        modGsGOAM.DeleteFile2(ImgFile)
+                        modFeaturestoPointCloud.DeleteFile2(ImgFile)
                     End If
 
 
@@ -276,7 +276,7 @@ Partial Public Class frm3dTools
                 Dim sLvlNo As String = ""
                 Dim sName As String = ""
                 For Each newFolder In nodeFiles
-                    modGsGOAM.GetFileName(newFolder, sLvlNo, sName)
+                    modFeaturestoPointCloud.GetFileName(newFolder, sLvlNo, sName)
                     Dim iLevel As Integer
 
                     ' Folders with non-integer names are skipped by the empty Catch, and only

@@ -93,48 +93,6 @@ Partial Public Class frm3dTools
 
     End Sub
 
-    Private Sub OpenGSViewer(ByVal argS As String)
-
-        Dim strFolder As String
-        Dim strFile As String
-
-        If g_GsViewerEXE = "" Then Exit Sub
-
-        Call GetFileName(g_GsViewerEXE, strFile, strFolder)
-
-        Call CreateFolder(strFolder & "tmp")
-
-        Dim strImage As String = strFolder & "tmp"
-        If argS.ToLower.StartsWith("https://") Then
-            strImage = argS
-        Else
-            strImage = argS
-        End If
-
-        Application.DoEvents()
-
-        Dim Proc5 As Process
-        Dim startInfoP As New ProcessStartInfo()
-
-        startInfoP.FileName = g_GsViewerEXE
-        ' The viewer runs from its own folder, given without a trailing backslash.
-        startInfoP.WorkingDirectory = strFolder.TrimEnd("\"c)
-        ' An empty argument opens the viewer with no file.
-        If argS = "" Then
-            startInfoP.Arguments = ""
-        Else
-            If IO.File.Exists(strImage) Then
-            End If
-            startInfoP.Arguments = """" & strImage & """"
-        End If
-
-        Proc5 = Process.Start(startInfoP)
-
-        startInfoP = Nothing
-
-    End Sub
-
-
     ''' <summary>
     ''' Open dropped file
     ''' </summary>

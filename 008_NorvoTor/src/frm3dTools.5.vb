@@ -107,7 +107,7 @@ Partial Public Class frm3dTools
 
 
         If Not Directory.Exists(argFolder) Then
-            Call modGsGOAM.CreateFolder(argFolder)
+            Call modFeaturestoPointCloud.CreateFolder(argFolder)
         End If
         ' WriteSchema keeps the column types in the file, so a reader gets the Boolean and
         ' DateTime columns back as those types rather than as strings.

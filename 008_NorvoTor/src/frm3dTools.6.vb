@@ -28,7 +28,7 @@ Partial Public Class frm3dTools
         If sGeoJSONFiles.Length > 0 Then
             Dim sGeoJSONFile = ""
             Dim sExt = ""
-            modGsGOAM.GetFileName(sGeoJSONFiles(0), sGeoJSONFile, sExt)
+            modFeaturestoPointCloud.GetFileName(sGeoJSONFiles(0), sGeoJSONFile, sExt)
             ' The GeoJSON template replaces whichever base template was chosen above, including
             ' the 1.6 one.
             sHtmlFile = Application.StartupPath & "\potree\html\cdp_base2_geojson.html.txt"

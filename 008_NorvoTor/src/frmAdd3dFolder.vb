@@ -101,9 +101,9 @@ Public Class frmAdd3dFolder
                 mStr = mStr.ToLower
                 ' For example, "My Site" becomes "my_site_" plus a random number. A match in
                 ' m_List draws one more suffix.
-                Dim mTest As String = mStr & "_" & modGsGOAM.GenerateRandomNumber
+                Dim mTest As String = mStr & "_" & modFeaturestoPointCloud.GenerateRandomNumber
                 If Not (Me.m_List.IndexOf(mTest) < 0) Then
-                    mTest = mStr & "_" & modGsGOAM.GenerateRandomNumber
+                    mTest = mStr & "_" & modFeaturestoPointCloud.GenerateRandomNumber
                 End If
                 txtFolder.Text = mTest
             ElseIf g_Ver = 2 Then

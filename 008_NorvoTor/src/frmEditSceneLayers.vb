@@ -40,9 +40,9 @@ Friend Class frmEditSceneLayers
         Dim n As String
         ListView1.Items.Clear()
 
-        Dim ds As DataSet = modGsGOAM.GetODBCDataSet(m_LayerPath & "\" & m_LayerName & ".csv", "select * from [" & m_LayerName & ".csv]", m_LayerName & ".csv")
+        Dim ds As DataSet = modFeaturestoPointCloud.GetODBCDataSet(m_LayerPath & "\" & m_LayerName & ".csv", "select * from [" & m_LayerName & ".csv]", m_LayerName & ".csv")
         If ds Is Nothing = False Then
-            If modGsGOAM.DataTableColumnExists(ds.Tables(0), "name") = False Then
+            If modFeaturestoPointCloud.DataTableColumnExists(ds.Tables(0), "name") = False Then
                 ' Adding the column lets r.Item("name") be read when the file has none; the value
                 ' is then DBNull, shown as an empty string.
                 ds.Tables(0).Columns.Add("name", GetType(System.String))

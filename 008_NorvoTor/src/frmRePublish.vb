@@ -94,7 +94,7 @@ Public Class frmRePublish
             If File_Path.ToLower.EndsWith(".las") Or File_Path.ToLower.EndsWith(".laz") Then
 
                 'Read File version
-                Dim pointStr As String = modGsGOAM.ReadLASHeader(File_Path)
+                Dim pointStr As String = modFeaturestoPointCloud.ReadLASHeader(File_Path)
                 Dim aryStr_Txt As String()
 
                 Dim bFileVer As String = ""
@@ -131,7 +131,7 @@ Public Class frmRePublish
 
                 Next
 
-                modGsGOAM.GetFileName(File_Path, File_Name, File_Ext)
+                modFeaturestoPointCloud.GetFileName(File_Path, File_Name, File_Ext)
 
                 lvwItem = Me.ListView1.Items.Add(File_Name)
                 lvwItem.SubItems.Add(bFileVer)

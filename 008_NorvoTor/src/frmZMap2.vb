@@ -45,7 +45,7 @@ Friend Class frmZMap2
         Dim vRefUTM As GPS.UTM
 
         With MainMap
-        vFolder = modGsGOAM.g_RootData & "\zmap"
+        vFolder = modFeaturestoPointCloud.g_RootData & "\zmap"
         ' The folder is created before it is used as the tile cache location.
         CreateFolder(vFolder)
         .CacheLocation = vFolder

@@ -27,10 +27,6 @@ Imports System.Data.OleDb
 Imports System.Net.Mail
 
 Module modGsGOAM
-    Public Structure DeedUTM
-        Public pnt2d As PNT2D
-        Public iZone As Integer
-    End Structure
     Public Structure GsRelate
         Dim Name As String
         Dim CS As String
@@ -45,12 +41,6 @@ Module modGsGOAM
         Dim PrintTemplate As String
         Dim DS As DataSet
         Dim isGIS As Boolean
-    End Structure
-    Friend Structure GsGoErr
-        Dim errDate As DateTime
-        Dim errMod As String
-        Dim errFunction As String
-        Dim errMessage As String
     End Structure
     Friend Structure ChangeList
         Dim reportMUID_G As String
@@ -71,16 +61,6 @@ Module modGsGOAM
         Dim geotype As String
         Dim min As PNT2D
         Dim max As PNT2D
-    End Structure
-    Public Structure PNT2D
-        Dim X As Double
-        Dim Y As Double
-        Dim Z As Double
-    End Structure
-    Public Structure geo_json
-        Dim type As String
-        Dim properties As String
-        Dim geometry As String
     End Structure
     Public Structure Road911
         Dim p0 As PNT2D
@@ -214,26 +194,19 @@ Module modGsGOAM
         End Sub
     End Class
 
-    Friend Const g_Key As String = "YOUR_KEY"
     Friend g_Blob As GalveRio.GsGoBlobService
     Friend g_DeviceID As String
     Friend SyncLocalFolders As Boolean = False 'turn off sync 2015-07-30
     Friend g_MediaSync As Boolean = False
-    Friend g_bytes As Integer = 0
     Friend g_Map As frmZMap = Nothing
     Friend g_LocalDBName As String = ""
     Private m_PostConnection As String = ""
-    Friend g_GsViewerEXE As String = ""
     Friend g_OSGEOPath As String = ""
     Friend g_PostLayers As New List(Of String)
     Friend g_PostSRID As String = ""
     Friend g_Ver As Integer = 2
     Friend g_StorageAvailable As Boolean = True
     Friend g_frmPub As frm3dTools = Nothing
-    Friend g_ZMapZoom As Integer = 3
-    Friend g_ZMapLat As Double = 38
-    Friend g_ZMapLng As Double = -84
-    Friend g_pdalPath As String = ""
     Friend g_RootWebIDPath As String
     Friend g_GroupFilter As String = "no filter"
     Friend g_Local3D As Integer = 0
@@ -244,7 +217,6 @@ Module modGsGOAM
     Friend g_FilterPolygonMax As List(Of PNT2D) = Nothing
     Friend g_FilterPolygonMin As List(Of PNT2D) = Nothing
     Friend g_DB As String = ""
-    Friend g_GsGoErrList As New List(Of GsGoErr)
 
     Friend g_ChangeList As New List(Of ChangeList)
 
@@ -253,7 +225,6 @@ Module modGsGOAM
     Friend g_GoUID As String = ""
     Friend g_Expires As Date = "1/1/2000"
 
-    Friend g_RootData As String = "" 'envar root for data
     Friend g_RootMediaMapFolder As String = ""
     Friend g_IsManager As Boolean = True
     Friend g_GoProject As GalveRio.GoProjectEntity = Nothing
@@ -391,18 +362,6 @@ Module modGsGOAM
 
         End Try
     End Sub
-    Friend Sub ClearFolder(ByVal argFolder As String)
-        Try
-            Dim folder As String
-            folder = argFolder
-            Dim sFiles() As String = System.IO.Directory.GetFiles(folder)
-            For Each f As String In sFiles
-                DeleteFile2(f)
-            Next
-        Catch ex As Exception
-
-        End Try
-    End Sub
     Friend Function CanElevate() As Boolean
 
     End Function
@@ -424,9 +383,6 @@ Module modGsGOAM
 
         End Try
         Return -1
-    End Function
-    Friend Function Is64Bit() As Boolean
-        Return Environment.Is64BitOperatingSystem
     End Function
     Friend Sub ReadChangeList()
         Dim tmp As String
@@ -493,15 +449,6 @@ Module modGsGOAM
         pnt.iZone = utm.Zone
         Return pnt
     End Function
-    Friend Function ProjectLLtoUTM2(ByVal argLL As PNT2D) As PNT2D
-        Dim lat As GPS.Coordinate = New GPS.Coordinate(argLL.Y, GPS.CoordinateType.Latitude)
-        Dim lng As GPS.Coordinate = New GPS.Coordinate(argLL.X, GPS.CoordinateType.Longitude)
-        Dim pnt As PNT2D
-        Dim utm As GPS.UTM = New GPS.UTM(lat, lng)
-        pnt.X = utm.Easting
-        pnt.Y = utm.Northing
-        Return pnt
-    End Function
     Friend Function ProjectLLtoUTM(ByVal argLL As System.Drawing.PointF) As PointF
         Dim lat As GPS.Coordinate = New GPS.Coordinate(argLL.Y, GPS.CoordinateType.Latitude)
         Dim lng As GPS.Coordinate = New GPS.Coordinate(argLL.X, GPS.CoordinateType.Longitude)
@@ -511,55 +458,6 @@ Module modGsGOAM
         Return pnt
     End Function
 
-    Friend Function GetKYAPEDElevation(ByVal argLat As String, ByVal argLong As String) As String
-        Dim tmp As String
-        Dim js As String
-        Dim data() As String
-        Dim fld As String
-        Dim response As HttpWebResponse
-
-        Try
-            response = Nothing
-            tmp = "https://kyraster.ky.gov/arcgis/rest/services/ElevationServices/Ky_DEM_KYAPED_5FT/ImageServer/identify?" & _
-            "geometry=%7B%0D%0A%22x%22+%3A+[XLONG]%2C+%22y%22+%3A+[YLAT]%2C+%22spatialReference%22+%3A+%7B%22wkid%22+%3A+4326%7D%0D%0A%7D&" & _
-            "geometryType=esriGeometryPoint&mosaicRule=&renderingRule=&pixelSize=&time=&returnGeometry=false&returnCatalogItems=false&f=pjson"
-            tmp = tmp.Replace("[XLONG]", argLong)
-            tmp = tmp.Replace("[YLAT]", argLat)
-            Dim req As HttpWebRequest = HttpWebRequest.Create(tmp)
-            response = req.GetResponse()
-            Dim reader As StreamReader = New StreamReader(response.GetResponseStream())
-            js = reader.ReadToEnd
-            data = js.Split(",")
-            Debug.WriteLine(js)
-            Dim isValue As Boolean = False
-            Dim jreader As JsonTextReader = New JsonTextReader(New StringReader(js))
-            Do While jreader.Read
-
-                If Not jreader.Value Is Nothing Then
-                    If isValue Then
-                        If jreader.TokenType.ToString = "String" Then
-                            fld = jreader.Value.ToString
-                            Return fld
-                        End If
-
-                    Else
-                        If jreader.TokenType.ToString = "PropertyName" Then
-                            If jreader.Value.ToString = "value" Then
-                                isValue = True
-
-                            End If
-                        End If
-                    End If
-
-
-                End If
-
-            Loop
-        Catch ex As Exception
-
-        End Try
-        Return "NoData"
-    End Function
     Friend Sub UpdateODBCFieldOption(ByVal CS As String, ByVal argField As String, ByVal argOption As String)
         Try
             CS = CS
@@ -645,74 +543,6 @@ Module modGsGOAM
         End Try
         Return d
     End Function
-    Friend Function ReadINI(ByVal argFile As String, ByVal argKey As String) As String
-
-        On Error Resume Next
-
-        Dim Rc, LineNum As String
-
-        Dim strSearch, Find As String
-
-        If Dir(argFile) <> "" Then   ' does the file exist?
-            FileClose() 'precaution
-            FileOpen(1, argFile, OpenMode.Input)
-            If Err.Number <> 0 Then 'unable to open user ini
-
-                Return (vbNullString)
-            End If
-
-            strSearch = LCase(argKey)  ' desired section
-
-            ReadINI = vbNullString 'set failure default
-
-            ' loop until we find the desired section
-            Do While Not EOF(1)  ' loop until end of file
-                ' read in a line from user ini file
-                Rc = LineInput(1)
-                Find = UCase(argKey)
-
-                If UCase(Rc) = Find Then
-                    Rc = LineInput(1)
-                    ReadINI = Rc
-
-                    FileClose() 'cleanup before you leave
-                    Exit Function
-
-                End If
-            Loop
-            'cleanup before you leave
-            FileClose()
-
-            Exit Function
-        End If
-
-    End Function
-    Friend Function ReadLASHeader(ByVal argLAS As String) As String
-        Dim lasInfo As String = ""
-        If File.Exists(argLAS) Then
-            Dim lsFileName As String = CheckforSlash(g_RootData) & "_temp\lidar_info.txt"
-            Dim strCommand As String = """" & argLAS & """" & " -no_check " & " -o " & """" & lsFileName & """"
-
-            ' run lasinfo.exe to generate lasinfo.txt
-            Dim p As New Process
-            DeleteFile2(lsFileName)
-            Try
-                p.StartInfo.Arguments = strCommand
-                p.StartInfo.FileName = Application.StartupPath & "\potree\lasinfo.exe"
-                p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-                p.Start()
-                p.WaitForExit()
-
-            Catch ex As Exception
-
-            End Try
-            p.Dispose()
-            p = Nothing
-            lasInfo = File.ReadAllText(lsFileName)
-
-        End If
-        Return lasInfo
-    End Function
     Friend Function ReadLasPolygon(ByVal argLas As String) As String
         Dim lasInfo As String = ""
         If File.Exists(argLas) Then
@@ -738,36 +568,6 @@ Module modGsGOAM
 
         End If
         Return lasInfo
-    End Function
-    Friend Function IsLAS12(ByVal argLas As String) As Boolean
-        Dim fld As String()
-        Dim tmp As String = ReadLASHeader(argLas)
-        Dim line As String
-        Dim rec As String()
-        Dim ver As String = ""
-        Dim pts As String = ""
-        Dim min As String = ""
-        Dim max As String = ""
-        tmp = tmp.Replace(vbLf, "")
-        fld = tmp.Split(vbCrLf)
-        For Each s As String In fld
-            line = s.ToLower.Trim
-            rec = line.Split(":")
-            Select Case rec(0)
-                Case "version major.minor"
-                    ver = rec(1).Trim
-                Case "number of point records"
-                    pts = rec(1).Trim
-                Case "min x y z"
-                    min = rec(1).Trim
-                Case "max x y z"
-                    max = rec(1).Trim
-
-            End Select
-        Next
-
-        If CDbl(ver) = 1.2 Then Return True
-        Return False
     End Function
     Friend Function IsFieldProtected(ByVal argField As String) As Boolean
         Select Case argField.ToLower
@@ -919,81 +719,7 @@ Module modGsGOAM
         p &= GenerateRandomNumber()
         Return p
     End Function
-    Friend Function GenerateRandomNumber() As String
-        Dim fn As String 'hold the ID of the random number file
-        Dim ProjectID As String
-        Dim ms As String
-        Dim dt As Date
-        Dim sn As Integer
-        Dim ichar As String
-        Dim aryBytes() As Byte
-        Dim sc As String 'sort character
-        Dim OldDir As String
-        Dim dir As String
 
-        'this is a psudo random number generator
-
-        ms = Date.Now.Millisecond
-        Randomize()
-        Dim x As Single
-        x = Rnd(Date.Now.Millisecond)
-        'x is up to 6 digits in long
-        ProjectID = Format(CInt(x * 1000000 + 3), "000000")
-        GenerateRandomNumber = ProjectID
-    End Function
-
-    Friend Function Encrypt(ByVal strText As String, ByVal strEncrKey As String) As String
-        Dim byKey() As Byte = {&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
-        Dim IV() As Byte = byKey
-        Try
-            Dim byteKey() As Byte = Encoding.UTF8.GetBytes(Left(strEncrKey, 8))
-            Dim byteText() As Byte = Encoding.UTF8.GetBytes(strText)
-            Dim des As New DESCryptoServiceProvider
-            Dim ms As New MemoryStream
-            Dim cs As New CryptoStream(ms, des.CreateEncryptor(byteKey, IV), CryptoStreamMode.Write)
-
-            cs.Write(byteText, 0, byteText.Length)
-            cs.FlushFinalBlock()
-            Return Convert.ToBase64String(ms.ToArray)
-        Catch ex As Exception
-            AddGsGOErr("modGalveRio", "Encrypt", ex.Message)
-            Return ex.Message
-
-        End Try
-
-    End Function
-
-    Friend Function Decrypt(ByVal strText As String, ByVal sDecrKey As String) As String
-        Dim byKey() As Byte = {&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
-        Dim IV() As Byte = byKey
-        Dim inputByteArray(strText.Length) As Byte
-
-        Try
-            Dim byteKey() As Byte = Encoding.UTF8.GetBytes(Left(sDecrKey, 8))
-            Dim des As New DESCryptoServiceProvider
-            inputByteArray = Convert.FromBase64String(strText)
-            Dim ms As New MemoryStream
-            Dim cs As New CryptoStream(ms, des.CreateDecryptor(byteKey, IV), CryptoStreamMode.Write)
-
-            cs.Write(inputByteArray, 0, inputByteArray.Length)
-            cs.FlushFinalBlock()
-            Dim enc As System.Text.Encoding = System.Text.Encoding.UTF8
-
-            Return enc.GetString(ms.ToArray)
-        Catch ex As Exception
-            AddGsGOErr("modGalveRio", "Decrypt", ex.Message)
-            Return ex.Message
-        End Try
-
-    End Function
-    Friend Sub AddGsGOErr(ByVal argMod As String, ByVal argFunc As String, ByVal argMsg As String)
-        Dim r As GsGoErr
-        r.errDate = Date.Now
-        r.errFunction = argFunc
-        r.errMessage = argMsg
-        r.errMod = argMod
-        g_GsGoErrList.Add(r)
-    End Sub
     Friend Sub SendEmail(ByVal argSubject As String, ByVal argTo As String, ByVal argFrom As String, ByVal argBody As String, Optional ByVal IsHTML As Boolean = False, Optional argMUIDG As String = "")
         Dim d As String = g_RootWebIDPath
         Dim fn As String
@@ -1180,93 +906,6 @@ Module modGsGOAM
         End Try
 
     End Function
-    Friend Function BuildGseXMLDataset2(ByVal fldList As List(Of String)) As DataSet
-        Try
-            Dim ds As New DataSet
-            Dim tbl As DataTable = ds.Tables.Add("GsLayer")
-
-            Dim f As String()
-            Dim dcol As DataColumn
-            For Each sf As String In fldList
-                If Not sf = "" Then
-                    f = sf.Split("^")
-                    If f.Length > 1 Then
-                        Dim dtyp As String = f(1).ToLower
-                        Dim iSingle As Integer
-                        Select Case dtyp
-                            Case "double", "(number)", "double precision decimal", "single precision decimal"
-                                tbl.Columns.Add(f(0), GetType(System.Double))
-                            Case "integer", "int32", "long integer (32-bit)", "small integer (16-bit)", "esri object identifier"
-                                tbl.Columns.Add(f(0), GetType(System.Int32))
-                            Case "datetime", "(date)", "date/time"
-                                tbl.Columns.Add(f(0), GetType(System.DateTime))
-                            Case "string", "(string)"
-                                dcol = tbl.Columns.Add(f(0), GetType(System.String))
-                                If Val(f(2)) < 50 Then
-                                    dcol.MaxLength = 50
-                                Else
-                                    dcol.MaxLength = CInt(f(2))
-                                End If
-                            Case Else
-                                tbl.Columns.Add(f(0), GetType(System.String))
-                        End Select
-                    Else
-                        tbl.Columns.Add(sf, GetType(System.String))
-                    End If
-                End If
-            Next
-            If Not DataTableColumnExists(tbl, "muid_g") Then tbl.Columns.Add("muid_g", GetType(String))
-            Try
-                tbl.Columns.Add("x1", GetType(Double))
-                tbl.Columns.Add("y1", GetType(Double))
-                tbl.Columns.Add("minx", GetType(Double))
-                tbl.Columns.Add("miny", GetType(Double))
-                tbl.Columns.Add("maxx", GetType(Double))
-                tbl.Columns.Add("maxy", GetType(Double))
-                tbl.Columns.Add("m_arc", GetType(Object))
-                tbl.Columns.Add("m_arctype", GetType(String))
-                tbl.Columns.Add("geocnt", GetType(Integer))
-                tbl.Columns.Add("geometry", GetType(String))
-                tbl.Columns.Add("geometrytype", GetType(String))
-                tbl.Columns.Add("gslength", GetType(Double))
-                tbl.Columns.Add("gsarea", GetType(Double))
-                tbl.Columns.Add("FlagReview", GetType(String))
-            Catch ex As Exception
-
-            End Try
-
-            'build settings table
-            tbl = ds.Tables.Add("Settings")
-            tbl.Columns.Add("SearchPrompt", GetType(String))
-            tbl.Columns.Add("Description", GetType(String))
-            tbl.Columns.Add("Projection", GetType(String))
-            tbl.Columns.Add("MinimumZoom", GetType(Integer))
-            tbl.Columns.Add("MaximumZoom", GetType(Integer))
-            tbl.Columns.Add("AllowClientExport", GetType(Integer))
-            tbl.Columns.Add("MaxDrawFeatures", GetType(Integer))
-            tbl.Columns.Add("sDate", GetType(Date))
-            tbl.Columns.Add("geometrytype", GetType(String))
-            tbl.Columns.Add("geometry", GetType(String))
-            tbl.Columns.Add("minx", GetType(Double))
-            tbl.Columns.Add("miny", GetType(Double))
-            tbl.Columns.Add("maxx", GetType(Double))
-            tbl.Columns.Add("maxy", GetType(Double))
-            tbl.Columns.Add("connectionstring", GetType(String))
-            tbl.Columns.Add("table", GetType(String))
-            tbl.Columns.Add("xsourcefield", GetType(String))
-            tbl.Columns.Add("ysourcefield", GetType(String))
-            tbl.Columns.Add("allowodbcedit", GetType(Integer))
-            tbl.Columns.Add("allowxmledit", GetType(Integer))
-            tbl.Columns.Add("relates", GetType(String))
-            tbl.Columns.Add("filter", GetType(String))
-            tbl.Columns.Add("group", GetType(String))
-            tbl.Columns.Add("workflowid", GetType(String))
-            Return ds
-        Catch ex As Exception
-            Return Nothing
-        End Try
-
-    End Function
     Private Sub RunQuery(ByVal argCS As String, ByVal argSQL As String)
         Dim cmd As OdbcCommand
         Dim cn As Odbc.OdbcConnection = New Odbc.OdbcConnection(argCS)
@@ -1284,30 +923,6 @@ Module modGsGOAM
         End Try
 
     End Sub
-    Friend Sub GetFileName(ByVal fName As String, ByRef ReturnName As String, ByRef ReturnPath As String)
-        Try
-
-            Dim i As Integer
-
-            For i = Len(fName) To 1 Step -1
-
-                If Mid(fName, i, 1) = "\" OrElse Mid(fName, i, 1) = "/" Then
-
-                    ReturnName = Mid(fName, i + 1)
-
-                    ReturnPath = fName.Substring(0, i)
-
-                    Exit For
-
-                End If
-
-            Next
-
-        Catch ex As Exception
-            Debug.WriteLine(ex.Message)
-        End Try
-
-    End Sub
     Friend Function CheckforSlash(ByVal argPath As String) As String
         On Error Resume Next
 
@@ -1318,19 +933,6 @@ Module modGsGOAM
             Return argPath
         End If
 
-    End Function
-    Friend Function DataTableColumnExists(ByVal argDT As DataTable, ByVal argColumnName As String) As Boolean
-        Try
-            Dim dc As DataColumn
-            For Each dc In argDT.Columns
-                If dc.Caption.ToLower = argColumnName.ToLower Then
-                    Return True
-                End If
-            Next
-            Return False
-        Catch ex As Exception
-            Return False
-        End Try
     End Function
     Friend Sub GetGlobal3dList()
         Dim bs As GsGoBlobService
@@ -1358,189 +960,6 @@ Module modGsGOAM
         End If
         bs = Nothing
     End Sub
-    Friend Sub DeleteFile2(ByVal argFile As String)
-        Try
-            If File.Exists(argFile) Then File.Delete(argFile)
-        Catch ex As Exception
-
-        End Try
-    End Sub
-    Friend Sub ExportXMLtoCSV(ByVal argPath As String, ByVal argNm As String, ByVal argDT As DataTable, Optional ByVal includeWKT As Boolean = False, Optional ByVal ShowMsg As Boolean = True)
-        Dim fexists As Boolean = False
-        Dim sb As Text.StringBuilder
-        Dim fldList As String = ""
-        Dim fldTyp As String
-        Dim fld As String
-        Dim recCnt As Integer
-        Dim dt As DataTable
-        Dim fn As String
-        Try
-            fexists = File.Exists(argPath & "\" & argNm & ".csv")
-            DeleteFile2(argPath & "\" & argNm & ".csvt")
-
-            If fexists Then
-                DeleteFile2(argPath & "\" & argNm & ".csv")
-                fexists = File.Exists(argPath & "\" & argNm & ".csv")
-            End If
-            If Not fexists Then
-                sb = New Text.StringBuilder
-
-                dt = argDT
-                If DataTableColumnExists(dt, "x1") And DataTableColumnExists(dt, "y1") Then
-                    Try
-                        dt.Columns.Remove("longitude")
-                    Catch ex As Exception
-
-                    End Try
-                    Try
-                        dt.Columns.Remove("latitude")
-                    Catch ex As Exception
-
-                    End Try
-                End If
-
-                Try
-                    dt.Columns.Remove("wkt")
-                Catch ex As Exception
-
-                End Try
-                Try
-                    dt.Columns.Remove("minx")
-                    dt.Columns.Remove("maxx")
-                    dt.Columns.Remove("miny")
-                    dt.Columns.Remove("maxy")
-                    dt.Columns.Remove("geocnt")
-                    dt.Columns.Remove("gslength")
-                    dt.Columns.Remove("gsarea")
-                    dt.Columns.Remove("flagreview")
-                Catch ex As Exception
-
-                End Try
-                For Each dc As DataColumn In dt.Columns
-                    If Not dc.Caption.ToLower.StartsWith("m_arc") Then
-                        If Not dc.Caption.ToLower.StartsWith("geometry") Then
-                            If dc.Caption.ToLower.StartsWith("x1") Then
-                                If Not DataTableColumnExists(dt, "longitude") Then
-                                    fldList = "longitude,"
-                                End If
-                            Else
-                                If dc.Caption.ToLower.StartsWith("y1") Then
-                                    If Not DataTableColumnExists(dt, "latitude") Then
-                                        fldList = "latitude,"
-                                    End If
-                                Else
-                                    fldList = dc.Caption & ","
-                                End If
-                            End If
-                            Select Case dc.DataType.Name.ToLower
-                                Case "int32", "integer"
-                                    fldTyp &= "integer,"
-                                Case "double"
-                                    fldTyp &= "real,"
-                                Case Else
-                                    fldTyp &= "string,"
-                            End Select
-                            sb = sb.Append(fldList)
-                        End If
-                    End If
-                Next
-                If includeWKT Then
-                    fldList = "wkt,"
-                    sb = sb.Append(fldList)
-                    fldTyp &= "string,"
-                End If
-                sb.Replace(",", vbNewLine, sb.Length - 1, 1)
-                fldTyp = fldTyp.TrimEnd(",")
-                Try
-                    File.WriteAllText(argPath & "\" & argNm & ".csvt", fldTyp)
-                Catch ex As Exception
-
-                End Try
-
-                recCnt = 0
-                For Each dr As DataRow In dt.Rows
-                    recCnt += 1
-                    For i As Integer = 0 To dt.Columns.Count - 1
-
-                        fldList = ""
-
-                        If Not dt.Columns(i).Caption.ToLower.StartsWith("m_arc") Then
-                            If Not dt.Columns(i).Caption.ToLower.StartsWith("geometry") Then
-                                If Not dt.Columns(i).DataType Is GetType(Object) Then
-                                    Select Case dt.Columns(i).DataType.Name.ToLower
-                                        Case "int32", "double"
-                                            If Not IsDBNull(dr.Item(i)) Then
-                                                fldList = dr.Item(i).ToString & ","
-                                                sb = sb.Append(fldList)
-                                            Else
-                                                fldList = "0" & ","
-                                                sb = sb.Append(fldList)
-                                            End If
-                                        Case "datetime"
-                                            If Not IsDBNull(dr.Item(i)) Then
-                                                fldList = dr.Item(i).ToString & ","
-                                                sb = sb.Append(fldList)
-                                            Else
-                                                fldList = "" & ","
-                                                sb = sb.Append(fldList)
-                                            End If
-                                        Case Else
-                                            If Not IsDBNull(dr.Item(i)) Then
-                                                fldList = """" & dr.Item(i).ToString & ""","
-                                                sb = sb.Append(fldList)
-                                            Else
-                                                fldList = """" & """" & ","
-                                                sb = sb.Append(fldList)
-                                            End If
-                                    End Select
-                                Else
-                                    fldList = """" & """" & ","
-                                    sb = sb.Append(fldList)
-                                End If
-                            End If
-
-                        End If
-                    Next
-                    If includeWKT Then
-                        Dim wkt As String = ""
-                        Dim wb As New clsToByteArray
-                        Dim pnts() As PNT2D
-                        Select Case dr.Item("geometrytype").ToString.ToLower
-                            Case "point"
-                                wkt = "point (" & dr("x1").ToString & " " & dr("y1").ToString & ")"
-                            Case "polyline"
-                                wkt = dr("geometry")
-                                pnts = GetPNTF(wkt)
-                                wkt = GetGeomList("polyline", pnts)
-                            Case "polygon"
-                                wkt = dr("geometry")
-                                pnts = GetPNTF(wkt)
-                                wkt = GetGeomList("polygon", pnts)
-
-                        End Select
-                        sb = sb.Append("""" & wkt & """,")
-
-                    End If
-                    sb.Replace(",", vbNewLine, sb.Length - 1, 1)
-                Next
-                If Not fexists Then
-                    My.Computer.FileSystem.WriteAllText(argPath & "\" & argNm.Replace("\", "_") & ".csv", sb.ToString, False, Encoding.ASCII)
-                End If
-            End If
-        Catch ex As Exception
-
-        End Try
-
-
-    End Sub
-    Friend Function CreateFolder(ByVal argPath As String) As Boolean
-        Try
-            System.IO.Directory.CreateDirectory(argPath)
-            Return True
-        Catch ex As Exception
-            Return False
-        End Try
-    End Function
 
     Friend Function CreateDBFfromDT5(ByVal argDTSchema As DataTable, ByVal argDT As DataTable, ByVal argGsImage As Boolean) As Boolean
         Dim cn As OleDbConnection
@@ -1955,178 +1374,7 @@ Module modGsGOAM
             Return Nothing
         End Try
     End Function
-    Friend Sub ProcessCSVtoGeoJSON(ByVal argCSVFile As String, ByVal argOutFile As String, Optional ByVal argSelect As String = "")
-        Dim json As String = ""
-        Dim exe As String
-        exe = g_pdalPath & "\ogr2ogr.exe"
-        Dim frmMsg As frmMessage
-        Dim strCmd As String
-        Dim file As String
-        Dim fn As String
-        Dim fn_nopath As String
-        Dim lname As String
-        Dim DestinationFolder As String
-        If Not IO.File.Exists(exe) Then
-            frmMsg = New frmMessage
-            frmMsg.label1.Text = "Can't find program. " & exe
-            Exit Sub
-        End If
 
-        strCmd = "-f ""GeoJSON"" -a_srs ""+proj=longlat +datum=WGS84 +no_defs"" ""<OUT>"" ""<IN>"""
-        If Not argSelect = "" Then
-            strCmd = "-f ""GeoJSON"" " & argSelect & " -a_srs ""+proj=longlat +datum=WGS84 +no_defs"" ""<OUT>"" ""<IN>"""
-
-        End If
-
-        file = argCSVFile
-        If file.ToLower.EndsWith(".csvt") Then Exit Sub
-
-        GetFileName(file, fn, fn_nopath)
-        Dim sa() As String
-        sa = fn.Split(".") 'to strip extension
-        lname = sa(0)
-
-        Dim source As String = argCSVFile 'csv file
-        Dim dest As String = argOutFile
-
-
-        DeleteFile2(dest)
-
-        strCmd = strCmd.Replace("<IN>", source)
-        strCmd = strCmd.Replace("<OUT>", dest)
-        Try
-            Dim myPDAflatten As New Process
-
-            myPDAflatten.StartInfo.FileName = exe
-
-            myPDAflatten.StartInfo.Arguments = strCmd
-            myPDAflatten.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            myPDAflatten.Start()
-            myPDAflatten.WaitForExit()
-            myPDAflatten.Dispose()
-            myPDAflatten = Nothing
-        Catch ex As Exception
-
-        End Try
-
-
-    End Sub
-    Friend Sub ProcessCSVtoSHP(ByVal argCSVFile As String, ByVal argOutFolder As String, Optional ByVal argSelect As String = "")
-        Dim json As String = ""
-        Dim exe As String
-
-        exe = g_pdalPath & "\ogr2ogr.exe"
-
-        Dim frmMsg As frmMessage
-        Dim strCmd As String
-        Dim file As String
-        Dim fn As String
-        Dim fn_nopath As String
-        Dim lname As String
-        Dim DestinationFolder As String
-        If Not IO.File.Exists(exe) Then
-            frmMsg = New frmMessage
-            frmMsg.label1.Text = "Can't find program. " & exe
-            Exit Sub
-        End If
-
-        strCmd = "-f ""ESRI Shapefile"" -a_srs ""+proj=longlat +datum=WGS84 +no_defs"" ""<OUT>"" ""<IN>"""
-
-        If Not argSelect = "" Then
-            strCmd = "-f ""ESRI Shapefile"" " & argSelect & " -a_srs ""+proj=longlat +datum=WGS84 +no_defs"" ""<OUT>"" ""<IN>"""
-        End If
-
-        file = argCSVFile
-        If file.ToLower.EndsWith(".csvt") Then Exit Sub
-
-        GetFileName(file, fn, fn_nopath)
-        Dim sa() As String
-        sa = fn.Split(".") 'to strip extension
-        lname = sa(0)
-
-        Dim source As String = argCSVFile 'csv file
-        Dim dest As String = argOutFolder
-
-        DeleteFile2(dest)
-
-        strCmd = strCmd.Replace("<IN>", source)
-        strCmd = strCmd.Replace("<OUT>", dest)
-        Try
-            Dim myPDAflatten As New Process
-
-            myPDAflatten.StartInfo.FileName = exe
-
-            myPDAflatten.StartInfo.Arguments = strCmd
-            myPDAflatten.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            myPDAflatten.Start()
-            myPDAflatten.WaitForExit()
-            myPDAflatten.Dispose()
-            myPDAflatten = Nothing
-        Catch ex As Exception
-
-        End Try
-
-
-    End Sub
-
-    Friend Function GetODBCDataSet(ByVal argCN As String, ByVal argSQL As String, ByVal argTableName As String) As DataSet
-        Dim ds As New DataSet
-        Dim cs As String = ""
-        If argCN.ToLower.EndsWith(".csv") Then
-            Dim d As String
-            Dim f As String
-            GetFileName(argCN, d, f)
-            cs = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & f & ";Extended Properties=""Text;HDR=YES;FMT=Delimited"""
-            Dim odbAdapter As OleDbDataAdapter
-            Try
-                odbAdapter = New OleDbDataAdapter()
-                odbAdapter.SelectCommand = New OleDbCommand(argSQL, New OleDbConnection(cs))
-                odbAdapter.Fill(ds, argTableName.ToLower.Replace(".csv", ""))
-                odbAdapter.Dispose()
-            Catch ex As Exception
-                ds = Nothing
-            End Try
-        Else
-            If argCN.ToLower.EndsWith(".mdb") Then
-                Dim pth As String
-                Dim fName As String
-                GetFileName(argCN, pth, fName)
-
-                cs = "DRIVER={Microsoft Access Driver (*.mdb)};DEFAULTDIR=" & fName.TrimEnd("\") & ";DBQ=" & pth & ";"
-                Dim odbAdapter As Odbc.OdbcDataAdapter
-                odbAdapter = New OdbcDataAdapter
-                Try
-                    odbAdapter.SelectCommand = New OdbcCommand(argSQL, New Odbc.OdbcConnection(cs))
-                    odbAdapter.Fill(ds, argTableName)
-                    ds.Dispose()
-                Catch ex As Exception
-                    ds = Nothing
-                End Try
-            Else
-                Dim odbAdapter As Odbc.OdbcDataAdapter
-                odbAdapter = New OdbcDataAdapter
-                Try
-                    odbAdapter.SelectCommand = New OdbcCommand(argSQL, New Odbc.OdbcConnection(argCN))
-                    odbAdapter.Fill(ds, argTableName)
-                    odbAdapter.Dispose()
-                Catch ex As Exception
-                    ds = Nothing
-                End Try
-                If argCN.ToLower.Contains(".cloudapp.net") Then
-                    Try
-                        Dim i As Integer = ds.Tables(0).Rows.Count * ds.Tables(0).Columns.Count * 30
-                        g_bytes += i
-                    Catch ex As Exception
-
-                    End Try
-
-                End If
-            End If
-
-        End If
-
-        Return ds
-    End Function
     Friend Function GetMapSettingDS() As DataSet
         Dim rtn As New DataSet
         Dim fp As String = CheckforSlash(g_RootWebIDPath) & "GoSettings.xml"
@@ -2298,121 +1546,6 @@ Module modGsGOAM
         End Try
 
     End Sub
-    Private Function PointstoList22(ByVal argPoints() As PNT2D, ByVal argType As String) As String
-        Try
-            Dim p As PNT2D
-            Dim sb As New StringBuilder
-            Dim s As String = ""
-            Dim cnt As Integer
-            If argType.ToLower = "polyline" Then
-                sb.Append("LINESTRING (")
-            Else
-                sb.Append("POLYGON ((")
-            End If
-            Try
-
-                For cnt = 0 To argPoints.Length - 1
-                    p = argPoints(cnt)
-                    If cnt = argPoints.Length - 1 Then
-                        sb.Append(p.X & " " & p.Y)
-                    Else
-                        sb.Append(p.X & " " & p.Y & ", ")
-
-                    End If
-
-                Next
-            Catch ex As Exception
-
-            End Try
-            If argType.ToLower = "polyline" Then
-                sb.Append(")")
-            Else
-                sb.Append("))")
-            End If
-            s = sb.ToString
-            Return s
-        Catch ex As Exception
-            Return ""
-        End Try
-    End Function
-    Friend Function GetPNTF(ByVal argGeometry As String) As PNT2D()
-
-        Dim ms As MemoryStream
-        Dim xr As XmlTextReader
-        Dim x As String = ""
-        Dim y As String = ""
-        Dim cnt As Integer = 0
-        Dim pnts() As PNT2D = Nothing
-        Dim bytes() As Byte
-        bytes = StrToByteArray(argGeometry)
-        ms = New MemoryStream(bytes)
-        xr = New XmlTextReader(ms)
-        Try
-            While xr.Read
-                If xr.Name = "X" Then
-                    x = xr.ReadString
-                Else
-                    If xr.Name = "Y" Then
-                        y = xr.ReadString
-                        ReDim Preserve pnts(cnt)
-                        cnt += 1
-                        pnts(cnt - 1).X = x
-                        pnts(cnt - 1).Y = y
-                        x = 0
-                        y = 0
-                    End If
-                End If
-            End While
-        Catch
-
-
-        End Try
-        bytes = Nothing
-        ms.Dispose()
-        ms = Nothing
-        xr = Nothing
-        Return pnts
-    End Function
-    Friend Function GetGeomList(ByVal argType As String, ByVal pntf() As PNT2D) As String
-        Dim s As String = ""
-        Try
-            Try
-                If argType.ToLower = "polygon" Then
-                    s = PointstoList22(pntf, "polygon")
-                Else
-                    If argType.ToLower = "polyline" Then
-                        s = PointstoList22(pntf, "polyline")
-                    End If
-                End If
-            Catch exx As Exception
-            End Try
-            Return s
-        Catch ex As Exception
-            GoTo out1
-        End Try
-out1:
-        pntf = Nothing
-        Return ""
-
-    End Function
-    Friend Function ShowImage(ByVal argFile As String) As Bitmap
-        Try
-            Dim img As Image = Image.FromFile(argFile)
-            Dim newImage As Bitmap = New Bitmap(img.Width, img.Height)
-            Dim newGraphics As Graphics = Graphics.FromImage(newImage)
-            newGraphics.SmoothingMode = SmoothingMode.None
-            newGraphics.InterpolationMode = InterpolationMode.NearestNeighbor
-            newGraphics.PixelOffsetMode = PixelOffsetMode.HighSpeed
-            newGraphics.DrawImage(img, 0, 0, img.Width, img.Height)
-            newImage.SelectActiveFrame(FrameDimension.Page, 0)
-            newGraphics.Dispose()
-            img.Dispose()
-            Return newImage
-        Catch ex As Exception
-            Return Nothing
-        End Try
-
-    End Function
     Friend Function GetSnapshotList() As List(Of String)
         Dim list As New List(Of String)
         If g_Blob.IsConnected Then
@@ -2421,10 +1554,6 @@ out1:
             End If
         End If
         Return list
-    End Function
-    Friend Function StrToByteArray(ByVal str As String) As Byte()
-        Dim enc As New System.Text.UTF8Encoding()
-        Return enc.GetBytes(str)
     End Function
 
     Friend Function WritePointWKB(ByVal argX As Double, ByVal argY As Double) As Byte()
@@ -2496,23 +1625,6 @@ out1:
         Return r
     End Function
 
-    Friend Function GeoListtoPolyline(ByVal argGeoList As String) As PNT2D()
-        Dim pstr() As String
-        pstr = argGeoList.Split("(")
-        pstr = pstr(1).Split(",")
-        Dim cntr As Integer = 0
-        Dim pnts(pstr.Length - 1) As PNT2D
-        For Each s As String In pstr
-            Dim c() As String
-            c = s.Trim.Split(" ")
-            pnts(cntr).X = c(0)
-            pnts(cntr).Y = c(1).TrimEnd(")")
-            cntr += 1
-        Next
-        Return pnts
-
-    End Function
-
     Friend Function GeoListtoMultipolygon(ByVal argGeoList As String) As PNT2D()
         Dim pstr() As String
         pstr = argGeoList.Split("(")
@@ -2531,21 +1643,4 @@ out1:
 
     End Function
 
-    Friend Function GeoListtoPolygon(ByVal argGeoList As String) As PNT2D()
-        Dim pstr() As String
-        pstr = argGeoList.Split("(")
-        pstr = pstr(pstr.Length - 1).Split(")")
-        pstr = pstr(0).Split(",")
-        Dim cntr As Integer = 0
-        Dim pnts(pstr.Length - 1) As PNT2D
-        For Each s As String In pstr
-            Dim c() As String
-            c = s.Trim.Split(" ")
-            pnts(cntr).X = c(0)
-            pnts(cntr).Y = c(1)
-            cntr += 1
-        Next
-        Return pnts
-
-    End Function
 End Module

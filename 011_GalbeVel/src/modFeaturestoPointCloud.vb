@@ -44,12 +44,12 @@ Module modFeaturestoPointCloud
     Friend g_Form As frmMain
     Friend g_rootProjects As String = ""
     Friend g_rootFolder As String = ""
-    Friend g_rootData As String = ""
+    Friend g_RootData As String = "" 'envar root for data
     Friend g_Project As String = ""
-    Friend g_PDALPath As String = ""
+    Friend g_pdalPath As String = ""
     Friend g_QGISpath As String = ""
     Friend g_CCexe As String = ""
-    Friend g_GsViewerExe As String = ""
+    Friend g_GsViewerEXE As String = ""
     Friend g_3DLicense As String = ""
     Friend g_isStandAlone As Boolean = False
     Friend g_IsTrial As Boolean = False
@@ -1315,5 +1315,21 @@ out1:
         r.errMod = argMod
         g_GsGoErrList.Add(r)
     End Sub
+
+    ''' <summary>
+    ''' StationLinebyValue for 3D lines: the stations take their Z from FindStationPoint3D.
+    ''' </summary>
+    Friend Function StationLine3DbyValue(argPnts() As PNT2D, argInterval As Double) As PNT2D()
+        Dim lastDist As Double
+        Dim retlist As New List(Of PNT2D)
+        retlist.Add(argPnts(0))
+        Dim numint As Integer = CInt((Int(MeasureDistance2(argPnts) / argInterval)))
+        For i = 0 To numint - 1
+            lastDist = lastDist + argInterval
+            retlist.Add(FindStationPoint3D(argPnts, lastDist))
+        Next
+        retlist.Add(argPnts(argPnts.Length - 1))
+        Return retlist.ToArray
+    End Function
 
 End Module

@@ -230,21 +230,6 @@ Module modGeometry
         Return retpnts
     End Function
     ''' <summary>
-    ''' StationLinebyValue for 3D lines: the stations take their Z from FindStationPoint3D.
-    ''' </summary>
-    Friend Function StationLine3DbyValue(argPnts() As PNT2D, argInterval As Double) As PNT2D()
-        Dim lastDist As Double
-        Dim retlist As New List(Of PNT2D)
-        retlist.Add(argPnts(0))
-        Dim numint As Integer = CInt((Int(MeasureDistance2(argPnts) / argInterval)))
-        For i = 0 To numint - 1
-            lastDist = lastDist + argInterval
-            retlist.Add(FindStationPoint3D(argPnts, lastDist))
-        Next
-        retlist.Add(argPnts(argPnts.Length - 1))
-        Return retlist.ToArray
-    End Function
-    ''' <summary>
     ''' Arguments are latitude then longitude, so callers that hold longitude in X pass (Y, X).
     ''' </summary>
     Friend Function GreatCircleDistance( _
@@ -946,7 +931,7 @@ Module modGeometry
             Dim sum2 As Double
             Dim mypnts = CType(argPnts.Clone, PNT2D())
             For i = 0 To mypnts.Length - 1
-                Dim pt = modFeaturestoPointCloud.ProjectLLtoUTM2(mypnts(i))
+                Dim pt = ProjectLLtoUTM2(mypnts(i))
                 mypnts(i).X = pt.X
                 mypnts(i).Y = pt.Y
             Next

@@ -3,6 +3,7 @@ Imports Xunit
 Imports NorvoTor
 Imports NorvoTor.GalveRio
 Imports NorvoTor.modGsGOAM
+Imports GalbeVel.modFeaturestoPointCloud
 
 ' Jobs on the chosen folder of a started publisher.
 Public Class JobTests

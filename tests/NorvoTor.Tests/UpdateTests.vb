@@ -3,6 +3,7 @@ Imports System.IO.Compression
 Imports Xunit
 Imports NorvoTor
 Imports NorvoTor.modGsGOAM
+Imports GalbeVel.modFeaturestoPointCloud
 
 ' Package updates: newer packages are downloaded at one start and installed at the next.
 Public Class UpdateTests

@@ -105,7 +105,7 @@ Partial Friend Class GsGoBlobService
                 ' OpenWrite does not truncate, so an older, longer file at this path would keep
                 ' its trailing bytes after the download; deleting it first avoids that.
                 If File.Exists(m_TargetFolder.TrimEnd("\") + "\" + BlobName) = True Then
-                    modGsGOAM.DeleteFile2(m_TargetFolder.TrimEnd("\") + "\" + BlobName)
+                    modFeaturestoPointCloud.DeleteFile2(m_TargetFolder.TrimEnd("\") + "\" + BlobName)
                 End If
 
                 Dim fileStream As System.IO.FileStream = System.IO.File.OpenWrite(m_TargetFolder.TrimEnd("\") + "\" + BlobName)

@@ -471,7 +471,7 @@ Partial Friend Class GsGoBlobService
             Dim sourceBlobRef As CloudBlob = argContainer.GetBlobReference(argPrefix.Trim("/"c) + "/" + argBlobName)
             Dim requestOptions As New BlobRequestOptions()
             requestOptions.Timeout = TimeSpan.FromMinutes(15.0)
-            If File.Exists(target) Then modGsGOAM.DeleteFile2(target)
+            If File.Exists(target) Then modFeaturestoPointCloud.DeleteFile2(target)
             Using fileStream As FileStream = File.OpenWrite(target)
                 sourceBlobRef.DownloadToStream(fileStream, requestOptions)
             End Using
