@@ -32,17 +32,22 @@ mapfile -t DLLS < <(ls tests/*/bin/Debug/net48/*.Tests.dll tests/*/bin/Debug/net
 if [ ${#DLLS[@]} -eq 0 ]; then echo "no test assemblies"; exit 1; fi
 export MONO_IOMAP=all LANG=C.UTF-8
 rc=0
-rm -f "$ROOT/tests/results.xml"
-# a fresh HOME: the tests' documents folders and Mono's registry start empty and leave the user's alone
-TEST_HOME="$(mktemp -d)"
-HOME="$TEST_HOME" timeout 45m xvfb-run -a -s "-screen 0 1280x1024x24" mono "$RUNNER" "${DLLS[@]}" -noshadow -xml "$ROOT/tests/results.xml" || rc=$?
-rm -rf "$TEST_HOME"
-python3 - "$ROOT/tests/results.xml" <<'PY' || true
+rm -f "$ROOT"/tests/results*.xml
+# one runner process per assembly: Mono can hang unloading an assembly's domain after WinForms tests, so no
+# assembly waits on another's unload
+i=0
+for dll in "${DLLS[@]}"; do
+  i=$((i + 1))
+  timeout 15m xvfb-run -a -s "-screen 0 1280x1024x24" mono "$RUNNER" "$dll" -noshadow -xml "$ROOT/tests/results$i.xml" || rc=1
+done
+python3 - "$ROOT"/tests/results*.xml <<'PY' || true
 import sys, xml.etree.ElementTree as ET
-try:
-    a = ET.parse(sys.argv[1]).getroot().findall("assembly")
-except Exception:
-    sys.exit(0)
+a = []
+for f in sys.argv[1:]:
+    try:
+        a += ET.parse(f).getroot().findall("assembly")
+    except Exception:
+        pass
 t = lambda k: sum(int(x.get(k, 0)) for x in a)
 print(f"{t('passed')} passed, {t('failed') + t('errors')} failed, {t('skipped')} skipped")
 PY

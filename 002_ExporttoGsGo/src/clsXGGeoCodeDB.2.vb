@@ -233,6 +233,89 @@ Partial Friend Class clsXGGeoCodeDB
         Me.mvarForm.cmdExit.Enabled = True
     End Sub
 
+    Private Sub mvarcmdWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mvarcmdWrite.Click
+        ' Locations are written as roads are: an AddressSessions row, then one AddressLayer row per
+        ' feature of the chosen layer, with the matched fields of lsvMatch (rows 0 to 6). As there, a
+        ' failing statement is skipped.
+        On Error Resume Next
+        Dim myGSConn As New dotNetDataConnection5.clsGsConn5
+        Dim myRS As ADODB.Recordset, SessionID As Integer, iCount As Integer = 0
+        Dim Columns() As String = {"FULLADD", "UNIT", "PLACENAME", "CITY", "STATE", "COUNTY", "ZIPCODE"}
+        Dim MatchText As String, TempStr As String, sPart As String, i As Integer, idx As Integer
+        myGSConn.Password = "<db-password>"
+        If myGSConn.ConnectADO_Access(mvartxtDB.Text) = False Then
+            MsgBox("Could not connect to GeoSearch Database.", MsgBoxStyle.Critical, "GeoSync XG Publisher")
+            Exit Sub
+        End If
+        mvarcmdWrite.Enabled = False
+        Me.mvarForm.cmdExit.Enabled = False
+        myRS = myGSConn.GetRecordset("AddressSessions")
+        myRS.AddNew()
+        myRS.Fields("Date").Value = Now()
+        myRS.Fields("LayerName").Value = UCase(Me.mvarForm.cboLayers.Text)
+        myRS.Update()
+        myRS.MoveLast()
+        SessionID = myRS.Fields("ID").Value
+        Call InitializeStandardizer()
+
+        Dim FC As ESRI.ArcGIS.Geodatabase.IFeatureClass = CType(New clsXGLyTools().GetILayerbyName(mvarMap, mvarCBOLayers.Text.ToUpper), ESRI.ArcGIS.Carto.IFeatureLayer).FeatureClass
+        Dim MUIDIdx As Integer = FC.FindField("MUID_G")
+        Dim rsAdd As ADODB.Recordset = myGSConn.GetRecordset("AddressLayer")
+        Dim fcursor As ESRI.ArcGIS.Geodatabase.IFeatureCursor = FC.Search(Nothing, False)
+        Dim ft As ESRI.ArcGIS.Geodatabase.IFeature = fcursor.NextFeature
+        Me.mvarForm.Label3.Text = "Processing Locations..."
+        Me.mvarForm.Label3.Visible = True
+        Application.DoEvents()
+        Do While Not ft Is Nothing
+            rsAdd.AddNew()
+            rsAdd.Fields("SessionID").Value = SessionID
+            For i = 0 To Columns.Length - 1
+                If mvarLSVMatch.Items(i).SubItems.Count > 1 Then
+                    MatchText = mvarLSVMatch.Items(i).SubItems(1).Text
+                    TempStr = ""
+                    If Left(MatchText, 9) = "CONSTANT:" Then
+                        TempStr = Mid(MatchText, 11)
+                    ElseIf Left(MatchText, 4) = "FN$:" Then
+                        For Each sPart In MatchText.Remove(0, 4).Split(CChar("+"))
+                            idx = ft.Fields.FindFieldByAliasName(sPart)
+                            If idx >= 0 AndAlso Not IsDBNull(ft.Value(idx)) Then TempStr = Trim(TempStr & " " & ft.Value(idx).ToString)
+                        Next
+                    ElseIf MatchText <> "" Then
+                        idx = ft.Fields.FindField(MatchText)
+                        If idx >= 0 AndAlso Not IsDBNull(ft.Value(idx)) Then TempStr = Trim(ft.Value(idx).ToString)
+                    End If
+                    If TempStr <> "" Then rsAdd.Fields(Columns(i)).Value = UCase(TempStr)
+                    If i = 0 And TempStr <> "" Then
+                        ' The standardized street goes to FULLNAME and the house number to ADD_NUM.
+                        rsAdd.Fields("FULLNAME").Value = UCase(myGC.StandardizeAddress(TempStr))
+                        If myGC.AddNum > -1 Then rsAdd.Fields("ADD_NUM").Value = myGC.AddNum
+                    End If
+                End If
+            Next
+            ' x1/y1 are in the map's spatial reference, as the roads' end points are.
+            Dim pEnv As ESRI.ArcGIS.Geometry.IEnvelope = ft.Shape.Envelope
+            Dim pPT As ESRI.ArcGIS.Geometry.IPoint
+            If TypeOf ft.Shape Is ESRI.ArcGIS.Geometry.IPoint Then pPT = CType(ft.Shape, ESRI.ArcGIS.Geometry.IPoint) Else pPT = CType(ft.Shape, ESRI.ArcGIS.Geometry.IArea).Centroid
+            rsAdd.Fields("X1").Value = pPT.X
+            rsAdd.Fields("Y1").Value = pPT.Y
+            rsAdd.Fields("MINX").Value = pEnv.XMin
+            rsAdd.Fields("MINY").Value = pEnv.YMin
+            rsAdd.Fields("MAXX").Value = pEnv.XMax
+            rsAdd.Fields("MAXY").Value = pEnv.YMax
+            If MUIDIdx >= 0 AndAlso Not IsDBNull(ft.Value(MUIDIdx)) Then rsAdd.Fields("MUID_G").Value = ft.Value(MUIDIdx)
+            rsAdd.Update()
+            iCount += 1
+            ft = fcursor.NextFeature
+        Loop
+        myGSConn.CloseConnection()
+
+        Call UpdateNewTemplate(mvarCBOLayers.Text.ToUpper)
+        mvarcmdWrite.Enabled = True
+        Me.mvarForm.cmdExit.Enabled = True
+        Me.mvarForm.Label3.Text = "Completed."
+        MsgBox("Process complete." & vbCrLf & vbCrLf & "Locations Cnt  = " & iCount.ToString)
+    End Sub
+
     Private Sub SetGSEProjection()
         Dim strProjection As String = ""
         Dim myGSConn As New clsGsConn5

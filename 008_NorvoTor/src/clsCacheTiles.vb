@@ -386,7 +386,7 @@ Partial Public Class clsCacheTiles
     Private Sub pubworker_DoWork(sender As Object, e As DoWorkEventArgs) Handles pubworker.DoWork
         Try
             Dim sCacheFolderName As String
-            sCacheFolderName = modGsGOAM.CheckforSlash(m_CacheFolder)
+            sCacheFolderName = modFeaturestoPointCloud.CheckforSlash(m_CacheFolder)
 
             For Each sLevel As String In m_LevelList
                 ' Level folders on disk are not zero-padded, so "05" becomes "5". A level of

@@ -923,17 +923,6 @@ Module modGsGOAM
         End Try
 
     End Sub
-    Friend Function CheckforSlash(ByVal argPath As String) As String
-        On Error Resume Next
-
-        If argPath.EndsWith("\") Then
-            Return argPath
-        Else
-            argPath &= "\"
-            Return argPath
-        End If
-
-    End Function
     Friend Sub GetGlobal3dList()
         Dim bs As GsGoBlobService
         Dim tmp As String = g_RootData & "\_temp"

@@ -182,7 +182,7 @@ Friend Class clsPublicBlob
     End Sub
 
     Friend Function CheckforSlash(ByVal argPath As String) As String
-        Return modGsGOAM.CheckforSlash(argPath)
+        Return GalbeVel.modFeaturestoPointCloud.CheckforSlash(argPath)
     End Function
 
 End Class

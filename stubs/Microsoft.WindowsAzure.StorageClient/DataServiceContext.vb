@@ -128,7 +128,17 @@ Namespace System.Data.Services.Client
                         row.ETag = If(d.ETag, "*")
                         op = AzTable.TableOperation.Delete(row)
                 End Select
-                Dim result As AzTable.TableResult = StorageCall.Run(Function() table.Execute(op))
+                Dim ctx As New Az.OperationContext()
+                Dim result As AzTable.TableResult
+                Try
+                    result = table.Execute(op, Nothing, ctx)
+                Catch ex As Az.StorageException When d.State = EntityStates.Added AndAlso ctx.RequestResults.Count > 1 AndAlso
+                                                     ex.RequestInformation.HttpStatusCode = 409
+                    ' a retried insert: the first try stored the row and only its answer was lost on the way back
+                    result = StorageCall.Run(Function() table.Execute(AzTable.TableOperation.Retrieve(row.PartitionKey, row.RowKey)))
+                Catch ex As Az.StorageException
+                    Throw New StorageClientException(ex)
+                End Try
                 m_Pending.RemoveAt(0)
                 Dim key As String = IdentityKey(d.Table, d.Entity.PartitionKey, d.Entity.RowKey)
                 If d.State = EntityStates.Deleted Then

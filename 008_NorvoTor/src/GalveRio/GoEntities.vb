@@ -131,8 +131,13 @@ Public Class GoPostEntity
     Public Property State As String
     Public Property Subject As String
     Public Property ZipCode As String
+    ''' <summary>The devices the post is sent to (a comma list).</summary>
+    Public Property DeviceList As String = ""
     Friend Function MessageID() As String
         MessageID = RowKey
+    End Function
+    Friend Function GoProjectID() As String
+        GoProjectID = PartitionKey
     End Function
 End Class
 
@@ -167,6 +172,10 @@ Public Class GoReportEntity
     End Sub
     Public Sub New()
     End Sub
+    Public Property LinkID As String
+    Public Property DeviceID As String
+    Public Property FormID As String
+    Public Property ReportXML As String
 End Class
 
 ''' <summary>Table go3dshares: partition = 3D folder name, row = GoUID of the account that holds the share.</summary>

@@ -164,12 +164,13 @@ Namespace ArcMapUI
             End Get
         End Property
 
-        ''' <summary>The normal template, then the document itself once it has a file.</summary>
+        ''' <summary>The normal template, then the document itself once it has a file; as Windows paths, which the
+        ''' add-in cuts at backslashes (MONO_IOMAP opens them).</summary>
         Public ReadOnly Property Templates As Framework.ITemplates Implements Framework.IApplication.Templates
             Get
                 Dim t As New Framework.Templates
-                If NormalTemplate <> "" Then t.Items.Add(NormalTemplate)
-                If m_Document.Path <> "" Then t.Items.Add(m_Document.Path)
+                If NormalTemplate <> "" Then t.Items.Add(NormalTemplate.Replace("/", "\"))
+                If m_Document.Path <> "" Then t.Items.Add(m_Document.Path.Replace("/", "\"))
                 Return t
             End Get
         End Property
