@@ -223,6 +223,8 @@ Friend Module Session
 
     ''' <summary>Answers the next file dialog (Mono's own window for Open/Save File) with argFile, as typed and accepted.</summary>
     Friend Sub WhenFileDialogShown(ByVal argFile As String)
+        ' Mono's dialog opens on the desktop folder when the code's c:\ is missing, and stops on a message if that is missing too
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         Dim tm As New Timer With {.Interval = 100}
         AddHandler tm.Tick, Sub()
                                 Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.GetType.Name = "DialogForm")
