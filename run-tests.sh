@@ -1,12 +1,12 @@
 #!/usr/bin/env bash
-# Installs what a new machine lacks, builds the whole suite and runs every test assembly in one run under Mono.
+# Installs what a new machine lacks, builds the whole suite and runs every test assembly under Mono (one runner process each).
 # Usage: bash run-tests.sh        (the README's one command; .ci/run calls it)
 set -euo pipefail
 cd "$(dirname "$0")"
 ROOT="$PWD"
 
 # 1. What a new machine lacks: Debian's Mono, Xvfb, SQLite and its ODBC driver; Azurite (the local storage server) from npm.
-APT_PKGS="mono-complete xvfb xauth libsqlite3-0 unixodbc unixodbc-dev odbcinst libsqliteodbc gcc libproj25 unzip gdal-bin python3"
+APT_PKGS="mono-complete xvfb xauth libsqlite3-0 unixodbc unixodbc-dev odbcinst libsqliteodbc gcc libproj25 unzip gdal-bin python3 python3-pyftpdlib openssl"
 missing=""
 for p in $APT_PKGS; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
 if [ -n "$missing" ]; then

@@ -1236,6 +1236,7 @@ Public Class frmAutoPublish
             If Not m_PubRunning Then
                 Me.m_PubList.Clear()
 
+                If Me.TreeView1.Nodes.Count > 1 Then
                 For Each o As Object In Me.TreeView1.Nodes(1).Nodes
                     o.backcolor = Color.White
                     o.checked = False
@@ -1259,6 +1260,7 @@ Public Class frmAutoPublish
                     Next
 
                 Next
+                End If
                 Me.m_PubList2.Clear()
 
                 For Each o As Object In Me.TreeView1.Nodes(0).Nodes

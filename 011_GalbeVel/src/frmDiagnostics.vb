@@ -30,7 +30,7 @@ Friend Class frmDiagnostics
         'Download and Install Data from Server
         Dim strDownloadURL As String
 
-        strDownloadURL = "ftp://ftp.kymartian.ky.gov/kyaped/DEMs_5FT/N110E289_DEM.zip"
+        strDownloadURL = My.Settings.KYFtpRoot & "kyaped/DEMs_5FT/N110E289_DEM.zip"
 
 
 
@@ -91,7 +91,7 @@ Friend Class frmDiagnostics
         'Download and Install Data from Server
         Dim strDownloadURL As String
 
-        strDownloadURL = "ftp://ftp.kymartian.ky.gov/kyaped/DEMs_5FT/N110E289_DEM.zip"
+        strDownloadURL = My.Settings.KYFtpRoot & "kyaped/DEMs_5FT/N110E289_DEM.zip"
 
 
 

@@ -235,7 +235,7 @@ Public Class frmPDALColor
                             Dim result As Double = (2000 * value2) / value
 
                             Dim user As String
-                            Dim sURL As String = "https://gis.apfo.usda.gov/arcgis/rest/services/" & cboState.Text & "/ImageServer/exportImage?"
+                            Dim sURL As String = My.Settings.USDAImageryRoot & cboState.Text & "/ImageServer/exportImage?"
                             ' Index 0 is the national server. Any other entry is inserted as a
                             ' folder path into the state service address.
                             If cboState.SelectedIndex = 0 Then

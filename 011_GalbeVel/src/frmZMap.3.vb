@@ -270,7 +270,7 @@ Partial Public Class frmZMap
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim Src As String = "https://gis.apfo.usda.gov/arcgis/rest/services/NAIP/Kentucky_2016_60cm/ImageServer/exportImage?"
+        Dim Src As String = My.Settings.USDAImageryRoot & "NAIP/Kentucky_2016_60cm/ImageServer/exportImage?"
         Dim SrcParams As String = "f=image&bbox=<XMIN>,<YMIN>,<XMAX>,<YMAX>&imageSR=<OUTPRJ>&bboxSR=4326&size=<WIDTH>,<HEIGHT>&format=TIFF"
         Dim sb As RectLatLng = MainMap.SelectedArea
         Dim tsrc As String = Src

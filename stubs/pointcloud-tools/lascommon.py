@@ -26,6 +26,23 @@ def read_header(path):
     }
 
 
+def read_points(path):
+    """The points of a LAS file as (x, y, z, r, g, b) tuples, RGB as stored (16 bit)."""
+    h = read_header(path)
+    with open(path, "rb") as f:
+        raw = f.read()
+    start = struct.unpack_from("<I", raw, 96)[0]
+    # the record length from the file itself (LAS writers of this folder may pad records), RGB its last 6 bytes
+    size = (len(raw) - start) // h["count"] if h["count"] else 0
+    rgb_at = size - 6 if h["format"] in (2, 3) else None
+    for i in range(h["count"]):
+        o = start + i * size
+        xi, yi, zi = struct.unpack_from("<3i", raw, o)
+        x, y, z = (v * s + off for v, s, off in zip((xi, yi, zi), h["scale"], h["offset"]))
+        r, g, b = struct.unpack_from("<3H", raw, o + rgb_at) if rgb_at else (0, 0, 0)
+        yield (x, y, z, r, g, b)
+
+
 def write_las12(path, points):
     """A LAS 1.2 file of point format 2 (x y z, intensity, RGB) from (x, y, z, r, g, b) tuples."""
     scale = (0.001, 0.001, 0.001)

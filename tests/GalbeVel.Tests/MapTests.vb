@@ -6,7 +6,7 @@ Imports Xunit
 Partial Public Class ZToolsTests
 
     <Fact>
-    Public Sub Map_PicksPointsWithTheirElevationAndSavesThePolygon()
+    Public Sub Map_PicksPointsWithTheirElevationAndSavesThemAsLayers()
         ' The KY elevation service: its identify answer for any point.
         Dim web As String = Path.Combine(m_Root, "web")
         Directory.CreateDirectory(Path.Combine(web, "Ky_DEM_KYAPED_5FT", "ImageServer"))
@@ -44,6 +44,22 @@ Partial Public Class ZToolsTests
                 Dim ring() As GalbeVel.modFeaturestoPointCloud.PNT2D = GalbeVel.modFeaturestoPointCloud.GetPNTF(ds.Tables(0).Rows(0)("geometry").ToString)
                 Assert.Equal(4, ring.Length)
                 Assert.Equal(Val(list.Items(1).SubItems(2).Text), ring(1).X, 5)
+
+                ' The same points as a line, then the area selected on the map (an Alt-drag) as a rectangle.
+                For Each save In {New With {.Button = "Button6", .Name = "route", .Type = "polyline", .Count = 3},
+                                  New With {.Button = "Button1", .Name = "box", .Type = "polygon", .Count = 5}}
+                    Dim nm As String = save.Name
+                    AnswerDialog(Of GalbeVel.frmSettingValue)(Sub(dlg)
+                                                                 dlg.TextBox1.Text = nm
+                                                                 dlg.butOK.PerformClick()
+                                                             End Sub)
+                    CType(mainMap, GMap.NET.WindowsForms.GMapControl).SelectedArea = GMap.NET.RectLatLng.FromLTRB(-84.51, 38.01, -84.49, 37.99)
+                    Click(tool, save.Button)
+                    Dim layer As New DataSet
+                    layer.ReadXml(Path.Combine(Site, "xml", nm & ".shp.gse.xml"), XmlReadMode.ReadSchema)
+                    Assert.Equal(save.Type, layer.Tables(1).Rows(0)("geometrytype").ToString.ToLower)
+                    Assert.Equal(save.Count, GalbeVel.modFeaturestoPointCloud.GetPNTF(layer.Tables(0).Rows(0)("geometry").ToString).Length)
+                Next
             End Using
         Finally
             GalbeVel.My.Settings.KYElevationRoot = keep

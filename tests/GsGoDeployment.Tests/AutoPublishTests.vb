@@ -43,6 +43,15 @@ Public Class AutoPublishTests
             f.butDeleteChecked.PerformClick()
             Assert.Empty(Storage.BlobNames(usr(1)))
             Assert.Equal(0, cloud.Items.Count)
+
+            ' the checked list is saved to the Manager's preferences folder (documents folder shown as "...")
+            Dim sPrefs As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/Manager/common/preferences/"
+            Directory.CreateDirectory(sPrefs)
+            layer.Checked = True
+            f.butSaveList.PerformClick()
+            Dim saved As String = File.ReadAllText(sPrefs & usr(1) & "_Publishing2.txt").Trim
+            Assert.StartsWith("prj1|...", saved)
+            Assert.EndsWith("roads.shp.gse.xml", saved)
         End Using
     End Sub
 
@@ -57,6 +66,56 @@ Public Class AutoPublishTests
             f.butConnect.PerformClick()
             Assert.Equal(usr(1), f.labelGoUID.Text)
             Assert.False(f.Panel1.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RememberedSignIn_ImportsLayer_PublishesCheckedLayers_DeletesLocalLayer()
+        Dim usr() As String = Storage.AddUser("pw")
+        Storage.AddProject(usr(1), "prj1", "Roads")
+        Dim sRoads As String = MakeLayer(usr(1), "prj1")
+        Dim sOld As String = Path.GetDirectoryName(MakeLayer(usr(1), "old")) & "/parks.shp.gse.xml"
+        File.Move(Path.GetDirectoryName(sOld) & "/roads.shp.gse.xml", sOld)
+        ' the account a sign-in with "Remember me" left in the registry (WebID and stored password)
+        SaveSetting("GalveRioPublish", "Startup", "BeldaTiaUser", usr(0))
+        SaveSetting("GalveRioPublish", "Startup", "BeldaTia2", "pw")
+        Using f As New frmAutoPublish
+            f.Show()
+            Assert.Equal(usr(1), f.labelGoUID.Text)
+            Dim prj As TreeNode = f.TreeView1.Nodes(0).Nodes(0)
+            f.TreeView1.SelectedNode = prj
+            Storage.WhenShown(Of ExporttoGsGo.frmPickFolder)(
+                Sub(p)
+                    ' the window lists the layer folders when "GsGoLayers" is picked
+                    DirectCast(p.Controls.Find("RadioButton2", True)(0), RadioButton).Checked = True
+                    DirectCast(p.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+                    Dim tv As TreeView = DirectCast(p.Controls.Find("TreeView1", True)(0), TreeView)
+                    tv.SelectedNode = tv.Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)).First(Function(n) n.Name.EndsWith("old"))
+                    DirectCast(p.Controls.Find("ListView1", True)(0), ListView).Items(0).Checked = True
+                    DirectCast(p.Controls.Find("Button2", True)(0), Button).PerformClick()
+                End Sub)
+            f.butImportLayers.PerformClick()
+            Assert.True(File.Exists(Path.GetDirectoryName(sRoads) & "/parks.shp.gse.xml"))
+            prj = f.TreeView1.Nodes(0).Nodes(0)
+            Assert.Equal(2, prj.Nodes.Count)
+
+            For Each n As TreeNode In prj.Nodes
+                n.Checked = True
+            Next
+            f.Button4.PerformClick()
+            Dim sw As Stopwatch = Stopwatch.StartNew
+            Do Until f.txtAutoPublish.Text = "Stopped" OrElse sw.ElapsedMilliseconds > 30000
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+            Assert.Equal({"prj1/parks.shp.gse.xml", "prj1/roads.shp.gse.xml"}, Storage.BlobNames(usr(1)).OrderBy(Function(x) x))
+            ' (Mono's tree selects its first node when the run turns the check boxes off and on; the project is picked again)
+            f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes(0)
+            Assert.Equal(2, DirectCast(f.Controls.Find("ListView2", True)(0), ListView).Items.Count)
+
+            f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text.StartsWith("parks"))
+            f.butDeleteLayer.PerformClick()
+            Assert.False(File.Exists(Path.GetDirectoryName(sRoads) & "/parks.shp.gse.xml"))
         End Using
     End Sub
 

@@ -73,6 +73,50 @@ Public Class Form1Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub NewTemplate_AddFileAndFolder_RemoveChecked_Save()
+        Dim usr() As String = Storage.AddUser("pw")
+        Dim sData As String = "/tmp/gsgo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Directory.CreateDirectory(sData & "/folder1")
+        File.WriteAllText(sData & "/a.txt", "file row")
+        File.WriteAllText(sData & "/gone.txt", "removed row")
+        File.WriteAllText(sData & "/folder1/b.txt", "folder row")
+        Dim sName As String = "t" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Try
+            Using f As New Form1
+                f.Show()
+                f.txtWebID.Text = usr(0)
+                f.txtPwd.Text = "pw"
+                f.butConnect.PerformClick()
+                Storage.WhenShown(Of Form)(Sub(box)
+                                               box.Controls.OfType(Of TextBox).First.Text = sName
+                                               CType(box.AcceptButton, Button).PerformClick()
+                                           End Sub, Function(x) x IsNot f AndAlso x.Controls.OfType(Of TextBox).Any)
+                f.butNew.PerformClick()
+                Assert.Equal(sName & ".deploy.xml", f.ComboBox1.Text)
+                For Each add As String() In {({"File", "/a.txt"}), ({"File", "/gone.txt"}), ({"Folder", "/folder1/b.txt"})}
+                    f.ComboBox2.Text = add(0)
+                    Storage.WhenFileDialogShown(sData & add(1))
+                    f.Button1.PerformClick()
+                Next
+                f.ListView1.Items(1).Checked = True
+                ClickLink(f.LinkLabel1)
+                ClickLink(f.LinkLabel2)
+            End Using
+            Dim ds As New DataSet
+            ds.ReadXml(m_Root.Replace("\", "/") & "/Deployments/" & sName & ".deploy.xml", XmlReadMode.ReadSchema)
+            Assert.Equal({"File|a.txt|" & sData & "/a.txt", "Folder|folder1|" & sData & "/folder1"}, ds.Tables("deploy").Rows.Cast(Of DataRow).Select(Function(r) r("type") & "|" & r("name") & "|" & r("path")))
+            Dim sFolderID As String = ds.Tables("deploy").Rows(1)("muid_g").ToString
+            Assert.Equal("b.txt", ds.Tables(sFolderID).Rows(0)(0))
+        Finally
+            File.Delete(m_Root.Replace("\", "/") & "/Deployments/" & sName & ".deploy.xml")
+        End Try
+    End Sub
+
+    Private Shared Sub ClickLink(ByVal argLink As LinkLabel)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(argLink, {New LinkLabelLinkClickedEventArgs(argLink.Links(0))})
+    End Sub
+
     ''' <summary>A template as the main window writes it: table deploy (one file row, one folder row) and settings.</summary>
     Private Shared Sub WriteTemplate(ByVal argPath As String, ByVal argData As String)
         Dim ds As New DataSet

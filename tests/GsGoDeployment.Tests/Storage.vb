@@ -97,6 +97,38 @@ Friend Module Storage
         t.Start()
     End Sub
 
+    ''' <summary>Runs argAction on the first shown window of type T (a modal one is answered so); a window whose action fails is closed.</summary>
+    Friend Sub WhenShown(Of T As Form)(ByVal argAction As Action(Of T), Optional ByVal argWhich As Func(Of T, Boolean) = Nothing)
+        Dim tm As New Timer With {.Interval = 200}
+        AddHandler tm.Tick, Sub()
+                                Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible AndAlso (argWhich Is Nothing OrElse argWhich(x)))
+                                If f Is Nothing Then Exit Sub
+                                tm.Stop()
+                                Try
+                                    argAction(f)
+                                Catch ex As Exception
+                                    Console.WriteLine(ex)
+                                    f.Close()
+                                End Try
+                            End Sub
+        tm.Start()
+    End Sub
+
+    ''' <summary>Answers the next file dialog (Mono's own Open File window) with argFile, as typed and accepted.</summary>
+    Friend Sub WhenFileDialogShown(ByVal argFile As String)
+        ' Mono's dialog opens on the desktop folder when the code's c:\ is missing
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
+        WhenShown(Of Form)(Sub(dlg)
+                               Dim box As Control = AllControls(dlg).First(Function(c) TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
+                               box.Text = argFile
+                               CType(dlg.AcceptButton, Button).PerformClick()
+                           End Sub, Function(f) f.GetType.Name = "DialogForm")
+    End Sub
+
+    Private Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(AllControls(k)))
+    End Function
+
     Friend Sub CloseOtherWindowsSoon(ByVal argKeep As Form)
         AnswerDialogsSoon(argKeep, "OK")
     End Sub

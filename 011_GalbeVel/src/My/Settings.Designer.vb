@@ -116,6 +116,26 @@ Namespace My
                 Me("PackageRoot") = value
             End Set
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("ftp://ftp.kymartian.ky.gov/")> _
+        Public Property KYFtpRoot() As String
+            Get
+                Return CType(Me("KYFtpRoot"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("KYFtpRoot") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("https://gis.apfo.usda.gov/arcgis/rest/services/")> _
+        Public Property USDAImageryRoot() As String
+            Get
+                Return CType(Me("USDAImageryRoot"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("USDAImageryRoot") = value
+            End Set
+        End Property
     End Class
 End Namespace
 
