@@ -253,7 +253,7 @@ Public Class frmPDALColor
                                 sURL = user
                             End If
                             If chkHillshade.Checked Then
-                                sURL = "http://kyraster.ky.gov/arcgis/rest/services/ElevationServices/Ky_DEM_KYAPED_5FT_MultiDirectionalHillshade/ImageServer/exportImage?"
+                                sURL = My.Settings.KYElevationRoot & "Ky_DEM_KYAPED_5FT_MultiDirectionalHillshade/ImageServer/exportImage?"
                             End If
                             Dim sQuery As String = "f=image&bbox=<XMIN>,<YMIN>,<XMAX>,<YMAX>&imageSR=<OUTPRJ>&bboxSR=4326&size=<WIDTH>,<HEIGHT>&format=tiff"
                             Dim useURL As String = sURL

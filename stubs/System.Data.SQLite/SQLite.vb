@@ -41,6 +41,10 @@ Namespace System.Data.SQLite
             End Get
             Set(ByVal value As SQLiteCommand)
                 m_Select = value
+                ' the real provider keys the rows of a table with no primary key on SQLite's rowid, so that a command
+                ' builder can update them; Mono's does so when the select names the rowid
+                Dim all = Global.System.Text.RegularExpressions.Regex.Match(value.Native.CommandText, "^\s*select\s+\*\s+from\s+(\[?\w+\]?)\s*$", Global.System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                If all.Success Then value.Native.CommandText = "SELECT *, rowid FROM " & all.Groups(1).Value
                 Native.SelectCommand = value.Native
             End Set
         End Property

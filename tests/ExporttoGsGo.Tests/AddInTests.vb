@@ -11,7 +11,7 @@ Imports Xunit
 Public Class AddInFixture
     Implements IDisposable
 
-    Private Const UTM16N As String = "PROJCS[""NAD_1983_UTM_Zone_16N"",GEOGCS[""GCS_North_American_1983"",DATUM[""D_North_American_1983"",SPHEROID[""GRS_1980"",6378137.0,298.257222101]],PRIMEM[""Greenwich"",0.0],UNIT[""Degree"",0.0174532925199433]],PROJECTION[""Transverse_Mercator""],PARAMETER[""False_Easting"",500000.0],PARAMETER[""False_Northing"",0.0],PARAMETER[""Central_Meridian"",-87.0],PARAMETER[""Scale_Factor"",0.9996],PARAMETER[""Latitude_Of_Origin"",0.0],UNIT[""Meter"",1.0]]"
+    Friend Const UTM16N As String = "PROJCS[""NAD_1983_UTM_Zone_16N"",GEOGCS[""GCS_North_American_1983"",DATUM[""D_North_American_1983"",SPHEROID[""GRS_1980"",6378137.0,298.257222101]],PRIMEM[""Greenwich"",0.0],UNIT[""Degree"",0.0174532925199433]],PROJECTION[""Transverse_Mercator""],PARAMETER[""False_Easting"",500000.0],PARAMETER[""False_Northing"",0.0],PARAMETER[""Central_Meridian"",-87.0],PARAMETER[""Scale_Factor"",0.9996],PARAMETER[""Latitude_Of_Origin"",0.0],UNIT[""Meter"",1.0]]"
 
     Friend ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "gsgo002_" & Guid.NewGuid().ToString("N"))
     Private ReadOnly m_Home As String = Environment.GetEnvironmentVariable("HOME")
@@ -36,8 +36,6 @@ Public Class AddInFixture
         Using w = Shapefile.OpenWrite(Path.Combine(Dir, "sites.shp"), sites)
             w.Geometry = f.CreatePoint(New Coordinate(600100, 4200050))
             w.Fields(0).Value = "SCHOOL"
-            w.Fields(1).Value = "100 Main St"
-            w.Fields(2).Value = "site-1"
             w.Fields(1).Value = "100 Main St"
             w.Fields(2).Value = "site-1"
             w.Write()
@@ -70,14 +68,15 @@ Public Class AddInTests
         m_App = host.App
     End Sub
 
-    ''' <summary>Runs the command while closing each dialog it opens; gives the dialogs' texts.</summary>
-    Private Shared Function DialogsOf(ByVal run As Action) As List(Of String)
+    ''' <summary>Runs the command while closing each dialog it opens (a file dialog answered with file, typed and
+    ''' accepted, where one is given); gives the other dialogs' texts.</summary>
+    Private Shared Function DialogsOf(ByVal run As Action, Optional ByVal file As String = Nothing) As List(Of String)
         Dim texts As New List(Of String)
         Using t As New Timer With {.Interval = 100}
             AddHandler t.Tick, Sub()
                                    For Each frm In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                       Dim shown = frm.Controls.Find("lblStatus", True).Concat(frm.Controls.Find("label1", True)).FirstOrDefault()
-                                       texts.Add(If(shown Is Nothing, frm.Text, shown.Text))
+                                       If file IsNot Nothing AndAlso AnswerFile(frm, file) Then Continue For
+                                       texts.Add(TextOf(frm))
                                        frm.Close()
                                    Next
                                End Sub
@@ -87,15 +86,38 @@ Public Class AddInTests
         Return texts
     End Function
 
+    ''' <summary>A dialog's text: its message (a message box or frmMessage) or else its title.</summary>
+    Private Shared Function TextOf(ByVal frm As Form) As String
+        Dim shown = frm.Controls.Find("lblStatus", True).Concat(frm.Controls.Find("label1", True)).FirstOrDefault()
+        ' (a message box: Mono's form holds its text in a field)
+        Dim message = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return If(shown IsNot Nothing, shown.Text, If(message Is Nothing, frm.Text, CStr(message.GetValue(frm))))
+    End Function
+
+    ''' <summary>Answers frm with file, typed and accepted, if it is a file dialog (Mono's own window for Open/Save File).</summary>
+    Private Shared Function AnswerFile(ByVal frm As Form, ByVal file As String) As Boolean
+        If frm.GetType().Name <> "DialogForm" Then Return False
+        ' (it opens on the desktop folder when the code's folder is missing, and stops on a message if that is missing too)
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
+        AllControls(frm).First(Function(c) TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown).Text = file
+        frm.AcceptButton.PerformClick()
+        Return True
+    End Function
+
+    Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(AllControls(k)))
+    End Function
+
     ''' <summary>Runs a command that shows the modal form T: takes the steps on it once it is open, then closes it;
-    ''' closes every other dialog (message boxes) on the way.</summary>
-    Private Shared Sub Drive(Of T As Form)(ByVal run As Action, ByVal steps As Action(Of T))
+    ''' answers or closes every other dialog (message boxes) on the way.</summary>
+    Private Shared Sub Drive(Of T As Form)(ByVal run As Action, ByVal steps As Action(Of T), Optional ByVal answer As Func(Of Form, Boolean) = Nothing)
         Dim started = False
         Using tm As New Timer With {.Interval = 100}
             AddHandler tm.Tick, Sub()
                                     For Each frm In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
                                         If Not TypeOf frm Is T Then
-                                            frm.Close()
+                                            ' (a dialog the steps open: answered where answer takes it, else closed)
+                                            If answer Is Nothing OrElse Not answer(frm) Then frm.Close()
                                         ElseIf Not started Then
                                             started = True
                                             ' (after this tick: a timer does not tick again while it ticks)
@@ -138,7 +160,8 @@ Public Class AddInTests
 
     ''' <summary>Raises a control's event as the user's action would.</summary>
     Private Shared Sub Raise(ByVal ctl As Control, ByVal onEvent As String, Optional ByVal args As EventArgs = Nothing)
-        ctl.GetType().GetMethod(onEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {If(args, EventArgs.Empty)})
+        args = If(args, EventArgs.Empty)
+        ctl.GetType().GetMethod(onEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(ctl, {args})
     End Sub
 
     ''' <summary>A GeoSearch database from the builder's own template.</summary>
@@ -148,6 +171,27 @@ Public Class AddInTests
             res.CopyTo(f)
         End Using
         Return gse
+    End Function
+
+    ''' <summary>A layer of a new shapefile in the map's projection, of text fields: each feature its geometry, then its
+    ''' values.</summary>
+    Private Function NewLayer(ByVal name As String, ByVal fields As String(), ByVal ParamArray features As Object()()) As ESRI.ArcGIS.Carto.FeatureLayer
+        Dim shp = Path.Combine(m_Dir, name & ".shp")
+        Dim type = If(TypeOf features(0)(0) Is LineString, ShapeType.PolyLine, ShapeType.Point)
+        Using w = Shapefile.OpenWrite(shp, New ShapefileWriterOptions(type, fields.Select(Function(f) CType(New DbfCharacterField(f, 40), DbfField)).ToArray()) With {.Projection = AddInFixture.UTM16N})
+            For Each f In features
+                w.Geometry = CType(f(0), Geometry)
+                For i = 1 To f.Length - 1
+                    w.Fields(i - 1).Value = f(i)
+                Next
+                w.Write()
+            Next
+        End Using
+        Return ESRI.ArcGIS.Carto.FeatureLayer.FromShapefile(shp)
+    End Function
+
+    Private Shared Function At(ByVal x As Double, ByVal y As Double) As Point
+        Return New GeometryFactory().CreatePoint(New Coordinate(x, y))
     End Function
 
     <Fact>
@@ -195,6 +239,11 @@ Public Class AddInTests
         Dim x = CDbl(rows(0)("x1")), y = CDbl(rows(0)("y1"))
         Assert.InRange(x, -85.9, -85.8)
         Assert.InRange(y, 37.9, 38.0)
+        ' each line's vertices in degrees; the layer's settings: geographic, its extent in degrees around them
+        Assert.Matches("^<Polyline><X>-85\.861\d*</X><Y>37\.942\d*</Y><X>-85\.856\d*</X><Y>37\.942\d*</Y></Polyline>$", CStr(rows(0)("geometry")))
+        Dim settings = ds.Tables("Settings").Rows(0)
+        Assert.Equal({"Geographic", "polyline", "Search by FULLNAME"}, {settings("Projection"), settings("geometrytype"), settings("SearchPrompt")})
+        Assert.Equal({-85.8619, 37.9456}, {Math.Round(CDbl(settings("minx")), 4), Math.Round(CDbl(settings("maxy")), 4)})
     End Sub
 
     <Fact>
@@ -247,23 +296,44 @@ Public Class AddInTests
         cn.CloseConnection()
     End Sub
 
-    <Fact>
-    Public Sub ExportFormLaunchesTheDeploymentToolAndWaitsForIt()
-        ' a stand-in of GsGoDeployment (part 010) where the form looks for it, noting its arguments after a second
+    ''' <summary>Runs the job with a stand-in of GsGoDeployment (part 010) where the add-in looks for it, which notes
+    ''' its arguments after a second; gives them.</summary>
+    Private Function DeploymentToolArguments(ByVal run As Action) As String
         Dim maker = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\IxtaVik", toolDir = maker & "\GeoSync Go Publish"
         Dim noted = Path.Combine(m_Dir, "launch.txt"), made = Not Directory.Exists(maker)
         Directory.CreateDirectory(toolDir)
         File.WriteAllText(toolDir & "\GsGoDeployment.exe", "#!/bin/sh" & vbLf & "sleep 1; echo ""$@"" > '" & noted & "'" & vbLf)
         Process.Start("chmod", "+x """ & Path.GetFullPath(toolDir & "\GsGoDeployment.exe") & """").WaitForExit()
         Try
-            Using frm As New ExporttoGsGo.frmExport
-                frm.Show()
-                frm.butGeoSnap.PerformClick()
-            End Using
-            Assert.Equal("geosnap", File.ReadAllText(noted).Trim())
+            File.Delete(noted)
+            run()
+            Return File.ReadAllText(noted).Trim()
         Finally
             If made Then Directory.Delete(maker, True) Else File.Delete(toolDir & "\GsGoDeployment.exe")
         End Try
+    End Function
+
+    <Fact>
+    Public Sub ExportFormLaunchesTheDeploymentToolAndWaitsForIt()
+        Assert.Equal("geosnap", DeploymentToolArguments(Sub()
+                                                            Using frm As New ExporttoGsGo.frmExport
+                                                                frm.Show()
+                                                                frm.butGeoSnap.PerformClick()
+                                                            End Using
+                                                        End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub SignInRunsTheSignInToolAndStaysUnauthorizedWithoutALicence()
+        Dim status = ""
+        Dim signIn = DirectCast(m_AddIn.FindCommand("IxtaVik_Co_ExporttoGsGo_SignIn").Command, Button)
+        Assert.Equal("signin", DeploymentToolArguments(Sub() Drive(Of ExporttoGsGo.frmAuthorization)(Sub() AddInHost.Click(signIn),
+                                                                                                           Sub(frm)
+                                                                                                               frm.butSignIn.PerformClick()
+                                                                                                               status = frm.lblStatus.Text
+                                                                                                           End Sub)))
+        ' (the tool wrote no GoTools.cfg licence of this computer)
+        Assert.Equal("Not Authorized", status)
     End Sub
 
     <Fact>
@@ -447,7 +517,7 @@ Public Class AddInTests
             frm.lsvLayers.Items.Cast(Of ListViewItem)().First(Function(i) i.Text.StartsWith("roads")).Checked = True
             frm.txtFolder.Text = gdbDir
             frm.cboName.Text = "copy"
-            Assert.Equal({"Add Layers?"}, DialogsOf(Sub() frm.butRunTool.PerformClick())) ' (closed, not Yes: no layers added)
+            Assert.Equal({"Add the GeoDatabase Layers to the project now?"}, DialogsOf(Sub() frm.butRunTool.PerformClick())) ' (closed, not Yes: no layers added)
         End Using
         Dim fc = New ESRI.ArcGIS.DataSourcesGDB.FileGDBWorkspaceFactory().OpenFromFile(Path.Combine(gdbDir, "copy.gdb"), 0)
         Dim roads = CType(fc, ESRI.ArcGIS.Geodatabase.IFeatureWorkspace).OpenFeatureClass("roads")
@@ -479,5 +549,546 @@ Public Class AddInTests
         Assert.Empty(Rows(cn, "SELECT * FROM AddressSessions"))
         Assert.Equal({"MAIN ST"}, Rows(cn, "SELECT FULLNAME FROM RoadsLayer"))
         cn.CloseConnection()
+    End Sub
+    <Fact>
+    Public Sub WebMapZoomsTheMapToATypedLatLong()
+        ' (its browsers show nothing here: Mono's WebBrowser has no engine on this machine)
+        Using frm As New ExporttoGsGo.frmWebMap
+            frm.StartMap(New ESRI.ArcGIS.Controls.HookHelperClass With {.Hook = m_App})
+            frm.Show()
+            frm.TextBox1.Text = "37.95,-85.85"
+            frm.butZoomTo.PerformClick()
+        End Using
+        Dim ext = m_App.MxDocument.ActiveView.Extent
+        ' the point, projected into the map's UTM zone 16N
+        Assert.InRange((ext.XMin + ext.XMax) / 2, 601036.5, 601037.5)
+        Assert.InRange((ext.YMin + ext.YMax) / 2, 4200890.5, 4200891.5)
+    End Sub
+    <Fact>
+    Public Sub XGPublisherImportsTheSettingsOfAnEarlierGssFile()
+        ' an XG settings document as the publisher writes one beside its .pmf
+        Dim gss = Path.Combine(m_Dir, "old.pmf.gss"), gse = NewGeoSearchDB("old.gse")
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(gse))
+        AddRows(cn, {({"settings", "option", "PROJECTION", "value", "NAD_1983_UTM_Zone_16N"})})
+        cn.CloseConnection()
+        Using res = GetType(ExporttoGsGo.frmGeoSearch).Assembly.GetManifestResourceStream("ExporttoGsGo._XG_TEMPLATE.pmf.gss"), f = File.Create(gss)
+            res.CopyTo(f)
+        End Using
+        Assert.True(cn.ConnectADO_Access(gss))
+        AddRows(cn, {({"settings", "option", "ZOOMCLOSE", "value", "2000|4000"}), ({"settings", "option", "ASIST DB", "value", "YES"}), ({"settings", "option", "WEBBROWSER", "value", "NO"}),
+                         ({"settings", "option", "GeoCodeDbOrigPath", "value", gse}), ({"admin_password", "password", "pw1"})})
+        cn.CloseConnection()
+        Using frm As New ExporttoGsGo.frmXGPub41
+            frm.SetApplication(m_App)
+            frm.Show()
+            Raise(frm, "OnActivated")
+            Dim shown = DialogsOf(Sub() frm.Button9.PerformClick(), gss)
+            Assert.Equal({"Import Layer Settings?"}, shown)
+            Assert.Equal({gss, "2000|4000", gse, "pw1"}, {frm.txtPickFile.Text, frm.txtZoomClose.Text, frm.txtGeoSearch.Text, frm.txtPwd.Text})
+            Assert.Equal({"asist db"}, frm.ListView1.CheckedItems.Cast(Of ListViewItem)().Select(Function(i) i.Name).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub XGPublisherPackagesThePublishedMapWithItsSettingsAndSearchFiles()
+        ' a map published as the publisher leaves it
+        Dim pubDir = Path.Combine(m_Dir, "pack"), pmf = Path.Combine(m_Dir, "pack", "map.pmf")
+        Directory.CreateDirectory(Path.Combine(pubDir, "XGSearchEngine"))
+        For Each f In {pmf, pmf & ".gss", Path.Combine(pubDir, "XGSearchEngine", "map.gse")}
+            File.WriteAllText(f, "x")
+        Next
+        Using frm As New ExporttoGsGo.frmXGPub41
+            frm.SetApplication(m_App)
+            frm.Show()
+            frm.TabControl1.SelectedTab = frm.TabPage4
+            ' what choosing the .pmf path in the file dialog (Button16) leaves
+            frm.txtPubPath.Text = pmf
+            frm.butPackage.Enabled = True
+            Drive(Of ExporttoGsGo.frmPackage)(Sub() frm.butPackage.PerformClick(), Sub(pack) pack.butPackage.PerformClick())
+        End Using
+        Using zip = IO.Compression.ZipFile.OpenRead(Path.Combine(pubDir, "map.zip"))
+            Assert.Equal({"map.pmf", "map.pmf.gss", "XGSearchEngine/map.gse"}, zip.Entries.Select(Function(e) e.FullName).ToArray())
+        End Using
+    End Sub
+    <Fact>
+    Public Sub GeoSearchBuilderWritesTheHyperlinksOfALayer()
+        Dim gse = NewGeoSearchDB("links.gse")
+        Dim sites = DirectCast(m_App.MxDocument.FocusMap.Layer(1), ESRI.ArcGIS.Carto.IHyperlinkContainer)
+        sites.AddHyperlink(New ESRI.ArcGIS.Carto.Hyperlink With {.Link = "http://127.0.0.1/school.html", .FeatureId = 0})
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                frm.TabControl1.SelectedIndex = 2
+                Raise(frm.TabControl1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                frm.txtDB.Text = gse
+                frm.cboLayers.SelectedIndex = frm.cboLayers.FindStringExact("sites")
+                Raise(frm.cboLayers, "OnSelectionChangeCommitted")
+                frm.cmdWrite3.PerformClick()
+            End Sub)
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(gse))
+        Assert.Equal({"SITES|0|http://127.0.0.1/school.html|" & m_Dir & "|sites"}, Rows(cn, "SELECT layer, fid, hyperlink, workspacepath, dataset FROM hyperlinks"))
+        cn.CloseConnection()
+    End Sub
+    <Fact>
+    Public Sub MediaSetupAddsALayersDatasetUnderItsWorkspaceWithAMediaFolder()
+        ' the media source folder: the empty sources database shipped with the add-in and a template of a dataset's media folder
+        Dim sources = Path.Combine(m_Dir, "mediasources")
+        Directory.CreateDirectory(Path.Combine(sources, "_MediaTemplate"))
+        File.WriteAllText(Path.Combine(sources, "_MediaTemplate", "media.txt"), "")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates", "XGMediaSources.mdb"), Path.Combine(sources, "XGMediaSources.mdb"))
+        SaveSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath", sources)
+        Dim tree As String() = Nothing
+        Using frm As New ExporttoGsGo.frmXGPub41
+            frm.SetApplication(m_App)
+            frm.Show()
+            Drive(Of ExporttoGsGo.frmMediaSetup)(Sub() frm.butMediaSetup.PerformClick(),
+                Sub(setup)
+                    setup.ToolStripButtonAdd.PerformClick()
+                    tree = setup.TreeView1.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).Select(Function(n) n.Text).ToArray()
+                End Sub,
+                Function(dlg)
+                    ' the list of the map's layers: the user picks sites
+                    Dim list = TryCast(dlg, ExporttoGsGo.frmList)
+                    If list Is Nothing Then Return False
+                    list.ListBox1.SelectedItem = "sites"
+                    list.Button2.PerformClick()
+                    Return True
+                End Function)
+        End Using
+        Assert.Equal({m_Dir, "sites(sites)"}, tree)
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(Path.Combine(sources, "XGMediaSources.mdb")))
+        Dim guid = Rows(cn, "SELECT sourceguid FROM qryMediaSources WHERE datasourcepath = '" & m_Dir & "' AND featureclass = 'sites'").Single()
+        cn.CloseConnection()
+        Assert.True(File.Exists(Path.Combine(sources, "sites(" & guid & ")", "media.txt")))
+    End Sub
+    <Fact>
+    Public Sub ExportFormBuildsTheMissingMuidGValuesOfACheckedLayer()
+        ' a layer of parcels, one with its muid_g and one without
+        Dim parcels = NewLayer("parcels", {"MUID_G"}, {At(600200, 4200100), ""}, {At(600200, 4200100), "p-2"})
+        m_App.MxDocument.FocusMap.AddLayer(parcels)
+        Try
+            Using frm As New ExporttoGsGo.frmExport
+                frm.Show()
+                frm.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "parcels<ShapeFile>").Checked = True
+                Assert.Equal({"Updated MUID_G values for the following: " & vbCrLf & "parcels<ShapeFile>" & vbCrLf}, DialogsOf(Sub() frm.BuildMUIDGToolStripMenuItem.PerformClick()))
+            End Using
+        Finally
+            m_App.MxDocument.FocusMap.DeleteLayer(parcels)
+        End Try
+        Dim values = Shapefile.ReadAllFeatures(Path.Combine(m_Dir, "parcels.shp")).Select(Function(f) CStr(f.Attributes("MUID_G"))).ToArray()
+        Assert.True(Guid.TryParse(values(0), Nothing))
+        Assert.Equal("p-2", values(1))
+    End Sub
+    <Fact>
+    Public Sub ExportFormBuildsTheQuickSearchFileOfAnExportedLayer()
+        ' an exported layer (as the export writes it: its fields with x1/y1 in degrees); one row has no name
+        ' (the folder as the user types it: the builder cuts the listed file names at backslashes)
+        Dim folder = Path.Combine(m_Dir, "search").Replace("/", "\")
+        Directory.CreateDirectory(folder)
+        Dim layer As New DataSet, t = layer.Tables.Add("GsLayer")
+        t.Columns.Add("NAME", GetType(String))
+        t.Columns.Add("FULLADD", GetType(String))
+        t.Columns.Add("x1", GetType(Double))
+        t.Columns.Add("y1", GetType(Double))
+        t.Rows.Add("school", "100 Main St", -85.86, 37.94)
+        t.Rows.Add("", "200 Main St", -85.85, 37.95)
+        layer.WriteXml(Path.Combine(folder, "sites.shp.gse.xml"), XmlWriteMode.WriteSchema)
+        Using frm As New ExporttoGsGo.frmExport
+            frm.Show()
+            frm.txtFolder.Text = folder
+            Drive(Of ExporttoGsGo.frmBuildSearch)(Sub() frm.BuildSearchFileToolStripMenuItem.PerformClick(),
+                Sub(builder)
+                    builder.butAdd.PerformClick()
+                    builder.ListView1.Items(0).Selected = True
+                    builder.cboLayer.Text = "sites.shp.gse.xml"
+                    builder.cboSearchField.Text = "NAME"
+                    builder.cboDesc.Text = "FULLADD"
+                    builder.txtType.Text = "sites"
+                    builder.butUpdate.PerformClick()
+                    builder.Button1.PerformClick()
+                End Sub)
+        End Using
+        Dim ds As New DataSet
+        ds.ReadXml(Path.Combine(folder, "GalveRio.search.xml"), XmlReadMode.ReadSchema)
+        Assert.Equal({"sites.shp.gse.xml|NAME|FULLADD||"}, ds.Tables("Definition").Rows.Cast(Of DataRow)().Select(Function(r) r("Layer") & "|" & r("SearchField") & "|" & r("DescField")).ToArray())
+        Assert.Equal({"SCHOOL|100 MAIN ST|SITES|37.94|-85.86"}, ds.Tables("Search").Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))).ToArray())
+    End Sub
+    <Fact>
+    Public Sub ExportFormPicksAnAccountsLayerFolderAndDeletesTheCheckedLayerFiles()
+        ' a GsGo account's web map folder with two exported layers (in the documents folder, which Mono takes from the home the runner started with)
+        Dim account = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "GeoSync Go", "Manager", "GsGo", "acct" & Guid.NewGuid().ToString("N"))
+        Dim layers = Path.Combine(account, "web1", "GeoSearchLayers")
+        Directory.CreateDirectory(layers)
+        File.WriteAllText(Path.Combine(account, "web1", "GsGo.info.txt"), "County|Parks map")
+        File.WriteAllText(Path.Combine(layers, "parks.shp.gse.xml"), "")
+        File.WriteAllText(Path.Combine(layers, "trails.shp.gse.xml"), "")
+        Try
+            Dim listed As String() = Nothing, picked = ""
+            Using frm As New ExporttoGsGo.frmExport
+                frm.Show()
+                Drive(Of ExporttoGsGo.frmPickFolder)(Sub() frm.butBrowse.PerformClick(),
+                    Sub(pick)
+                        Dim acct = pick.TreeView1.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text.EndsWith(" (County)"))
+                        pick.TreeView1.SelectedNode = acct.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Parks map")
+                        listed = pick.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) Path.GetFileName(i.Text)).OrderBy(Function(n) n).ToArray()
+                        pick.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text.EndsWith("parks.shp.gse.xml")).Checked = True
+                        pick.Button3.PerformClick()
+                        pick.Button2.PerformClick()
+                    End Sub)
+                picked = frm.txtFolder.Text
+            End Using
+            Assert.Equal({"parks.shp.gse.xml", "trails.shp.gse.xml"}, listed)
+            Assert.Equal({"trails.shp.gse.xml"}, Directory.GetFiles(layers).Select(Function(f) Path.GetFileName(f)).ToArray())
+            Assert.Equal(Path.GetFullPath(layers), Path.GetFullPath(picked.Replace("\", "/")))
+        Finally
+            Directory.Delete(account, True)
+        End Try
+    End Sub
+    <Fact>
+    Public Sub GeoSearchBuilderCreatesANewSQLiteDatabaseInTheMapsProjection()
+        Dim db = Path.Combine(m_Dir, "new.sqlite"), shown As New List(Of String), chosen = ""
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                frm.cmdBrowse.PerformClick()
+                chosen = frm.txtDB.Text
+            End Sub,
+            Function(dlg)
+                If AnswerFile(dlg, db) Then Return True
+                shown.Add(TextOf(dlg))
+                Return False
+            End Function)
+        Assert.Equal(db, chosen)
+        Assert.Equal({"Warning: Projection not set. " & vbCrLf & "NAD_1983_UTM_Zone_16N will be set as projection."}, shown)
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(db))
+        Assert.Equal({"NAD_1983_UTM_Zone_16N"}, Rows(cn, "SELECT value FROM settings WHERE option = 'PROJECTION'"))
+        cn.CloseConnection()
+    End Sub
+    <Fact>
+    Public Sub GeoSearchBuilderWritesRoadsWithAConstantAndACombinedName()
+        ' streets whose name is in two fields; a saved (empty) template, which the combined name asks for
+        Dim streets = NewLayer("streets", {"STNAME", "STTYPE"}, {New GeometryFactory().CreateLineString({New Coordinate(600000, 4200500), New Coordinate(600500, 4200500)}), "ELM", "STREET"})
+        Dim templates = Path.Combine(m_Dir, "templates")
+        Directory.CreateDirectory(templates)
+        File.WriteAllText(Path.Combine(templates, "gstemplate.gst"), "")
+        m_App.MxDocument.FocusMap.AddLayer(streets)
+        Dim gse = NewGeoSearchDB("streets.gse")
+        Try
+            Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+            builder.OnCreate(m_App)
+            Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+                Sub(frm)
+                    frm.TabControl1.SelectedIndex = 1
+                    Raise(frm.TabControl1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                    frm.txtDB.Text = gse
+                    frm.txtBoxTemplate.Text = templates
+                    frm.cboLayers.SelectedIndex = frm.cboLayers.FindStringExact("streets")
+                    Raise(frm.cboLayers, "OnSelectionChangeCommitted")
+                    ' the city: a constant; the full name: the name then the type
+                    frm.lsvMatch2.Items(8).Selected = True
+                    frm.cmdConstant.PerformClick()
+                    frm.Button3.PerformClick()
+                    frm.cmdMatchAll.PerformClick()
+                    frm.cmdWrite2.PerformClick()
+                End Sub,
+                Function(dlg)
+                    Dim pick = TryCast(dlg, ExporttoGsGo.frmPickFields)
+                    If pick IsNot Nothing Then
+                        For Each f In {"STNAME", "STTYPE"}
+                            pick.ListBox1.SelectedItem = f
+                            pick.butAdd.PerformClick()
+                        Next
+                        pick.butOK.PerformClick()
+                        Return True
+                    ElseIf dlg.GetType() Is GetType(Form) Then
+                        ' the input box of the constant
+                        AllControls(dlg).OfType(Of TextBox)().First().Text = "Louisville"
+                        dlg.AcceptButton.PerformClick()
+                        Return True
+                    End If
+                    Return False
+                End Function)
+        Finally
+            m_App.MxDocument.FocusMap.DeleteLayer(streets)
+        End Try
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(gse))
+        Assert.Equal({"ELM STREET|ELM STREET|LOUISVILLE"}, Rows(cn, "SELECT RAWNAME, FULLNAME, CITY FROM RoadsLayer"))
+        cn.CloseConnection()
+    End Sub
+    <Fact>
+    Public Sub ExportFormListsAndExportsOnlyTheFeaturesOfTheDefinitionQueryOrTheSelection()
+        Dim outDir = Path.Combine(m_Dir, "lots")
+        Directory.CreateDirectory(outDir)
+        Dim lots = NewLayer("lots", {"NAME"}, {At(600300, 4200300), "A"}, {At(600300, 4200300), "B"}, {At(600300, 4200300), "C"})
+        lots.DefinitionExpression = "NAME <> 'C'"
+        m_App.MxDocument.FocusMap.AddLayer(lots)
+        Dim exported = Function(frm As ExporttoGsGo.frmExport) As String()
+                           frm.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "lots<ShapeFile>").Checked = True
+                           frm.txtFolder.Text = outDir
+                           frm.butExport2.PerformClick()
+                           Dim ds As New DataSet
+                           ds.ReadXml(Path.Combine(outDir, "lots.shp.gse.xml"), XmlReadMode.ReadSchema)
+                           Return ds.Tables("GsLayer").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("NAME"))).ToArray()
+                       End Function
+        Try
+            Using frm As New ExporttoGsGo.frmExport
+                frm.Show()
+                Dim item = frm.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "lots<ShapeFile>")
+                Assert.Equal("2", item.SubItems(2).Text)
+                Assert.NotEqual(Color.LightGreen, item.BackColor)
+                Assert.Equal({"A", "B"}, exported(frm))
+            End Using
+            ' a selection (within the definition query) goes before it where the export is told to use it
+            lots.SelectionSet.Add(1)
+            Using frm As New ExporttoGsGo.frmExport
+                frm.Show()
+                frm.chkUseSelection.Checked = True
+                Assert.Equal(Color.LightGreen, frm.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "lots<ShapeFile>").BackColor)
+                Assert.Equal({"B"}, exported(frm))
+            End Using
+        Finally
+            m_App.MxDocument.FocusMap.DeleteLayer(lots)
+        End Try
+    End Sub
+    <Fact>
+    Public Sub GetMediaNotesTheLocationOfEveryFeatureWithAMediaFolder()
+        Dim media = Path.Combine(m_Dir, "media2")
+        Directory.CreateDirectory(Path.Combine(media, "site-1"))
+        File.WriteAllBytes(Path.Combine(media, "site-1", "photo.jpg"), New Byte(9) {})
+        Using frm As New ExporttoGsGo.frmGoMedia
+            frm.Show()
+            frm.TextBox1.Text = media
+            Using export As New ExporttoGsGo.frmExport
+                export.FillComboBoxWithMediaLayers(frm.ToolStripComboBox1.ComboBox, True, False)
+            End Using
+            frm.ToolStripComboBox1.ComboBox.SelectedIndex = 0
+            frm.UpdateGsGOMediaFeaturesToolStripMenuItem.PerformClick()
+        End Using
+        ' the school, (600100, 4200050) in UTM zone 16N, in degrees
+        Dim noted = File.ReadAllText(Path.Combine(media, "site-1", "MediaXY.del")).Split("|"c)
+        Assert.Equal("sites<ShapeFile>", noted(0))
+        Assert.InRange(CDbl(noted(1)), -85.8610, -85.8605)
+        Assert.InRange(CDbl(noted(2)), 37.9423, 37.9427)
+    End Sub
+    <Fact>
+    Public Sub GeoSearchBuilderAnalysesTheRoadsForGapsBreaksAndChanges()
+        ' MAIN ST in two segments: 100 apart on the ground, 199 then 205 in the addresses, in two cities; OAK AVE in one
+        Dim gse = NewGeoSearchDB("analysis.gse")
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(gse))
+        AddRows(cn, {({"RoadsLayer", "SessionID", 1, "FULLNAME", "MAIN ST", "LOW", 101, "HIGH", 199, "CITY", "A", "REVERSED", "N", "X1", 0.0, "Y1", 0.0, "X2", 500.0, "Y2", 0.0}),
+                         ({"RoadsLayer", "SessionID", 1, "FULLNAME", "MAIN ST", "LOW", 205, "HIGH", 299, "CITY", "B", "REVERSED", "N", "X1", 600.0, "Y1", 0.0, "X2", 900.0, "Y2", 0.0}),
+                         ({"RoadsLayer", "SessionID", 1, "FULLNAME", "OAK AVE", "LOW", 1, "HIGH", 99, "CITY", "A", "REVERSED", "N", "X1", 500.0, "Y1", 0.0, "X2", 500.0, "Y2", 400.0})})
+        cn.CloseConnection()
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                frm.txtDB.Text = gse
+                frm.TabControl1.SelectedIndex = 3
+                Raise(frm.TabControl1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                frm.Button5.PerformClick()
+            End Sub)
+        Assert.True(cn.ConnectADO_Access(gse))
+        ' name, network, overlap, gap, city changes, low, high, segments
+        Assert.Equal({"MAIN ST|N|N|Y|Y|101|299|2", "OAK AVE|Y|N|N|N|1|99|1"},
+                     Rows(cn, "SELECT fullname, network, overlap, gap, commvar, low, high, segments FROM roadanalysis ORDER BY fullname"))
+        cn.CloseConnection()
+    End Sub
+    <Fact>
+    Public Sub GeoSearchBuilderSavesTheMatchOfALayerAsTemplateAndRestoresIt()
+        Dim templates = Path.Combine(m_Dir, "gst")
+        Directory.CreateDirectory(templates)
+        Dim matched As String() = Nothing
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Dim chooseSites = Sub(frm As ExporttoGsGo.frmGeoCodeDBBuilder)
+                              frm.txtBoxTemplate.Text = templates
+                              frm.cboLayers.SelectedIndex = frm.cboLayers.FindStringExact("sites")
+                              Raise(frm.cboLayers, "OnSelectionChangeCommitted")
+                          End Sub
+        ' the full address matched and a constant city, saved
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                chooseSites(frm)
+                frm.cmdMatchAll.PerformClick()
+                frm.lsvMatch.Items(3).Selected = True
+                frm.cmdConstant.PerformClick()
+                frm.Button2.PerformClick()
+            End Sub,
+            Function(dlg)
+                If dlg.GetType() IsNot GetType(Form) Then Return False
+                ' the input box of the constant
+                AllControls(dlg).OfType(Of TextBox)().First().Text = "Louisville"
+                dlg.AcceptButton.PerformClick()
+                Return True
+            End Function)
+        Assert.StartsWith("[LOCATIONS_SITES]" & vbCrLf & "FULLADDRESS;FULLADD|", File.ReadAllText(Path.Combine(templates, "gstemplate.gst")).Trim())
+        ' the next time the layer is chosen
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                chooseSites(frm)
+                matched = frm.lsvMatch.Items.Cast(Of ListViewItem)().Where(Function(i) i.SubItems.Count > 1).Select(Function(i) i.Text & "=" & i.SubItems(1).Text).ToArray()
+            End Sub)
+        Assert.Equal({"FullAddress=FULLADD", "City=CONSTANT: LOUISVILLE"}, matched)
+    End Sub
+    <Fact>
+    Public Sub GeoSearchBuilderFindsIntersectionsBySqlOnTheRoadsWritten()
+        Dim gse = NewGeoSearchDB("sqlinter.gse")
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                frm.TabControl1.SelectedIndex = 1
+                Raise(frm.TabControl1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                frm.txtDB.Text = gse
+                frm.cboLayers.SelectedIndex = frm.cboLayers.FindStringExact("roads")
+                Raise(frm.cboLayers, "OnSelectionChangeCommitted")
+                frm.cmdMatchAll.PerformClick()
+                frm.cmdWrite2.PerformClick()
+            End Sub,
+            Function(dlg)
+                ' the write's options: intersections by SQL on the roads written (each location once)
+                Dim options = TryCast(dlg, ExporttoGsGo.frmPickOption)
+                If options Is Nothing Then Return False
+                options.CheckBox4.Checked = True
+                options.CheckBox5.Checked = True
+                options.butOK.PerformClick()
+                Return True
+            End Function)
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(gse))
+        Assert.Equal({"MAIN ST & OAK AVE|600500|4200000", "OAK AVE & MAIN ST|600500|4200000"}, Rows(cn, "SELECT LOCATION, X1, Y1 FROM Inter ORDER BY LOCATION"))
+        cn.CloseConnection()
+    End Sub
+    <Fact>
+    Public Sub XGPublisherSavesItsWebMapListAndLoadsItAgain()
+        Dim list = Path.Combine(m_Dir, "maps.lst"), loaded As String() = Nothing
+        Using frm As New ExporttoGsGo.frmXGPub41
+            frm.SetApplication(m_App)
+            frm.Show()
+            frm.TabControl1.SelectedTab = frm.TabPage5
+            ' a new web map, edited, then the list saved
+            frm.Button25.PerformClick()
+            frm.ListView2.Items(frm.ListView2.Items.Count - 1).Selected = True
+            Raise(frm.ListView2, "OnSelectedIndexChanged") ' (Mono raises it only on a click)
+            frm.TextBox11.Text = "County Map"
+            frm.TextBox13.Text = "http://127.0.0.1/county"
+            frm.Button26.PerformClick()
+            DialogsOf(Sub() frm.Button28.PerformClick(), list)
+        End Using
+        Using frm As New ExporttoGsGo.frmXGPub41
+            frm.SetApplication(m_App)
+            frm.Show()
+            frm.TabControl1.SelectedTab = frm.TabPage5
+            frm.ListView2.Items.Clear()
+            DialogsOf(Sub() frm.Button29.PerformClick(), list)
+            loaded = frm.ListView2.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(si) si.Text))).ToArray()
+        End Using
+        Assert.Equal("County Map|ArcIMS|http://127.0.0.1/county|GCS_WGS_1984", loaded.Last())
+        Assert.Equal(File.ReadAllText(list).Split("^"c).Count(Function(r) r <> ""), loaded.Length)
+    End Sub
+    <Fact>
+    Public Sub GsGoSearchMarksTheChosenResultOnTheHostsMap()
+        Dim gse = NewGeoSearchDB("marker.gse")
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(gse))
+        AddRows(cn, {({"Inter", "STREET1", "MAIN ST", "STREET2", "OAK AVE", "LOCATION", "MAIN ST & OAK AVE", "X1", 600500.0, "Y1", 4200000.0})})
+        cn.CloseConnection()
+        Using host As New ArcMap.MainForm(m_App, m_AddIn), gs As New ExporttoGsGo.frmGeoSearch
+            host.Show()
+            gs.Show()
+            gs.txtGeoSearchFolder.Text = m_Dir
+            gs.cboGeoSearchFile.Items.Add("marker.gse")
+            gs.cboGeoSearchFile.SelectedIndex = 0
+            gs.txtAddressSearch.Text = "main & oak"
+            gs.butAddressSearch.PerformClick()
+            gs.DataGridView2.Rows(0).Selected = True
+            Application.DoEvents()
+            ' the map is centred on the result: its marker (red at the middle) is drawn after the layers
+            Dim view = host.Controls.Find("MapView", True).Single()
+            Using shot As New Bitmap(view.Width, view.Height)
+                view.DrawToBitmap(shot, New Rectangle(0, 0, view.Width, view.Height))
+                Assert.Equal(Color.FromArgb(255, 0, 0).ToArgb(), shot.GetPixel(view.Width \ 2, view.Height \ 2).ToArgb())
+            End Using
+        End Using
+    End Sub
+    <Fact>
+    Public Sub GeoSearchBuilderKeepsOneDescriptionOfTheDatabase()
+        Dim gse = NewGeoSearchDB("described.gse")
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                frm.txtDB.Text = gse
+                frm.TabControl1.SelectedIndex = 3
+                Raise(frm.TabControl1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                For Each description In {"County roads", "County roads 2026"}
+                    frm.TextBox1.Text = description
+                    frm.Button6.PerformClick()
+                Next
+            End Sub)
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(gse))
+        Assert.Equal({"County roads 2026"}, Rows(cn, "SELECT value FROM settings WHERE option = 'DESCRIPTION'"))
+        cn.CloseConnection()
+    End Sub
+    <Fact>
+    Public Sub XGPublisherTakesTheLayersMediaAndLinkedTablesFromTheMediaSources()
+        ' the media sources: the sites dataset of the map's folder with its media library, photos and one linked table
+        Dim sources = Path.Combine(m_Dir, "sources2")
+        Directory.CreateDirectory(sources)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates", "XGMediaSources.mdb"), Path.Combine(sources, "XGMediaSources.mdb"))
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(Path.Combine(sources, "XGMediaSources.mdb")))
+        AddRows(cn, {({"tbldatasources", "idguid", "src1", "datasourcepath", m_Dir, "datasourcetype", "SHAPEFILE"}),
+                         ({"tblmediadb", "sourceguid", "src1", "featureguid", "ds1", "featureclass", "SITES", "mediadb", "medialib1", "imagepath", "photos"}),
+                         ({"tbllinkedtables", "sourceguid", "ds1", "button", "Permits", "b_order", 1, "rel_database", "permits.mdb", "rel_table", "permit", "rel_field", "site", "shp_field", "NAME", "defaultfield", "site", "image_path", ""})})
+        cn.CloseConnection()
+        SaveSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath", sources)
+        Dim sites As String() = Nothing
+        Using frm As New ExporttoGsGo.frmXGPub41
+            frm.SetApplication(m_App)
+            frm.Show()
+            Raise(frm, "OnActivated")
+            sites = frm.TreeView1.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "sites").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray()
+        End Using
+        Assert.Contains("PhotoPath: photos", sites)
+        Assert.Contains("MediaViewer: medialib1", sites)
+        Assert.Contains("TabCnt: 1", sites)
+    End Sub
+    <Fact>
+    Public Sub ExportFormNamesTheColumnsByTheLayersAliasesAndLeavesHiddenFieldsOut()
+        Dim outDir = Path.Combine(m_Dir, "owners")
+        Directory.CreateDirectory(outDir)
+        Dim owners = NewLayer("owners", {"OWNER", "NOTE"}, {At(600300, 4200300), "SMITH", "private"})
+        ' in the layer's properties: OWNER shown as "Owner Name", NOTE hidden
+        Dim fields = DirectCast(owners, ESRI.ArcGIS.Carto.ILayerFields)
+        fields.FieldInfo(fields.FindField("OWNER")).Alias = "Owner Name"
+        fields.FieldInfo(fields.FindField("NOTE")).Visible = False
+        m_App.MxDocument.FocusMap.AddLayer(owners)
+        Try
+            Using frm As New ExporttoGsGo.frmExport
+                frm.Show()
+                frm.chkUseAlias.Checked = True
+                frm.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "owners<ShapeFile>").Checked = True
+                frm.txtFolder.Text = outDir
+                frm.butExport2.PerformClick()
+            End Using
+        Finally
+            m_App.MxDocument.FocusMap.DeleteLayer(owners)
+        End Try
+        Dim ds As New DataSet
+        ds.ReadXml(Path.Combine(outDir, "owners.shp.gse.xml"), XmlReadMode.ReadSchema)
+        Dim layer = ds.Tables("GsLayer")
+        Assert.Equal("SMITH", layer.Rows(0)("Owner_Name"))
+        Assert.False(layer.Columns.Contains("NOTE"))
     End Sub
 End Class

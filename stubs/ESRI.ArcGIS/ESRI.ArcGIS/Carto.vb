@@ -98,13 +98,21 @@ Namespace Carto
     End Interface
 
     Public Interface IHyperlink
-        ReadOnly Property Link As String
-        ReadOnly Property FeatureId As Integer
+        Property Link As String
+        Property FeatureId As Integer
     End Interface
+
+    ''' <summary>A link (URL or document) a user put on one feature of a layer.</summary>
+    Public Class Hyperlink
+        Implements IHyperlink
+        Public Property Link As String Implements IHyperlink.Link
+        Public Property FeatureId As Integer Implements IHyperlink.FeatureId
+    End Class
 
     Public Interface IHyperlinkContainer
         ReadOnly Property HyperlinkCount As Integer
         ReadOnly Property Hyperlink(ByVal index As Integer) As IHyperlink
+        Sub AddHyperlink(ByVal link As IHyperlink)
     End Interface
 
     Public Interface IIMSSubLayer
@@ -123,6 +131,7 @@ Namespace Carto
         ReadOnly Property Layers(Optional ByVal uid As UID = Nothing, Optional ByVal recursive As Boolean = True) As IEnumLayer
         Property SpatialReference As ISpatialReference
         Sub AddLayer(ByVal layer As ILayer)
+        Sub DeleteLayer(ByVal layer As ILayer)
     End Interface
 
     Public Interface IActiveView
@@ -315,18 +324,25 @@ Namespace Carto
             End Get
         End Property
 
-        ''' <summary>Hyperlinks are added in ArcMap's identify window; a layer opened here has none.</summary>
+        ''' <summary>The layer's hyperlinks (in ArcMap added in its identify window and kept in the map document; a layer
+        ''' opened here starts with none).</summary>
+        Private ReadOnly m_Hyperlinks As New List(Of IHyperlink)
+
         Public ReadOnly Property HyperlinkCount As Integer Implements IHyperlinkContainer.HyperlinkCount
             Get
-                Return 0
+                Return m_Hyperlinks.Count
             End Get
         End Property
 
         Public ReadOnly Property Hyperlink(ByVal index As Integer) As IHyperlink Implements IHyperlinkContainer.Hyperlink
             Get
-                Throw New ArgumentOutOfRangeException(NameOf(index))
+                Return m_Hyperlinks(index)
             End Get
         End Property
+
+        Public Sub AddHyperlink(ByVal link As IHyperlink) Implements IHyperlinkContainer.AddHyperlink
+            m_Hyperlinks.Add(link)
+        End Sub
     End Class
 
     Public Class EnumLayer
@@ -402,6 +418,10 @@ Namespace Carto
             Dim full = FullExtent
             full.PutCoords(full.XMin - full.Width * 0.05, full.YMin - full.Height * 0.05, full.XMax + full.Width * 0.05, full.YMax + full.Height * 0.05)
             Extent = full
+        End Sub
+
+        Public Sub DeleteLayer(ByVal layer As ILayer) Implements IMap.DeleteLayer
+            m_Layers.Remove(layer)
         End Sub
 
         Public ReadOnly Property FullExtent As IEnvelope
