@@ -26,19 +26,22 @@ if [ -f stubs/azurite/start.sh ]; then
   trap 'bash stubs/azurite/stop.sh || true' EXIT
 fi
 
-# 4. All test assemblies in one run of the net48 console runner, under Mono and Xvfb.
-RUNNER="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: *//')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+# 4. Every test assembly under Mono and Xvfb by the net48 console runner, one process each, started from the test's own
+# output folder (a copy of the runner there, the test's config as its config) and without a separate app domain: Mono can
+# hang unloading a test domain (its timer thread aborted mid-sort, the runner's exit then waits on the unload).
+RUNNER_DIR="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: *//')/xunit.runner.console/2.9.3/tools/net48"
 mapfile -t DLLS < <(ls tests/*/bin/Debug/net48/*.Tests.dll tests/*/bin/Debug/net48/*.Tests.exe 2>/dev/null || true)
 if [ ${#DLLS[@]} -eq 0 ]; then echo "no test assemblies"; exit 1; fi
 export MONO_IOMAP=all LANG=C.UTF-8
 rc=0
 rm -f "$ROOT"/tests/results*.xml
-# one runner process per assembly: Mono can hang unloading an assembly's domain after WinForms tests, so no
-# assembly waits on another's unload
 i=0
 for dll in "${DLLS[@]}"; do
   i=$((i + 1))
-  timeout 15m xvfb-run -a -s "-screen 0 1280x1024x24" mono "$RUNNER" "$dll" -noshadow -xml "$ROOT/tests/results$i.xml" || rc=1
+  bin="$(dirname "$dll")"
+  cp "$RUNNER_DIR"/xunit.console.exe "$RUNNER_DIR"/xunit.runner.*.dll "$bin/"
+  if [ -f "$dll.config" ]; then cp "$dll.config" "$bin/xunit.console.exe.config"; else cp "$RUNNER_DIR/xunit.console.exe.config" "$bin/"; fi
+  timeout 15m xvfb-run -a -s "-screen 0 1280x1024x24" mono "$bin/xunit.console.exe" "$dll" -noshadow -noappdomain -xml "$ROOT/tests/results$i.xml" || rc=1
 done
 python3 - "$ROOT"/tests/results*.xml <<'PY' || true
 import sys, xml.etree.ElementTree as ET

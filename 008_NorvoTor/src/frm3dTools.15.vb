@@ -163,9 +163,9 @@ Partial Public Class frm3dTools
             myds.ReadXml(m_GOUIDPath & "\Cloud_3d_db.xml")
             Dim bln3dxml As Boolean = True
             For Each drc As DataRow In myds.Tables(0).Rows
-                ' For a root of "c:\data\manager" and folder "f1", this checks
-                ' "c:\data\valreren3d\working\f1\3dviewer\xml\f1\3d_data.xml".
-                Dim mypath As String = g_RootData.ToLower.Replace("manager", "valreren3d\working") & "\" & drc("folder").ToString & "\3dviewer\xml\" & drc("folder").ToString & "\3d_data.xml"
+                ' For a working folder "c:\data\working" and folder "f1", this checks
+                ' "c:\data\working\f1\3dviewer\xml\f1\3d_data.xml".
+                Dim mypath As String = txtLocalPath.Text & "\" & drc("folder").ToString & "\3dviewer\xml\" & drc("folder").ToString & "\3d_data.xml"
                 If Not File.Exists(mypath) Then bln3dxml = False
             Next
             If bln3dxml = True Then

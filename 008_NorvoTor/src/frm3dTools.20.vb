@@ -371,7 +371,7 @@ Partial Public Class frm3dTools
                         result = True
                         For Each S2 As String In subs
                             If S2.ToLower.EndsWith(".laz") Or S2.ToLower.EndsWith(".las") Then
-                                result = modFeaturestoPointCloud.IsLAS12(S2)
+                                If Not modFeaturestoPointCloud.IsLAS12(S2) Then result = False
 
                                 If m_3dLicense.ToLower = "standard" Then
                                     total = total + CountLASPoints(S2)

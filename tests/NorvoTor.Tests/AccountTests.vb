@@ -55,6 +55,70 @@ Public Class AccountTests
     End Sub
 
     <Fact>
+    Public Sub AuthorizeWithItsPasswordWritesTheSignInAndAFolderPerProject()
+        Dim user As GoContainerEntity = NewUser("gold-3d-zt1")
+        Dim svc As New GsGoBlobService
+        svc.ConnecttoAzure()
+        Dim ctx = svc.cloudaccount.CreateCloudTableClient.GetDataServiceContext
+        ctx.AddObject("goprojects", New GoProjectEntity(user.RowKey, "p1") With {.GoProjectID = "p1", .Description = "Campus"})
+        ctx.SaveChangesWithRetries()
+        Dim root As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync Go", "Manager")
+        g_Blob = New GsGoBlobService
+        Dim dlg As New frm3dAuthorize
+        dlg.Show()
+        dlg.txtWebID.Text = user.PartitionKey
+        dlg.txtPwd.Text = "secret1"
+        Try
+            Invoke(dlg, "butConnect_Click", dlg, EventArgs.Empty)
+            Assert.Equal("Connected", dlg.Label2.Text)
+            Assert.True(g_Connected)
+            Assert.Single(GoToolsFiles("GoTools.cfg"))
+            Assert.Equal(user.PartitionKey, GetSetting("GalveRioPublish", "Startup", "BeldaTiaUser", ""))
+            Assert.EndsWith("|Campus(p1)", File.ReadAllText(Path.Combine(root, "GsGo", user.RowKey, "p1", "GsGo.info.txt")))
+        Finally
+            For Each f In GoToolsFiles("GoTools.cfg")
+                File.Delete(f)
+            Next
+            DeleteSetting("GalveRioPublish", "Startup")
+            g_Connected = False
+            dlg.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeedRunnerSeatsOfThePlanAreNamedPerComputerAndSaved()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = OpenSignedIn("gold-3d-zt1-dr2", root)
+        ' the seat files' folder as frmDRManage lists it (frm3dAuthorize makes it)
+        Dim tools As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync GO", "Manager", "_GoTools")
+        Dim made As String = If(IsExactFolder(tools), Nothing, tools)
+        While made IsNot Nothing AndAlso Not IsExactFolder(Path.GetDirectoryName(made))
+            made = Path.GetDirectoryName(made)
+        End While
+        Directory.CreateDirectory(tools)
+        Dim listed As String = ""
+        Try
+            WhenShown(Of frmDRManage)(Sub(dlg)
+                                          listed = String.Join(",", dlg.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text))
+                                          dlg.ListView1.Items(0).Text = "SURVEY-PC"
+                                          dlg.Button1.PerformClick()
+                                          dlg.Close()
+                                      End Sub)
+            Invoke(frm, "llManageDR_LinkClicked", frm, Nothing)
+            ' two seats of the plan ("dr2"), the first named; a seat file each and the list in the account
+            Assert.Equal("not set 1,not set 2", listed)
+            Assert.Equal({"SURVEY-PC_1.drcfg", "not set_2.drcfg"}, GoToolsFiles("*.drcfg").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
+            Assert.Equal("SURVEY-PC,not set,", g_Blob.QueryGoUser(g_Acct, g_GoUID).Settings)
+        Finally
+            For Each f In GoToolsFiles("*.drcfg")
+                File.Delete(f)
+            Next
+            If made IsNot Nothing Then Directory.Delete(made, True)
+        End Try
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub StartTakesProAndZToolsSeatsOfTheirOwnAndCloseFreesThem()
         Dim root As String = NewRoot()
         ' one pro publisher and one Z Tools user: Pro is preselected

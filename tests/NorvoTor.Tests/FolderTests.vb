@@ -55,6 +55,26 @@ Public Class FolderTests
     End Sub
 
     <Fact>
+    Public Sub QuickStartTakesTheSavedCatalogueWithoutScanningTheCloud()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1")
+        ' published from elsewhere after this start: only a complete scan finds it
+        PublishedEarlier(frm, root, "site2", 10)
+        frm.m_Started = False
+        WhenShown(Of frmStartOptions)(Sub(dlg)
+                                          Assert.True(dlg.RadioButton2.Enabled)
+                                          dlg.RadioButton2.Checked = True
+                                          CType(dlg.AcceptButton, Button).PerformClick()
+                                      End Sub)
+        Invoke(frm, "butStart_Click", frm, EventArgs.Empty)
+        Assert.True(WaitFor(Function() frm.m_Started))
+        Dim data As DataSet = Field(frm, "m_Data")
+        Assert.Equal({"site1"}, data.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("folder").ToString))
+        Assert.True(File.Exists(Path.Combine(root, "working", "site1", "3dviewer", "xml", "site1", "3d_data.xml")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub DroppedLasBecomesANewFolderWhosePointCloudIsPublishedByTheJobQueue()
         PlaceTools()
         Dim root As String = NewRoot()
@@ -106,6 +126,60 @@ Public Class FolderTests
     End Sub
 
     <Fact>
+    Public Sub StandardLicenceRefusesPtsAndFoldersHoldingOtherLasVersions()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root)
+        Dim pts As String = Path.Combine(root, "scan.pts")
+        File.WriteAllText(pts, "1 2 3 255 0 0" & vbLf & "4 5 6 0 255 0" & vbLf)
+        ' one LAS 1.4 file among LAS 1.2 files, wherever the folder lists it
+        Dim dir As String = Path.Combine(root, "scans")
+        Directory.CreateDirectory(dir)
+        For Each f In {"a", "b", "c", "d"}
+            WriteLas(Path.Combine(dir, f & ".las"), 10)
+        Next
+        Using s As FileStream = File.OpenWrite(Path.Combine(dir, "b.las"))
+            s.Position = 25
+            s.WriteByte(4)
+        End Using
+        Dim msgs As New List(Of String)
+        For Each drop In {pts, dir}
+            WhenShown(Of IxtaVik.frmMessage)(Sub(dlg)
+                                                 msgs.Add(dlg.Label1.Text)
+                                                 dlg.Close()
+                                             End Sub)
+            DropFiles(frm, "panlasdrop_DragDrop", drop)
+        Next
+        Assert.Equal({"PTS file are not supported with Standard Publisher", "Folder contains files with extensions other than *.las or *.laz or folder contains versions other than 1.2"}, msgs)
+        Assert.Equal(0, CType(Field(frm, "m_Data"), DataSet).Tables(0).Rows.Count)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub ProLicenceTurnsADroppedPtsFileIntoANewPublishedFolder()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1-3dp1", root)
+        Assert.Equal("Professional", frm.m_3dLicense)
+        Dim pts As String = Path.Combine(root, "scan.pts")
+        File.WriteAllText(pts, "1 2 3 255 0 0" & vbLf & "4 5 6 0 255 0" & vbLf & "7 8 9 0 0 255" & vbLf)
+        WhenShown(Of frmAdd3dFolder)(Sub(dlg)
+                                         Assert.Equal("scan_pts", dlg.txtName.Text)
+                                         dlg.Button1.PerformClick()
+                                     End Sub)
+        DropFiles(frm, "panlasdrop_DragDrop", pts)
+        Dim folder As String = frm.m_FolderName
+        Assert.Single(CType(Field(frm, "m_Data"), DataSet).Tables(0).Select("folder = '" & folder & "'"))
+        ' converted to LAS, then published by the queued job
+        Assert.True(WaitFor(Function() frm.lsvJobs.Items.Count = 1 AndAlso frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 40))
+        Dim dl As String = Path.Combine(root, "dl")
+        Directory.CreateDirectory(dl)
+        Assert.True(g_Blob.Download3DPntsTo("pointclouds/" & folder, "cloud.js", dl, ""))
+        Assert.Contains("""points"": 3", File.ReadAllText(Path.Combine(dl, "cloud.js")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub MapOfFoldersMakesTheChosenFolderActive()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1", "site2")
@@ -142,6 +216,31 @@ Public Class FolderTests
         Directory.CreateDirectory(dl)
         g_Blob.Download3DTo("3dviewer", "Cloud_3d_db.xml", dl, "")
         Assert.Contains("Library", File.ReadAllText(Path.Combine(dl, "Cloud_3d_db.xml")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub FolderLocationIsPickedFromTheMapAndSaved()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        WhenShown(Of frmAdd3dFolder)(Sub(dlg)
+                                         ' the user zooms the map in on the place and accepts its centre
+                                         WhenShown(Of frmZMap2)(Sub(map)
+                                                                    map.MainMap.Zoom = 18
+                                                                    map.MainMap.Position = New GMap.NET.PointLatLng(37.75, -84.25)
+                                                                    map.Button2.PerformClick()
+                                                                End Sub)
+                                         Invoke(dlg, "butFromMap_Click", dlg, EventArgs.Empty)
+                                         Assert.Equal(37.75, Val(dlg.txtLatitude.Text), 3)
+                                         Assert.Equal(-84.25, Val(dlg.txtLongitude.Text), 3)
+                                         dlg.Button1.PerformClick()
+                                     End Sub)
+        Invoke(frm, "butEdit_Click", frm, EventArgs.Empty)
+        Dim row As DataRow = CType(Field(frm, "m_Data"), DataSet).Tables(0).Rows(0)
+        Assert.Equal(37.75, Val(row("latitude")), 3)
+        Assert.Equal(-84.25, Val(row("longitude")), 3)
         CloseForm(frm)
     End Sub
 

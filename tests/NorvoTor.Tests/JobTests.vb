@@ -287,6 +287,35 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub PastedSceneCameraAndAClipBoxGoIntoTheViewerPage()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        ' the camera as the viewer copies it
+        Clipboard.SetText("Camera position: 1.5, 2, 3 Camera target: 4,5, 6")
+        Invoke(frm, "Button18_Click_1", frm, EventArgs.Empty)
+        Assert.Equal("1.5,2,3|4,5,6", frm.txtCameraPosition.Text & "|" & frm.txtCameraTarget.Text)
+        frm.chkVolume.Checked = True
+        frm.txtVolumePosition.Text = "10,20,30"
+        frm.txtVolumeScale.Text = "5,5,5"
+        frm.txtVolumeRotation.Text = "0,0,1"
+        frm.chkVolumeVisible.Checked = False
+
+        Invoke(frm, "butSaveXML_Click", frm, EventArgs.Empty)
+        Dim dl As String = Path.Combine(root, "dl")
+        Directory.CreateDirectory(dl)
+        Assert.True(g_Blob.Download3DTo("3dviewer", "site1.html", dl, ""))
+        Dim page As String = File.ReadAllText(Path.Combine(dl, "site1.html"))
+        Assert.Contains("viewer.scene.view.position.set(1.5,2,3);", page)
+        Assert.Contains("lookAt(new THREE.Vector3(4,5,6))", page)
+        Assert.Contains("volume.position.set(10,20,30);", page)
+        Assert.Contains("volume.clip = true; volume.visible = false;", page)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub CheckedPointCloudsOfOtherFoldersJoinTheScene()
         PlaceTools()
         Dim root As String = NewRoot()
@@ -332,6 +361,174 @@ Public Class JobTests
             Assert.Contains("3dviewer/site1.html", g_Blob.QueryBlobs3DList("3dviewer"))
         Finally
             g_GsViewerEXE = ""
+        End Try
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub LayerGroupAndZoomAreKeptWithTheSceneMapAndReadBack()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Dim layer As String = Path.Combine(root, "Trees.geojson")
+        File.WriteAllText(layer, "{""type"": ""FeatureCollection"", ""features"": [{""type"": ""Feature"", ""properties"": {""name"": ""oak""}, ""geometry"": {""type"": ""Point"", ""coordinates"": [-84.5, 38.05]}}]}")
+        WhenFileDialogShown(layer)
+        WhenShown(Of frmPickLayerType)(Sub(dlg) CType(dlg.AcceptButton, Button).PerformClick())
+        Invoke(frm, "Button21_Click", frm, EventArgs.Empty)
+        Invoke(frm, "butRefreshMap_Click", frm, EventArgs.Empty)
+        frm.lsvSceneLayers.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "trees(name)_p.geojson").Checked = True
+        ' the group and the search zoom of the checked layers, as typed into the input box
+        For Each answer In {"Trees", "16"}
+            Dim tm As New Timer With {.Interval = 100}
+            AddHandler tm.Tick, Sub()
+                                    Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal)
+                                    If box Is Nothing Then Exit Sub
+                                    tm.Stop()
+                                    box.Controls.OfType(Of TextBox).Single.Text = answer
+                                    CType(box.AcceptButton, Button).PerformClick()
+                                End Sub
+            tm.Start()
+            Invoke(frm, If(answer = "Trees", "linkSetGroup_LinkClicked", "linkSetZoom_LinkClicked"), frm, Nothing)
+        Next
+        Invoke(frm, "butPublishSceneMap_Click", frm, EventArgs.Empty)
+        Invoke(frm, "butRefreshMap_Click", frm, EventArgs.Empty)
+        Dim item As ListViewItem = frm.lsvSceneLayers.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "trees(name)_p.geojson")
+        Assert.Equal("Trees|16", item.SubItems(1).Text & "|" & item.SubItems(2).Text)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub TileAndLineLayersJoinTheSceneMapSourcesAndTheMapOpensInTheViewer()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        ' a tile cache published for this folder earlier
+        File.WriteAllText(Path.Combine(root, "1.png"), "png")
+        g_Blob.CreatePubContainer()
+        g_Blob.LoadTileToPub("site1", "2", "3", Path.Combine(root, "1.png"))
+        WhenShown(Of frmPickTiles)(Sub(dlg)
+                                       Assert.Equal("Site site1", dlg.lsvTiles.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "site1").SubItems(1).Text)
+                                       dlg.lsvTiles.Items(0).Checked = True
+                                       CType(dlg.AcceptButton, Button).PerformClick()
+                                   End Sub)
+        Invoke(frm, "Button23_Click", frm, EventArgs.Empty)
+        Dim dl As String = Path.Combine(root, "dl")
+        Directory.CreateDirectory(dl)
+        Assert.True(g_Blob.Download3DTo("3dviewer/xml/site1/sources", "Site_site1.json", dl, ""))
+        Assert.Contains("https://tilestore.example/" & g_GoUID & "-pub/tile/site1/{z}/{x}/{y}.png", File.ReadAllText(Path.Combine(dl, "Site_site1.json")))
+
+        ' a line layer takes the place of the scene's lines
+        Dim lines As String = Path.Combine(root, "roads.geojson")
+        File.WriteAllText(lines, "{""type"": ""FeatureCollection"", ""features"": []}")
+        WhenFileDialogShown(lines)
+        Invoke(frm, "butAddLineJson_Click", frm, EventArgs.Empty)
+        Assert.True(g_Blob.Download3DTo("3dviewer/xml/site1/sources", "lines.geojson", dl, ""))
+        Assert.Equal(File.ReadAllText(lines), File.ReadAllText(Path.Combine(dl, "lines.geojson")))
+
+        ' the refreshed list shows both; the map opens in the viewer
+        Invoke(frm, "butRefreshMap_Click", frm, EventArgs.Empty)
+        Assert.True(frm.chkSceneTilesFound.Checked)
+        Assert.Equal({"lines.geojson", "Site_site1.json"}, frm.lsvSceneLayers.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(t) t))
+        GalbeVel.modFeaturestoPointCloud.g_GsViewerEXE = Path.Combine(root, "programs", "gsviewer", "gsviewer.exe")
+        Dim opened As String = NoteStarts(GalbeVel.modFeaturestoPointCloud.g_GsViewerEXE)
+        frm.chkUseDefaultBrowser.Checked = False
+        Try
+            Invoke(frm, "butViewSceneMap_Click", frm, EventArgs.Empty)
+            Assert.True(WaitFor(Function() File.Exists(opened), 10))
+            Assert.Equal("https://maps.example/maps/" & g_GoUID & "-3d?id=site1", File.ReadAllText(opened).Trim)
+        Finally
+            GalbeVel.modFeaturestoPointCloud.g_GsViewerEXE = ""
+        End Try
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub SceneMapExportDownloadsTheLayersWithATableOfEach()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Dim layer As String = Path.Combine(root, "Trees.geojson")
+        File.WriteAllText(layer, "{""type"": ""FeatureCollection"", ""features"": [{""type"": ""Feature"", ""properties"": {""name"": ""oak""}, ""geometry"": {""type"": ""Point"", ""coordinates"": [-84.5, 38.05]}}]}")
+        WhenFileDialogShown(layer)
+        WhenShown(Of frmPickLayerType)(Sub(dlg) CType(dlg.AcceptButton, Button).PerformClick())
+        Invoke(frm, "Button21_Click", frm, EventArgs.Empty)
+
+        Try
+            Invoke(frm, "butSceneMapExport_Click", frm, EventArgs.Empty)
+        Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is ComponentModel.Win32Exception
+            ' then the folder is shown through the shell, which Mono here cannot do (no desktop opener)
+        End Try
+        Dim fol As String = Path.Combine(root, "source", g_Acct, "site1", "scenemap")
+        Assert.Equal(File.ReadAllText(layer), File.ReadAllText(Path.Combine(fol, "trees(name)_p.geojson")))
+        Assert.Contains("oak", File.ReadAllText(Path.Combine(fol, "trees(name)_p_geojson.csv")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub AnnotationIsEditedWithItsPictureAndImportedFromASavedFile()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Dim text = Function(dlg As Form, name As String) CType(Field(dlg, name), TextBox)
+        WhenShown(Of GalbeVel.frmAddAnno)(Sub(dlg)
+                                              text(dlg, "txtTitle").Text = "Door"
+                                              text(dlg, "txtXYZ").Text = "1,2,3"
+                                              text(dlg, "txtDesc").Text = "Main door"
+                                              text(dlg, "txtImg").Text = "https://img.example/door.jpg"
+                                              text(dlg, "txtImgWidth").Text = "640"
+                                              CType(Field(dlg, "Button1"), Button).PerformClick()
+                                          End Sub)
+        Invoke(frm, "butAddAnno_Click", frm, EventArgs.Empty)
+        ' the edit form gets the description and the picture back out of the row's html
+        Dim shown As String = ""
+        WhenShown(Of GalbeVel.frmAddAnno)(Sub(dlg)
+                                              shown = text(dlg, "txtDesc").Text & "|" & text(dlg, "txtImg").Text & "|" & text(dlg, "txtImgWidth").Text
+                                              text(dlg, "txtTitle").Text = "Front door"
+                                              CType(Field(dlg, "Button1"), Button).PerformClick()
+                                          End Sub)
+        frm.DataGridView1.Rows(0).Selected = True
+        Invoke(frm, "butEditAnno_Click", frm, EventArgs.Empty)
+        Assert.Equal("Main door|https://img.example/door.jpg|640", shown)
+        Dim annos As DataTable = frm.DataGridView1.DataSource
+        Assert.Equal("Front door", annos.Rows(0)("title"))
+
+        ' a saved file is added to the annotations of the scene
+        Invoke(frm, "butSaveAnnotations_Click", frm, EventArgs.Empty)
+        WhenFileDialogShown(Path.Combine(root, "source", "annotations", "Site site1-site1.anno.xml"))
+        Invoke(frm, "linklabelImportAnno_LinkClicked", frm, Nothing)
+        Assert.Equal({"Front door", "Front door"}, annos.Rows.Cast(Of DataRow).Select(Function(r) r("title").ToString))
+        Assert.Equal(annos.Rows(0)("description"), annos.Rows(1)("description"))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub View3DOpensTheLocalPageOnlyWhenItAndItsPointCloudAreThere()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        GalbeVel.modFeaturestoPointCloud.g_GsViewerEXE = Path.Combine(root, "programs", "gsviewer", "gsviewer.exe")
+        Dim opened As String = NoteStarts(GalbeVel.modFeaturestoPointCloud.g_GsViewerEXE)
+        frm.chkUseDefaultBrowser.Checked = False
+        ' "local when there": a local page whose point cloud is missing is not opened
+        frm.cboCloudLocalServer.SelectedIndex = 1
+        File.WriteAllText(Path.Combine(root, "server", "site1-local.html"), "page")
+        Dim open = Function() As String
+                       If File.Exists(opened) Then File.Delete(opened)
+                       Invoke(frm, "tlView3DDoc_Click", frm, EventArgs.Empty)
+                       Assert.True(WaitFor(Function() File.Exists(opened), 10))
+                       Return File.ReadAllText(opened).Trim
+                   End Function
+        Try
+            Assert.StartsWith("https://blobstore.example/" & g_GoUID & "-3d/3dviewer/site1.html?", open())
+            Directory.CreateDirectory(Path.Combine(root, "server", "pointclouds", "site1"))
+            File.WriteAllText(Path.Combine(root, "server", "pointclouds", "site1", "cloud.js"), "{}")
+            Assert.Equal(root & "\server\site1-local.html", open())
+        Finally
+            GalbeVel.modFeaturestoPointCloud.g_GsViewerEXE = ""
+            frm.cboCloudLocalServer.SelectedIndex = 0
         End Try
         CloseForm(frm)
     End Sub

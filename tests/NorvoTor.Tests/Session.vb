@@ -65,6 +65,7 @@ Friend Module Session
         frm.m_LocalWebServerPath = root & "\server"
         frm.m_GOUIDPath = root & "\gouid"
         Invoke(frm, "FillAccountTab")
+        WatchDialogs()
         frm.Show()
         Application.DoEvents()
         Return frm
@@ -113,6 +114,8 @@ Friend Module Session
     ''' </summary>
     Friend Sub PlaceTools()
         Dim src As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "potree")
+        ' run-tests.sh starts the runner from this folder: then they are in place already
+        If Path.GetFullPath(AppDomain.CurrentDomain.BaseDirectory).TrimEnd("/"c) = Path.GetFullPath(Application.StartupPath).TrimEnd("/"c) Then Exit Sub
         For Each f In Directory.GetFiles(src, "*", SearchOption.AllDirectories)
             Dim dest As String = Path.Combine(Application.StartupPath, "potree", f.Substring(src.Length + 1))
             Directory.CreateDirectory(Path.GetDirectoryName(dest))
@@ -244,9 +247,46 @@ Friend Module Session
     ''' <summary>A program at argExe that only notes the argument it was started with (in argExe & ".arg"), to see what the code opens.</summary>
     Friend Function NoteStarts(ByVal argExe As String) As String
         Directory.CreateDirectory(Path.GetDirectoryName(argExe))
-        File.WriteAllText(argExe, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & argExe & ".arg""" & vbLf)
+        File.WriteAllText(argExe, "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" > """ & argExe & ".arg""" & vbLf)
         Process.Start("chmod", "+x """ & argExe & """").WaitForExit()
         Return argExe & ".arg"
+    End Function
+
+    ''' <summary>
+    ''' Closes a question window that stays open for 30 s (one the test did not expect would otherwise hold the whole run),
+    ''' saying so on the console; the test then fails on what it finds. Started by OpenSignedIn on the test's thread.
+    ''' </summary>
+    Friend Sub WatchDialogs()
+        If m_Watch IsNot Nothing Then m_Watch.Dispose()
+        Dim seen As New Dictionary(Of Form, Date)
+        m_Watch = New Timer With {.Interval = 1000}
+        AddHandler m_Watch.Tick, Sub()
+                                     For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Modal).ToList
+                                         If Not seen.ContainsKey(f) Then seen(f) = Date.Now
+                                         If (Date.Now - seen(f)).TotalSeconds < 30 Then Continue For
+                                         Console.WriteLine("closed a window left open: " & f.Text)
+                                         f.Close()
+                                     Next
+                                 End Sub
+        m_Watch.Start()
+    End Sub
+    Private m_Watch As Timer
+
+    ''' <summary>
+    ''' The files of the sign-in folder Documents\GeoSync Go\Manager\_GoTools under either spelling the code gives it (one
+    ''' folder on Windows; here folder listings are case-exact, while a file opened under one spelling may land in the other).
+    ''' </summary>
+    Friend Function GoToolsFiles(ByVal argPattern As String) As List(Of String)
+        Dim docs As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+        Return {"GeoSync GO", "GeoSync Go"}.Select(Function(d) Path.Combine(docs, d, "Manager", "_GoTools")).Where(Function(d) IsExactFolder(d)).
+            SelectMany(Function(d) Directory.GetFiles(d, argPattern)).ToList
+    End Function
+
+    ''' <summary>Whether argFolder exists spelled exactly so (case-exact listings of each parent).</summary>
+    Friend Function IsExactFolder(ByVal argFolder As String) As Boolean
+        Dim parent As String = Path.GetDirectoryName(argFolder)
+        If parent = Path.GetPathRoot(argFolder) Then Return Directory.GetDirectories(parent).Contains(argFolder)
+        Return IsExactFolder(parent) AndAlso Directory.GetDirectories(parent).Contains(argFolder)
     End Function
 
 End Module

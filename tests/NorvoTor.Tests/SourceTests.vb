@@ -38,6 +38,24 @@ Public Class SourceTests
     End Sub
 
     <Fact>
+    Public Sub NetworkSourcesAreListedWithPointCloudsMovedIntoPoints()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ' the network share of the settings, per account and folder as the local sources
+        frm.txtNetSource.Text = root & "\net"
+        g_NetSourcePath = frm.txtNetSource.Text
+        Dim net As String = Path.Combine(root, "net", g_Acct, "site1")
+        Directory.CreateDirectory(net)
+        WriteLas(Path.Combine(net, "scan.las"), 10)
+        File.WriteAllText(Path.Combine(net, "notes.txt"), "notes")
+        ChooseFolder(frm, "site1")
+        frm.radNetwork.Checked = True
+        Assert.Equal({"notes.txt other", "scan.las point"}, frm.lsvSources.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text).OrderBy(Function(t) t))
+        Assert.False(File.Exists(Path.Combine(net, "scan.las")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub CloudSourceIsDownloadedByTheDownloadJob()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
@@ -135,6 +153,49 @@ Public Class SourceTests
         Invoke(frm, "butRename360Images_Click", frm, EventArgs.Empty)
         Assert.Equal({"door.jpg", "hall.360.jpg", "images.csv"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
         Assert.Equal("360", frm.lsvJPGImages.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "hall.360.jpg").SubItems(2).Text)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub DroppedPanoramaOpensInTheViewerAsA360Copy()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = OpenSignedIn("gold-3d-zt1", root)
+        Dim pano As String = Path.Combine(root, "hall.jpg")
+        Using b As New Bitmap(400, 200)
+            b.Save(pano, Imaging.ImageFormat.Jpeg)
+        End Using
+        GalbeVel.modFeaturestoPointCloud.g_GsViewerEXE = Path.Combine(root, "programs", "gsviewer", "gsviewer.exe")
+        Dim opened As String = NoteStarts(GalbeVel.modFeaturestoPointCloud.g_GsViewerEXE)
+        Try
+            DropFiles(frm, "Panel14_DragDrop", pano)
+            Assert.True(WaitFor(Function() File.Exists(opened), 10))
+            ' a copy named as a 360 image, the dropped file left as it is
+            Dim copy As String = File.ReadAllText(opened).Trim
+            Assert.EndsWith(".360.jpg", copy)
+            Assert.Equal(File.ReadAllBytes(pano), File.ReadAllBytes(copy))
+        Finally
+            GalbeVel.modFeaturestoPointCloud.g_GsViewerEXE = ""
+        End Try
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub CheckedSharedSourceIsDownloadedIntoTheShareFolder()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        For Each f In {"plan.pdf", "notes.txt"}
+            File.WriteAllText(Path.Combine(root, f), f)
+            g_Blob.UploadTo3d("3dviewer/pointclouds/site1/source", Path.Combine(root, f), "", "", "")
+        Next
+        ChooseFolder(frm, "site1")
+        ShowTabOf(frm.lsvDownloads)
+        Invoke(frm, "butDownloadRefresh_Click", frm, EventArgs.Empty)
+        frm.lsvDownloads.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "plan.pdf").Checked = True
+        Invoke(frm, "butMediaDownload_Click", frm, EventArgs.Empty)
+        Assert.Equal("Download", frm.lsvJobs.Items(0).Text)
+        Assert.True(WaitFor(Function() frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 30))
+        Dim share As String = Path.Combine(root, "source", g_Acct, "site1", "share")
+        Assert.Equal({"plan.pdf"}, Directory.GetFiles(share).Select(Function(f) Path.GetFileName(f)))
         CloseForm(frm)
     End Sub
 

@@ -22,4 +22,25 @@ Public Class StartTests
         CloseForm(frm)
     End Sub
 
+    <Fact>
+    Public Sub SettingsSavedOnCloseAreReadAtTheNextStart()
+        Dim root As String = NewRoot()
+        Dim frm As NorvoTor.frm3dTools = OpenSignedIn("gold-3d-zt1", root)
+        frm.chkUseDefaultBrowser.Checked = False
+        frm.radViewer16.Checked = True
+        Try
+            frm.Close()
+            Dim again As New NorvoTor.frm3dTools
+            Assert.False(again.chkUseDefaultBrowser.Checked)
+            Assert.True(again.radViewer16.Checked)
+            Assert.Equal(root & "\server", again.txtLocalWebPath.Text)
+            again.Dispose()
+        Finally
+            For Each k In {"OSGEO", "UseBrowser", "LocalWebServerPath", "PotreeVersion"}
+                DeleteSetting("GeoSync GO", "AM Tools", k)
+            Next
+            NorvoTor.modGsGOAM.g_PotreeVersion = "1.5"
+        End Try
+    End Sub
+
 End Class
