@@ -32,7 +32,7 @@ def read_points(path):
     with open(path, "rb") as f:
         raw = f.read()
     start = struct.unpack_from("<I", raw, 96)[0]
-    # the record length from the file itself (LAS writers of this folder may pad records), RGB its last 6 bytes
+    # the record length from the file itself (other writers may pad records), RGB its last 6 bytes
     size = (len(raw) - start) // h["count"] if h["count"] else 0
     rgb_at = size - 6 if h["format"] in (2, 3) else None
     for i in range(h["count"]):
@@ -63,4 +63,4 @@ def write_las12(path, points):
         f.write(hdr)
         for x, y, z, r, g, b in points:
             xi, yi, zi = (int(round((v - o) / s)) for v, o, s in zip((x, y, z), offset, scale))
-            f.write(struct.pack("<3iHBBhBxH3H", xi, yi, zi, 0, 0, 0, 0, 0, 0, r, g, b))
+            f.write(struct.pack("<3iHBBbBH3H", xi, yi, zi, 0, 0, 0, 0, 0, 0, r, g, b))
