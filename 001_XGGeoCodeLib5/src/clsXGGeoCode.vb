@@ -2597,14 +2597,14 @@ Error_Handler:
 
                 If GetPerp(curXmin, curYmin, P1, P2, P0) = True Then
                     If P1.X > P2.X Then
-                        If curXmin < P1.X And curXmin > P2.X Then
+                        If curXmin <= P1.X And curXmin >= P2.X Then
                             'HAS PLACE
                         Else
                             hasPlace = False
 
                         End If
                     Else
-                        If curXmin < P2.X And curXmin > P1.X Then
+                        If curXmin <= P2.X And curXmin >= P1.X Then
                             'HAS PLACE
                         Else
                             hasPlace = False
@@ -2613,14 +2613,14 @@ Error_Handler:
                     End If
                     If hasPlace = True Then
                         If P1.Y > P2.Y Then
-                            If curYmin < P1.Y And curYmin > P2.Y Then
+                            If curYmin <= P1.Y And curYmin >= P2.Y Then
                                 'HAS PLACE
                             Else
                                 hasPlace = False
 
                             End If
                         Else
-                            If curYmin < P2.Y And curYmin > P1.Y Then
+                            If curYmin <= P2.Y And curYmin >= P1.Y Then
                                 'HAS PLACE
                             Else
                                 hasPlace = False

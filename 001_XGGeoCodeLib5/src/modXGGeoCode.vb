@@ -16,14 +16,14 @@ Friend Module modXGGeoCode
 	Const MODULE_NAME As String = "modXGGeoCode."
 
     ''' <summary>
-    ''' Splits at the last backslash, e.g. "C:\a\b.txt" gives name "b.txt" and path "C:\a\" with the
-    ''' trailing backslash. With no backslash both outputs are left unchanged.
+    ''' Splits at the last backslash or slash, e.g. "C:\a\b.txt" gives name "b.txt" and path "C:\a\" with the
+    ''' trailing backslash. With neither both outputs are left unchanged.
     ''' </summary>
     Friend Sub GetFileName(ByVal fName As String, ByRef ReturnName As String, ByRef ReturnPath As String)
         On Error Resume Next
         Dim pos As Integer
         For pos = Len(fName) To 1 Step -1
-            If Mid(fName, pos, 1) = "\" Then
+            If Mid(fName, pos, 1) = "\" Or Mid(fName, pos, 1) = "/" Then
                 ReturnName = Mid(fName, pos + 1)
                 ReturnPath = Left(fName, pos)
                 Exit For

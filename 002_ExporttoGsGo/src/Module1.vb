@@ -131,7 +131,7 @@ Module Module1
 
             For index = Len(fName) To 1 Step -1
 
-                If Mid(fName, index, 1) = "\" Then
+                If Mid(fName, index, 1) = "\" OrElse Mid(fName, index, 1) = "/" Then
                     ReturnName = Mid(fName, index + 1)
 
                     ReturnPath = fName.Substring(0, index)

@@ -346,6 +346,11 @@ Public Class frmGetXY
 
     End Sub
 
+    Private Sub cboGeoSearchFile_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboGeoSearchFile.SelectedIndexChanged
+        ' Mono raises no TextChanged when a list pick changes the text.
+        cboGeoSearchFile_TextChanged(sender, e)
+    End Sub
+
     Private Sub cboGeoSearchFile_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboGeoSearchFile.TextChanged
         ' Every text change rewrites the global path used by UpdateXY.
         g_XGSettings.GeoCodePath = txtGeoSearchFolder.Text & "\" & cboGeoSearchFile.Text

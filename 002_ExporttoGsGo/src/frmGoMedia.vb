@@ -80,11 +80,11 @@ Public Class frmGoMedia
 
             intLen = Len(fName)
             Do While intLen >= 1
-                ' Scans backwards for the last backslash. For "C:\a\b.jpg" ReturnName is "b.jpg"
-                ' and ReturnPath is "C:\a\" with the trailing backslash kept. If there is no
-                ' backslash, both ByRef outputs are left untouched, so a caller reusing them in a
+                ' Scans backwards for the last backslash or slash. For "C:\a\b.jpg" ReturnName is "b.jpg"
+                ' and ReturnPath is "C:\a\" with the trailing separator kept. If there is no
+                ' separator, both ByRef outputs are left untouched, so a caller reusing them in a
                 ' loop keeps the previous values.
-                If Mid(fName, intLen, 1) = "\" Then
+                If Mid(fName, intLen, 1) = "\" OrElse Mid(fName, intLen, 1) = "/" Then
                     ReturnName = Mid(fName, intLen + 1)
                     ReturnPath = fName.Substring(0, intLen)
                     Exit Do

@@ -29,7 +29,7 @@ Partial Public Class frm3dTools
         ' settings.
         Call butSaveXML_Click(butSaveXML, New System.EventArgs)
         strURL = "https://viewer-host.example/go3d/" & modGsGOAM.g_Blob.GoUID & "/" & m_FolderName.ToLower & ".html"
-        strURLWeb = "https://blobstore.example/" & modGsGOAM.g_Blob.GoUID & "-3d/3dviewer/" & m_FolderName.ToLower & ".html"
+        strURLWeb = modGsGOAM.g_Blob.cloudaccount.BlobEndpoint.ToString.TrimEnd("/"c) & "/" & modGsGOAM.g_Blob.GoUID & "-3d/3dviewer/" & m_FolderName.ToLower & ".html"
         ' g_Local3D = 2 always opens the local page, 1 opens it only if its files exist and
         ' otherwise uses the cloud, and any other value always uses the cloud.
         If g_Local3D = 2 Then

@@ -4,7 +4,7 @@ Imports System.Data.Services.Client
 Imports NorvoTor.GalveRio
 
 Public Class frm3dAuthorize
-    Private m_Root As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync Go"
+    Private m_Root As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync GO"
 
     Private Sub butConnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butConnect.Click
         Me.Cursor = Cursors.WaitCursor

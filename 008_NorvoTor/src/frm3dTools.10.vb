@@ -68,9 +68,8 @@ Partial Public Class frm3dTools
 
     Private Function LAStoLAZ(argFile As String) As String
 
-        ' The whole path is lowercased and every ".las" in it is replaced, e.g. C:\Scans\A.LAS
-        ' gives c:\scans\a_1.laz.
-        Dim lazfile As String = argFile.ToLower.Replace(".las", "_1.laz")
+        ' Every ".las" in the path is replaced, in any case, e.g. C:\Scans\A.LAS gives C:\Scans\A_1.laz.
+        Dim lazfile As String = Replace(argFile, ".las", "_1.laz", Compare:=CompareMethod.Text)
         Dim nPID As New Process
         Dim arguments = "-i """ & argFile & """ -o """ & lazfile & """"
         nPID.StartInfo.Arguments = arguments

@@ -33,7 +33,7 @@ Partial Public Class frm3dTools
 
             strPassword = strParts(2).Trim
             strPassword = strPassword.Substring(5)
-            strPassword = modFeaturestoPointCloud.Decrypt(strPassword.Trim, "YOUR_DECRYPT_KEY")
+            strPassword = modFeaturestoPointCloud.Decrypt(strPassword.Trim, "<encryption-key>")
 
             strDalneRexID = strParts(3)
 
@@ -141,7 +141,7 @@ Partial Public Class frm3dTools
         Dim s As String = Args
         Dim term As String() = s.Split("|")
         s = term(1)
-        s = modFeaturestoPointCloud.Decrypt(s, "YOUR_DECRYPT_KEY")
+        s = modFeaturestoPointCloud.Decrypt(s, "<encryption-key>")
         Dim user As String() = s.Split("|")
 
 
@@ -524,7 +524,7 @@ Partial Public Class frm3dTools
                         End If
 
                         If img IsNot Nothing Then
-                            img.Save(pth & "\" & b)
+                            img.Save((pth & "\" & b).Replace("\", IO.Path.DirectorySeparatorChar))
                             img.Dispose()
                             img = Nothing
                             System.GC.Collect()
@@ -550,7 +550,7 @@ Partial Public Class frm3dTools
                         End If
 
                         If img IsNot Nothing Then
-                            img.Save(pth & "\" & b)
+                            img.Save((pth & "\" & b).Replace("\", IO.Path.DirectorySeparatorChar))
                             img.Dispose()
                             img = Nothing
                             System.GC.Collect()

@@ -191,9 +191,8 @@ Partial Public Class frm3dTools
                         ' under a different name.
                         IO.File.Copy(sFile, strTemp, False)
                         Call DeleteFile2(sFile)
-                        ' Lower-casing the whole path and replacing every ".jpg" maps
-                        ' "C:\Pics\A.JPG" to "c:\pics\a.360.jpg".
-                        Dim sFileNew As String = sFile.ToLower.Replace(".jpg", ".360.jpg")
+                        ' Replacing every ".jpg", in any case, maps "C:\Pics\A.JPG" to "C:\Pics\A.360.jpg".
+                        Dim sFileNew As String = Replace(sFile, ".jpg", ".360.jpg", Compare:=CompareMethod.Text)
                         IO.File.Copy(strTemp, sFileNew, True)
 
                     Catch ex As Exception

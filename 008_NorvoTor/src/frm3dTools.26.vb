@@ -332,7 +332,7 @@ Partial Public Class frm3dTools
                     GetFileName(strFile.ToLower, strPath, strFN)
                     Dim strCmpPath As String
                     strCmpPath = strFN.Replace(strServerPath.ToLower, "")
-                    strCmpPath = strCmpPath.Trim("\")
+                    strCmpPath = strCmpPath.Trim("\"c, "/"c)
                     strCmpPath = strCmpPath.Replace("\", "/")
                     If strFile.EndsWith(".css") Then
                     ElseIf strFile.EndsWith(".svg") Then

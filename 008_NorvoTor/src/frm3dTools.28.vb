@@ -153,6 +153,12 @@ Partial Public Class frm3dTools
         End With
         ds.WriteXml(sFolder & "\3d_data.xml", XmlWriteMode.WriteSchema)
         Addto3dData(ds)
+        ' kept in the cloud as Edit folder keeps it: the catalogue and the folder's 3d_data.xml
+        If Directory.Exists(m_GOUIDPath) Then
+            m_Data.WriteXml(m_GOUIDPath & "\Cloud_3d_db.xml", XmlWriteMode.WriteSchema)
+            g_Blob.UploadTo3d("3dviewer", m_GOUIDPath & "\Cloud_3d_db.xml", "", "", "")
+        End If
+        g_Blob.UploadTo3d("3dviewer/xml/" & m_FolderName, sFolder & "\3d_data.xml", "", "", "")
         treeGroup.Nodes.Clear()
         If cboView.SelectedIndex = 0 Then
             FillTreeGroupList()

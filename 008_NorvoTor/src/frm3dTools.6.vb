@@ -291,11 +291,10 @@ Partial Public Class frm3dTools
         If Not (sMultiplePointClouds = "") Then
             sHTML = sHTML.Replace("//multiplepointclouds", sMultiplePointClouds)
         End If
-        ' The path is lowercased before the suffix change, so both saved names are lowercase. The
-        ' same page is written twice, once with each extension, e.g. "site1.html" becomes
-        ' "site1-local.html" and "site1-local.gshtml".
-        File.WriteAllText(s3dFilePath.ToLower.Replace(".html", "-local.html"), sHTML)
-        File.WriteAllText(s3dFilePath.ToLower.Replace(".html", "-local.gshtml"), sHTML)
+        ' Both saved names are lowercase. The same page is written twice, once with each
+        ' extension, e.g. "Site1.html" becomes "site1-local.html" and "site1-local.gshtml".
+        File.WriteAllText(m_3dFolder & "\" & m_FolderName.ToLower & "-local.html", sHTML)
+        File.WriteAllText(m_3dFolder & "\" & m_FolderName.ToLower & "-local.gshtml", sHTML)
     End Sub
 
 End Class

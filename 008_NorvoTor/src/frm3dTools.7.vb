@@ -410,10 +410,9 @@ Partial Public Class frm3dTools
             End If
         End If
         If argPublishHTML = True Then
-            Dim htmlFile As String = m_3dFolder & "\" & m_FolderName & ".html"
             ' The container copy is named in lower case anyway; Windows finds the source
             ' regardless of case.
-            htmlFile = htmlFile.ToLower
+            Dim htmlFile As String = m_3dFolder & "\" & m_FolderName.ToLower & ".html"
             CreateLocal3dContainer()
             UploadFiletoLocal3dContainer("3dviewer", htmlFile)
             ' The old JSON is removed first so that, if the local one no longer exists, no stale

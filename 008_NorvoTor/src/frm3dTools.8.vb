@@ -24,12 +24,10 @@ Partial Public Class frm3dTools
 
         If argPublishHTML And argAddtoJob = False Then
 
-            Dim n3dFile As String = m_3dFolder & "\" & m_FolderName & ".html"
-            ' The viewer file paths are lowercased before upload, and the local-file check at 74
-            ' uses the lowercased path.
-            n3dFile = n3dFile.ToLower
-            Dim n3dLocalFile = m_3dFolder & "\" & m_FolderName & "-15.html"
-            n3dLocalFile = n3dLocalFile.ToLower
+            Dim n3dFile As String = m_3dFolder & "\" & m_FolderName.ToLower & ".html"
+            ' The viewer file names are lowercased before upload, and the local-file check at 74
+            ' uses the lowercased name.
+            Dim n3dLocalFile = m_3dFolder & "\" & m_FolderName.ToLower & "-15.html"
             g_Blob.UploadTo3d("3dviewer", n3dFile, "", "text/html", "")
 
             If IO.File.Exists(n3dLocalFile) Then

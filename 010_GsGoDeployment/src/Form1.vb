@@ -209,7 +209,7 @@ Public Class Form1
             ' load. A row whose file or folder exists is shown green with live date and size.
             ' Otherwise it is shown coral with the values stored at the last save.
             For Each DR In templateDS.Tables(0).Rows
-                Dim fPath As String = DR("path").ToString.Replace("<relative>", TextBox1.Text.ToLower)
+                Dim fPath As String = DR("path").ToString.Replace("<relative>", TextBox1.Text)
                 Try
                     Dim FI As New System.IO.FileInfo(fPath)
                     Debug.WriteLine(DR("type"))
@@ -222,7 +222,7 @@ Public Class Form1
                                 ' Sizes are in MB of 1,000,000 bytes. For example, 2,500,000 bytes
                                 ' shows as 2.5.
                                 lv.SubItems.Add(FI.Length / 1000000)
-                                lv.SubItems.Add(DR("path").ToString.Replace("<relative>", TextBox1.Text.ToLower))
+                                lv.SubItems.Add(DR("path").ToString.Replace("<relative>", TextBox1.Text))
                                 lv.BackColor = Color.LightGreen
                                 lv.Name = DR("muid_g")
                             Else
@@ -230,7 +230,7 @@ Public Class Form1
                                 lv.SubItems.Add(DR("name"))
                                 lv.SubItems.Add(DR("date"))
                                 lv.SubItems.Add(DR("size"))
-                                lv.SubItems.Add(DR("path").ToString.Replace("<relative>", TextBox1.Text.ToLower))
+                                lv.SubItems.Add(DR("path").ToString.Replace("<relative>", TextBox1.Text))
                                 lv.BackColor = Color.LightCoral
                                 lv.Name = DR("muid_g")
 
@@ -242,7 +242,7 @@ Public Class Form1
                                 lv.SubItems.Add(DR("name"))
                                 lv.SubItems.Add(FI.Directory.LastWriteTime)
                                 lv.SubItems.Add(CalculateFolderSize(FI.FullName) / 1000000)
-                                lv.SubItems.Add(DR("path").ToString.Replace("<relative>", TextBox1.Text.ToLower))
+                                lv.SubItems.Add(DR("path").ToString.Replace("<relative>", TextBox1.Text))
                                 lv.BackColor = Color.LightGreen
                                 lv.Name = DR("muid_g")
                             Else
@@ -251,7 +251,7 @@ Public Class Form1
                                 lv.SubItems.Add(DR("name"))
                                 lv.SubItems.Add(DR("date"))
                                 lv.SubItems.Add(DR("size"))
-                                lv.SubItems.Add(DR("path").ToString.Replace("<relative>", TextBox1.Text.ToLower))
+                                lv.SubItems.Add(DR("path").ToString.Replace("<relative>", TextBox1.Text))
                                 lv.BackColor = Color.LightCoral
                                 lv.Name = DR("muid_g")
 
@@ -305,7 +305,7 @@ Public Class Form1
                     lv.SubItems.Add(sName.ToLower)
                     lv.SubItems.Add(FI.LastWriteTime)
                     lv.SubItems.Add(Format(FI.Length / 1000000, "0.00"))
-                    lv.SubItems.Add(FileName.ToLower)
+                    lv.SubItems.Add(FileName)
                     lv.Name = Guid.NewGuid.ToString
                 Next
 
@@ -364,8 +364,8 @@ Public Class Form1
                     lv.SubItems.Add(FI.Directory.LastWriteTime)
                     ShowWorking(True, "Calculating folder size")
                     Application.DoEvents()
-                    lv.SubItems.Add(Format(CalculateFolderSize(FI.Directory.FullName.ToLower) / 1000000, "0.00"))
-                    lv.SubItems.Add(FI.Directory.FullName.ToLower)
+                    lv.SubItems.Add(Format(CalculateFolderSize(FI.Directory.FullName) / 1000000, "0.00"))
+                    lv.SubItems.Add(FI.Directory.FullName)
                     lv.Name = Guid.NewGuid.ToString
                     Exit For
                 Next
@@ -419,7 +419,7 @@ Public Class Form1
                     lv.SubItems.Add(sName.ToLower)
                     lv.SubItems.Add(FI.LastWriteTime)
                     lv.SubItems.Add(Format(FI.Length / 1000000, "0.00"))
-                    lv.SubItems.Add(FileName.ToLower)
+                    lv.SubItems.Add(FileName)
                     lv.Name = Guid.NewGuid.ToString
                 Next
 
@@ -491,7 +491,7 @@ Public Class Form1
         Try
 
             ' Update the list
-            m_PubBlob.UploadTo("templates", (m_Root & "\" & ComboBox1.Text).ToLower, "")
+            m_PubBlob.UploadTo("templates", m_Root & "\" & ComboBox1.Text, "")
 
             ' The index covers every template in storage, not only this one. Only the last "/"
             ' segment of each blob name is kept. For example, blobs "a.deploy.xml" and
@@ -506,7 +506,7 @@ Public Class Form1
             Next
             tmpstr = tmpstr.TrimEnd(",")
             File.WriteAllText(m_Root & "\deploylist.txt", tmpstr)
-            m_PubBlob.UploadTo("list", (m_Root & "\deploylist.txt").ToLower, "")
+            m_PubBlob.UploadTo("list", m_Root & "\deploylist.txt", "")
 
             For Each lv As ListViewItem In ListView1.Items
 
@@ -537,7 +537,7 @@ Public Class Form1
                             Label6.Text = lv.SubItems(1).Text & "\" & sName.ToLower
                             Application.DoEvents()
 
-                            m_PubBlob.UploadTo(lv.Name, str.ToLower, "")
+                            m_PubBlob.UploadTo(lv.Name, str, "")
 
                         Next
 
@@ -580,7 +580,7 @@ Public Class Form1
             If tmpstr = "" Then tmpstr = "||"
 
             Dim templateDS As DataSet = CreateDS()
-            templateDS.Tables("settings").Rows(0).Item("relative") = TextBox1.Text.ToLower
+            templateDS.Tables("settings").Rows(0).Item("relative") = TextBox1.Text
 
             For Each lv In ListView1.Items
                 Dim tmpDR As DataRow = templateDS.Tables(0).Rows.Add
@@ -589,10 +589,10 @@ Public Class Form1
                 tmpDR("name") = lv.subitems(1).text
                 tmpDR("date") = lv.subitems(2).text
                 tmpDR("size") = Val(lv.subitems(3).text)
-                ' Paths are lowercased before the relative prefix is swapped out, so the match
-                ' ignores case. For example, with relative "c:\data", the path "C:\Data\roads.shp"
+                ' The relative prefix is swapped out ignoring case. For example, with relative
+                ' "c:\data", the path "C:\Data\roads.shp"
                 ' is stored as "<relative>\roads.shp".
-                tmpDR("path") = lv.subitems(4).text.ToString.ToLower.Replace(tmpstr, "<relative>")
+                tmpDR("path") = Replace(lv.subitems(4).text.ToString, tmpstr, "<relative>", Compare:=CompareMethod.Text)
 
                 tmpDR("muid_g") = lv.name
 

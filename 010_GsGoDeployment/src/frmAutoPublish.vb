@@ -1162,6 +1162,7 @@ Public Class frmAutoPublish
         Dim gp As GoProjectEntity = Me.TreeView1.SelectedNode.Tag
         Dim myfolder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync Go\Manager\GsGo\" & gp.GoUID & "\" & gp.GoProjectID & "\GeoSearchLayers"
 
+        frm.FillTreeView()
         frm.ShowDialog()
         If Not frm.Cancel Then
             Me.Cursor = Cursors.WaitCursor

@@ -306,7 +306,7 @@ ExitTheTry:
     Friend Function ShowImage(ByVal argFile As String) As Bitmap
         Try
             Dim BMP1 As Bitmap
-            Dim oImage As Image = Image.FromFile(argFile)
+            Dim oImage As Image = Image.FromFile(argFile.Replace("\", IO.Path.DirectorySeparatorChar))
             BMP1 = New Bitmap(oImage.Width, oImage.Height)
             Dim g1 As Graphics = Graphics.FromImage(BMP1)
             g1.SmoothingMode = Drawing2D.SmoothingMode.None
@@ -379,8 +379,8 @@ ExitTheTry:
         End Try
     End Function
     ''' <summary>
-    ''' Uploads every listed file to "lm/" plus its LinkID column, with both the target and the path
-    ''' lowercased. There is no existence check here, unlike MediaAddtoCloud. Failed uploads are
+    ''' Uploads every listed file to "lm/" plus its LinkID column, with the target lowercased.
+    ''' There is no existence check here, unlike MediaAddtoCloud. Failed uploads are
     ''' ignored.
     ''' </summary>
     Private Sub butSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butSend.Click
@@ -397,7 +397,7 @@ ExitTheTry:
                 ' Rebuilds the local path as the folder part from GetFileName followed by the
                 ' displayed name.
                 File = Ext & File
-                If Not m_pubblob.UploadTo(Target.ToLower, File.ToLower, "root") = True Then
+                If Not m_pubblob.UploadTo(Target.ToLower, File, "root") = True Then
                 End If
             Next
             GetMediaFiles(m_MUIDG)

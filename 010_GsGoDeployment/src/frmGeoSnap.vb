@@ -708,7 +708,7 @@ Public Class frmGeoSnap
             dr.Cells("subject").Value = frm.TextBox8.Text
             dr.Cells("message").Value = frm.TextBox2.Text
             dr.Cells("country").Value = frm.TextBox10.Text
-            dr.Cells("snapdate").Value = Date.Now.ToUniversalTime
+            Dim snapdate As Date = Date.Now.ToUniversalTime
             If dr.Cells("snaptype").Value.ToString.ToLower = "line" Then
                 Dim r_line As GoLineEntity = m_Pubblob.QueryGoLine(g_GoProject.GoProjectID, dr.Cells("muid_g").Value)
                 If r_line Is Nothing Then
@@ -728,7 +728,7 @@ Public Class frmGeoSnap
                     .SenderID = "xg-" & My.Computer.Name.ToLower
                     .Latitude = dr.Cells("latitude").Value
                     .Longitude = dr.Cells("longitude").Value
-                    .MessageDate = dr.Cells("snapdate").Value
+                    .MessageDate = snapdate
                     .MsgType = "geo"
                     .Message = dr.Cells("message").Value
                     .Geometry = dr.Cells("geometry").Value
@@ -749,12 +749,14 @@ Public Class frmGeoSnap
                     .SenderID = "xg-" & My.Computer.Name.ToLower
                     .Latitude = dr.Cells("latitude").Value
                     .Longitude = dr.Cells("longitude").Value
-                    .MessageDate = dr.Cells("snapdate").Value
+                    .MessageDate = snapdate
                     .MsgType = "geo"
                     .Message = dr.Cells("message").Value
                 End With
                 PostMessage(g_post)
             End If
+            ' Set last: the list is sorted by date, so the row moves.
+            dr.Cells("snapdate").Value = snapdate
         End If
 
         frm.Dispose()

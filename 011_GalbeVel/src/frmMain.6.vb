@@ -179,7 +179,7 @@ Partial Public Class frmMain
         CreateFolder(txtProjectPath.Text & "\local_dems")
         CreateFolder(txtProjectPath.Text & "\Projects")
 
-        g_rootProjects = txtProjectPath.Text & "\projects"
+        g_rootProjects = txtProjectPath.Text & "\Projects"
 
         panUpdate.Visible = False
         Me.Text &= " - " & Application.ProductVersion
@@ -633,6 +633,7 @@ Partial Public Class frmMain
     Private Sub butDeployDownload_Click(sender As System.Object, e As System.EventArgs) Handles butDeployDownload.Click
         Dim tmpFldUser As String = g_rootFolder & "\grids\user"
         Dim tmpFldDownload As String = g_rootFolder & "\grids\downloads"
+        CreateFolder(tmpFldUser)
 
         For Each itm In Me.lsvDownload.CheckedItems
             Try

@@ -106,11 +106,11 @@ Public Class frmProcessDXF
         Dim IN_PROJ4 As String = cboProj4.Text
 
         Dim mySHP As String = argSHP
-        ' Inner dots become underscores and the name is lowercased before ".shp" is restored. For
-        ' example "Site.V2.SHP" becomes "site_v2.shp", and this changed path is what gets
+        ' Inner dots become underscores before ".shp" is restored. For
+        ' example "Site.V2.SHP" becomes "Site_V2.shp", and this changed path is what gets
         ' converted.
         mySHP = mySHP.Replace(".", "_")
-        mySHP = mySHP.ToLower.Replace("_shp", ".shp")
+        mySHP = Replace(mySHP, "_shp", ".shp", Compare:=CompareMethod.Text)
 
         Dim myName As String
         Dim myExt As String
@@ -255,7 +255,7 @@ Public Class frmProcessDXF
 
         Dim myDXF As String = argDXF
         myDXF = myDXF.Replace(".", "_")
-        myDXF = myDXF.ToLower.Replace("_dxf", ".dxf")
+        myDXF = Replace(myDXF, "_dxf", ".dxf", Compare:=CompareMethod.Text)
 
         Dim myName As String
         Dim myExt As String
@@ -650,14 +650,14 @@ Public Class frmProcessDXF
 
 
     ''' <summary>
-    ''' The output name is the whole path lowercased with .las replaced by .laz. Any existing LAZ is
+    ''' The output name is the path with .las replaced by .laz. Any existing LAZ is
     ''' deleted first, and the LAS is deleted after laszip exits whether or not it produced output.
     ''' </summary>
     Private Sub LAStoLAZ(ByVal argLAS As String)
         Dim svr As String = Application.StartupPath & "\potree\" & "laszip.exe"
         Dim vpro As New Process
         vpro.StartInfo.FileName = svr
-        Dim mylaz As String = argLAS.ToLower.Replace(".las", ".laz")
+        Dim mylaz As String = Replace(argLAS, ".las", ".laz", Compare:=CompareMethod.Text)
         DeleteFile2(mylaz)
         vpro.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         vpro.StartInfo.Arguments = "-i """ & argLAS & """ -o """ & mylaz & """"

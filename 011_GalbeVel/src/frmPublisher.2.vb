@@ -278,11 +278,11 @@ Partial Public Class frmPublisher
             l_New = l_New.Replace("//multiplepointclouds", l_multiplePCs)
         End If
 
-        ' The whole path is lower-cased and every ".html" in it is replaced. For argFolder "Site"
+        ' Every ".html" in the path is replaced. For argFolder "site"
         ' the files are "...server\site-local.html" and "...server\site-local.gshtml", both with
         ' the same content.
-        File.WriteAllText(l_File.ToLower.Replace(".html", "-local.html"), l_New)
-        File.WriteAllText(l_File.ToLower.Replace(".html", "-local.gshtml"), l_New)
+        File.WriteAllText(Replace(l_File, ".html", "-local.html", Compare:=CompareMethod.Text), l_New)
+        File.WriteAllText(Replace(l_File, ".html", "-local.gshtml", Compare:=CompareMethod.Text), l_New)
         'Also copy the local json file...
         Try
             ' The old json copy is deleted first, so when the source json is missing no earlier
@@ -299,7 +299,7 @@ Partial Public Class frmPublisher
 
         End Try
 
-        OpenGSViewer(l_File.ToLower.Replace(".html", "-local.html"))
+        OpenGSViewer(Replace(l_File, ".html", "-local.html", Compare:=CompareMethod.Text))
 
     End Sub
 
@@ -364,8 +364,7 @@ Partial Public Class frmPublisher
             Dim ds_xml As DataSet
             ds_xml = New DataSet
             ds_xml.ReadXml(txtFolder.Text & "\" & l_XmlName)
-            ' m_Folder is lower-cased to match the page name MakeHTMLLocal writes, which
-            ' lower-cases the whole output path.
+            ' m_Folder is lower-cased, and MakeHTMLLocal names the page after it.
             m_Folder = ds_xml.Tables(0).Rows(0).Item("pointcloud").ToString.ToLower
 
 

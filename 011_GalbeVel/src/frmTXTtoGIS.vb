@@ -56,7 +56,6 @@ Public Class frmTXTtoGIS
         RunStart()
         Dim proj4() As String = cboProj4.Text.Split("|"c)
         Dim sProj4 As String = proj4(proj4.Length - 1).Trim
-        Dim q As New clsQGISXML
         For Each item As ListViewItem In ListView1.CheckedItems
             Dim nm As String = IO.Path.GetFileNameWithoutExtension(item.Text)
             Dim csv As String = txtOut.Text & "\" & nm & "_pnts.csv"
@@ -74,6 +73,7 @@ Public Class frmTXTtoGIS
             ProcessCSVtoGeoJSON2(csv, geojson, sProj4, "", "")
             DeleteFile2(csv)
             If IO.File.Exists(geojson) Then
+                Dim q As New clsQGISXML
                 Dim ds As DataSet = q.ProcessJSON(geojson)
                 If ds IsNot Nothing Then ds.WriteXml(txtOut.Text & "\" & nm & ".shp.gse.xml", XmlWriteMode.WriteSchema)
             End If

@@ -38,11 +38,11 @@ Friend Class frmTileCache
                 ' EXIF orientation 6 means the camera was turned 90 degrees clockwise, so a
                 ' rotated copy is written and tiled instead of the original file.
                 If iPhotoOrientation = 6 Then
-                    theImage = Drawing.Image.FromFile(l_photoFile)
+                    theImage = Drawing.Image.FromFile(l_photoFile.Replace("\", IO.Path.DirectorySeparatorChar))
                     theImage.RotateFlip(RotateFlipType.Rotate90FlipNone)
-                    newImage = l_photoFile.ToLower.Replace(".jpg", "-rotated.jpg")
+                    newImage = Replace(l_photoFile, ".jpg", "-rotated.jpg", Compare:=CompareMethod.Text)
                     Try
-                        theImage.Save(newImage, System.Drawing.Imaging.ImageFormat.Jpeg)
+                        theImage.Save(newImage.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
                     Catch ex As Exception
 
                     End Try
@@ -57,10 +57,10 @@ Friend Class frmTileCache
             inFileName = l_photoFile
             ' The output path is derived from the input path, for example "map.tif" becomes
             ' "map_1.tif" so the input is not overwritten, and "map.png" becomes "map.tif".
-            outFileName = l_photoFile.ToLower.Replace(".tif", "_1.tif")
-            outFileName = outFileName.ToLower.Replace(".jpg", ".tif")
-            outFileName = outFileName.ToLower.Replace(".png", ".tif")
-            outFileName = outFileName.ToLower.Replace(".pdf", ".tif")
+            outFileName = Replace(l_photoFile, ".tif", "_1.tif", Compare:=CompareMethod.Text)
+            outFileName = Replace(outFileName, ".jpg", ".tif", Compare:=CompareMethod.Text)
+            outFileName = Replace(outFileName, ".png", ".tif", Compare:=CompareMethod.Text)
+            outFileName = Replace(outFileName, ".pdf", ".tif", Compare:=CompareMethod.Text)
             Dim theProcess As New Process
 
             theProcess.StartInfo.FileName = g_FwToolFullPath

@@ -1315,9 +1315,9 @@ Public Class frmUSGSDEM
                                     ' For example, "area_dem_elv_m.txt" becomes
                                     ' "area_dem_elv_ft.laz", which is the name the colorize
                                     ' pipeline in GetQuickTerrain reads.
-                                    objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sOutLAS & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & strOut.ToLower.Replace("_m.txt", "_ft.laz") & Chr(34)
+                                    objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sOutLAS & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & Replace(strOut, "_m.txt", "_ft.laz", Compare:=CompareMethod.Text) & Chr(34)
                                 Else
-                                    objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sOutLAS & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & strOut.ToLower.Replace(".txt", ".laz") & Chr(34)
+                                    objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sOutLAS & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & Replace(strOut, ".txt", ".laz", Compare:=CompareMethod.Text) & Chr(34)
 
                                 End If
 
@@ -1337,9 +1337,9 @@ Public Class frmUSGSDEM
                         xyOffset = MeasureDistance2(IMGBound)
                         If chkElevFeet.Checked = True Then
                             ' This must be the same name las2las wrote just above.
-                            LAZtoDEM(strOut.ToLower.Replace("_m.txt", "_ft.laz"), xyOffset, xyOffset, "min")
+                            LAZtoDEM(Replace(strOut, "_m.txt", "_ft.laz", Compare:=CompareMethod.Text), xyOffset, xyOffset, "min")
                         Else
-                            LAZtoDEM(strOut.ToLower.Replace(".txt", ".laz"), xyOffset, xyOffset, "min")
+                            LAZtoDEM(Replace(strOut, ".txt", ".laz", Compare:=CompareMethod.Text), xyOffset, xyOffset, "min")
                         End If
 
 
@@ -1503,7 +1503,7 @@ Public Class frmUSGSDEM
                                 ' Here the LAZ name always keeps its original stem, even when Z
                                 ' was converted to feet. LAZtoDEM then adds "_elv_ft" to the
                                 ' GeoTIFF name.
-                                objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sOutLAS & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & strOut.ToLower.Replace(".txt", ".laz") & Chr(34)
+                                objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sOutLAS & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & Replace(strOut, ".txt", ".laz", Compare:=CompareMethod.Text) & Chr(34)
 
                                 objProcessLas2Las.Start()
                                 objProcessLas2Las.WaitForExit()
@@ -1519,7 +1519,7 @@ Public Class frmUSGSDEM
 
                         DeleteFile2(sOutLAS)
 
-                        LAZtoDEM(strOut.ToLower.Replace(".txt", ".laz"), xyOffset, xyOffset, "min")
+                        LAZtoDEM(Replace(strOut, ".txt", ".laz", Compare:=CompareMethod.Text), xyOffset, xyOffset, "min")
 
                     End If
 

@@ -233,7 +233,7 @@ Partial Public Class frmZMap
                                 End If
                                 ' The loaded image holds the file open until it is disposed, so it
                                 ' must be released before the original is deleted.
-                                Dim FullsizeImage As Image = System.Drawing.Image.FromFile(myF)
+                                Dim FullsizeImage As Image = System.Drawing.Image.FromFile(myF.Replace("\", IO.Path.DirectorySeparatorChar))
                                 Dim ratio As Double = FullsizeImage.Width / FullsizeImage.Height
                                 Dim newImage As String = sFolder
 
@@ -252,7 +252,7 @@ Partial Public Class frmZMap
                                 ' removed.
                                 If (g_rootProjects & "\" & g_Project & "\hotspot\" & argFolder & "\" & newImage).ToLower <> myF.ToLower Then
                                     Try
-                                        FullsizeImage.Save(g_rootProjects & "\" & g_Project & "\hotspot\" & argFolder & "\" & newImage)
+                                        FullsizeImage.Save((g_rootProjects & "\" & g_Project & "\hotspot\" & argFolder & "\" & newImage).Replace("\", IO.Path.DirectorySeparatorChar))
                                         FullsizeImage.Dispose()
                                         FullsizeImage = Nothing
                                         GC.Collect()

@@ -66,9 +66,9 @@ Partial Public Class frmZMap
 
 
                                     If chkDownsizeImages.Checked Then
-                                        Dim thumbimage As Image = Image.FromFile(imagefile)
+                                        Dim thumbimage As Image = Image.FromFile(imagefile.Replace("\", IO.Path.DirectorySeparatorChar))
                                         thumbimage = ResizeImage(thumbimage, New Size(2400, 1800), True)
-                                        thumbimage.Save(mediaimagefolder & "\" & dr(0).Item("image").ToString, System.Drawing.Imaging.ImageFormat.Jpeg)
+                                        thumbimage.Save((mediaimagefolder & "\" & dr(0).Item("image").ToString).Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
                                         thumbimage.Dispose()
                                         thumbimage = Nothing
                                         GC.Collect()
@@ -162,9 +162,9 @@ Partial Public Class frmZMap
                         Dim mediaimagefolder As String = mediafolder & "\" & img
                         CreateFolder(mediaimagefolder)
                         If chkDownsizeImages.Checked Then
-                            Dim thumbimage As Image = Image.FromFile(imagefile)
+                            Dim thumbimage As Image = Image.FromFile(imagefile.Replace("\", IO.Path.DirectorySeparatorChar))
                             thumbimage = ResizeImage(thumbimage, New Size(2400, 1800), True)
-                            thumbimage.Save(mediaimagefolder & "\" & r.Item("image").ToString, System.Drawing.Imaging.ImageFormat.Jpeg)
+                            thumbimage.Save((mediaimagefolder & "\" & r.Item("image").ToString).Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
                             thumbimage.Dispose()
                             thumbimage = Nothing
                             GC.Collect()

@@ -910,7 +910,7 @@ out1:
 
     Friend Function ShowImage(ByVal argFile As String) As Bitmap
         Try
-            Dim img As Image = Image.FromFile(argFile)
+            Dim img As Image = Image.FromFile(argFile.Replace("\", IO.Path.DirectorySeparatorChar))
             Dim newImage As Bitmap = New Bitmap(img.Width, img.Height)
             Dim newGraphics As Graphics = Graphics.FromImage(newImage)
             newGraphics.SmoothingMode = SmoothingMode.None
@@ -1082,7 +1082,7 @@ out1:
         argCombo.Text = keep
     End Sub
 
-    ''' <summary>Downloads one index file (grid XML or video list) into the root's grids\downloads folder.</summary>
+    ''' <summary>Downloads one index file (grid XML or video list) into the root's grids\downloads folder; one the server lacks is skipped.</summary>
     Friend Sub DownloadIndexFile(ByVal argName As String)
         Dim folder As String = CheckforSlash(g_rootFolder) & "grids\downloads"
         CreateFolder(folder)
@@ -1091,6 +1091,7 @@ out1:
         Try
             webClient.DownloadFile(My.Settings.DownloadRoot & argName, tmpFile)
             File.Copy(tmpFile, folder & "\" & argName, True)
+        Catch ex As Exception
         Finally
             webClient.Dispose()
             DeleteFile2(tmpFile)

@@ -258,9 +258,8 @@ Public Class AddInTests
         Using gs As New ExporttoGsGo.frmGeoSearch
             gs.Show()
             gs.txtGeoSearchFolder.Text = m_Dir
-            ' (the list's own filling splits paths on "" only)
-            gs.cboGeoSearchFile.Items.Add("test.gse")
-            gs.cboGeoSearchFile.SelectedIndex = 0
+            Raise(gs.cboGeoSearchFile, "OnDropDown")
+            gs.cboGeoSearchFile.SelectedIndex = gs.cboGeoSearchFile.FindStringExact("test.gse")
             gs.txtAddressSearch.Text = "main & oak"
             gs.butAddressSearch.PerformClick()
             Application.DoEvents()
@@ -351,9 +350,14 @@ Public Class AddInTests
             frm.ToolStripComboBox1.ComboBox.SelectedIndex = 0
             frm.SetPoint(New ESRI.ArcGIS.Geometry.Point With {.X = -85.85, .Y = 37.94})
             frm.GetMediaFiles("site-1", "SCHOOL")
-            ' (the name is cut at the last backslash: under Mono the listed path ends in "site-1/photo.jpg")
-            Assert.Equal({"photo.jpg", "jpg", "2.5 KB", "site-1"}, frm.ListView2.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) Path.GetFileName(s.Text)).ToArray())
+            Assert.Equal({"photo.jpg", "jpg", "2.5 KB", "site-1"}, frm.ListView2.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text).ToArray())
+            ' a plan added from another folder: copied into the feature's folder and listed
+            Dim plan = Path.Combine(m_Dir, "plan.pdf")
+            File.WriteAllText(plan, "")
+            DialogsOf(Sub() frm.butAddMedia.PerformClick(), plan)
+            Assert.Equal({"photo.jpg", "plan.pdf"}, frm.ListView2.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(n) n).ToArray())
         End Using
+        Assert.Equal(",plan.pdf", File.ReadAllText(Path.Combine(media, "site-1", "synclist.del")))
         Assert.Equal("sites<ShapeFile>|-85.85|37.94", File.ReadAllText(Path.Combine(media, "site-1", "MediaXY.del")))
         Dim cn As New dotNetDataConnection5.clsGsConn5
         Assert.True(cn.ConnectADO_Access(Path.Combine(media, "MediaFeatures.mdb")))
@@ -378,9 +382,8 @@ Public Class AddInTests
         Using frm As New ExporttoGsGo.frmGetXY
             frm.Show()
             frm.txtGeoSearchFolder.Text = m_Dir
-            frm.cboGeoSearchFile.Items.Add("xy.gse")
-            frm.cboGeoSearchFile.SelectedIndex = 0
-            Raise(frm.cboGeoSearchFile, "OnTextChanged") ' (Mono's list-only combo box does not on a selection)
+            Raise(frm.cboGeoSearchFile, "OnDropDown")
+            frm.cboGeoSearchFile.SelectedIndex = frm.cboGeoSearchFile.FindStringExact("xy.gse")
             frm.chkGeocodeOn.Checked = True
             ' as the tool hands on a map click
             frm.UpdateXY(New ESRI.ArcGIS.Geometry.Point With {.X = 600130.0, .Y = 4200090.0}, m_App.MxDocument)
@@ -495,8 +498,8 @@ Public Class AddInTests
             gs.Show()
             gs.TabControl1.SelectedTab = gs.TabPage2
             gs.txtQuickSearchFolder.Text = m_Dir
-            gs.cboQuickSearchFile.Items.Add("quick.search.xml")
-            gs.cboQuickSearchFile.SelectedIndex = 0
+            Raise(gs.cboQuickSearchFile, "OnDropDown")
+            gs.cboQuickSearchFile.SelectedIndex = gs.cboQuickSearchFile.FindStringExact("quick.search.xml")
             gs.TextBox1.Text = "sch"
             gs.Button3.PerformClick()
             Assert.Equal({"SCHOOL"}, gs.TreeView1.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
@@ -661,7 +664,7 @@ Public Class AddInTests
         Assert.Equal({m_Dir, "sites(sites)"}, tree)
         Dim cn As New dotNetDataConnection5.clsGsConn5
         Assert.True(cn.ConnectADO_Access(Path.Combine(sources, "XGMediaSources.mdb")))
-        Dim guid = Rows(cn, "SELECT sourceguid FROM qryMediaSources WHERE datasourcepath = '" & m_Dir & "' AND featureclass = 'sites'").Single()
+        Dim guid = Rows(cn, "SELECT datasourcepath, featureclass, sourceguid FROM qryMediaSources").Single(Function(r) r.StartsWith(m_Dir & "|sites|")).Split("|"c).Last()
         cn.CloseConnection()
         Assert.True(File.Exists(Path.Combine(sources, "sites(" & guid & ")", "media.txt")))
     End Sub
@@ -686,8 +689,7 @@ Public Class AddInTests
     <Fact>
     Public Sub ExportFormBuildsTheQuickSearchFileOfAnExportedLayer()
         ' an exported layer (as the export writes it: its fields with x1/y1 in degrees); one row has no name
-        ' (the folder as the user types it: the builder cuts the listed file names at backslashes)
-        Dim folder = Path.Combine(m_Dir, "search").Replace("/", "\")
+        Dim folder = Path.Combine(m_Dir, "search")
         Directory.CreateDirectory(folder)
         Dim layer As New DataSet, t = layer.Tables.Add("GsLayer")
         t.Columns.Add("NAME", GetType(String))
@@ -704,7 +706,7 @@ Public Class AddInTests
                 Sub(builder)
                     builder.butAdd.PerformClick()
                     builder.ListView1.Items(0).Selected = True
-                    builder.cboLayer.Text = "sites.shp.gse.xml"
+                    builder.cboLayer.SelectedIndex = builder.cboLayer.FindStringExact("sites.shp.gse.xml")
                     builder.cboSearchField.Text = "NAME"
                     builder.cboDesc.Text = "FULLADD"
                     builder.txtType.Text = "sites"
@@ -720,7 +722,7 @@ Public Class AddInTests
     <Fact>
     Public Sub ExportFormPicksAnAccountsLayerFolderAndDeletesTheCheckedLayerFiles()
         ' a GsGo account's web map folder with two exported layers (in the documents folder, which Mono takes from the home the runner started with)
-        Dim account = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "GeoSync Go", "Manager", "GsGo", "acct" & Guid.NewGuid().ToString("N"))
+        Dim name = "acct" & Guid.NewGuid().ToString("N"), account = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "GeoSync Go", "Manager", "GsGo", name)
         Dim layers = Path.Combine(account, "web1", "GeoSearchLayers")
         Directory.CreateDirectory(layers)
         File.WriteAllText(Path.Combine(account, "web1", "GsGo.info.txt"), "County|Parks map")
@@ -732,7 +734,7 @@ Public Class AddInTests
                 frm.Show()
                 Drive(Of ExporttoGsGo.frmPickFolder)(Sub() frm.butBrowse.PerformClick(),
                     Sub(pick)
-                        Dim acct = pick.TreeView1.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text.EndsWith(" (County)"))
+                        Dim acct = pick.TreeView1.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = name & " (County)")
                         pick.TreeView1.SelectedNode = acct.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Parks map")
                         listed = pick.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) Path.GetFileName(i.Text)).OrderBy(Function(n) n).ToArray()
                         pick.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text.EndsWith("parks.shp.gse.xml")).Checked = True
@@ -858,7 +860,7 @@ Public Class AddInTests
         End Try
     End Sub
     <Fact>
-    Public Sub GetMediaNotesTheLocationOfEveryFeatureWithAMediaFolder()
+    Public Sub GetMediaNotesTheLocationOfEveryFeatureWithAMediaFolderAndRecordsTheFolders()
         Dim media = Path.Combine(m_Dir, "media2")
         Directory.CreateDirectory(Path.Combine(media, "site-1"))
         File.WriteAllBytes(Path.Combine(media, "site-1", "photo.jpg"), New Byte(9) {})
@@ -870,7 +872,12 @@ Public Class AddInTests
             End Using
             frm.ToolStripComboBox1.ComboBox.SelectedIndex = 0
             frm.UpdateGsGOMediaFeaturesToolStripMenuItem.PerformClick()
+            frm.UpdateFromFoldersToolStripMenuItem.PerformClick()
         End Using
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(Path.Combine(media, "MediaFeatures.mdb")))
+        Assert.Equal({"site-1|sites<ShapeFile>|1"}, Rows(cn, "SELECT muid_g, featurelayer, hasmedia FROM GsGoMediaFeatures"))
+        cn.CloseConnection()
         ' the school, (600100, 4200050) in UTM zone 16N, in degrees
         Dim noted = File.ReadAllText(Path.Combine(media, "site-1", "MediaXY.del")).Split("|"c)
         Assert.Equal("sites<ShapeFile>", noted(0))

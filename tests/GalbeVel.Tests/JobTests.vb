@@ -688,18 +688,27 @@ Partial Public Class ZToolsTests
             File.Copy(Path.Combine(gscli, "copy"), Path.Combine(m_Root, "programs", "gscli", "copy"))
             Dim keepPath As String = Environment.GetEnvironmentVariable("PATH")
             Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(gscli) & ":" & keepPath)
-            ' A plan image with its world file (Web Mercator metres near -84.5, 38).
-            Dim images As String = Path.Combine(m_Root, "images")
+            ' In the tool's own folder: a plan image with its world file (Web Mercator metres near -84.5, 38), and a photo
+            ' taken with the camera turned (EXIF orientation 6: an APP1 segment after the JPEG's start).
+            Dim images As String = Path.Combine(Site, "xyz_tiles")
             Directory.CreateDirectory(images)
             Using bmp As New Bitmap(64, 64)
                 bmp.Save(Path.Combine(images, "plan.png"), Imaging.ImageFormat.Png)
             End Using
-            File.WriteAllText(Path.Combine(images, "plan.pgw"), "50" & vbLf & "0" & vbLf & "0" & vbLf & "-50" & vbLf & "-9405975" & vbLf & "4582175" & vbLf)
+            Using bmp As New Bitmap(20, 10), jpg As New MemoryStream
+                bmp.Save(jpg, Imaging.ImageFormat.Jpeg)
+                Dim exif() As Byte = {&HFF, &HE1, 0, 34, &H45, &H78, &H69, &H66, 0, 0, &H49, &H49, &H2A, 0, 8, 0, 0, 0, 1, 0, &H12, 1, 3, 0, 1, 0, 0, 0, 6, 0, 0, 0, 0, 0, 0, 0}
+                File.WriteAllBytes(Path.Combine(images, "Photo.jpg"), jpg.ToArray.Take(2).Concat(exif).Concat(jpg.ToArray.Skip(2)).ToArray)
+            End Using
+            For Each world In {"plan.pgw", "Photo-rotated.jgw"}
+                File.WriteAllText(Path.Combine(images, world), "50" & vbLf & "0" & vbLf & "0" & vbLf & "-50" & vbLf & "-9405975" & vbLf & "4582175" & vbLf)
+            Next
             Try
                 Dim tool As Panel = HostTool(frm, "image_to_xyztiles...")
-                Find(Of TextBox)(tool, "txtFolder").Text = images
                 Click(tool, "Button2")
-                Find(Of ListView)(tool, "ListView1").Items(0).Checked = True
+                For Each item As ListViewItem In Find(Of ListView)(tool, "ListView1").Items
+                    item.Checked = True
+                Next
                 Find(Of NumericUpDown)(tool, "NumericUpDown1").Value = 12
                 Click(tool, "butGetFeatures")
             Finally
@@ -707,6 +716,9 @@ Partial Public Class ZToolsTests
             End Try
             ' gdal_translate made the GeoTIFF, the tile copy cut zooms 10 to 12, moved into the project's xyz_tiles.
             Assert.True(File.Exists(Path.Combine(images, "plan.tif")))
+            Using turned As Image = Image.FromFile(Path.Combine(images, "Photo-rotated.jpg"))
+                Assert.Equal({10, 20}, {turned.Width, turned.Height})
+            End Using
             Dim tiles As String = Path.Combine(Site, "xyz_tiles", "plan")
             Assert.Equal({"10", "11", "12"}, Directory.GetDirectories(tiles).Select(Function(d) Path.GetFileName(d)).OrderBy(Function(d) d))
             Assert.True(File.Exists(Path.Combine(tiles, "10", "271", "394.png")))

@@ -66,6 +66,41 @@ Partial Public Class ZToolsTests
         End Try
     End Sub
 
+    ''' <summary>The map's hotspot layer: its photo folder scanned (a panorama renamed), a photo shown, the photos exported downsized.</summary>
+    <Fact>
+    Public Sub Map_HotspotLayerScansShowsAndExportsItsPhotos()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            Dim photos As String = Path.Combine(Site, "hotspot", "Photos")
+            Directory.CreateDirectory(photos)
+            Using bmp As New Bitmap(200, 100)
+                bmp.Save(Path.Combine(photos, "Door.jpg"), Imaging.ImageFormat.Jpeg)
+            End Using
+            Dim tool As Panel = HostTool(frm, "z-tools_map...")
+            Dim map As GalbeVel.frmZMap = ToolForm(Of GalbeVel.frmZMap)(frm)
+            AnswerDialog(Of GalbeVel.frmAddHotspotLayer)(Sub(dlg)
+                                                            dlg.TextBox1.Text = "survey"
+                                                            dlg.ComboBox1.Text = "Photos"
+                                                            dlg.butOK.PerformClick()
+                                                        End Sub)
+            Raise(map, "linkNewHotspot_LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+            Raise(map, "cboHotSpot_DropDown")
+            Find(Of ComboBox)(tool, "cboHotSpot").SelectedItem = "survey.hotspot.xml"
+            Raise(map, "linkScanImageFolder_LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+            ' Twice as wide as high: kept as a panorama under its .360 name.
+            Assert.Equal({"door.360.jpg"}, Directory.GetFiles(photos).Select(Function(f) Path.GetFileName(f)))
+            Find(Of TabControl)(tool, "TabControl2").SelectedIndex = 2
+            Raise(map, "DataGridView1_SelectionChanged")
+            Assert.Equal(200, Find(Of PictureBox)(tool, "PictureBox1").Image.Width)
+            Find(Of CheckBox)(tool, "chkDownsizeImages").Checked = True
+            AnswerDialog(Of IxtaVik.frmMessage)(Sub(m) m.Close())
+            Raise(map, "linkExportHotspot_LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+            Dim media() As String = Directory.GetFiles(Path.Combine(photos, "export", "media"), "door.360.jpg", SearchOption.AllDirectories)
+            Using img As Image = Image.FromFile(media.Single)
+                Assert.Equal(2400, img.Width)
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>The map's Check for LiDAR: the elevation availability report from the USGS index and elevation services.</summary>
     <Fact>
     Public Sub Map_CheckForLidar_ReportsTheDEMAndLidarAtTheMapCentre()

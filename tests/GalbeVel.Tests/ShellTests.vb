@@ -114,13 +114,16 @@ Partial Public Class ZToolsTests
         End Using
     End Sub
 
-    ''' <summary>The background download of the index files, then the grid indexes deployed to the user's and the videos list.</summary>
+    ''' <summary>
+    ''' The background download of the index files (one the server lacks is skipped), then a grid index deployed to the
+    ''' user's grids (a folder not made yet) and the videos list.
+    ''' </summary>
     <Fact>
     Public Sub IndexFiles_DownloadedInTheBackground_FeedTheGridsAndVideos()
         Dim web As String = Path.Combine(m_Root, "web")
         Directory.CreateDirectory(web)
         File.WriteAllText(Path.Combine(web, "Z-Tools_Videos.csv"), "name,length,date,tags,url" & vbLf & "Clip a layer,3:10,2019,layers;clip,http://127.0.0.1:1/v1" & vbLf)
-        WriteLayer(Path.Combine(web, "tennessee_dem.shp.gse.xml"))
+        WriteLayer(Path.Combine(web, "marion_co_in_1m_dem_2016.shp.gse.xml"))
         Dim keep As String = GalbeVel.My.Settings.DownloadRoot
         GalbeVel.My.Settings.DownloadRoot = ServeFolder(web)
         Try
@@ -134,10 +137,9 @@ Partial Public Class ZToolsTests
                     Application.DoEvents()
                 End While
                 Assert.True(done, "index download still running")
-                Raise(frm, "butRefreshUserFolder_Click")
                 Raise(frm, "butRefreshDownload_Click")
                 Assert.Equal(1, frm.lsvDownload.Items.Count)
-                Assert.Equal("tennessee_dem.shp.gse.xml", frm.lsvDownload.Items(0).Text)
+                Assert.Equal("marion_co_in_1m_dem_2016.shp.gse.xml", frm.lsvDownload.Items(0).Text)
                 frm.lsvDownload.Items(0).Checked = True
                 Raise(frm, "butDeployDownload_Click")
                 Assert.Equal(1, frm.lsvUserGrid.Items.Count)

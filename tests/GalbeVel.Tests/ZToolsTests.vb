@@ -9,7 +9,7 @@ Imports Xunit
 Partial Public Class ZToolsTests
     Implements IDisposable
 
-    Private ReadOnly m_Root As String = Path.Combine(Path.GetTempPath(), "ztools_" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly m_Root As String = Path.Combine(Path.GetTempPath(), "ZTools_" & Guid.NewGuid.ToString("N"))
 
     Private m_Host As Form
 
@@ -156,12 +156,19 @@ Partial Public Class ZToolsTests
             Dim text As String = Path.Combine(m_Root, "Projects", "Site1", "text")
             Directory.CreateDirectory(text)
             File.WriteAllText(Path.Combine(text, "shots.txt"), "x y z" & vbLf & "-84.50 38.00 250.5" & vbLf & "-84.40 38.10 251.0" & vbLf & "-84.30 38.20 252.5" & vbLf)
+            File.WriteAllText(Path.Combine(text, "bad.txt"), "no points here" & vbLf)
             LoadToolTree(frm)
             frm.TreeView1.SelectedNode = frm.TreeView1.Nodes("txt_to_gis...")
             Dim tool As Panel = CType(frm.pantool.Controls(0), Panel)
             tool.Controls.Find("cboProj4", True)(0).Text = "Geographic(4326) | +proj=longlat +datum=WGS84 +no_defs"
-            tool.Controls.Find("ListView1", True).OfType(Of ListView).First.Items(0).Checked = True
+            ' Both files, the one with points first: the file without any makes no layer.
+            Dim files As ListView = tool.Controls.Find("ListView1", True).OfType(Of ListView).First
+            files.Sorting = SortOrder.Descending
+            For Each item As ListViewItem In files.Items
+                item.Checked = True
+            Next
             tool.Controls.Find("butGetFeatures", True).OfType(Of Button).First.PerformClick()
+            Assert.False(File.Exists(Path.Combine(m_Root, "Projects", "Site1", "xml", "bad.shp.gse.xml")))
             Dim layer As String = Path.Combine(m_Root, "Projects", "Site1", "xml", "shots.shp.gse.xml")
             Assert.True(File.Exists(layer))
             Dim ds As New DataSet

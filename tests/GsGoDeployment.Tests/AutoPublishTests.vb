@@ -86,9 +86,7 @@ Public Class AutoPublishTests
             f.TreeView1.SelectedNode = prj
             Storage.WhenShown(Of ExporttoGsGo.frmPickFolder)(
                 Sub(p)
-                    ' the window lists the layer folders when "GsGoLayers" is picked
-                    DirectCast(p.Controls.Find("RadioButton2", True)(0), RadioButton).Checked = True
-                    DirectCast(p.Controls.Find("RadioButton1", True)(0), RadioButton).Checked = True
+                    ' the window opens listing the layer folders
                     Dim tv As TreeView = DirectCast(p.Controls.Find("TreeView1", True)(0), TreeView)
                     tv.SelectedNode = tv.Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)).First(Function(n) n.Name.EndsWith("old"))
                     DirectCast(p.Controls.Find("ListView1", True)(0), ListView).Items(0).Checked = True

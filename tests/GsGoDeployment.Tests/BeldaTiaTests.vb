@@ -5,7 +5,6 @@ Public Class BeldaTiaTests
 
     Public Sub New()
         Storage.ForgetRememberedUser()
-        Storage.LowerCaseFolders()
         SaveSetting("GalveRio", "Preferences", "RootMediaPath", "")
         SaveSetting("GalveRio", "Preferences", "RootMediaPathUser", "")
     End Sub
@@ -39,6 +38,20 @@ Public Class BeldaTiaTests
             f.butDeleteFiles.PerformClick()
             Assert.False(File.Exists(sLocal))
             Assert.Empty(Storage.BlobNames(usr(1)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectingAnImage_ShowsItsPreview()
+        Using f As New frmBeldaTia
+            f.Show()
+            f.GetMediaFiles("muid3")
+            Using bmp As New Bitmap(4, 3)
+                bmp.Save(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/GsGo/muid3/photo.png")
+            End Using
+            f.GetMediaFiles("muid3")
+            f.ListView2.Items(0).Selected = True
+            Assert.NotNull(f.PictureBox1.Image)
         End Using
     End Sub
 

@@ -7,7 +7,6 @@ Public Class Form1Tests
 
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
-        Storage.LowerCaseFolders()
     End Sub
 
     <Fact>
@@ -39,11 +38,12 @@ Public Class Form1Tests
     <Fact>
     Public Sub SaveAndDeploy_UploadsTemplateListAndFiles()
         Dim usr() As String = Storage.AddUser("pw")
-        Dim sData As String = "/tmp/gsgo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim sData As String = "/tmp/GsGo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Directory.CreateDirectory(sData & "/folder1")
         File.WriteAllText(sData & "/a.txt", "file row")
         File.WriteAllText(sData & "/folder1/b.txt", "folder row")
         Dim sName As String = "t" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Directory.CreateDirectory(m_Root.Replace("\", "/") & "/Deployments")
         Dim sTemplate As String = m_Root & "\Deployments\" & sName & ".deploy.xml"
         WriteTemplate(sTemplate, sData)
         Try
@@ -76,7 +76,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub NewTemplate_AddFileAndFolder_RemoveChecked_Save()
         Dim usr() As String = Storage.AddUser("pw")
-        Dim sData As String = "/tmp/gsgo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim sData As String = "/tmp/GsGo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Directory.CreateDirectory(sData & "/folder1")
         File.WriteAllText(sData & "/a.txt", "file row")
         File.WriteAllText(sData & "/gone.txt", "removed row")

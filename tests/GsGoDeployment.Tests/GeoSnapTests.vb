@@ -23,7 +23,8 @@ Public Class GeoSnapTests
         Dim line As New GoLineEntity(sPrj, "msg-line")
         line.Subject = "Crack"
         line.Geometry = "-84.5 38.5,-84.4 38.6"
-        line.MessageDate = New Date(2024, 5, 2)
+        ' The older snap: the list shows the newest first, so the edit (dated now) moves its row to the top.
+        line.MessageDate = New Date(2024, 4, 30)
         Storage.AddRow("golines", line)
         Dim sOut As String = "/tmp/gsgo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Directory.CreateDirectory(sOut)

@@ -41,28 +41,6 @@ Friend Module Storage
         SaveSetting("GalveRioPublish", "Startup", "BeldaTia2", "")
     End Sub
 
-    ''' <summary>
-    ''' Some jobs open lower-cased paths (a case-blind Windows disk finds them): on this case-sensitive disk, gives
-    ''' the folders MyDocuments\GeoSync Go\{Deployments,GsGo} and each folder above them their lower-case names too
-    ''' (symbolic links; the documents folder may be a temp folder with capitals in its name). A link made outside
-    ''' the documents folder goes when the tests end.
-    ''' </summary>
-    Friend Sub LowerCaseFolders()
-        Dim sDocs As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-        For Each sFolder As String In {sDocs & "/GeoSync Go/Deployments", sDocs & "/GeoSync Go/GsGo"}
-            Directory.CreateDirectory(sFolder)
-            Dim sLower As String = ""
-            For Each sPart As String In sFolder.Split({"/"c}, StringSplitOptions.RemoveEmptyEntries)
-                Dim sLink As String = sLower & "/" & sPart.ToLower
-                If Not Directory.Exists(sLink) Then
-                    Process.Start("ln", "-s """ & sPart & """ """ & sLink & """").WaitForExit()
-                    If Not sLink.StartsWith(sDocs) Then AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() File.Delete(sLink)
-                End If
-                sLower = sLink
-            Next
-        Next
-    End Sub
-
     ''' <summary>Puts a project row (partition = the account's GoUID) into the project table.</summary>
     Friend Sub AddProject(ByVal argGoUID As String, ByVal argProjectID As String, ByVal argDescription As String)
         Dim prj As New GoProjectEntity(argGoUID, argProjectID)

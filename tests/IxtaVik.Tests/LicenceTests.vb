@@ -17,12 +17,10 @@ Public Class LicenceTests
     Public Sub New()
         Directory.CreateDirectory(m_Folder)
         Environment.CurrentDirectory = m_Folder
-        Directory.CreateDirectory("c:/_xgpersonallayers/common/logs")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.CurrentDirectory = m_Cwd
-        ' Directory.Delete maps the "c:\_xgpersonallayers" names the log's folder check leaves
         Process.Start("rm", "-rf " & m_Folder).WaitForExit()
     End Sub
 
@@ -37,7 +35,9 @@ Public Class LicenceTests
     <Fact>
     Public Sub V10SchemeRefusesWithoutTheLicenceFile()
         Dim reg As New clsRegister10
+        ' the refusal is logged in the log folder the error class makes itself
         Assert.False(reg.CheckforRegistration())
+        Assert.Contains("CheckforRegistration - File not found", File.ReadAllText("c:/_xgpersonallayers/common/logs/XG_Error.log"))
         Assert.False(reg.Registered)
         ' the defaults leave features 1 to 15 off (0 would be on)
         Assert.DoesNotContain(0, reg.ActiveList.Skip(1))

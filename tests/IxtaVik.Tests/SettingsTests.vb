@@ -25,9 +25,6 @@ Public Class SettingsTests
         Directory.CreateDirectory(Path.Combine(m_Folder, "XGSearchEngine"))
         ' the fixed c:\_xgpersonallayers folders (error log) are folders of the working folder on this machine
         Environment.CurrentDirectory = m_Folder
-        ' the error log opens c:/_xgpersonallayers/common/logs/XG_Error.log, after checking for the folders under their
-        ' unmapped names (Mono maps "\" in File.Open only); the log shows what a job swallowed
-        Directory.CreateDirectory("c:/_xgpersonallayers/common/logs")
         CopyTemplate("_XG_TEMPLATE.pmf.gss", "map.pmf.gss")
         CopyTemplate("XGGeoCodeTemplateDB.gse", "XGSearchEngine\city.gse")
         Exec(m_Dir & "map.pmf.gss",
@@ -44,7 +41,6 @@ Public Class SettingsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.CurrentDirectory = m_Cwd
-        ' Directory.Delete maps the "c:\_xgpersonallayers" names the log check leaves
         Process.Start("rm", "-rf " & m_Folder).WaitForExit()
     End Sub
 
@@ -137,10 +133,14 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub UpdateCheckOffersNoUpdateAndSeedsItsRegistryKey()
+        ' as on a machine where the key never existed
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("Software\IxtaVik\Updates\{748B73FB-BB84-42D5-89AF-DC1091831FAD}", False)
         Dim u As New clsUpdate
         Assert.False(u.CheckForUpdate("{748B73FB-BB84-42D5-89AF-DC1091831FAD}"))
         Assert.False(u.DownloadUpdate())
-        Dim k = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\IxtaVik\Updates\{748B73FB-BB84-42D5-89AF-DC1091831FAD}")
+        ' opened under the name the code creates it with: Mono keeps the values of that key in memory and writes them
+        ' to disk a few seconds later, and a key opened under another spelling reads the disk
+        Dim k = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\\IxtaVik\Updates\{748B73FB-BB84-42D5-89AF-DC1091831FAD}\")
         Assert.NotNull(k.GetValue("LastCheck"))
     End Sub
 

@@ -62,7 +62,9 @@ Public Class AccountTests
         Dim ctx = svc.cloudaccount.CreateCloudTableClient.GetDataServiceContext
         ctx.AddObject("goprojects", New GoProjectEntity(user.RowKey, "p1") With {.GoProjectID = "p1", .Description = "Campus"})
         ctx.SaveChangesWithRetries()
-        Dim root As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync Go", "Manager")
+        Dim root As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync GO", "Manager")
+        ' the publisher, started first, makes its Documents folders
+        Dim frm As New frm3dTools
         g_Blob = New GsGoBlobService
         Dim dlg As New frm3dAuthorize
         dlg.Show()
@@ -75,6 +77,10 @@ Public Class AccountTests
             Assert.Single(GoToolsFiles("GoTools.cfg"))
             Assert.Equal(user.PartitionKey, GetSetting("GalveRioPublish", "Startup", "BeldaTiaUser", ""))
             Assert.EndsWith("|Campus(p1)", File.ReadAllText(Path.Combine(root, "GsGo", user.RowKey, "p1", "GsGo.info.txt")))
+            ' the next Authorize window finds the sign-in
+            Using again As New frm3dAuthorize
+                Assert.Equal(user.PartitionKey, again.txtWebID.Text)
+            End Using
         Finally
             For Each f In GoToolsFiles("GoTools.cfg")
                 File.Delete(f)
@@ -82,6 +88,7 @@ Public Class AccountTests
             DeleteSetting("GalveRioPublish", "Startup")
             g_Connected = False
             dlg.Close()
+            frm.Dispose()
         End Try
     End Sub
 

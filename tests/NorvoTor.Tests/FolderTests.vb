@@ -104,6 +104,11 @@ Public Class FolderTests
         Directory.CreateDirectory(dl)
         Assert.True(g_Blob.Download3DPntsTo("pointclouds/" & folder, "cloud.js", dl, ""))
         Assert.Contains("""points"": 50", File.ReadAllText(Path.Combine(dl, "cloud.js")))
+        Assert.NotEmpty(g_Blob.QueryBlobsPnts("pointclouds/" & folder & "/data/r"))
+        ' the new folder is in the cloud catalogue, with its 3d_data.xml, for the next start
+        Assert.True(g_Blob.Download3DTo("3dviewer", "Cloud_3d_db.xml", dl, ""))
+        Assert.Contains(folder, File.ReadAllText(Path.Combine(dl, "Cloud_3d_db.xml")))
+        Assert.Contains("3dviewer/xml/" & folder & "/3d_data.xml", g_Blob.QueryBlobs3DList("3dviewer/xml/" & folder))
         CloseForm(frm)
     End Sub
 

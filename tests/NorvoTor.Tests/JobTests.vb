@@ -186,6 +186,15 @@ Public Class JobTests
         Invoke(frm, "butDeleteFromCloud_Click", frm, EventArgs.Empty)
         Assert.Equal("This folder is shared from another account. Job cannot be created", msg)
         Assert.Empty(frm.lsvJobs.Items)
+        Dim message As String = frm.txtPackageEmail.Text
+        CloseForm(frm)
+
+        ' another account opens the package from the message it was sent
+        frm = FolderTests.Started("gold-3d-zt1-pc1", NewRoot())
+        frm.txtPackageMessage.Text = message
+        Invoke(frm, "butPackageOpen_Click", frm, EventArgs.Empty)
+        Assert.Equal("site1|" & name, frm.txtPackageFolder2.Text & "|" & frm.txtPackageName2.Text)
+        Assert.True(File.Exists(Path.Combine(g_RootData.Replace("\", "/"), "_temp", "packages", "share", "site1", "3d_data.xml")))
         CloseForm(frm)
     End Sub
 
@@ -355,10 +364,9 @@ Public Class JobTests
             Assert.True(WaitFor(Function() File.Exists(opened), 10))
             ' a read link of a few minutes to the page just published
             Dim link As String = File.ReadAllText(opened).Trim
-            Assert.StartsWith("https://blobstore.example/" & g_GoUID & "-3d/3dviewer/site1.html?", link)
+            Assert.StartsWith("http://127.0.0.1:10000/devstoreaccount1/" & g_GoUID & "-3d/3dviewer/site1.html?", link)
             Assert.Contains("sp=r", link)
-            Assert.Contains("sig=", link)
-            Assert.Contains("3dviewer/site1.html", g_Blob.QueryBlobs3DList("3dviewer"))
+            Assert.Contains("pointclouds/site1/cloud.js", New Net.WebClient().DownloadString(link))
         Finally
             g_GsViewerEXE = ""
         End Try
@@ -522,7 +530,7 @@ Public Class JobTests
                        Return File.ReadAllText(opened).Trim
                    End Function
         Try
-            Assert.StartsWith("https://blobstore.example/" & g_GoUID & "-3d/3dviewer/site1.html?", open())
+            Assert.StartsWith("http://127.0.0.1:10000/devstoreaccount1/" & g_GoUID & "-3d/3dviewer/site1.html?", open())
             Directory.CreateDirectory(Path.Combine(root, "server", "pointclouds", "site1"))
             File.WriteAllText(Path.Combine(root, "server", "pointclouds", "site1", "cloud.js"), "{}")
             Assert.Equal(root & "\server\site1-local.html", open())

@@ -30,9 +30,9 @@ Friend Module Session
         Return user
     End Function
 
-    ''' <summary>A temp folder with the working, data, source and local web folders of one test.</summary>
+    ''' <summary>A temp folder (mixed case, as the Documents defaults are) with the working, data, source and local web folders of one test.</summary>
     Friend Function NewRoot() As String
-        Dim root As String = Path.Combine(Path.GetTempPath(), "norvotor-" & Guid.NewGuid.ToString("N").Substring(0, 8))
+        Dim root As String = Path.Combine(Path.GetTempPath(), "NorvoTor-" & Guid.NewGuid.ToString("N").Substring(0, 8))
         For Each d In {"working", "data", "source", "server", "gouid", "OSGeo4W64"}
             Directory.CreateDirectory(Path.Combine(root, d))
         Next

@@ -15,12 +15,17 @@ Public Class SourceTests
         Directory.CreateDirectory(drop)
         File.WriteAllText(Path.Combine(drop, "report.pdf"), "pdf")
         WriteLas(Path.Combine(drop, "scan.las"), 10)
+        Using b As New Bitmap(40, 30)
+            b.Save(Path.Combine(drop, "door.jpg"), Imaging.ImageFormat.Jpeg)
+        End Using
 
-        DropFiles(frm, "panSrcDrop_DragDrop", Path.Combine(drop, "report.pdf"), Path.Combine(drop, "scan.las"))
+        DropFiles(frm, "panSrcDrop_DragDrop", Path.Combine(drop, "report.pdf"), Path.Combine(drop, "scan.las"), Path.Combine(drop, "door.jpg"))
         ' the sources of a folder are kept per account: <source>\<WebID>\<folder>, point clouds in "points"
         Dim src As String = Path.Combine(root, "source", g_Acct, "site1")
         Assert.True(File.Exists(Path.Combine(src, "points", "scan.las")))
         Assert.Equal("pdf", File.ReadAllText(Path.Combine(src, "report.pdf")))
+        ' a dropped JPG is kept as an image beside them
+        Assert.Equal(New Size(40, 30), Image.FromFile(Path.Combine(src, "mb_door.jpg")).Size)
         Assert.NotNull(frm.lsvSources.Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Text = "report.pdf"))
 
         WhenShown(Of frmBackupLocation)(Sub(dlg) dlg.Button2.PerformClick())
@@ -34,6 +39,7 @@ Public Class SourceTests
         Assert.Equal("Archive", frm.lsvJobs.Items(0).Text)
         Assert.True(WaitFor(Function() frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 30))
         Assert.Contains("3dviewer/archive/site1/source/report.pdf", g_Blob.QueryBlobs3DList("3dviewer/archive/site1/source"))
+        Assert.True(g_Blob.QueryGoUser(g_Acct, g_GoUID).UsedStorage > 0)
         CloseForm(frm)
     End Sub
 

@@ -25,7 +25,6 @@ Public Class GeoCodeTests
         Directory.CreateDirectory(m_Folder)
         ' the error log's fixed c:\_xgpersonallayers\common\logs is a folder of the working folder on this machine
         Environment.CurrentDirectory = m_Folder
-        Directory.CreateDirectory("c:/_xgpersonallayers/common/logs")
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XGGeoCodeTemplateDB.gse"), Path.Combine(m_Folder, "city.gse"))
         Dim cn As New dotNetDataConnection5.clsGsConn5
         Assert.True(cn.ConnectADO_Access(m_Gse))
@@ -50,7 +49,6 @@ Public Class GeoCodeTests
     Public Sub Dispose() Implements IDisposable.Dispose
         m_GC.CloseAddressSearch()
         Environment.CurrentDirectory = m_Cwd
-        ' Directory.Delete maps the "c:\_xgpersonallayers" names the log's folder check leaves
         Process.Start("rm", "-rf " & m_Folder).WaitForExit()
     End Sub
 
@@ -76,6 +74,27 @@ Public Class GeoCodeTests
         Assert.Contains(f, Function(x) x.Type = 3 AndAlso x.FullName = "MAIN ST & N OAK AVE")
         Assert.Contains(f, Function(x) x.Type = 0 AndAlso x.FullName = "150 MAIN ST")
         Assert.StartsWith("Place: 150 MAIN ST", m_GC.CalcPlace)
+    End Sub
+
+    <Fact>
+    Public Sub CalculateAddressTakesLevelAndUprightRoads()
+        ' south of town: OAK RD level at y -1000, ELM ST sloped below it, PINE ST upright at x 2000
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(m_Gse))
+        For Each sql As String In {
+            "insert into roadslayer (fid, fullname, lfrom, lto, rfrom, rto, reversed, length) values (3, 'OAK RD', 1, 99, 2, 98, 'N', 1000)",
+            "insert into roadslayer (fid, fullname, lfrom, lto, rfrom, rto, reversed, length) values (4, 'ELM ST', 201, 299, 200, 298, 'N', 1000)",
+            "insert into roadslayer (fid, fullname, lfrom, lto, rfrom, rto, reversed, length) values (5, 'PINE ST', 301, 399, 300, 398, 'N', 1000)",
+            "insert into pnts values (3, 1, 0, -1000, 1000, -1000, 1000, 1000, 1)", "insert into pnts values (4, 1, 0, -1088, 1000, -1078, 1000, 1000, 1)",
+            "insert into pnts values (5, 1, 2000, -2000, 2000, -1000, 1000, 1000, 1)"}
+            Assert.True(cn.RunQuery(sql), sql)
+        Next
+        cn.CloseConnection()
+        Assert.True(m_GC.InitializeAddressSearch(m_Gse))
+        m_GC.CalculateAddress(250, -980, 300)
+        Assert.Equal("27 OAK RD", m_GC.CalcAddress)
+        m_GC.CalculateAddress(1980, -1500, 600)
+        Assert.Equal("PINE ST", m_GC.CalcStreet)
     End Sub
 
     <Fact>
@@ -169,12 +188,19 @@ Public Class GeoCodeTests
         Dim cn As New dotNetDataConnection5.clsGsConn5
         Assert.True(cn.ConnectADO_Access(m_Gse))
         cn.RunQuery("delete * from roadslayer")
-        For Each r As String In {"1, 'A ST', 0, -2000, 1000, -2000, 1000, ''", "2, 'B ST', 1000, -2000, 1000, -1000, 1000, ''",
-                                 "3, 'C ST', 0, -2000, 0, -1000, 1500, ''", "4, 'D ST', 0, -1000, 1000, -1000, 1500, ''"}
-            Assert.True(cn.RunQuery("insert into roadslayer (fid, fullname, x1, y1, x2, y2, length, oneway) values (" & r & ")"))
+        Dim rs = cn.GetRecordset("roadslayer")
+        For Each r As Object() In {New Object() {1, "A ST", 0, -2000, 1000, -2000, 1000}, New Object() {2, "B ST", 1000, -2000, 1000, -1000, 1000},
+                                   New Object() {3, "C ST", 0, -2000, 0, -1000, 1500}, New Object() {4, "D ST", 0, -1000, 1000, -1000, 1500}}
+            rs.AddNew()
+            For i As Integer = 0 To 6
+                rs.Fields({"fid", "fullname", "x1", "y1", "x2", "y2", "length"}(i)).Value = r(i)
+            Next
+            rs.Fields("oneway").Value = ""
+            rs.Update()
         Next
         cn.CloseConnection()
-        Dim rt As New clsXGRouting With {.GeoCodeDB = m_Gse}
+        ' the database path as this machine writes it, with "/"
+        Dim rt As New clsXGRouting With {.GeoCodeDB = Path.Combine(m_Folder, "city.gse")}
         rt.BuildNetwork()
         Assert.True(File.Exists(Path.Combine(m_Folder, "city_network.mdb")))
         rt.SetFrom(0, -2000)

@@ -288,35 +288,35 @@ Public Class clsdnErr5
         '       false - Error or folder doesnt exist
 
         Try
-            If System.IO.Directory.Exists("c:\_xgpersonallayers\common\logs") Then
+            If System.IO.Directory.Exists("c:/_xgpersonallayers/common/logs") Then
                 Return True
             End If
-            If Not System.IO.Directory.Exists("c:\_XGPersonalLayers") Then
-                System.IO.Directory.CreateDirectory("c:\_xgpersonallayers")
-                If Not System.IO.Directory.Exists("c:\_xgpersonallayers\common") Then
-                    System.IO.Directory.CreateDirectory("c:\_xgpersonallayers\common")
-                    If Not System.IO.Directory.Exists("c:\_xgpersonallayers\common\logs") Then
-                        System.IO.Directory.CreateDirectory("c:\_xgpersonallayers\common\logs")
+            If Not System.IO.Directory.Exists("c:/_XGPersonalLayers") Then
+                System.IO.Directory.CreateDirectory("c:/_xgpersonallayers")
+                If Not System.IO.Directory.Exists("c:/_xgpersonallayers/common") Then
+                    System.IO.Directory.CreateDirectory("c:/_xgpersonallayers/common")
+                    If Not System.IO.Directory.Exists("c:/_xgpersonallayers/common/logs") Then
+                        System.IO.Directory.CreateDirectory("c:/_xgpersonallayers/common/logs")
 
                     End If
                 End If
             Else
-                If Not System.IO.Directory.Exists("c:\_xgpersonallayers\common") Then
-                    System.IO.Directory.CreateDirectory("c:\_xgpersonallayers\common")
-                    If Not System.IO.Directory.Exists("c:\_xgpersonallayers\common\logs") Then
-                        System.IO.Directory.CreateDirectory("c:\_xgpersonallayers\common\logs")
+                If Not System.IO.Directory.Exists("c:/_xgpersonallayers/common") Then
+                    System.IO.Directory.CreateDirectory("c:/_xgpersonallayers/common")
+                    If Not System.IO.Directory.Exists("c:/_xgpersonallayers/common/logs") Then
+                        System.IO.Directory.CreateDirectory("c:/_xgpersonallayers/common/logs")
 
                     End If
                 Else
-                    If Not System.IO.Directory.Exists("c:\_xgpersonallayers\common\logs") Then
-                        System.IO.Directory.CreateDirectory("c:\_xgpersonallayers\common\logs")
+                    If Not System.IO.Directory.Exists("c:/_xgpersonallayers/common/logs") Then
+                        System.IO.Directory.CreateDirectory("c:/_xgpersonallayers/common/logs")
 
                     End If
                 End If
             End If
             ' The result depends only on this final check. Windows paths are case-insensitive, so
             ' the mixed-case names above all refer to the same folders.
-            If System.IO.Directory.Exists("c:\_xgpersonallayers\common\logs") Then
+            If System.IO.Directory.Exists("c:/_xgpersonallayers/common/logs") Then
                 Return True
             Else
                 Return False
