@@ -370,9 +370,7 @@ Partial Public Class frm3dTools
         Else
             Dim coll As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/archive/" + arArg(0) + "/source")
             For Each blob In coll
-                ' Only the argument is lower-cased, so a blob name with upper-case letters never
-                ' matches.
-                If arArg(1).ToLower = blob.Name Then
+                If arArg(1).ToLower.Split(",").Contains(blob.Name.ToLower) Then
                     g_Blob.Download3DTo("3dviewer/archive/" + arArg(0) + "/source", blob.Name, sNTemp, "")
                     'Local or network folder?
                     If arArg(2).ToLower = "local" Then

@@ -231,6 +231,18 @@ Partial Public Class frm3dTools
                             table.Columns.Add("minz")
                             table.Columns.Add("pub3dviewer", GetType(Boolean))
                             table.Columns.Add("pub3dmedia", GetType(Boolean))
+                            table.Columns.Add("scenemap", GetType(Boolean))
+                            table.Columns.Add("hasmap", GetType(Boolean))
+                            table.Columns.Add("meta_date", GetType(DateTime))
+                            table.Columns.Add("meta_by", GetType(String))
+                            table.Columns.Add("meta_method", GetType(String))
+                            table.Columns.Add("meta_details", GetType(String))
+                            table.Columns.Add("meta_name", GetType(String))
+                            table.Columns.Add("meta_id", GetType(String))
+                            table.Columns.Add("meta_client", GetType(String))
+                            table.Columns.Add("meta_hor", GetType(String))
+                            table.Columns.Add("meta_vert", GetType(String))
+                            table.Columns.Add("meta_notes", GetType(String))
                             m_Data = gut
                         End If
                     End If

@@ -225,6 +225,27 @@ Public Class FolderTests
     End Sub
 
     <Fact>
+    Public Sub FolderAddedToANewAccountCanBeEdited()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root)
+        WhenShown(Of frmAdd3dFolder)(Sub(dlg)
+                                         dlg.txtName.Text = "Barn"
+                                         dlg.Button1.PerformClick()
+                                     End Sub)
+        Invoke(frm, "butAddFolder_Click", frm, EventArgs.Empty)
+        Dim folder As String = frm.m_FolderName
+        ChooseFolder(frm, folder)
+        WhenShown(Of frmAdd3dFolder)(Sub(dlg)
+                                         Assert.Equal("Barn", dlg.txtName.Text)
+                                         dlg.cboMetaBy.Text = "J. Surveyor"
+                                         dlg.Button1.PerformClick()
+                                     End Sub)
+        Invoke(frm, "butEdit_Click", frm, EventArgs.Empty)
+        Assert.Equal("J. Surveyor", CType(Field(frm, "m_Data"), DataSet).Tables(0).Rows(0)("meta_by"))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub FolderLocationIsPickedFromTheMapAndSaved()
         Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
         Dim root As String = NewRoot()

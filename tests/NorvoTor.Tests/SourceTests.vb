@@ -65,24 +65,31 @@ Public Class SourceTests
     Public Sub CloudSourceIsDownloadedByTheDownloadJob()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
-        File.WriteAllText(Path.Combine(root, "notes.txt"), "survey notes")
-        g_Blob.UploadTo3d("3dviewer/archive/site1/source", Path.Combine(root, "notes.txt"), "", "", "")
+        For Each f In {"notes.txt", "mb_Photo1.jpg", "left.txt"}
+            File.WriteAllText(Path.Combine(root, f), f)
+            g_Blob.UploadTo3d("3dviewer/archive/site1/source", Path.Combine(root, f), "", "", "")
+        Next
         ChooseFolder(frm, "site1")
         frm.radCloud.Checked = True
-        Assert.Equal("notes.txt", frm.lsvSources.Items(0).Text)
+        Assert.Equal(3, frm.lsvSources.Items.Count)
 
         WhenShown(Of frmBackupLocation)(Sub(dlg)
                                             dlg.RadioButton1.Checked = True
                                             dlg.Button2.PerformClick()
                                         End Sub)
         WhenShown(Of frmManageFiles)(Sub(dlg)
-                                         dlg.ListView1.Items(0).Checked = True
+                                         ' two ticked, one named with capitals
+                                         For Each lvi As ListViewItem In dlg.ListView1.Items
+                                             lvi.Checked = lvi.Text <> "left.txt"
+                                         Next
                                          CType(dlg.AcceptButton, Button).PerformClick()
                                      End Sub)
         Invoke(frm, "butDownloadSources_Click", frm, EventArgs.Empty)
         Assert.Equal("Download", frm.lsvJobs.Items(0).Text)
         Assert.True(WaitFor(Function() frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 30))
-        Assert.Equal("survey notes", File.ReadAllText(Path.Combine(root, "source", g_Acct, "site1", "notes.txt")))
+        Dim src As String = Path.Combine(root, "source", g_Acct, "site1")
+        Assert.Equal({"mb_Photo1.jpg", "notes.txt"}, Directory.GetFiles(src).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
+        Assert.Equal("notes.txt", File.ReadAllText(Path.Combine(src, "notes.txt")))
         CloseForm(frm)
     End Sub
 
