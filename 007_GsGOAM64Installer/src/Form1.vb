@@ -775,7 +775,7 @@ Public Class Form1
         If strLocal = "" Then Exit Sub
 
         ' The designer already checks RadioButton1 and sets this path, so nothing needs changing.
-        If strLocal.ToLower = "c:\gsgo3d" Then
+        If strLocal.ToLower = IO.Path.GetFullPath("c:\gsgo3d").ToLower Then
             Exit Sub
         End If
 
@@ -810,7 +810,7 @@ Public Class Form1
     Private Sub RadioButton1_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RadioButton1.CheckedChanged, RadioButton2.CheckedChanged, RadioButton3.CheckedChanged
 
         If RadioButton1.Checked = True Then
-            txtProjectfolder.Text = "c:\gsgo3d"
+            txtProjectfolder.Text = IO.Path.GetFullPath("c:\gsgo3d")
             Exit Sub
         End If
 

@@ -637,7 +637,7 @@ Public Class frmFilterLAS
                         ' Worked example: Min 100, Max 160 and 3 sections give 20 per section. The
                         ' first file gets "_0100-0_0120-0" before its extension. Dots become
                         ' dashes so the extension's dot stays the only dot in the name.
-                        Dim pathOut As String = strOutFile.ToLower().Replace(fileExt, "_" & Min & "_" & Max & fileExt)
+                        Dim pathOut As String = Replace(strOutFile, fileExt, "_" & Min & "_" & Max & fileExt, Compare:=CompareMethod.Text)
 
                         objp.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                         objp.StartInfo.Arguments = "-i " & Chr(34) & strInfile & Chr(34) & " -o " & Chr(34) & pathOut & Chr(34) & " -keep_z " & dblMin.ToString & " " & dblMax.ToString
@@ -729,9 +729,9 @@ Public Class frmFilterLAS
         Dim pdalOut As String = ""
         ' The DTM is written as .tif beside the ground file, with the same base name.
         If argLAS.ToLower.EndsWith(".laz") = True Then
-            pdalOut = argLAS.ToLower.Replace(".laz", ".tif")
+            pdalOut = Replace(argLAS, ".laz", ".tif", Compare:=CompareMethod.Text)
         ElseIf argLAS.ToLower.EndsWith(".las") = True Then
-            pdalOut = argLAS.ToLower.Replace(".las", ".tif")
+            pdalOut = Replace(argLAS, ".las", ".tif", Compare:=CompareMethod.Text)
         End If
 
         Call GetFileName(argLAS, strFileName, strFileExt)

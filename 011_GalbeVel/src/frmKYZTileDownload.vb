@@ -1245,9 +1245,8 @@ Public Class frmKYZTileDownload
     ''' <summary>
     ''' Converts every .img in the output folder to a .laz in imglaz in three steps. PDAL writes the
     ''' raster cells as text, the text is filtered and given colour columns, then las2las builds the
-    ''' .laz. For example, N225E004_dem.img gives imglaz\n225e004_dem.txt, then
-    ''' imglaz\n225e004_dem.laz. Names are lowercased, and the later File.Exists checks still find
-    ''' them because Windows paths are case-insensitive.
+    ''' .laz. For example, N225E004_dem.img gives imglaz\N225E004_dem.txt, then
+    ''' imglaz\N225E004_dem.laz.
     ''' </summary>
     Private Sub IMGtoLAZ()
         Dim p As New Process
@@ -1274,7 +1273,7 @@ Public Class frmKYZTileDownload
                 Dim strNew As String = ".txt"
                 ' The .txt path is the existence check for this tile. While it exists the .img is
                 ' not processed.
-                Dim strLAS As String = strOut + "\" + strName.ToLower.Replace(strOrig, strNew)
+                Dim strLAS As String = strOut + "\" + Replace(strName, strOrig, strNew, Compare:=CompareMethod.Text)
                 If Not File.Exists(strLAS) Then
                     strJSON = strJSON.Replace("<IMG>", txtFolder.Text & "\" & strName)
                     strJSON = strJSON.Replace("<OUT>", strLAS)
@@ -1349,8 +1348,8 @@ Public Class frmKYZTileDownload
                                 prc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                                 ' -iparse xyzRGB must match the column order of the header line.
                                 ' The output keeps the .txt base name with .laz, so
-                                ' "n225e004_dem.txt" becomes "n225e004_dem.laz" in imglaz.
-                                prc.StartInfo.Arguments = "-i """ & strTmp & """ -iparse xyzRGB -o """ & strLAS.ToLower.Replace(".txt", ".laz") & """"
+                                ' "N225E004_dem.txt" becomes "N225E004_dem.laz" in imglaz.
+                                prc.StartInfo.Arguments = "-i """ & strTmp & """ -iparse xyzRGB -o """ & Replace(strLAS, ".txt", ".laz", Compare:=CompareMethod.Text) & """"
                                 prc.Start()
                                 prc.WaitForExit()
                                 prc.Dispose()

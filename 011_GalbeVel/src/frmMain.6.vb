@@ -133,7 +133,7 @@ Partial Public Class frmMain
             If Not tmpLocalFld = "" Then
                 txtLocalPath.Text = tmpLocalFld
             Else
-                txtLocalPath.Text = "c:\gsgo3d"
+                txtLocalPath.Text = IO.Path.GetFullPath("c:\gsgo3d")
 
             End If
         Else
@@ -155,7 +155,7 @@ Partial Public Class frmMain
             If Not tmpLocalFld = "" Then
                 txtLocalPath.Text = tmpLocalFld
             Else
-                txtLocalPath.Text = "c:\gsgo3d"
+                txtLocalPath.Text = IO.Path.GetFullPath("c:\gsgo3d")
 
             End If
         End If
@@ -166,7 +166,7 @@ Partial Public Class frmMain
 
             ShowMessage("Problem encountered creating data path. " & vbCrLf & txtLocalPath.Text & vbCrLf & System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments), False)
 
-            txtLocalPath.Text = "c:\gsgo3d"
+            txtLocalPath.Text = IO.Path.GetFullPath("c:\gsgo3d")
 
             CreateFolder(txtLocalPath.Text)
 
@@ -212,7 +212,7 @@ Partial Public Class frmMain
             If Not tmpLocalFld = "" Then
                 txtOSGEO.Text = tmpLocalFld
             Else
-                txtLocalPath.Text = "c:\gsgo3d"
+                txtLocalPath.Text = IO.Path.GetFullPath("c:\gsgo3d")
             End If
         End If
 

@@ -86,13 +86,13 @@ Public Class frmPDALColor
                 Else
                     If oItem.Name.ToString.ToLower.EndsWith(".laz") Then
 
-                        ' Example: tile "Tile01.LAZ" gives raster "tile01.tif" and output
+                        ' Example: tile "Tile01.LAZ" gives raster "Tile01.tif" and output
                         ' "tile01_rgb.laz". The input path keeps the item's original case.
-                        sRaster = Replace(oItem.Name.ToString.ToLower, ".laz", ".tif")
+                        sRaster = Replace(oItem.Name.ToString, ".laz", ".tif", Compare:=CompareMethod.Text)
                         sTif = oItem.Text
                         outLAS1 = sRaster.ToLower.Replace(".tif", "_rgb.laz")
                     Else
-                        sRaster = Replace(oItem.Name.ToString.ToLower, ".las", ".tif")
+                        sRaster = Replace(oItem.Name.ToString, ".las", ".tif", Compare:=CompareMethod.Text)
                         sTif = oItem.Text
                         outLAS1 = sRaster.ToLower.Replace(".tif", "_rgb.las")
                     End If
@@ -342,9 +342,9 @@ Public Class frmPDALColor
                     Else
                         Dim sTIF As String = ""
                         If it.Name.ToLower.EndsWith(".laz") Then
-                            sTIF = it.Name.ToLower.Replace(".laz", ".tif")
+                            sTIF = Replace(it.Name, ".laz", ".tif", Compare:=CompareMethod.Text)
                         ElseIf it.Name.ToLower.EndsWith(".las") Then
-                            sTIF = it.Name.ToLower.Replace(".las", ".tif")
+                            sTIF = Replace(it.Name, ".las", ".tif", Compare:=CompareMethod.Text)
                         End If
                         If IO.File.Exists(sPath & sTIF) Then
                             it.SubItems.Add(sTIF)

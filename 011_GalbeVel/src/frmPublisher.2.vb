@@ -57,7 +57,7 @@ Partial Public Class frmPublisher
         l_Description = l_Description & "<br><a href=""https://viewerhelp.example/3dviewer-basics"" target=""_blank"">(3D Viewer Help)</a></p>"
 
         l_New = l_New.Replace("<DESCRIPTION>", l_Description)
-        l_New = l_New.Replace("<FOLDERNAME>", cboPointCloud.Text.ToLower)
+        l_New = l_New.Replace("<FOLDERNAME>", cboPointCloud.Text)
         Try
             l_New = l_New.Replace("<NAME>", txtDocName.Text)
         Catch ex As Exception
@@ -364,8 +364,8 @@ Partial Public Class frmPublisher
             Dim ds_xml As DataSet
             ds_xml = New DataSet
             ds_xml.ReadXml(txtFolder.Text & "\" & l_XmlName)
-            ' m_Folder is lower-cased, and MakeHTMLLocal names the page after it.
-            m_Folder = ds_xml.Tables(0).Rows(0).Item("pointcloud").ToString.ToLower
+            ' MakeHTMLLocal names the page after m_Folder.
+            m_Folder = ds_xml.Tables(0).Rows(0).Item("pointcloud").ToString
 
 
             m_XML = txtFolder.Text & "\" & l_XmlName

@@ -322,9 +322,7 @@ Partial Public Class frmPublisher
 
             End Try
 
-            ' The folder name goes in lower case, while the folder created below keeps the
-            ' original case.
-            Call Create3dXML(m_src.ToLower, txtFolder.Text & "\" & m_FolderPotree, m_MinArray(2).Trim, m_MaxArray(2).Trim, txtBoxName.Text)
+            Call Create3dXML(m_src, txtFolder.Text & "\" & m_FolderPotree, m_MinArray(2).Trim, m_MaxArray(2).Trim, txtBoxName.Text)
 
             Call CreateFolder(txtFolder.Text & "\" & m_src)
             ' The folder is emptied after it is created, so the single copy below never meets an
@@ -364,7 +362,7 @@ Partial Public Class frmPublisher
 
                 ' The min and max heights are passed as text from the PointF, with the fixed title
                 ' "Point Cloud".
-                Call Create3dXML(m_src.ToLower, txtFolder.Text & "\" & m_FolderPotree, m_min.X.ToString, m_min.Y.ToString, "Point Cloud")
+                Call Create3dXML(m_src, txtFolder.Text & "\" & m_FolderPotree, m_min.X.ToString, m_min.Y.ToString, "Point Cloud")
 
             End If
         End If

@@ -1068,17 +1068,17 @@ Public Class frmUSGSDEM
             ' "-105 40 -104 39".
             Dim sProjwin As String = sBounds(0) & " " & sBounds(3) & " " & sBounds(2) & " " & sBounds(1)
             ' Tries three names in turn: "<tile>.img", then "img<tile>_1.img", then
-            ' "img<tile>_13.img", with the whole path lowercased. If none exists, the whole run
+            ' "img<tile>_13.img". If none exists, the whole run
             ' stops, the remaining tiles are skipped and IMGtoLAZ is not reached.
             If System.IO.File.Exists(sFImg) = True Then
 
             Else
                 sFImg = txtFolder.Text & "\img" & itm("tilename") & ".img"
-                sFImg = (sFImg.ToLower.Replace(".img", "_1.img"))
+                sFImg = Replace(sFImg, ".img", "_1.img", Compare:=CompareMethod.Text)
                 If System.IO.File.Exists(sFImg) = True Then
 
                 Else
-                    sFImg = sFImg.ToLower.Replace("_1.img", "_13.img")
+                    sFImg = Replace(sFImg, "_1.img", "_13.img", Compare:=CompareMethod.Text)
                     If System.IO.File.Exists(sFImg) = True Then
 
                     Else
@@ -1205,7 +1205,7 @@ Public Class frmUSGSDEM
                 Dim sExt1 As String = ".tif"
                 Dim sExt2 As String = ".txt"
 
-                strOut = sFFolder & "\" & sFNameWithExt.ToLower.Replace(sExt1, sExt2)
+                strOut = sFFolder & "\" & Replace(sFNameWithExt, sExt1, sExt2, Compare:=CompareMethod.Text)
 
                 If System.IO.File.Exists(strOut) = False Then ' do not reconvert or delete tiffiles
 
@@ -1404,7 +1404,7 @@ Public Class frmUSGSDEM
                 Dim sExt1 As String = ".tif"
                 Dim sExt2 As String = ".txt"
 
-                strOut = sFFolder & "\" & sFNameWithExt.ToLower.Replace(sExt1, sExt2)
+                strOut = sFFolder & "\" & Replace(sFNameWithExt, sExt1, sExt2, Compare:=CompareMethod.Text)
 
                 If System.IO.File.Exists(strOut) = False Then ' do not reconvert or delete tiffiles
 

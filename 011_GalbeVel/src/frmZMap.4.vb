@@ -250,7 +250,7 @@ Partial Public Class frmZMap
                                 ' The image is rewritten only when the new name differs, ignoring
                                 ' case. It is saved under the new name and the original is
                                 ' removed.
-                                If (g_rootProjects & "\" & g_Project & "\hotspot\" & argFolder & "\" & newImage).ToLower <> myF.ToLower Then
+                                If newImage.ToLower <> sFolder.ToLower Then
                                     Try
                                         FullsizeImage.Save((g_rootProjects & "\" & g_Project & "\hotspot\" & argFolder & "\" & newImage).Replace("\", IO.Path.DirectorySeparatorChar))
                                         FullsizeImage.Dispose()

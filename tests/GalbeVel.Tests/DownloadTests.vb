@@ -173,7 +173,7 @@ Partial Public Class ZToolsTests
     ''' </summary>
     <Fact>
     Public Sub USGSDEM_FetchesTheListedTilesOverHttpsAndMakesTheirCloud()
-        ' The tile: a 20 x 20 grid of 0.005 degree cells over the polygon, as an Erdas image in a zip.
+        ' The tile: a 20 x 20 grid of 0.005 degree cells over the polygon, as an Erdas image in a zip (the usual USGS name).
         Dim tiles As String = Path.Combine(m_Root, "tiles")
         Dim grid As New Text.StringBuilder("ncols 20" & vbLf & "nrows 20" & vbLf & "xllcorner -84.5" & vbLf & "yllcorner 38" & vbLf & "cellsize 0.005" & vbLf)
         For r As Integer = 0 To 19
@@ -181,7 +181,7 @@ Partial Public Class ZToolsTests
         Next
         Directory.CreateDirectory(Path.Combine(m_Root, "img"))
         File.WriteAllText(Path.Combine(m_Root, "dem.asc"), grid.ToString)
-        Process.Start("gdal_translate", "-q -of HFA -a_srs EPSG:4326 """ & Path.Combine(m_Root, "dem.asc") & """ """ & Path.Combine(m_Root, "img", "n39w085.img") & """").WaitForExit()
+        Process.Start("gdal_translate", "-q -of HFA -a_srs EPSG:4326 """ & Path.Combine(m_Root, "dem.asc") & """ """ & Path.Combine(m_Root, "img", "imgn39w085_13.img") & """").WaitForExit()
         Directory.CreateDirectory(tiles)
         IO.Compression.ZipFile.CreateFromDirectory(Path.Combine(m_Root, "img"), Path.Combine(tiles, "n39w085.zip"))
         ' The elevation service's answer to its id query and its record query.
@@ -219,12 +219,12 @@ Partial Public Class ZToolsTests
                 list.Items(0).Checked = True
                 Click(tool, "butGetFeatures")
                 ' Downloaded and unzipped, clipped to the polygon's extent and projected (gdal), then a cloud of its cells.
-                Dim info As New ProcessStartInfo("gdalinfo", """" & Path.Combine(folder, "n39w085_clip_projected.tif") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+                Dim info As New ProcessStartInfo("gdalinfo", """" & Path.Combine(folder, "imgn39w085_13_clip_projected.tif") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
                 Using p As Process = Process.Start(info)
                     Dim text As String = p.StandardOutput.ReadToEnd
                     Assert.Contains("Mercator", text)
                 End Using
-                Assert.InRange(BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(folder, "imglaz", "n39w085_clip_projected.laz")), 107), 100UI, 300UI)
+                Assert.InRange(BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(folder, "imglaz", "imgn39w085_13_clip_projected.laz")), 107), 100UI, 300UI)
             End Using
         Finally
             Net.ServicePointManager.ServerCertificateValidationCallback = Nothing

@@ -579,10 +579,10 @@ Partial Public Class ZToolsTests
             frm.txtOSGEO.Text = OSGeoStubs
             PlacePotreeTools()
             Dim folder As String = Path.Combine(Site, "z_tools", "tile_downloads")
-            WriteLas(Path.Combine(folder, "tile1.las"), 7)
+            WriteLas(Path.Combine(folder, "Tile1.las"), 7)
             WriteLas(Path.Combine(folder, "tile2.las"), 3)
-            WriteAsc(Path.Combine(folder, "tile1.asc"))
-            Process.Start("gdal_translate", "-q """ & Path.Combine(folder, "tile1.asc") & """ """ & Path.Combine(folder, "tile1.tif") & """").WaitForExit()
+            WriteAsc(Path.Combine(folder, "Tile1.asc"))
+            Process.Start("gdal_translate", "-q """ & Path.Combine(folder, "Tile1.asc") & """ """ & Path.Combine(folder, "Tile1.tif") & """").WaitForExit()
             Dim tool As Panel = HostTool(frm, "colorize_lidar...")
             ' The folder as the folder picker sets it.
             Find(Of TextBox)(tool, "txtFolder").Text = folder
@@ -590,8 +590,8 @@ Partial Public Class ZToolsTests
             Directory.CreateDirectory(Path.Combine(folder, "rgb"))
             Click(tool, "Button2")
             Dim tiles As ListView = Find(Of ListView)(tool, "ListView1")
-            Assert.Equal({"tile1.tif", "Not Found"}, tiles.Items.Cast(Of ListViewItem).OrderBy(Function(i) i.Text).Select(Function(i) i.SubItems(5).Text))
-            tiles.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "tile1.las").Checked = True
+            Assert.Equal({"Tile1.tif", "Not Found"}, tiles.Items.Cast(Of ListViewItem).OrderBy(Function(i) i.Text).Select(Function(i) i.SubItems(5).Text))
+            tiles.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Tile1.las").Checked = True
             Click(tool, "butGetFeatures")
             ' pdal's colorization pipeline wrote the coloured tile.
             Assert.Equal(7UI, BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(folder, "rgb", "tile1_rgb.las")), 107))
@@ -650,26 +650,26 @@ Partial Public Class ZToolsTests
                 frm.txtOSGEO.Text = OSGeoStubs
                 PlacePotreeTools()
                 GalbeVel.modFeaturestoPointCloud.g_Project = "Site1"
-                WritePolygonLayer("area", -84.48, 38.02, -84.42, 38.02, -84.45, 38.08)
+                WritePolygonLayer("Area", -84.48, 38.02, -84.42, 38.02, -84.45, 38.08)
                 Dim tool As Panel = HostTool(frm, "usgs_dem_download...")
                 Dim dem As GalbeVel.frmUSGSDEM = ToolForm(Of GalbeVel.frmUSGSDEM)(frm)
                 Dim folder As String = Path.Combine(m_Root, "usgs")
                 Find(Of TextBox)(tool, "txtFolder").Text = folder
                 Directory.CreateDirectory(folder)
                 Raise(dem, "cboXML_DropDown")
-                Find(Of ComboBox)(tool, "cboXML").SelectedItem = "area.shp.gse.xml"
+                Find(Of ComboBox)(tool, "cboXML").SelectedItem = "Area.shp.gse.xml"
                 Dim prj As ComboBox = Find(Of ComboBox)(tool, "cboProj4")
                 prj.Items.Add("Web Mercator(3857) | +proj=merc +a=6378137 +b=6378137 +lon_0=0 +k=1 +x_0=0 +y_0=0 +units=m +no_defs")
                 prj.SelectedIndex = prj.Items.Count - 1
                 Find(Of CheckBox)(tool, "chkQuick").Checked = True
                 Click(tool, "butGetFeatures")
                 ' Downloaded DEM and image, the DEM's cells as a cloud (pdal, las2las), then coloured by the image (pdal).
-                Assert.True(File.Exists(Path.Combine(folder, "area_dem_elv_m.tif")))
-                Assert.True(File.Exists(Path.Combine(folder, "area_image.tif")))
-                Dim las() As Byte = File.ReadAllBytes(Path.Combine(folder, "imglaz", "area_dem_elv_m.laz"))
+                Assert.True(File.Exists(Path.Combine(folder, "Area_dem_elv_m.tif")))
+                Assert.True(File.Exists(Path.Combine(folder, "Area_image.tif")))
+                Dim las() As Byte = File.ReadAllBytes(Path.Combine(folder, "imglaz", "Area_dem_elv_m.laz"))
                 Assert.Equal(900UI, BitConverter.ToUInt32(las, 107))
                 Assert.Equal(229.0, BitConverter.ToDouble(las, 211), 3)
-                Assert.Equal(900UI, BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(folder, "imglaz", "rgb", "area_dem_elv_m_rgb.laz")), 107))
+                Assert.Equal(900UI, BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(folder, "imglaz", "rgb", "Area_dem_elv_m_rgb.laz")), 107))
             End Using
         Finally
             GalbeVel.My.Settings.USGSElevationRoot = keep(0)

@@ -66,7 +66,7 @@ Partial Public Class ZToolsTests
         End Try
     End Sub
 
-    ''' <summary>The map's hotspot layer: its photo folder scanned (a panorama renamed), a photo shown, the photos exported downsized.</summary>
+    ''' <summary>The map's hotspot layer: its photo folder scanned (a panorama renamed, a photo kept), a photo shown, the photos exported downsized.</summary>
     <Fact>
     Public Sub Map_HotspotLayerScansShowsAndExportsItsPhotos()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
@@ -74,6 +74,9 @@ Partial Public Class ZToolsTests
             Directory.CreateDirectory(photos)
             Using bmp As New Bitmap(200, 100)
                 bmp.Save(Path.Combine(photos, "Door.jpg"), Imaging.ImageFormat.Jpeg)
+            End Using
+            Using bmp As New Bitmap(100, 100)
+                bmp.Save(Path.Combine(photos, "Gate.jpg"), Imaging.ImageFormat.Jpeg)
             End Using
             Dim tool As Panel = HostTool(frm, "z-tools_map...")
             Dim map As GalbeVel.frmZMap = ToolForm(Of GalbeVel.frmZMap)(frm)
@@ -86,8 +89,8 @@ Partial Public Class ZToolsTests
             Raise(map, "cboHotSpot_DropDown")
             Find(Of ComboBox)(tool, "cboHotSpot").SelectedItem = "survey.hotspot.xml"
             Raise(map, "linkScanImageFolder_LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
-            ' Twice as wide as high: kept as a panorama under its .360 name.
-            Assert.Equal({"door.360.jpg"}, Directory.GetFiles(photos).Select(Function(f) Path.GetFileName(f)))
+            ' Twice as wide as high: kept as a panorama under its .360 name; the square photo stays as it is.
+            Assert.Equal({"Gate.jpg", "door.360.jpg"}, Directory.GetFiles(photos).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
             Find(Of TabControl)(tool, "TabControl2").SelectedIndex = 2
             Raise(map, "DataGridView1_SelectionChanged")
             Assert.Equal(200, Find(Of PictureBox)(tool, "PictureBox1").Image.Width)

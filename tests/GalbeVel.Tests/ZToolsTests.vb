@@ -219,7 +219,7 @@ Partial Public Class ZToolsTests
     Public Sub Publisher_ImportsSavesAndPublishesAPointCloud()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
             PlacePotreeTools()
-            Dim las As String = WriteLas(Path.Combine(m_Root, "survey", "site.las"), 20)
+            Dim las As String = WriteLas(Path.Combine(m_Root, "survey", "SiteNorth.las"), 20)
             LoadToolTree(frm)
             frm.TreeView1.SelectedNode = frm.TreeView1.Nodes("standard_publisher...")
             Dim pub As GalbeVel.frmPublisher = ToolForm(Of GalbeVel.frmPublisher)(frm)
@@ -227,15 +227,15 @@ Partial Public Class ZToolsTests
             ' Import: the LAS file dropped on the import panel, then Create (settings file and a copy in 3dviewer).
             Dim drop As New DataObject(DataFormats.FileDrop, New String() {las})
             GetType(GalbeVel.frmPublisher).GetMethod("Label3_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pub, New Object() {pub.Label3, New DragEventArgs(drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
-            Assert.Equal("site_las", pub.txtBoxName.Text)
+            Assert.Equal("SiteNorth_las", pub.txtBoxName.Text)
             Raise(pub, "butImportCreate_Click")
             Dim xml As String = Path.GetFileName(Directory.GetFiles(viewer, "*.publish.xml").Single)
             Dim cloud As String = xml.Replace(".publish.xml", "")
-            Assert.True(File.Exists(Path.Combine(viewer, cloud, "site.las")))
+            Assert.True(File.Exists(Path.Combine(viewer, cloud, "SiteNorth.las")))
             ' Opening the list fills it from the 3dviewer folder; choosing the file loads its settings.
             Raise(pub, "cboInFile_DropDown")
             pub.cboInFile.SelectedItem = xml
-            Assert.Equal("site_las", pub.txtDocDesc.Text)
+            Assert.Equal("SiteNorth_las", pub.txtDocDesc.Text)
             pub.NumericUpDown1.Value = 55
             pub.butSave.PerformClick()
             Dim ds As New DataSet

@@ -2,15 +2,14 @@ Imports System.IO
 
 ''' <summary>
 ''' Started by InstallerTests.InstallsFromThePackagesFolder as a copy beside its packages folder, since the
-''' installer takes the packages from the folder of the program that runs. It opens Form1, sets the data
-''' folder (args(0)), presses Install and answers the installer's message with OK, writing its text out.
+''' installer takes the packages from the folder of the program that runs. It opens Form1 (its data folder
+''' choice left as it starts), presses Install and answers the installer's message with OK, writing its text out.
 ''' </summary>
 Module InstallDriver
 
     Sub Main(ByVal args() As String)
         Dim f As New Form1
         f.Show()
-        f.txtProjectfolder.Text = args(0)
 
         Dim answer As New Timer With {.Interval = 200}
         AddHandler answer.Tick,

@@ -32,12 +32,16 @@ Public Class InstallerTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Installs with the default data folder choice "C Drive", started in the working folder m_Root: c:\gsgo3d is
+    ''' m_Root/c:\gsgo3d here, whose "\" Mono maps alike for every call, so 011 finds the data where localfolder.txt says.
+    ''' </summary>
     <Fact>
     Public Sub InstallsFromThePackagesFolder()
         Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
         Dim inst As String = Path.Combine(m_Root, "inst")
         Dim pkg As String = Path.Combine(inst, "packages")
-        Dim data As String = Path.Combine(m_Root, "gsgo3d")
+        Dim data As String = m_Root & "/c:\gsgo3d"
         Directory.CreateDirectory(pkg)
         Directory.CreateDirectory(Path.Combine(m_Root, "home"))
         File.Copy(Path.Combine(bin, "GsGOAM64Installer.Tests.exe"), Path.Combine(inst, "GsGOAM64Installer.Tests.exe"))
@@ -53,7 +57,8 @@ Public Class InstallerTests
         File.WriteAllText(Path.Combine(pkg, "exporttogsgo.esriaddin"), "add-in")
         If File.Exists(ProductFolder & "/norvotor.exe.ran") Then File.Delete(ProductFolder & "/norvotor.exe.ran")
 
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(inst, "GsGOAM64Installer.Tests.exe") & """ """ & data & """")
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(inst, "GsGOAM64Installer.Tests.exe") & """")
+        psi.WorkingDirectory = m_Root
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
         psi.EnvironmentVariables("HOME") = Path.Combine(m_Root, "home")
