@@ -525,10 +525,10 @@ Public Class frmUSGSDEM
         Dim sDEMGeoTif As String = ""
 
         If argLAS.ToLower.EndsWith(".laz") Then
-            sDEMGeoTif = sLASPath & "\" & sFNameWithExt.ToLower.Replace(".laz", ".tif")
+            sDEMGeoTif = sLASPath & "\" & Replace(sFNameWithExt, ".laz", ".tif", Compare:=CompareMethod.Text)
 
         ElseIf argLAS.ToLower.EndsWith(".las") Then
-            sDEMGeoTif = sLASPath & "\" & sFNameWithExt.ToLower.Replace(".las", ".tif")
+            sDEMGeoTif = sLASPath & "\" & Replace(sFNameWithExt, ".las", ".tif", Compare:=CompareMethod.Text)
         End If
         DeleteFile2(sLASPath & "\pipeline.json")
         DeleteFile2(sDEMGeoTif)

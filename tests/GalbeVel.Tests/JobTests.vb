@@ -670,6 +670,11 @@ Partial Public Class ZToolsTests
                 Assert.Equal(900UI, BitConverter.ToUInt32(las, 107))
                 Assert.Equal(229.0, BitConverter.ToDouble(las, 211), 3)
                 Assert.Equal(900UI, BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(folder, "imglaz", "rgb", "Area_dem_elv_m_rgb.laz")), 107))
+                ' In feet: the feet cloud coloured, and its DEM (pdal, in imglaz\geotif) copied up to the folder.
+                Find(Of CheckBox)(tool, "chkElevFeet").Checked = True
+                Click(tool, "butGetFeatures")
+                Assert.Equal(900UI, BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(folder, "imglaz", "rgb", "Area_dem_elv_ft_rgb.laz")), 107))
+                Assert.StartsWith("ncols", File.ReadAllText(Path.Combine(folder, "Area_dem_elv_ft.tif")))
             End Using
         Finally
             GalbeVel.My.Settings.USGSElevationRoot = keep(0)
