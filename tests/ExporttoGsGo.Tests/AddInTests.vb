@@ -1098,4 +1098,40 @@ Public Class AddInTests
         Assert.Equal("SMITH", layer.Rows(0)("Owner_Name"))
         Assert.False(layer.Columns.Contains("NOTE"))
     End Sub
+    <Fact>
+    Public Sub ExportThenGeoSearchBuilderInOneSessionWritesTheLayersOwnCoordinates()
+        ' the export takes each feature's point into degrees; the builder after it in the same session gets the layer's
+        Dim outDir = Path.Combine(m_Dir, "stops")
+        Directory.CreateDirectory(outDir)
+        Dim stops = NewLayer("stops", {"NAME", "FULLADD", "MUID_G"}, {At(600250, 4200030), "DEPOT", "250 Main St", "stop-1"})
+        Dim gse = NewGeoSearchDB("stops.gse")
+        m_App.MxDocument.FocusMap.AddLayer(stops)
+        Try
+            Using frm As New ExporttoGsGo.frmExport
+                frm.Show()
+                frm.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "stops<ShapeFile>").Checked = True
+                frm.txtFolder.Text = outDir
+                frm.butExport2.PerformClick()
+            End Using
+            Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+            builder.OnCreate(m_App)
+            Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+                Sub(frm)
+                    frm.txtDB.Text = gse
+                    frm.cboLayers.SelectedIndex = frm.cboLayers.FindStringExact("stops")
+                    Raise(frm.cboLayers, "OnSelectionChangeCommitted")
+                    frm.cmdMatchAll.PerformClick()
+                    frm.cmdWrite.PerformClick()
+                End Sub)
+        Finally
+            m_App.MxDocument.FocusMap.DeleteLayer(stops)
+        End Try
+        Dim ds As New DataSet
+        ds.ReadXml(Path.Combine(outDir, "stops.shp.gse.xml"), XmlReadMode.ReadSchema)
+        Assert.InRange(CDbl(ds.Tables("GsLayer").Rows(0)("x1")), -85.9, -85.8)
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(gse))
+        Assert.Equal({"STOPS|600250|4200030"}, Rows(cn, "SELECT LayerName, X1, Y1 FROM qryaddsessions"))
+        cn.CloseConnection()
+    End Sub
 End Class

@@ -85,6 +85,14 @@ Namespace Geodatabase
             Owner.StoreFeature(Me)
         End Sub
 
+        ''' <summary>A fetch of the feature: its own values and its own copy of the shape, as each fetch is in ArcMap.</summary>
+        Friend Function Copy() As Feature
+            Dim c = DirectCast(MemberwiseClone(), Feature)
+            c.Values = DirectCast(Values.Clone(), Object())
+            If m_Shape IsNot Nothing Then c.m_Shape = DirectCast(DirectCast(m_Shape, IClone).Clone(), IGeometry)
+            Return c
+        End Function
+
     End Class
 
     Public Class FeatureCursor
@@ -99,7 +107,7 @@ Namespace Geodatabase
         Public Function NextFeature() As IFeature Implements IFeatureCursor.NextFeature
             If m_Pos >= m_Items.Count Then Return Nothing
             m_Pos += 1
-            Return m_Items(m_Pos - 1)
+            Return m_Items(m_Pos - 1).Copy()
         End Function
 
         Public Function NextRow() As IRow Implements ICursor.NextRow
@@ -279,7 +287,8 @@ Namespace Geodatabase
         End Sub
 
         Friend Sub StoreFeature(ByVal feat As Feature)
-            If Not Features.Contains(feat) Then Features.Add(feat)
+            Dim i = Features.FindIndex(Function(f) f.OID = feat.OID)
+            If i < 0 Then Features.Add(feat) Else Features(i) = feat
             Dirty = True
             If Not Owner.Editing Then Save()
         End Sub
