@@ -201,7 +201,7 @@ Error_in_ExtractMDBResource:
             .CreatePrompt = False
 
             CreateGeoSearchFolders()
-            .InitialDirectory = "c:\_xgpersonallayers\geosearchbuilder"
+            .InitialDirectory = IO.Path.GetFullPath("c:\_xgpersonallayers\geosearchbuilder")
             .Filter = "GeoSearch  (*.gse;*.sqlite)|*.gse;*.sqlite"
             .Title = "Select GeoCode Database"
             ' The overwrite prompt is off because picking an existing file reuses that database

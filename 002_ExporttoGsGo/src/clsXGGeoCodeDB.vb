@@ -189,7 +189,7 @@ Partial Friend Class clsXGGeoCodeDB
                 mvarcmdDelete = mvarForm.cmdDelete
                 mvartxtBoxTemplate = mvarForm.txtBoxTemplate
                 mvarButtonSave = mvarForm.Button2
-                mvartxtBoxTemplate.Text = "c:\_xgpersonallayers\common\settings"
+                mvartxtBoxTemplate.Text = IO.Path.GetFullPath("c:\_xgpersonallayers\common\settings")
 
                 Dim pMap As IMap = mvarHook.FocusMap
 
@@ -271,18 +271,18 @@ Partial Friend Class clsXGGeoCodeDB
         Try
 
             ' An existing folder returns early, so nothing is created twice.
-            If Directory.Exists("c:\_xgpersonallayers\geosearchbuilder") = True Then
+            If Directory.Exists(IO.Path.GetFullPath("c:\_xgpersonallayers\geosearchbuilder")) = True Then
                 Return True
             End If
 
             ' The parent folder is made first, so the builder folder below it can be created.
-            If Not System.IO.Directory.Exists("c:\_xgpersonallayers") Then
-                System.IO.Directory.CreateDirectory("c:\_xgpersonallayers")
+            If Not System.IO.Directory.Exists(IO.Path.GetFullPath("c:\_xgpersonallayers")) Then
+                System.IO.Directory.CreateDirectory(IO.Path.GetFullPath("c:\_xgpersonallayers"))
             End If
 
-            System.IO.Directory.CreateDirectory("c:\_xgpersonallayers\geosearchbuilder")
+            System.IO.Directory.CreateDirectory(IO.Path.GetFullPath("c:\_xgpersonallayers\geosearchbuilder"))
 
-            Return Directory.Exists("c:\_xgpersonallayers\geosearchbuilder")
+            Return Directory.Exists(IO.Path.GetFullPath("c:\_xgpersonallayers\geosearchbuilder"))
         Catch ex As Exception
             Return False
 

@@ -50,18 +50,18 @@ Public Class frmGDBTools
         Try
             ' The gps2gis folder is created only when its parent folder already exists. Any
             ' failure is ignored, and the text box then falls back to "c:\".
-            If System.IO.Directory.Exists("c:\_xgpersonallayers") Then
-                If System.IO.Directory.Exists("c:\_xgpersonallayers\gps2gis") = False Then
-                    System.IO.Directory.CreateDirectory("c:\_xgpersonallayers\gps2gis")
+            If System.IO.Directory.Exists(IO.Path.GetFullPath("c:\_xgpersonallayers")) Then
+                If System.IO.Directory.Exists(IO.Path.GetFullPath("c:\_xgpersonallayers\gps2gis")) = False Then
+                    System.IO.Directory.CreateDirectory(IO.Path.GetFullPath("c:\_xgpersonallayers\gps2gis"))
                 End If
             End If
         Catch ex As Exception
         End Try
         ' This replaces the folder text set in the designer.
-        If System.IO.Directory.Exists("c:\_xgpersonallayers\gps2gis") Then
-            txtFolder.Text = "c:\_xgpersonallayers\gps2gis"
+        If System.IO.Directory.Exists(IO.Path.GetFullPath("c:\_xgpersonallayers\gps2gis")) Then
+            txtFolder.Text = IO.Path.GetFullPath("c:\_xgpersonallayers\gps2gis")
         Else
-            txtFolder.Text = "c:\"
+            txtFolder.Text = IO.Path.GetFullPath("c:\")
         End If
     End Sub
 

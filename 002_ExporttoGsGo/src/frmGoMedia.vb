@@ -132,7 +132,7 @@ Public Class frmGoMedia
             Catch oErr As Exception
             End Try
             Try
-                IO.Directory.CreateDirectory("c:\_xgpersonallayers\xglayer\gsgo\pending")    ' make sure code common place for live editing
+                IO.Directory.CreateDirectory(IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo\Pending"))    ' make sure code common place for live editing
             Catch oErr As Exception
             End Try
 

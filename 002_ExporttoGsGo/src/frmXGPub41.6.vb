@@ -412,16 +412,16 @@ Partial Friend Class frmXGPub41
 
         Try
 
-            If System.IO.Directory.Exists("c:\_xgpersonallayers\geosearchbuilder") Then
+            If System.IO.Directory.Exists(IO.Path.GetFullPath("c:\_xgpersonallayers\geosearchbuilder")) Then
                 Return True
             End If
 
-            If Not System.IO.Directory.Exists("c:\_xgpersonallayers") Then
-                System.IO.Directory.CreateDirectory("c:\_xgpersonallayers")
+            If Not System.IO.Directory.Exists(IO.Path.GetFullPath("c:\_xgpersonallayers")) Then
+                System.IO.Directory.CreateDirectory(IO.Path.GetFullPath("c:\_xgpersonallayers"))
             End If
 
-            System.IO.Directory.CreateDirectory("c:\_xgpersonallayers\geosearchbuilder")
-            Return System.IO.Directory.Exists("c:\_xgpersonallayers\geosearchbuilder")
+            System.IO.Directory.CreateDirectory(IO.Path.GetFullPath("c:\_xgpersonallayers\geosearchbuilder"))
+            Return System.IO.Directory.Exists(IO.Path.GetFullPath("c:\_xgpersonallayers\geosearchbuilder"))
 
         Catch ex As Exception
             Return False

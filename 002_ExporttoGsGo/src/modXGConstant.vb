@@ -327,7 +327,7 @@ Module modXGConstant
     ''' </summary>
     Friend Function GetMediaSourceDB() As String
         'look in registry
-        Dim str As String = GetSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath", "C:\_xgpersonallayers\XGMediaSources")
+        Dim str As String = GetSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath", IO.Path.GetFullPath("C:\_xgpersonallayers\XGMediaSources"))
         str = CheckforSlash(str) & "XGMediaSources.mdb"
         If System.IO.File.Exists(str) Then
             Return str
@@ -341,7 +341,7 @@ Module modXGConstant
     ''' Folder only: no file name and no existence check.
     ''' </summary>
     Friend Function GetMediaSourcePath2() As String
-        Return GetSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath", "C:\_xgpersonallayers\XGMediaSources")
+        Return GetSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath", IO.Path.GetFullPath("C:\_xgpersonallayers\XGMediaSources"))
     End Function
 
     ''' <summary>
@@ -499,7 +499,7 @@ Module modXGConstant
             Return "<PMFPATH>\XGMediaSources"
 
         End If
-        Return GetSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath", "C:\_xgpersonallayers\XGMediaSources")
+        Return GetSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath", IO.Path.GetFullPath("C:\_xgpersonallayers\XGMediaSources"))
 
     End Function
 

@@ -1134,4 +1134,110 @@ Public Class AddInTests
         Assert.Equal({"STOPS|600250|4200030"}, Rows(cn, "SELECT LayerName, X1, Y1 FROM qryaddsessions"))
         cn.CloseConnection()
     End Sub
+    ''' <summary>Runs the job in a new working folder (where this machine keeps the code's c:\ folders); gives the folder.</summary>
+    Private Function InWorkingFolder(ByVal run As Action) As String
+        Dim work = Path.Combine(m_Dir, "work" & Guid.NewGuid().ToString("N")), old = Environment.CurrentDirectory
+        Directory.CreateDirectory(work)
+        Environment.CurrentDirectory = work
+        Try
+            run()
+        Finally
+            Environment.CurrentDirectory = old
+        End Try
+        Return work
+    End Function
+
+    <Fact>
+    Public Sub GeoSearchBuilderMakesItsDatabaseAndSavesItsTemplateInItsDefaultFolders()
+        Dim work = InWorkingFolder(Sub()
+                                       ' the template folder the user keeps; the builder makes its own
+                                       Directory.CreateDirectory(Path.Combine("c:", "_xgpersonallayers", "common", "settings"))
+                                       Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+                                       builder.OnCreate(m_App)
+                                       Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+                                           Sub(frm)
+                                               frm.cmdBrowse.PerformClick()
+                                               frm.cboLayers.SelectedIndex = frm.cboLayers.FindStringExact("sites")
+                                               Raise(frm.cboLayers, "OnSelectionChangeCommitted")
+                                               frm.cmdMatchAll.PerformClick()
+                                               frm.Button2.PerformClick()
+                                           End Sub,
+                                           Function(dlg) AnswerFile(dlg, "city.gse"))
+                                   End Sub)
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(Path.Combine(work, "c:", "_xgpersonallayers", "geosearchbuilder", "city.gse")))
+        Assert.Equal({"NAD_1983_UTM_Zone_16N"}, Rows(cn, "SELECT value FROM settings WHERE option = 'PROJECTION'"))
+        cn.CloseConnection()
+        Assert.StartsWith("[LOCATIONS_SITES]", File.ReadAllText(Path.Combine(work, "c:", "_xgpersonallayers", "common", "settings", "gstemplate.gst")))
+    End Sub
+
+    <Fact>
+    Public Sub GeodatabaseToolsCopyIntoTheirDefaultFolder()
+        Dim work = InWorkingFolder(Sub()
+                                       Directory.CreateDirectory(Path.Combine("c:", "_xgpersonallayers"))
+                                       Using frm As New ExporttoGsGo.frmGDBTools
+                                           frm.Show()
+                                           frm.lsvLayers.Items.Cast(Of ListViewItem)().First(Function(i) i.Text.StartsWith("roads")).Checked = True
+                                           frm.cboName.Text = "copy"
+                                           DialogsOf(Sub() frm.butRunTool.PerformClick())
+                                       End Using
+                                   End Sub)
+        Dim gdb = New ESRI.ArcGIS.DataSourcesGDB.FileGDBWorkspaceFactory().OpenFromFile(Path.Combine(work, "c:", "_xgpersonallayers", "gps2gis", "copy.gdb"), 0)
+        Assert.Equal(2, CType(gdb, ESRI.ArcGIS.Geodatabase.IFeatureWorkspace).OpenFeatureClass("roads").FeatureCount(Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub GetMediaMakesThePendingFolderWhereTheXGSyncReadsIt()
+        Dim media = Path.Combine(m_Dir, "media3")
+        Directory.CreateDirectory(media)
+        Dim work = InWorkingFolder(Sub()
+                                       Using frm As New ExporttoGsGo.frmGoMedia
+                                           frm.Show()
+                                           frm.TextBox1.Text = media
+                                           frm.GetMediaFiles("site-1", "SCHOOL")
+                                       End Using
+                                   End Sub)
+        ' (part 010's XG sync: c:\_XGPersonalLayers\XGLayer\GsGo\Pending)
+        Assert.True(Directory.Exists(Path.Combine(work, "c:", "_XGPersonalLayers", "XGLayer", "GsGo", "Pending")))
+    End Sub
+
+    <Fact>
+    Public Sub MediaSetupWorksInTheDefaultMediaSourceFolder()
+        Try
+            DeleteSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath")
+        Catch ex As ArgumentException
+        End Try
+        Dim sources = "", folders As String() = Nothing
+        Dim work = InWorkingFolder(Sub()
+                                       sources = Path.GetFullPath(Path.Combine("C:", "_xgpersonallayers", "XGMediaSources"))
+                                       Directory.CreateDirectory(Path.Combine(sources, "_MediaTemplate"))
+                                       File.WriteAllText(Path.Combine(sources, "_MediaTemplate", "media.txt"), "")
+                                       File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates", "XGMediaSources.mdb"), Path.Combine(sources, "XGMediaSources.mdb"))
+                                       Using frm As New ExporttoGsGo.frmXGPub41
+                                           frm.SetApplication(m_App)
+                                           frm.Show()
+                                           Drive(Of ExporttoGsGo.frmMediaSetup)(Sub() frm.butMediaSetup.PerformClick(),
+                                               Sub(setup)
+                                                   setup.ToolStripButtonAdd.PerformClick()
+                                                   ' the dataset's media tab: the source folder's folders offered as media folders
+                                                   Dim dataset = setup.TreeView1.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = m_Dir).Nodes(0)
+                                                   Raise(setup.TreeView1, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(dataset, MouseButtons.Left, 1, 0, 0))
+                                                   folders = setup.cboMediaFolder.Items.Cast(Of String)().ToArray()
+                                               End Sub,
+                                               Function(dlg)
+                                                   Dim list = TryCast(dlg, ExporttoGsGo.frmList)
+                                                   If list Is Nothing Then Return False
+                                                   list.ListBox1.SelectedItem = "sites"
+                                                   list.Button2.PerformClick()
+                                                   Return True
+                                               End Function)
+                                       End Using
+                                   End Sub)
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(Path.Combine(sources, "XGMediaSources.mdb")))
+        Dim guid = Rows(cn, "SELECT datasourcepath, featureclass, sourceguid FROM qryMediaSources").Single(Function(r) r.StartsWith(m_Dir & "|sites|")).Split("|"c).Last()
+        cn.CloseConnection()
+        Assert.True(File.Exists(Path.Combine(sources, "sites(" & guid & ")", "media.txt")))
+        Assert.Equal({"sites(" & guid & ")\xgArcMediaLib\"}, folders.Where(Function(f) Not f.Contains("_MediaTemplate")).Select(Function(f) f.Substring(f.LastIndexOf("/") + 1)).ToArray())
+    End Sub
 End Class
