@@ -441,7 +441,7 @@ L0:
         m_application = My.ArcMap.Application
         FillLSVWithLayers(Me.ListView1, True, False)
         Dim s As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
-        s += "\GeoSync Go"
+        s += "\GeoSync GO"
         CreateFolder(s)
         s += "\Export"
         CreateFolder(s)
@@ -1846,7 +1846,7 @@ L0:
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         Dim s As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
-        s += "\GeoSync Go\Export\GeoSearchLayer\FromArcMap"
+        s += "\GeoSync GO\Export\GeoSearchLayer\FromArcMap"
         If System.IO.Directory.Exists(s) = True Then
             txtFolder.Text = s
         End If

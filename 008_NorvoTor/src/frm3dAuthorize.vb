@@ -58,7 +58,7 @@ Public Class frm3dAuthorize
                 End Try
 
                 File.WriteAllText(sCfg & "\GoTools.cfg", Encrypt(sCreds, "ENCRYPTION_KEY_PLACEHOLDER"))
-                s &= "\GsGo"
+                s = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync Go\Manager\GsGo"
                 CreateFolder(s)
                 s &= "\" & g_Blob.GoUser.GoUID
                 CreateFolder(s)
@@ -126,7 +126,7 @@ Public Class frm3dAuthorize
                 CreateFolder(s & "\_GoTools")
                 Dim sCfg As String = s & "\_GoTools"
                 File.WriteAllText(sCfg & "\GoTools.cfg", Encrypt(sCreds, "ENCRYPTION_KEY_PLACEHOLDER"))
-                s &= "\GsGo"
+                s = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync Go\Manager\GsGo"
                 CreateFolder(s)
                 s &= "\" & g_Blob.GoUser.GoUID
                 CreateFolder(s)

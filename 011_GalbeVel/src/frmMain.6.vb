@@ -15,7 +15,7 @@ Partial Public Class frmMain
         Dim m_Status As String
 
         Try
-            Dim tmpFolder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & "\GeoSync Go\Manager\_gotools"
+            Dim tmpFolder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & "\GeoSync GO\Manager\_GoTools"
             tmpFolder = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\IxtaVik"
 
             CreateFolder(tmpFolder)

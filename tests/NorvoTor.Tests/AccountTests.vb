@@ -62,7 +62,7 @@ Public Class AccountTests
         Dim ctx = svc.cloudaccount.CreateCloudTableClient.GetDataServiceContext
         ctx.AddObject("goprojects", New GoProjectEntity(user.RowKey, "p1") With {.GoProjectID = "p1", .Description = "Campus"})
         ctx.SaveChangesWithRetries()
-        Dim root As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync GO", "Manager")
+        Dim root As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync Go", "Manager")
         ' the publisher, started first, makes its Documents folders
         Dim frm As New frm3dTools
         g_Blob = New GsGoBlobService
