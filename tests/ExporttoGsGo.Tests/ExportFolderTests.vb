@@ -7,6 +7,8 @@ Partial Public Class AddInTests
     ''' (Documents\GeoSync GO\Export\GeoSearchLayer, frmXML and the others).</summary>
     <Fact>
     Public Sub ExportFormsDefaultFolderIsWhereZToolsImportLooks()
+        ' no folder kept from an earlier export window (each one keeps its folder when it closes)
+        SaveSetting("GalveRio", "ArcExportTool", "DefaultFolder", "")
         Dim import = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync GO", "Export", "GeoSearchLayer")
         Using frm As New ExporttoGsGo.frmExport
             frm.Show()
