@@ -70,7 +70,7 @@ Public Class Form1
         ' For "xgf" the constructor has already started the report. The main window closes before
         ' any folders are made or templates listed.
         If Command().ToLower.StartsWith("xgf") Then
-            Me.Close()
+            BeginInvoke(New MethodInvoker(AddressOf Close))
             Exit Sub
         End If
 
@@ -491,7 +491,7 @@ Public Class Form1
         Try
 
             ' Update the list
-            m_PubBlob.UploadTo("templates", m_Root & "\" & ComboBox1.Text, "")
+            m_PubBlob.UploadTo("templates", m_Root & "\" & ComboBox1.Text, "", "", ComboBox1.Text.ToLower)
 
             ' The index covers every template in storage, not only this one. Only the last "/"
             ' segment of each blob name is kept. For example, blobs "a.deploy.xml" and
@@ -521,7 +521,7 @@ Public Class Form1
 
                         ' The first argument is the row's muid_g, so uploads are grouped by item
                         ' GUID, not by file name.
-                        m_PubBlob.UploadTo(lv.Name, lv.SubItems(4).Text, "")
+                        m_PubBlob.UploadTo(lv.Name, lv.SubItems(4).Text, "", "", lv.SubItems(1).Text.ToLower)
 
                     Case "folder"
                         ' Only the folder's top-level files are uploaded. Subfolders are not
@@ -537,7 +537,7 @@ Public Class Form1
                             Label6.Text = lv.SubItems(1).Text & "\" & sName.ToLower
                             Application.DoEvents()
 
-                            m_PubBlob.UploadTo(lv.Name, str, "")
+                            m_PubBlob.UploadTo(lv.Name, str, "", "", sName.ToLower)
 
                         Next
 

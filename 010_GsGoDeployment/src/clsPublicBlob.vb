@@ -68,6 +68,11 @@ Friend Class clsPublicBlob
         Return UploadTo(argPrefix, argFile, argDevice, "")
     End Function
 
+    ''' <summary>Uploads argFile (read in its own case) as argPrefix/argBlobName.</summary>
+    Friend Overloads Function UploadTo(ByVal argPrefix As String, ByVal argFile As String, ByVal argDevice As String, ByVal argContentType As String, ByVal argBlobName As String) As Boolean
+        Return UploadToContainer(cloudContainer, argPrefix, argFile, argContentType, argBlobName)
+    End Function
+
     ''' <summary>Downloads argPrefix/argBlobName into argFolder\argBlobName (an older file there is replaced).</summary>
     Friend Function DownloadTo(ByVal argPrefix As String, ByVal argBlobName As String, ByVal argFolder As String) As Boolean
         Try

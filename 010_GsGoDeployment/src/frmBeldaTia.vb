@@ -436,8 +436,8 @@ ExitTheTry:
                     m_pubblob.QueryGoUserbyWebID4(LastUser, LastPWD)
                     If Not m_pubblob.GoUser Is Nothing Then
                         ' The media root is chosen in this order. A RootMediaPathUser setting is
-                        ' used as is. Otherwise RootMediaPath gets "GeoSync Go\GsGo\<GoUID>\lm"
-                        ' added, and failing that the default root gets "\<GoUID>\lm". The same
+                        ' used as is. Otherwise RootMediaPath gets "GeoSync Go\GsGo\<GoUID>\LM"
+                        ' added, and failing that the default root gets "\<GoUID>\LM". The same
                         ' rule is repeated in the "medi2" branch and in butConnect_Click, so all
                         ' three copies must change together.
                         If GetSetting("GalveRio", "Preferences", "RootMediaPathUser", "").Trim = "" Then
@@ -445,9 +445,9 @@ ExitTheTry:
                                 Dim xRootMedia As String = GetSetting("GalveRio", "Preferences", "RootMediaPath", "")
                                 If Not xRootMedia.Trim = "" Then xRootMedia = m_pubblob.CheckforSlash(xRootMedia) & "GeoSync Go\GsGo"
                                 g_RootMediaMapFolder = xRootMedia
-                                g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\lm"
+                                g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\LM"
                             Else
-                                g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\lm"
+                                g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\LM"
                             End If
                         Else
                             Dim xRootMedia As String = GetSetting("GalveRio", "Preferences", "RootMediaPathUser", "")
@@ -507,9 +507,9 @@ ExitTheTry:
                                 Dim xRootMedia As String = GetSetting("GalveRio", "Preferences", "RootMediaPath", "")
                                 If Not xRootMedia.Trim = "" Then xRootMedia = m_pubblob.CheckforSlash(xRootMedia) & "GeoSync Go\GsGo"
                                 g_RootMediaMapFolder = xRootMedia
-                                g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\lm"
+                                g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\LM"
                             Else
-                                g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\lm"
+                                g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\LM"
                             End If
                         Else
                             Dim xRootMedia As String = GetSetting("GalveRio", "Preferences", "RootMediaPathUser", "")
@@ -614,9 +614,9 @@ ExitTheTry:
                         Dim xRootMedia As String = GetSetting("GalveRio", "Preferences", "RootMediaPath", "")
                         If Not xRootMedia.Trim = "" Then xRootMedia = m_pubblob.CheckforSlash(xRootMedia) & "GeoSync Go\GsGo"
                         g_RootMediaMapFolder = xRootMedia
-                        g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\lm"
+                        g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\LM"
                     Else
-                        g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\lm"
+                        g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\LM"
                     End If
                 Else
                     Dim xRootMedia As String = GetSetting("GalveRio", "Preferences", "RootMediaPathUser", "")

@@ -469,9 +469,9 @@ Public Class frmGeoSnap
                         End If
                         'ROOTMEDIACODE
                         g_RootMediaMapFolder = sRootMedia
-                        g_RootMediaMapFolder = g_RootMediaMapFolder & "\" & m_Pubblob.GoUID & "\lm"
+                        g_RootMediaMapFolder = g_RootMediaMapFolder & "\" & m_Pubblob.GoUID & "\LM"
                     Else
-                        g_RootMediaMapFolder = g_RootMediaMapFolder & "\" & m_Pubblob.GoUID & "\lm"
+                        g_RootMediaMapFolder = g_RootMediaMapFolder & "\" & m_Pubblob.GoUID & "\LM"
                     End If
                 Else
                     Dim sRootMedia As String = Microsoft.VisualBasic.GetSetting("GalveRio", "Preferences", "RootMediaPathUser", "")
@@ -755,8 +755,8 @@ Public Class frmGeoSnap
                 End With
                 PostMessage(g_post)
             End If
-            ' Set last: the list is sorted by date, so the row moves.
-            dr.Cells("snapdate").Value = snapdate
+            ' Reloaded from storage: rebound and sorted by date again, the edited snap first.
+            RefreshSnapList()
         End If
 
         frm.Dispose()

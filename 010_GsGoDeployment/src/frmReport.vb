@@ -17,7 +17,7 @@ Public Class frmReport
     Private m_IsPreview As Boolean = False
     Private m_ViewForm As Boolean = False
 
-    Private g_RootWebIDPath As String = "c:\_XGPersonalLayers\XGLayer\GsGo"
+    Private g_RootWebIDPath As String = IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo")
     Dim WithEvents m_Media As New frmBeldaTia
     Private g_RootData As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) + "\GeoSync Go\Manager"
     Private g_RootMediaMapFolder As String = ""
@@ -407,7 +407,7 @@ Public Class frmReport
         Try
             Dim c As New clsPublicBlob
             ComboBox1.DisplayMember = "FormName"
-            Dim forms = c.GetListofForms("c:\_xgpersonallayers\xglayer\gsgo\" + m_PubBlob.m_GoProjectID + "\forms")
+            Dim forms = c.GetListofForms(IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo\") + m_PubBlob.m_GoProjectID + "\Forms")
             Dim v As objForm
             For Each v In forms
                 ComboBox1.Items.Add(v.GoForm)
@@ -613,7 +613,7 @@ Public Class frmReport
 
             Dim l As Integer = Len(fName)
             For i = l To 1 Step -1
-                If Mid(fName, i, 1) = "\" Then
+                If Mid(fName, i, 1) = "\" OrElse Mid(fName, i, 1) = "/" Then
                     ReturnName = Mid(fName, i + 1)
                     ReturnPath = fName.Substring(0, i)
                     Exit Sub

@@ -26,7 +26,7 @@ Public Class frmXGGsGO
     ' SendUnsentReports writes as DeviceID.
     txtDeviceID.Text = "xg-" & My.Computer.Name.ToLower
     'get the last GOUID from the settings file
-    Dim l_ProjectPath As String = "c:\_XGPersonalLayers\XGLayer"
+    Dim l_ProjectPath As String = IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer")
     Try
       System.IO.Directory.CreateDirectory(l_ProjectPath)
     Catch ex As Exception
@@ -103,7 +103,7 @@ Public Class frmXGGsGO
   Private Sub DeployUserPnts()
 
     Try
-      Dim lPath As String = "c:\_XGPersonalLayers\XGLayer\GsGo"
+      Dim lPath As String = IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo")
       If System.IO.File.Exists(lPath & "\GoUserPoint.mdb") = False Then
         System.IO.File.Copy(lPath & "\BlankMDB\GoUserPoint.mdb", lPath & "\GoUserPoint.mdb", True)
       End If
@@ -119,7 +119,7 @@ Public Class frmXGGsGO
 
     'make sure getting the correct file
 
-    Dim l_ProjectPath As String = "c:\_XGPersonalLayers\XGLayer\GsGo\" & TextBox1.Text
+    Dim l_ProjectPath As String = IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo\") & TextBox1.Text
     Try
       System.IO.Directory.CreateDirectory(l_ProjectPath)
     Catch ex As Exception
@@ -195,7 +195,7 @@ Public Class frmXGGsGO
             ' Settings are saved only after the user and device are found. The format
             ' "UserID|GoUID|ProjectID" is what the constructor reads back.
             l_Str = String.Concat(txtWebID.Text, "|", txtGoUID.Text, "|", TextBox1.Text)
-            System.IO.File.WriteAllText("c:\_XGPersonalLayers\XGLayer\GsGo\gosettings.txt", l_Str)
+            System.IO.File.WriteAllText(IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo\gosettings.txt"), l_Str)
             AddMsg("Settings written - " & l_Str)
             ' This disables the form until m_PubWorker_RunWorkerCompleted re-enables it. That also
             ' keeps Button1 from starting the worker while it is busy.
@@ -260,7 +260,7 @@ Public Class frmXGGsGO
     ' dropped too.
     Me.ListView1.Tag = Nothing
     Me.m_UserItem = Nothing
-    Dim l_ProjectPath As String = "c:\_XGPersonalLayers\XGLayer\GsGo"
+    Dim l_ProjectPath As String = IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo")
     If System.IO.File.Exists(l_ProjectPath & "\GoUserPoint.mdb") = True Then
       Try
 
@@ -295,7 +295,7 @@ Public Class frmXGGsGO
 
   End Sub
   Friend Sub UpdateUserPntsSaved(ByVal argMUIDG As String)
-    Dim l_ProjectPath As String = "c:\_XGPersonalLayers\XGLayer\GsGo"
+    Dim l_ProjectPath As String = IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo")
     If System.IO.File.Exists(l_ProjectPath & "\GoUserPoint.mdb") = True Then
       Try
         Dim l_db As String = "DRIVER={Microsoft Access Driver (*.mdb)};DEFAULTDIR=" & l_ProjectPath & ";DBQ= gouserpoint.mdb;"
@@ -369,7 +369,7 @@ Public Class frmXGGsGO
     ''''  ground worker  '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
   Private Sub m_PubWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_PubWorker.DoWork
-    Dim l_ProjectPath As String = "c:\_XGPersonalLayers\XGLayer\GsGo\" & m_ProjectID & "\Layers"
+    Dim l_ProjectPath As String = IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo\") & m_ProjectID & "\Layers"
     'Download the local file or files
     Try
       Dim l_Blobs As List(Of clsPublicBlob.GoCloudBlob) = m_PubBlob.QueryBlobs(m_ProjectID)
@@ -406,7 +406,7 @@ Public Class frmXGGsGO
     End Try
     'copy the pending documents to the active documents
     Try
-      Dim l_PreDocsFolder As String = "c:\_XGPersonalLayers\XGLayer\GsGo\Pending"
+      Dim l_PreDocsFolder As String = IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo\Pending")
       AddMsg("Uploading linked documents...")
       'fix problem where the attached file is the wrong one
       'go through each file and if the name is wrong then rename
@@ -557,7 +557,7 @@ Public Class frmXGGsGO
     Try
       Dim l_ReadOnly As Boolean = False
 
-      Dim l_ProjectPath As String = "c:\_XGPersonalLayers\XGLayer\GsGo\" & TextBox1.Text & "\"
+      Dim l_ProjectPath As String = IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo\") & TextBox1.Text & "\"
       CreateFolder(l_ProjectPath & "insp_sent")
 
       Dim allFiles() As String = System.IO.Directory.GetFiles(l_ProjectPath & "insp", "*.snap.xml")
@@ -693,7 +693,7 @@ Public Class frmXGGsGO
 
       Dim l_ReadOnly As Boolean = False
 
-      Dim l_ProjectPath As String = "c:\_XGPersonalLayers\XGLayer\GsGo\" & argProjectID & "\"
+      Dim l_ProjectPath As String = IO.Path.GetFullPath("c:\_XGPersonalLayers\XGLayer\GsGo\") & argProjectID & "\"
       CreateFolder(l_ProjectPath & "insp_sent")
 
       Dim allFiles() As String = System.IO.Directory.GetFiles(l_ProjectPath & "insp", "*.goreport.xml")

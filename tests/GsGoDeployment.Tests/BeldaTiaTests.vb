@@ -87,7 +87,7 @@ Public Class BeldaTiaTests
     <Fact>
     Public Sub StartedWithMedi2_SignsInWithTheGivenAccount_AndOpensTheIdFolder()
         Dim usr() As String = Storage.AddUser("pw")
-        Dim sFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/GsGo/" & usr(1) & "/lm/snap7"
+        Dim sFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/GsGo/" & usr(1) & "/LM/snap7"
         Dim pi As New ProcessStartInfo("mono", """" & Path.GetDirectoryName(GetType(Storage).Assembly.Location) & "/GsGoDeployment.exe"" ""medi2|snap7|" & usr(0) & "|pw""")
         pi.UseShellExecute = False
         Using p As Process = Process.Start(pi)

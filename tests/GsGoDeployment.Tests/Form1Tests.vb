@@ -113,6 +113,38 @@ Public Class Form1Tests
         End Try
     End Sub
 
+    ''' <summary>Deploy reads each file in its own case and names its blob in lower case, as the template's name column; the template's blob too.</summary>
+    <Fact>
+    Public Sub Deploy_NamesItsBlobsInLowerCase()
+        Dim usr() As String = Storage.AddUser("pw")
+        Dim sData As String = "/tmp/GsGo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Directory.CreateDirectory(sData & "/folder1")
+        File.WriteAllText(sData & "/a.txt", "file row")
+        File.WriteAllText(sData & "/Photo1.JPG", "photo row")
+        File.WriteAllText(sData & "/folder1/Notes.TXT", "folder row")
+        Dim sName As String = "Site" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Directory.CreateDirectory(m_Root.Replace("\", "/") & "/Deployments")
+        Dim sTemplate As String = m_Root & "\Deployments\" & sName & ".deploy.xml"
+        WriteTemplate(sTemplate, sData)
+        Dim ds As New DataSet
+        ds.ReadXml(sTemplate, XmlReadMode.ReadSchema)
+        ds.Tables("deploy").Rows.Add("File", "photo1.jpg", Date.Now, 0, sData & "/Photo1.JPG", "muid-photo")
+        ds.WriteXml(sTemplate, XmlWriteMode.WriteSchema)
+        Try
+            Using f As New Form1
+                f.Show()
+                f.txtWebID.Text = usr(0)
+                f.txtPwd.Text = "pw"
+                f.butConnect.PerformClick()
+                f.ComboBox1.SelectedItem = sName & ".deploy.xml"
+                f.Button2.PerformClick()
+            End Using
+            Assert.Equal({"list/deploylist.txt", "muid-file/a.txt", "muid-folder/notes.txt", "muid-photo/photo1.jpg", "templates/" & sName.ToLower & ".deploy.xml"}, Storage.BlobNames(usr(1)).OrderBy(Function(x) x, StringComparer.Ordinal))
+        Finally
+            File.Delete(sTemplate)
+        End Try
+    End Sub
+
     Private Shared Sub ClickLink(ByVal argLink As LinkLabel)
         GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(argLink, {New LinkLabelLinkClickedEventArgs(argLink.Links(0))})
     End Sub

@@ -89,4 +89,44 @@ Public Class GeoSnapTests
         End Using
     End Sub
 
+    ''' <summary>Editing the oldest snap of the date-sorted list (twice) reloads the list newest first, the mark on the edited snap; another row can then be clicked.</summary>
+    <Fact>
+    Public Sub EditOldestTwice_ReloadsTheListNewestFirst_AnotherRowCanBeClicked()
+        Dim usr() As String = Storage.AddUser("pw")
+        Dim sPrj As String = "p" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Storage.AddProject(usr(1), sPrj, "Roads")
+        For i As Integer = 1 To 3
+            Storage.AddRow("goposts", New GoPostEntity(sPrj, "pt" & i) With {.Subject = "P" & i, .MessageDate = New Date(2024, 5, i)})
+        Next
+        For i As Integer = 1 To 2
+            Storage.AddRow("golines", New GoLineEntity(sPrj, "ln" & i) With {.Subject = "L" & i, .Geometry = "-84.5 38.5,-84.4 38.6", .MessageDate = New Date(2024, 4, i)})
+        Next
+        Using f As New frmGeoSnap
+            f.Show()
+            f.txtWebID.Text = usr(0)
+            f.txtPwd.Text = "pw"
+            f.butConnect.PerformClick()
+            Dim g As DataGridView = f.DataGridView2
+            For Each sEdit As String() In {({"ln1", "edit1"}), ({"ln2", "edit2"})}
+                ClickRow(g, 4)
+                Storage.WhenShown(Of frmSaveSnap)(Sub(d)
+                                                      d.TextBox8.Text = sEdit(1)
+                                                      d.Controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                                                  End Sub)
+                f.butEdit.PerformClick()
+                Assert.Equal({"0", sEdit(0)}, {g.CurrentRow.Index.ToString, g.CurrentRow.Cells("muid_g").Value.ToString})
+            Next
+            ClickRow(g, 2)
+            Assert.Equal({"edit2", "edit1", "P3", "P2", "P1"}, g.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("subject").Value.ToString))
+        End Using
+    End Sub
+
+    ''' <summary>A left click on the subject cell of row argRow, as the mouse gives it.</summary>
+    Private Shared Sub ClickRow(ByVal argGrid As DataGridView, ByVal argRow As Integer)
+        Dim rc As Rectangle = argGrid.GetCellDisplayRectangle(argGrid.Rows(argRow).Cells("subject").ColumnIndex, argRow, False)
+        For Each sName As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(DataGridView).GetMethod(sName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(argGrid, {New MouseEventArgs(MouseButtons.Left, 1, rc.X + 4, rc.Y + 4, 0)})
+        Next
+    End Sub
+
 End Class

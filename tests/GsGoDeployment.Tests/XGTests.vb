@@ -1,24 +1,17 @@
-Imports System.Runtime.InteropServices
 Imports Microsoft.WindowsAzure.StorageClient
 Imports Xunit
 
 ''' <summary>
 ''' Job 5: the XG sync window ("xg") and its report form. Both work under the fixed folder
-''' c:\_XGPersonalLayers\XGLayer\GsGo, which Mono resolves in the working folder two ways: a file it opens or copies
-''' as the nested folders c:/_XGPersonalLayers/XGLayer/GsGo/..., and a folder listing, existence check or delete as
-''' one entry named literally "c:\_XGPersonalLayers\XGLayer\GsGo\...". Each test works in a temp working folder
-''' where the literal names the windows use are links to the nested folders.
+''' c:\_XGPersonalLayers\XGLayer\GsGo, which is the nested folders c:/_XGPersonalLayers/XGLayer/GsGo of the working
+''' folder here. Each test works in a temp working folder where it leaves what the XG field program leaves there.
 ''' </summary>
 Public Class XGTests
     Implements IDisposable
 
-    Private Const Root As String = "c:\_XGPersonalLayers\XGLayer\GsGo"
+    Private Const Root As String = "c:/_XGPersonalLayers/XGLayer/GsGo"
     Private ReadOnly m_OldFolder As String = Environment.CurrentDirectory
     Private ReadOnly m_Prj As String = "p" & Guid.NewGuid.ToString("N").Substring(0, 8)
-
-    <DllImport("libc")>
-    Private Shared Function symlink(ByVal argTarget As String, ByVal argLink As String) As Integer
-    End Function
 
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
@@ -26,19 +19,8 @@ Public Class XGTests
         SaveSetting("GalveRio", "Preferences", "RootMediaPath", "")
         SaveSetting("GalveRio", "Preferences", "RootMediaPathUser", "")
         Environment.CurrentDirectory = Directory.CreateDirectory("/tmp/gsgo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)).FullName
-        For Each sFile As String In {Root & "\gosettings.txt", Root & "\GoUserPoint.mdb"}
-            WinPath(sFile, False)
-        Next
-        For Each sFolder As String In {"Pending", m_Prj & "\insp", m_Prj & "\insp_sent", m_Prj & "\Forms", m_Prj & "\Layers"}
-            WinPath(Root & "\" & sFolder, True)
-        Next
-        ' the report form names a listed report by the part of its path after the last backslash ("insp/<id>.goreport.xml"
-        ' here, as Mono lists a folder with "/") and opens it as ...\insp\insp/<id>.goreport.xml
-        symlink(".", Root.Replace("\", "/") & "/" & m_Prj & "/insp/insp")
-        ' the report form lists the forms under the lower-case name of the same folder (literal, and nested for the files)
-        symlink(Root.Replace("\", "/") & "/" & m_Prj & "/Forms", (Root & "\" & m_Prj & "\forms").ToLower)
-        For Each sPart As String() In {({"c:", "_XGPersonalLayers"}), ({"c:/_XGPersonalLayers", "XGLayer"}), ({"c:/_XGPersonalLayers/XGLayer", "GsGo"}), ({Root.Replace("\", "/") & "/" & m_Prj, "Forms"})}
-            symlink(sPart(1), sPart(0) & "/" & sPart(1).ToLower)
+        For Each sFolder As String In {"Pending", m_Prj & "/insp", m_Prj & "/Forms"}
+            Directory.CreateDirectory(Root & "/" & sFolder)
         Next
     End Sub
 
@@ -48,16 +30,9 @@ Public Class XGTests
         Process.Start("rm", "-rf """ & sFolder & """").WaitForExit()
     End Sub
 
-    ''' <summary>The nested folder of Windows path argWin, and its literal name linked to it.</summary>
-    Private Shared Sub WinPath(ByVal argWin As String, ByVal argFolder As Boolean)
-        Dim sNested As String = argWin.Replace("\", "/")
-        Directory.CreateDirectory(If(argFolder, sNested, Path.GetDirectoryName(sNested)))
-        symlink(sNested, argWin)
-    End Sub
-
     ''' <summary>The user points file of the XG product (its blank database) with one point.</summary>
     Private Shared Sub AddUserPoint(ByVal argMsg As String, ByVal argMUIDG As String)
-        File.Copy(Path.GetDirectoryName(GetType(Storage).Assembly.Location) & "/GeoSnap/geosnap.mdb.blank", Root.Replace("\", "/") & "/GoUserPoint.mdb")
+        File.Copy(Path.GetDirectoryName(GetType(Storage).Assembly.Location) & "/GeoSnap/geosnap.mdb.blank", Root & "/GoUserPoint.mdb")
         Using cn As New Odbc.OdbcConnection("DRIVER={Microsoft Access Driver (*.mdb)};DBQ=" & Root & "\GoUserPoint.mdb;")
             cn.Open()
             Dim cmd As New Odbc.OdbcCommand("insert into userpoint (usermsg, created, userflag, latitude, longitude, muid_g) values (?, ?, 'new', 38.5, -84.5, ?)", cn)
@@ -97,12 +72,12 @@ Public Class XGTests
     <Fact>
     Public Sub ReportOnUserPoint_SavesListsOpensReport_MarksPoint_ShowsFeatureMedia()
         Dim usr() As String = Storage.AddUser("pw")
-        File.WriteAllText(Root.Replace("\", "/") & "/gosettings.txt", usr(0) & "|" & usr(1) & "|" & m_Prj)
+        File.WriteAllText(Root & "/gosettings.txt", usr(0) & "|" & usr(1) & "|" & m_Prj)
         AddUserPoint("Broken sign", "pt1")
         Dim ds As New DataSet("goform")
         ds.Tables.Add("form").Columns.AddRange({New DataColumn("FormID"), New DataColumn("FormName"), New DataColumn("FormDefinition")})
         ds.Tables(0).Rows.Add("f1", "Sign inspection", FormDefinition())
-        ds.WriteXml(Root.Replace("\", "/") & "/" & m_Prj & "/Forms/f1.goform.xml", XmlWriteMode.WriteSchema)
+        ds.WriteXml(Root & "/" & m_Prj & "/Forms/f1.goform.xml", XmlWriteMode.WriteSchema)
         Dim sMedia As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/GsGo/" & usr(1) & "/LM/pt1"
         Directory.CreateDirectory(sMedia)
         File.WriteAllBytes(sMedia & "/sign.jpg", New Byte() {1})
@@ -144,7 +119,7 @@ Public Class XGTests
         Assert.Equal("sign.jpg", sMediaListed)
         Assert.Equal("ReportSaved", UserFlag("pt1"))
         Dim report As New DataSet
-        report.ReadXml(Directory.GetFiles(Root.Replace("\", "/") & "/" & m_Prj & "/insp", "*.goreport.xml").Single, XmlReadMode.ReadSchema)
+        report.ReadXml(Directory.GetFiles(Root & "/" & m_Prj & "/insp", "*.goreport.xml").Single, XmlReadMode.ReadSchema)
         Dim value As Func(Of String, String) = Function(k) report.Tables(0).Select("key='" & k & "'")(0)("value").ToString
         Assert.Equal({"pt1", "f1", "source=XG", "38.5"}, {value("linkid"), value("formid"), value("linkinfo"), value("latitude")})
     End Sub
@@ -160,7 +135,7 @@ Public Class XGTests
         dt.Columns.Add("xlong", GetType(Double))
         dt.Columns.Add("messagedate", GetType(Date))
         dt.Rows.Add(argType, argMUIDG, m_Prj, argSubject, "", "Ann", "xg-pc", "", "", "", "", "", "-84.5 38.5,-84.4 38.6", 38.5, -84.5, New Date(2024, 5, 1))
-        ds.WriteXml(Root.Replace("\", "/") & "/" & m_Prj & "/insp/" & argMUIDG & ".snap.xml", XmlWriteMode.WriteSchema)
+        ds.WriteXml(Root & "/" & m_Prj & "/insp/" & argMUIDG & ".snap.xml", XmlWriteMode.WriteSchema)
     End Sub
 
     <Fact>
@@ -174,17 +149,17 @@ Public Class XGTests
         container.CreateIfNotExist()
         container.GetBlobReference(m_Prj & "/roads.shp.gse.xml").UploadText("<layer/>")
         container.GetBlobReference("lm/pt8/cloud.jpg").UploadText("cloud media")
-        File.WriteAllText(Root.Replace("\", "/") & "/gosettings.txt", "old|old|" & m_Prj)
+        File.WriteAllText(Root & "/gosettings.txt", "old|old|" & m_Prj)
         ' what the XG product and the report form left to send: a report, a point and a line snap, a photo of pt9
         Dim report As New DataSet("report")
         report.Tables.Add("field").Columns.AddRange({New DataColumn("key"), New DataColumn("label"), New DataColumn("type"), New DataColumn("options"), New DataColumn("value")})
         For Each kv As String() In {({"reportid", "r1"}), ({"linkid", "pt1"}), ({"formid", "f1"}), ({"condition", "bad"})}
             report.Tables(0).Rows.Add(kv(0), kv(0), "text", "", kv(1))
         Next
-        report.WriteXml(Root.Replace("\", "/") & "/" & m_Prj & "/insp/r1.goreport.xml", XmlWriteMode.WriteSchema)
+        report.WriteXml(Root & "/" & m_Prj & "/insp/r1.goreport.xml", XmlWriteMode.WriteSchema)
         WriteSnap("point", "snap-pt", "Sign down")
         WriteSnap("line", "snap-ln", "Crack")
-        File.WriteAllBytes(Root.Replace("\", "/") & "/Pending/(pt9)photo.jpg", New Byte() {7})
+        File.WriteAllBytes(Root & "/Pending/(pt9)photo.jpg", New Byte() {7})
 
         Using f As New frmXGGsGO
             f.Show()
@@ -207,8 +182,8 @@ Public Class XGTests
             Assert.Contains("Sync Complete", f.TextBox2.Text)
         End Using
 
-        Dim sPrj As String = Root.Replace("\", "/") & "/" & m_Prj
-        Assert.Equal(usr(0) & "|" & usr(1) & "|" & m_Prj, File.ReadAllText(Root.Replace("\", "/") & "/gosettings.txt"))
+        Dim sPrj As String = Root & "/" & m_Prj
+        Assert.Equal(usr(0) & "|" & usr(1) & "|" & m_Prj, File.ReadAllText(Root & "/gosettings.txt"))
         Assert.True(File.Exists(sPrj & "/Forms/f1.goform.xml"))
         Assert.Equal("<layer/>", File.ReadAllText(sPrj & "/Layers/roads.shp.gse.xml"))
         Dim points As New DataSet
@@ -226,8 +201,52 @@ Public Class XGTests
         Assert.Equal("Sign down", (From p In ctx.CreateQuery(Of GoPostEntity)("goposts") Where p.PartitionKey = m_Prj AndAlso p.RowKey = "snap-pt" Select p).Single.Subject)
         Assert.Equal("Crack", (From l In ctx.CreateQuery(Of GoLineEntity)("golines") Where l.PartitionKey = m_Prj Select l).Single.Subject)
         Assert.Contains("lm/pt9/photo.jpg", Storage.BlobNames(usr(1)))
-        Assert.Empty(Directory.GetFiles(Root.Replace("\", "/") & "/Pending"))
+        Assert.Empty(Directory.GetFiles(Root & "/Pending"))
         Assert.Equal("cloud media", File.ReadAllText(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/GsGo/" & usr(1) & "/LM/pt8/cloud.jpg"))
+    End Sub
+
+    ''' <summary>Media added to a feature in the linked media window are listed by the report form's Feature Media.</summary>
+    <Fact>
+    Public Sub MediaAddedInTheMediaWindow_AreListedByTheReportFormsFeatureMedia()
+        Dim usr() As String = Storage.AddUser("pw")
+        File.WriteAllBytes("sign.jpg", New Byte() {1})
+        Using f As New frmBeldaTia
+            f.Show()
+            f.txtWebID.Text = usr(0)
+            f.txtPwd.Text = "pw"
+            f.butConnect.PerformClick()
+            f.GetMediaFiles("pt5")
+            f.cboOption.SelectedIndex = 0
+            Storage.WhenFileDialogShown(Path.GetFullPath("sign.jpg"))
+            f.butAddFiles.PerformClick()
+        End Using
+        Dim blob As New clsPublicBlob
+        blob.SetGoUID(usr(1))
+        blob.SetProjectID(m_Prj)
+        Dim sListed As String = ""
+        Using r As New frmReport
+            r.SetPublicBlob(blob)
+            r.SetReportHeader(New GoReportHeaderEntity With {.LinkID = "pt5"})
+            Storage.WhenShown(Of frmGoMedia)(Sub(m)
+                                                 sListed = String.Join(",", m.Controls.OfType(Of ListView).First.Items.Cast(Of ListViewItem).Select(Function(x) x.Text))
+                                                 m.Close()
+                                             End Sub)
+            r.butFeatureMedia.PerformClick()
+        End Using
+        Assert.Equal("sign.jpg", sListed)
+    End Sub
+
+    ''' <summary>The program started with "xgf|..." ends quietly when its report is done (here the values are too few for the fields, so the report stays shut).</summary>
+    <Fact>
+    Public Sub StartedWithXgf_EndsQuietly()
+        Dim pi As New ProcessStartInfo("mono", """" & Path.GetDirectoryName(GetType(Storage).Assembly.Location) & "/GsGoDeployment.exe"" ""xgf|38.5|-84.5|pt1|UserMsg,PntDate|Sign""")
+        pi.UseShellExecute = False
+        pi.RedirectStandardError = True
+        Using p As Process = Process.Start(pi)
+            Assert.True(p.WaitForExit(60000))
+            Assert.DoesNotContain("Exception", p.StandardError.ReadToEnd)
+            Assert.Equal(0, p.ExitCode)
+        End Using
     End Sub
 
 End Class

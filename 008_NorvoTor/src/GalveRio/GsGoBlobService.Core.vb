@@ -421,7 +421,7 @@ Partial Friend Class GsGoBlobService
     ''' adds the new bytes to the account's used storage (a replaced blob adds nothing, as the upload worker counts).
     ''' With argOverwrite False an existing blob of that name is kept and the call returns False.
     ''' </summary>
-    Private Function UploadToContainer(ByVal argContainer As CloudBlobContainer, ByVal argPrefix As String, ByVal argFile As String, ByVal argContentType As String, ByVal argBlobName As String, Optional ByVal argOverwrite As Boolean = True) As Boolean
+    Friend Function UploadToContainer(ByVal argContainer As CloudBlobContainer, ByVal argPrefix As String, ByVal argFile As String, ByVal argContentType As String, ByVal argBlobName As String, Optional ByVal argOverwrite As Boolean = True) As Boolean
         Try
             Dim name As String = If(argBlobName = "", Path.GetFileName(argFile.Replace("\", "/")), argBlobName)
             Dim reference As String = If(argPrefix.Trim("/"c) = "", name, argPrefix.Trim("/"c) + "/" + name)
