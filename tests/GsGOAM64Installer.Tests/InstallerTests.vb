@@ -93,6 +93,7 @@ Public Class InstallerTests
         Directory.CreateDirectory(ProductFolder)
         If Not File.Exists(ProductFolder & "/galbevel.exe") Then File.WriteAllText(ProductFolder & "/galbevel.exe", "")
         Dim stored As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\IxtaVik\gsgo3d"
+        Directory.CreateDirectory(Path.GetDirectoryName(m_LocalFolderFile))
         File.WriteAllText(m_LocalFolderFile, stored)
 
         Using f As New Form1
