@@ -35,17 +35,23 @@ Public Class Form1Tests
         End Using
     End Sub
 
+    ''' <summary>Deploy reads each file in its own case and names its blob in lower case, as the template's name column; the template's blob too.</summary>
     <Fact>
     Public Sub SaveAndDeploy_UploadsTemplateListAndFiles()
         Dim usr() As String = Storage.AddUser("pw")
         Dim sData As String = "/tmp/GsGo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Directory.CreateDirectory(sData & "/folder1")
         File.WriteAllText(sData & "/a.txt", "file row")
-        File.WriteAllText(sData & "/folder1/b.txt", "folder row")
-        Dim sName As String = "t" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        File.WriteAllText(sData & "/Photo1.JPG", "photo row")
+        File.WriteAllText(sData & "/folder1/Notes.TXT", "folder row")
+        Dim sName As String = "Site" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Directory.CreateDirectory(m_Root.Replace("\", "/") & "/Deployments")
         Dim sTemplate As String = m_Root & "\Deployments\" & sName & ".deploy.xml"
         WriteTemplate(sTemplate, sData)
+        Dim dsIn As New DataSet
+        dsIn.ReadXml(sTemplate, XmlReadMode.ReadSchema)
+        dsIn.Tables("deploy").Rows.Add("File", "photo1.jpg", Date.Now, 0, sData & "/Photo1.JPG", "muid-photo")
+        dsIn.WriteXml(sTemplate, XmlWriteMode.WriteSchema)
         Try
             Using f As New Form1
                 f.Show()
@@ -53,20 +59,16 @@ Public Class Form1Tests
                 f.txtPwd.Text = "pw"
                 f.butConnect.PerformClick()
                 f.ComboBox1.SelectedItem = sName & ".deploy.xml"
-                Assert.Equal(2, f.ListView1.Items.Count)
+                Assert.Equal(3, f.ListView1.Items.Count)
                 Assert.Equal(Color.LightGreen, f.ListView1.Items(0).BackColor)
 
                 f.Button2.PerformClick()
 
-                Dim blobs As List(Of String) = Storage.BlobNames(usr(1))
-                Assert.Contains("templates/" & sName & ".deploy.xml", blobs)
-                Assert.Contains("list/deploylist.txt", blobs)
-                Assert.Contains("muid-file/a.txt", blobs)
-                Assert.Contains("muid-folder/b.txt", blobs)
+                Assert.Equal({"list/deploylist.txt", "muid-file/a.txt", "muid-folder/notes.txt", "muid-photo/photo1.jpg", "templates/" & sName.ToLower & ".deploy.xml"}, Storage.BlobNames(usr(1)).OrderBy(Function(x) x, StringComparer.Ordinal))
                 ' The save wrote the folder row's file list as a table named after its muid_g.
                 Dim ds As New DataSet
                 ds.ReadXml(sTemplate, XmlReadMode.ReadSchema)
-                Assert.Equal("b.txt", ds.Tables("muid-folder").Rows(0)(0))
+                Assert.Equal("Notes.TXT", ds.Tables("muid-folder").Rows(0)(0))
             End Using
         Finally
             File.Delete(sTemplate)
@@ -110,38 +112,6 @@ Public Class Form1Tests
             Assert.Equal("b.txt", ds.Tables(sFolderID).Rows(0)(0))
         Finally
             File.Delete(m_Root.Replace("\", "/") & "/Deployments/" & sName & ".deploy.xml")
-        End Try
-    End Sub
-
-    ''' <summary>Deploy reads each file in its own case and names its blob in lower case, as the template's name column; the template's blob too.</summary>
-    <Fact>
-    Public Sub Deploy_NamesItsBlobsInLowerCase()
-        Dim usr() As String = Storage.AddUser("pw")
-        Dim sData As String = "/tmp/GsGo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Directory.CreateDirectory(sData & "/folder1")
-        File.WriteAllText(sData & "/a.txt", "file row")
-        File.WriteAllText(sData & "/Photo1.JPG", "photo row")
-        File.WriteAllText(sData & "/folder1/Notes.TXT", "folder row")
-        Dim sName As String = "Site" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Directory.CreateDirectory(m_Root.Replace("\", "/") & "/Deployments")
-        Dim sTemplate As String = m_Root & "\Deployments\" & sName & ".deploy.xml"
-        WriteTemplate(sTemplate, sData)
-        Dim ds As New DataSet
-        ds.ReadXml(sTemplate, XmlReadMode.ReadSchema)
-        ds.Tables("deploy").Rows.Add("File", "photo1.jpg", Date.Now, 0, sData & "/Photo1.JPG", "muid-photo")
-        ds.WriteXml(sTemplate, XmlWriteMode.WriteSchema)
-        Try
-            Using f As New Form1
-                f.Show()
-                f.txtWebID.Text = usr(0)
-                f.txtPwd.Text = "pw"
-                f.butConnect.PerformClick()
-                f.ComboBox1.SelectedItem = sName & ".deploy.xml"
-                f.Button2.PerformClick()
-            End Using
-            Assert.Equal({"list/deploylist.txt", "muid-file/a.txt", "muid-folder/notes.txt", "muid-photo/photo1.jpg", "templates/" & sName.ToLower & ".deploy.xml"}, Storage.BlobNames(usr(1)).OrderBy(Function(x) x, StringComparer.Ordinal))
-        Finally
-            File.Delete(sTemplate)
         End Try
     End Sub
 
