@@ -284,7 +284,7 @@ Partial Public Class frm3dTools
             End If
 
 
-            Dim strServerPath As String = m_LocalWebServerPath & "\pointclouds\" & strFolder
+            Dim strServerPath As String = txtLocalWebPath.Text & "\pointclouds\" & strFolder
             Dim src As New clsSearchDirs
             src.SearchDirs(strServerPath)
             Dim blnIncludePointClouds = True

@@ -165,14 +165,15 @@ Partial Public Class frm3dTools
         Else
             FillTreeGroup()
         End If
-        ' a dropped point cloud is published into the new folder
+        ' a dropped point cloud is published into the new folder (under Mono, Nodes.Clear above raised AfterSelect on another folder)
+        m_FolderName = mFrm.txtFolder.Text
         If m_IsDragDropLas And m_DragDropLASFile <> "" Then Publish_Button(m_DragDropLASFile)
         m_IsDragDropLas = False
     End Sub
 
     ''' <summary>
     ''' Converts a LAS/LAZ file or a "points" folder (argPath) to a potree point cloud in the account's local web
-    ''' server folder (m_LocalWebServerPath\pointclouds, m_workerpotree), then queues the "Publish Server" job that
+    ''' server folder (txtLocalWebPath\pointclouds, m_workerpotree), then queues the "Publish Server" job that
     ''' uploads it.
     ''' </summary>
     Private Sub Publish_Button(ByVal argPath As String)
@@ -185,7 +186,7 @@ Partial Public Class frm3dTools
     End Sub
 
     Private Sub m_workerpotree_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_workerpotree.DoWork
-        Dim sOut As String = m_LocalWebServerPath & "\pointclouds"
+        Dim sOut As String = txtLocalWebPath.Text & "\pointclouds"
         CreateFolder(sOut)
         Dim sArgs As String = """" & m_LASFile & """ -o """ & sOut & """ -p " & e.Argument
         If m_Proj4 <> "" Then sArgs &= " --projection """ & m_Proj4 & """"
