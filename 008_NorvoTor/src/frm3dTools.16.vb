@@ -554,7 +554,7 @@ Partial Public Class frm3dTools
                             ' publishing starts.
                             g_Blob.CreatePubContainer()
 
-                            Me.txtXYZTilesURL.Text = "https://valreren.blob.core.windows.net/" & g_Blob.GoUID & "-pub/tile/" & m_FolderName
+                            Me.txtXYZTilesURL.Text = g_Blob.cloudaccount.BlobEndpoint.ToString.TrimEnd("/"c) & "/" & g_Blob.GoUID & "-pub/tile/" & m_FolderName
 
                             m_PublishTiles = New clsCacheTiles()
                             Dim blErase As String = "true"

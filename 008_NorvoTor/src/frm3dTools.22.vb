@@ -422,8 +422,8 @@ Partial Public Class frm3dTools
         ' txtBaseXYZ needs at least one entry, or setting index 0 throws.
         txtBaseXYZ.SelectedIndex = 0
 
-        ' The URL follows the pattern GoUID-pub/tile/folder under the tile store.
-        txtXYZTilesURL.Text = "https://tilestore.example/" + g_Blob.GoUID + "-pub/tile/" + m_FolderName
+        ' The URL follows the pattern GoUID-pub/tile/folder under the account's blob endpoint.
+        txtXYZTilesURL.Text = g_Blob.cloudaccount.BlobEndpoint.ToString.TrimEnd("/"c) + "/" + g_Blob.GoUID + "-pub/tile/" + m_FolderName
 
 
         ' Only the fourth tab (index 3) enables layer editing and export and reloads the map.

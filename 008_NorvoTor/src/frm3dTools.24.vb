@@ -229,7 +229,7 @@ Partial Public Class frm3dTools
 
         Dim fol As String = g_RootData & "\_temp"
         For Each item In m.lsvTiles.CheckedItems
-            Dim u As String = "https://tilestore.example/" & g_Blob.GoUID & "-pub/tile/" & item.text
+            Dim u As String = g_Blob.cloudaccount.BlobEndpoint.ToString.TrimEnd("/"c) & "/" & g_Blob.GoUID & "-pub/tile/" & item.text
             Dim tmp As String = My.Resources.tile_json
             Dim nm As String = item.subitems(1).text
             ' The zoom range 14 to 21 and an XYZ tile URL are filled into the tile template.

@@ -424,7 +424,7 @@ Public Class JobTests
         Dim dl As String = Path.Combine(root, "dl")
         Directory.CreateDirectory(dl)
         Assert.True(g_Blob.Download3DTo("3dviewer/xml/site1/sources", "Site_site1.json", dl, ""))
-        Assert.Contains("https://tilestore.example/" & g_GoUID & "-pub/tile/site1/{z}/{x}/{y}.png", File.ReadAllText(Path.Combine(dl, "Site_site1.json")))
+        Assert.Contains("/" & g_GoUID & "-pub/tile/site1/{z}/{x}/{y}.png", File.ReadAllText(Path.Combine(dl, "Site_site1.json")))
 
         ' a line layer takes the place of the scene's lines
         Dim lines As String = Path.Combine(root, "roads.geojson")
