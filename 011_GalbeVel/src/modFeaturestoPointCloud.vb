@@ -798,10 +798,10 @@ out1:
             Exit Sub
         End If
 
-        strCmd = "-f ""ESRI Shapefile"" -a_srs ""+proj=longlat +datum=WGS84 +no_defs"" ""<OUT>"" ""<IN>"""
+        strCmd = "-f ""ESRI Shapefile"" -overwrite -a_srs ""+proj=longlat +datum=WGS84 +no_defs"" ""<OUT>"" ""<IN>"""
 
         If Not argSelect = "" Then
-            strCmd = "-f ""ESRI Shapefile"" " & argSelect & " -a_srs ""+proj=longlat +datum=WGS84 +no_defs"" ""<OUT>"" ""<IN>"""
+            strCmd = "-f ""ESRI Shapefile"" -overwrite " & argSelect & " -a_srs ""+proj=longlat +datum=WGS84 +no_defs"" ""<OUT>"" ""<IN>"""
         End If
 
         file = argCSVFile
