@@ -78,9 +78,9 @@ Public Class Form1
                 Dim scp As String = allarg
 
                 Try
-                    ' The copy target is the lower-cased path ending in .html. An existing copy is
+                    ' The copy target is the path ending in .html. An existing copy is
                     ' overwritten, and a failed copy is ignored.
-                    allarg = allarg.ToLower.Replace(".gshtml", ".html")
+                    allarg = Replace(allarg, ".gshtml", ".html", Compare:=CompareMethod.Text)
                     System.IO.File.Copy(scp, allarg, True)
                 Catch ex As Exception
                 End Try

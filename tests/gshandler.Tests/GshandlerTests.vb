@@ -51,7 +51,7 @@ Public Class GshandlerTests
     End Function
 
     <Theory>
-    <InlineData("Site Page.GSHTML", "<html/>", "site page.html")>
+    <InlineData("Site Page.GSHTML", "<html/>", "Site Page.html")>
     <InlineData("photo.jpg", "jpg", "photo.jpg")>
     <InlineData("map.scenemap", "https://example.invalid/scene" & vbLf, Nothing)>
     <InlineData(Nothing, Nothing, "https://example.invalid/page?a=1")>
@@ -61,7 +61,7 @@ Public Class GshandlerTests
         If name IsNot Nothing Then
             arg = Path.Combine(m_Root, "docs", name)
             File.WriteAllText(arg, contents)
-            ' a scene file hands on its contents; the others their (lower-cased .html) path
+            ' a scene file hands on its contents; the others their path (a .gshtml's copy ending in .html)
             expected = If(expected Is Nothing, contents, Path.Combine(m_Root, "docs", expected))
         End If
 
