@@ -59,8 +59,8 @@ Public Class frmReport
         Dim Strout As String
         Try
 
-            CreateFolder(CheckforSlash(g_RootWebIDPath) + "INSP")
-            CreateFolder(CheckforSlash(g_RootWebIDPath) + "INSP_Sent")
+            CreateFolder(CheckforSlash(g_RootWebIDPath) + "insp")
+            CreateFolder(CheckforSlash(g_RootWebIDPath) + "insp_sent")
             CreateFolder(CheckforSlash(g_RootWebIDPath) + "Reports")
 
         Catch ex As Exception
@@ -531,8 +531,7 @@ Public Class frmReport
 
 
             ' CreateDirectory does nothing for an existing folder, so GetFiles below does not fail
-            ' on a first run. These folder names differ only in case from the ones SetPublicBlob
-            ' creates, which relies on the case-insensitive Windows file system.
+            ' on a first run.
             CreateFolder(CheckforSlash(g_RootWebIDPath) + "insp_sent")
             CreateFolder(CheckforSlash(g_RootWebIDPath) + "insp")
 

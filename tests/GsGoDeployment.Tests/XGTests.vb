@@ -153,13 +153,20 @@ Public Class XGTests
         ' what the XG product and the report form left to send: a report, a point and a line snap, a photo of pt9
         Dim report As New DataSet("report")
         report.Tables.Add("field").Columns.AddRange({New DataColumn("key"), New DataColumn("label"), New DataColumn("type"), New DataColumn("options"), New DataColumn("value")})
-        For Each kv As String() In {({"reportid", "r1"}), ({"linkid", "pt1"}), ({"formid", "f1"}), ({"condition", "bad"})}
+        For Each kv As String() In {({"reportid", "r1"}), ({"linkid", "pt1"}), ({"formid", "f1"}), ({"condition", "bad"}), ({"lastupdated", Date.UtcNow.ToString})}
             report.Tables(0).Rows.Add(kv(0), kv(0), "text", "", kv(1))
         Next
         report.WriteXml(Root & "/" & m_Prj & "/insp/r1.goreport.xml", XmlWriteMode.WriteSchema)
         WriteSnap("point", "snap-pt", "Sign down")
         WriteSnap("line", "snap-ln", "Crack")
         File.WriteAllBytes(Root & "/Pending/(pt9)photo.jpg", New Byte() {7})
+        ' the report form, opened before the sync, makes its folders
+        Dim blob As New clsPublicBlob
+        blob.SetGoUID(usr(1))
+        blob.SetProjectID(m_Prj)
+        Using r As New frmReport
+            r.SetPublicBlob(blob)
+        End Using
 
         Using f As New frmXGGsGO
             f.Show()
@@ -194,6 +201,14 @@ Public Class XGTests
         Assert.Equal("-84.5 38.5,-84.4 38.6", lines.Tables("GsLayer").Rows(0)("geometry"))
         Assert.Equal({"r1.goreport.xml", "snap-ln.snap.xml", "snap-pt.snap.xml"}, Directory.GetFiles(sPrj & "/insp_sent").Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x))
         Assert.Empty(Directory.GetFiles(sPrj & "/insp"))
+        Using r As New frmReport
+            r.SetPublicBlob(blob)
+            r.GetForms()
+            r.Show()
+            r.TabControl1.SelectedTab = r.TabControl1.TabPages("sent")
+            r.ComboBox1.SelectedIndex = 0
+            Assert.Equal("r1.goreport.xml", r.DataGridView1.Rows(0).Cells(1).Value)
+        End Using
         Dim ctx As TableServiceContext = Storage.Account.CreateCloudTableClient.GetDataServiceContext
         Dim rep As GoReportEntity = (From r In ctx.CreateQuery(Of GoReportEntity)("goreports") Where r.PartitionKey = m_Prj Select r).Single
         Assert.Equal({"r1", "pt1", "f1", sDevice}, {rep.RowKey, rep.LinkID, rep.FormID, rep.DeviceID})
