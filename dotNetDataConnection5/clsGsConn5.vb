@@ -30,13 +30,13 @@ Public Class clsGsConn5
         End Set
     End Property
 
-    ''' <summary>Opens the file; False when it is missing or cannot be opened. An open connection is closed first.</summary>
+    ''' <summary>Opens the file (or a "DSN=" data source as given); False when it is missing or cannot be opened. An open connection is closed first.</summary>
     Public Function ConnectADO_Access(ByVal argPath As String) As Boolean
         CloseConnection()
         Try
             m_CN = New ADODB.Connection
             If m_IsReadOnly Then m_CN.Mode = ADODB.ConnectModeEnum.adModeRead
-            m_CN.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & argPath & ";Jet OLEDB:Database Password=" & m_Password)
+            m_CN.Open(If(argPath.ToUpper.StartsWith("DSN="), argPath, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & argPath & ";Jet OLEDB:Database Password=" & m_Password))
             Return True
         Catch ex As Exception
             m_CN = Nothing

@@ -499,6 +499,7 @@ Partial Friend Class frmXGPub41
             pmfPath = gssPath.Remove(gssPath.Length - 4, 4)
             m_Import.PMFDocument = pmfPath
             m_Import.ReadSettings()
+            m_Import.CheckXGAuthentication()
             ReadWebSettings(gssPath)
 
             BuildMapLayers(gssPath)

@@ -261,6 +261,11 @@ Partial Friend Class frmXGPub41
                 argADO.Update()
 
                 argADO.AddNew()
+                argADO.Fields("option").Value = "CUSTOMTOOLBAR"
+                argADO.Fields("value").Value = .CustomToolbar
+                argADO.Update()
+
+                argADO.AddNew()
                 argADO.Fields("option").Value = "ZOOMCLOSE"
                 argADO.Fields("value").Value = m_ZoomClose
                 argADO.Update()

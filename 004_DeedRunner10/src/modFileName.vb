@@ -1,14 +1,14 @@
-' GetFileName as it stands in 003_gshandler/src/Module1.vb (same in 002 Module1, 008 modGsGOAM, 010 Form1); DeedFileIO calls it.
+' GetFileName as it stands in 003_gshandler/src/Module1.vb (same in 008 modGsGOAM, 010 Form1), splitting at "/" too as 002's Module1 does; DeedFileIO calls it.
 Module modFileName
 
     ''' <summary>
-    ''' Splits at the last backslash, and ReturnPath keeps that backslash. Without any backslash,
+    ''' Splits at the last backslash or slash, and ReturnPath keeps it. Without either,
     ''' both outputs are left unchanged.
     ''' </summary>
     Friend Sub GetFileName(ByVal fName As String, ByRef ReturnName As String, ByRef ReturnPath As String)
         Try
             For i As Integer = Len(fName) To 1 Step -1
-                If Mid(fName, i, 1) = "\" Then
+                If Mid(fName, i, 1) = "\" OrElse Mid(fName, i, 1) = "/" Then
                     ReturnName = Mid(fName, i + 1)
                     ReturnPath = fName.Substring(0, i)
                     Exit For

@@ -1,13 +1,16 @@
 ' ADODB stand-in (see ADODB.vbproj): Connection over a SQLite file. The connection string is the one an Access file
 ' is opened with ("Provider=...;Data Source=<file>;Jet OLEDB:Database Password=..."); the SQLite files of this build
 ' carry no password, so the password is not used. libsqlite3 opens the file itself, so its Windows path is mapped
-' here (see LocalPath).
+' here (see LocalPath). A "DSN=<name>" string opens that ODBC data source through unixODBC instead: with Debian's
+' SQLite ODBC driver it names an SQLite database, so the same SQL and rowid updates hold.
+Imports System.Data.Common
+Imports System.Data.Odbc
 Imports System.IO
 Imports Mono.Data.Sqlite
 
 Public Class Connection
 
-    Private m_Cn As SqliteConnection
+    Private m_Cn As DbConnection
 
     Public Property ConnectionString As String = ""
     Public Property Mode As ConnectModeEnum = ConnectModeEnum.adModeUnknown
@@ -19,7 +22,7 @@ Public Class Connection
         End Get
     End Property
 
-    Friend ReadOnly Property Native As SqliteConnection
+    Friend ReadOnly Property Native As DbConnection
         Get
             If m_Cn Is Nothing Then Throw New InvalidOperationException("The connection is closed.")
             Return m_Cn
@@ -28,6 +31,11 @@ Public Class Connection
 
     Public Sub Open(Optional ByVal ConnectionString As String = "", Optional ByVal UserID As String = "", Optional ByVal Password As String = "", Optional ByVal Options As Integer = -1)
         If ConnectionString <> "" Then Me.ConnectionString = ConnectionString
+        If Me.ConnectionString.StartsWith("DSN=", StringComparison.OrdinalIgnoreCase) Then
+            m_Cn = New OdbcConnection(Me.ConnectionString)
+            m_Cn.Open()
+            Exit Sub
+        End If
         Dim dataSource As String = ""
         For Each part As String In Me.ConnectionString.Split(";"c)
             Dim kv() As String = part.Split(New Char() {"="c}, 2)
@@ -58,10 +66,22 @@ Public Class Connection
             rs.Open(CommandText, Me)
             Return rs
         End If
-        Using cmd As New SqliteCommand(sql, Native)
+        Using cmd As DbCommand = Command(sql)
             RecordsAffected = cmd.ExecuteNonQuery()
         End Using
         Return Nothing
+    End Function
+
+    ''' <summary>A command on this connection with the values for its "?" parameters, in order.</summary>
+    Friend Function Command(ByVal sql As String, ByVal ParamArray values() As Object) As DbCommand
+        Dim cmd As DbCommand = Native.CreateCommand()
+        cmd.CommandText = sql
+        For Each v As Object In values
+            Dim p As DbParameter = cmd.CreateParameter()
+            p.Value = v
+            cmd.Parameters.Add(p)
+        Next
+        Return cmd
     End Function
 
     ''' <summary>adSchemaTables: one row per table and saved query (view), with TABLE_NAME and TABLE_TYPE.</summary>

@@ -2,8 +2,8 @@
 ' rs.Fields("name"). A query on one table (a bare table name or SELECT ... FROM table [WHERE/ORDER BY ...]) is updatable:
 ' AddNew / Fields(..).Value = / Update / Delete write to that table, keyed by SQLite's rowid; moving off a changed row
 ' saves it, as ADO does.
+Imports System.Data.Common
 Imports System.Text.RegularExpressions
-Imports Mono.Data.Sqlite
 
 Public Class Recordset
 
@@ -40,8 +40,7 @@ Public Class Recordset
         Dim table As String = ""
         If m.Success AndAlso Not Regex.IsMatch(m.Groups("rest").Value, "\b(GROUP\s+BY|UNION|JOIN)\b", RegexOptions.IgnoreCase) Then
             table = m.Groups("t").Value.Trim("["c, "]"c)
-            Using cmd As New SqliteCommand("SELECT count(*) FROM sqlite_master WHERE type = 'table' AND name = @n COLLATE NOCASE", m_Conn.Native)
-                cmd.Parameters.AddWithValue("@n", table)
+            Using cmd As DbCommand = m_Conn.Command("SELECT count(*) FROM sqlite_master WHERE type = 'table' AND name = ? COLLATE NOCASE", table)
                 If CLng(cmd.ExecuteScalar()) = 0 Then table = ""
             End Using
         End If
@@ -50,8 +49,8 @@ Public Class Recordset
             sql = "SELECT [" & table & "].rowid AS " & RowIdName & ", " & m.Groups("cols").Value & " FROM [" & table & "] " & m.Groups("rest").Value
         End If
         m_Names.Clear() : m_Types.Clear() : m_Rows.Clear()
-        Using cmd As New SqliteCommand(sql, m_Conn.Native)
-            Using rd As SqliteDataReader = cmd.ExecuteReader()
+        Using cmd As DbCommand = m_Conn.Command(sql)
+            Using rd As DbDataReader = cmd.ExecuteReader()
                 Dim offset As Integer = If(m_Table <> "", 1, 0)
                 For i As Integer = offset To rd.FieldCount - 1
                     m_Names.Add(rd.GetName(i))
@@ -63,7 +62,7 @@ Public Class Recordset
                     For i As Integer = offset To rd.FieldCount - 1
                         row(i - offset) = ReadValue(rd, i)
                     Next
-                    If offset = 1 Then row(m_RowIdCol) = rd.GetInt64(0)
+                    If offset = 1 Then row(m_RowIdCol) = Convert.ToInt64(rd.GetValue(0))
                     m_Rows.Add(row)
                 Loop
             End Using
@@ -74,7 +73,7 @@ Public Class Recordset
     End Sub
 
     ' a value stored in another type than the column declares comes back as stored
-    Private Shared Function ReadValue(ByVal rd As SqliteDataReader, ByVal i As Integer) As Object
+    Private Shared Function ReadValue(ByVal rd As DbDataReader, ByVal i As Integer) As Object
         Try
             Return rd.GetValue(i)
         Catch ex As Exception
@@ -157,8 +156,7 @@ Public Class Recordset
         If m_Pos < 0 OrElse m_Pos >= m_Rows.Count Then Throw New InvalidOperationException("Either BOF or EOF is True, or the current record has been deleted.")
         If m_Table = "" Then Throw New InvalidOperationException("The recordset is not updatable.")
         If Not m_New Then
-            Using cmd As New SqliteCommand("DELETE FROM [" & m_Table & "] WHERE rowid = @r", m_Conn.Native)
-                cmd.Parameters.AddWithValue("@r", m_Rows(m_Pos)(m_RowIdCol))
+            Using cmd As DbCommand = m_Conn.Command("DELETE FROM [" & m_Table & "] WHERE rowid = ?", m_Rows(m_Pos)(m_RowIdCol))
                 cmd.ExecuteNonQuery()
             End Using
         End If
@@ -174,41 +172,41 @@ Public Class Recordset
         Dim cols As New List(Of Integer)(m_Changed)
         cols.Sort()
         If Not m_New AndAlso cols.Count = 0 Then Exit Sub
-        Using cmd As New SqliteCommand("", m_Conn.Native)
-            Dim names As New List(Of String)
-            For k As Integer = 0 To cols.Count - 1
-                names.Add("[" & m_Names(cols(k)) & "]")
-                cmd.Parameters.AddWithValue("@p" & k, row(cols(k)))
-            Next
-            If m_New Then
-                If cols.Count = 0 Then
-                    cmd.CommandText = "INSERT INTO [" & m_Table & "] DEFAULT VALUES"
-                Else
-                    cmd.CommandText = "INSERT INTO [" & m_Table & "] (" & String.Join(", ", names) & ") VALUES (" &
-                        String.Join(", ", Enumerable.Range(0, cols.Count).Select(Function(k) "@p" & k)) & ")"
-                End If
-                cmd.ExecuteNonQuery()
-                cmd.CommandText = "SELECT last_insert_rowid()"
-                row(m_RowIdCol) = CLng(cmd.ExecuteScalar())
-                ' read the row back so that defaults and the autonumber show, as in ADO
-                Using back As New SqliteCommand("SELECT * FROM [" & m_Table & "] WHERE rowid = @r", m_Conn.Native)
-                    back.Parameters.AddWithValue("@r", row(m_RowIdCol))
-                    Using rd As SqliteDataReader = back.ExecuteReader()
-                        If rd.Read() Then
-                            For i As Integer = 0 To rd.FieldCount - 1
-                                Dim c As Integer = IndexOf(rd.GetName(i))
-                                If c >= 0 Then row(c) = ReadValue(rd, i)
-                            Next
-                        End If
-                    End Using
-                End Using
+        Dim names As New List(Of String), values As New List(Of Object)
+        For Each c As Integer In cols
+            names.Add("[" & m_Names(c) & "]")
+            values.Add(row(c))
+        Next
+        If m_New Then
+            Dim sql As String
+            If cols.Count = 0 Then
+                sql = "INSERT INTO [" & m_Table & "] DEFAULT VALUES"
             Else
-                cmd.CommandText = "UPDATE [" & m_Table & "] SET " &
-                    String.Join(", ", Enumerable.Range(0, cols.Count).Select(Function(k) names(k) & " = @p" & k)) & " WHERE rowid = @rowid"
-                cmd.Parameters.AddWithValue("@rowid", row(m_RowIdCol))
-                cmd.ExecuteNonQuery()
+                sql = "INSERT INTO [" & m_Table & "] (" & String.Join(", ", names) & ") VALUES (" & String.Join(", ", names.Select(Function(n) "?")) & ")"
             End If
-        End Using
+            Using cmd As DbCommand = m_Conn.Command(sql, values.ToArray())
+                cmd.ExecuteNonQuery()
+            End Using
+            Using cmd As DbCommand = m_Conn.Command("SELECT last_insert_rowid()")
+                row(m_RowIdCol) = CLng(cmd.ExecuteScalar())
+            End Using
+            ' read the row back so that defaults and the autonumber show, as in ADO
+            Using back As DbCommand = m_Conn.Command("SELECT * FROM [" & m_Table & "] WHERE rowid = ?", row(m_RowIdCol))
+                Using rd As DbDataReader = back.ExecuteReader()
+                    If rd.Read() Then
+                        For i As Integer = 0 To rd.FieldCount - 1
+                            Dim c As Integer = IndexOf(rd.GetName(i))
+                            If c >= 0 Then row(c) = ReadValue(rd, i)
+                        Next
+                    End If
+                End Using
+            End Using
+        Else
+            values.Add(row(m_RowIdCol))
+            Using cmd As DbCommand = m_Conn.Command("UPDATE [" & m_Table & "] SET " & String.Join(", ", names.Select(Function(n) n & " = ?")) & " WHERE rowid = ?", values.ToArray())
+                cmd.ExecuteNonQuery()
+            End Using
+        End If
         m_New = False
         m_Changed.Clear()
     End Sub

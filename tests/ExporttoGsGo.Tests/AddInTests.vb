@@ -173,6 +173,14 @@ Public Class AddInTests
         Return gse
     End Function
 
+    ''' <summary>Declares the ODBC data source name for the SQLite file db as the README says, in an odbc.ini of the
+    ''' test folder that ODBCINI names in place of ~/.odbc.ini.</summary>
+    Private Sub DeclareDsn(ByVal name As String, ByVal db As String)
+        Dim ini = Path.Combine(m_Dir, "odbc.ini")
+        File.AppendAllText(ini, "[" & name & "]" & vbLf & "Driver=SQLite3" & vbLf & "Database=" & db & vbLf)
+        Environment.SetEnvironmentVariable("ODBCINI", ini)
+    End Sub
+
     ''' <summary>A layer of a new shapefile in the map's projection, of text fields: each feature its geometry, then its
     ''' values.</summary>
     Private Function NewLayer(ByVal name As String, ByVal fields As String(), ByVal ParamArray features As Object()()) As ESRI.ArcGIS.Carto.FeatureLayer
@@ -276,12 +284,14 @@ Public Class AddInTests
 
     <Fact>
     Public Sub GeoSearchBuilderWritesTheLocationsOfAPointLayer()
+        ' into a database named by a DSN
         Dim gse = NewGeoSearchDB("locations.gse")
+        DeclareDsn("Locations", gse)
         Dim builder As New ExporttoGsGo.clsXGGeoCodeDB, writable = False
         builder.OnCreate(m_App)
         Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
             Sub(frm)
-                frm.txtDB.Text = gse
+                frm.txtDB.Text = "DSN=Locations"
                 frm.cboLayers.SelectedIndex = frm.cboLayers.FindStringExact("sites")
                 Raise(frm.cboLayers, "OnSelectionChangeCommitted")
                 frm.cmdMatchAll.PerformClick()
@@ -290,7 +300,7 @@ Public Class AddInTests
             End Sub)
         Assert.True(writable)
         Dim cn As New dotNetDataConnection5.clsGsConn5
-        Assert.True(cn.ConnectADO_Access(gse))
+        Assert.True(cn.ConnectADO_Access("DSN=Locations"))
         Assert.Equal({"SITES|100|MAIN ST|100 MAIN ST|600100|site-1"}, Rows(cn, "SELECT LayerName, ADD_NUM, FULLNAME, FULLADD, X1, MUID_G FROM qryaddsessions"))
         cn.CloseConnection()
     End Sub
@@ -401,13 +411,14 @@ Public Class AddInTests
         ' (paths as the user types them: the form cuts them at backslashes)
         Dim pubDir = Path.Combine(m_Dir, "pub").Replace("/", "\"), gse = NewGeoSearchDB("pub.gse").Replace("/", "\")
         Directory.CreateDirectory(pubDir)
-        Dim publisher As New ExporttoGsGo.clsXGPub41, layerTree As String() = Nothing
+        Dim publisher As New ExporttoGsGo.clsXGPub41, layerTree As String() = Nothing, toolbar = Path.Combine(m_Dir, "Tools.xtf")
         publisher.OnCreate(m_App)
         Drive(Of ExporttoGsGo.frmXGPub41)(AddressOf publisher.OnClick,
             Sub(frm)
                 Raise(frm, "OnActivated") ' (under Xvfb with no window manager no window is activated)
                 layerTree = frm.TreeView1.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray()
                 frm.txtGeoSearch.Text = gse
+                frm.txtToolbar.Text = toolbar
                 frm.TabControl1.SelectedTab = frm.TabPage4
                 ' what choosing the .pmf path in the file dialog (Button16) leaves
                 frm.txtPubPath.Text = pubDir & "\map.pmf"
@@ -424,6 +435,10 @@ Public Class AddInTests
         Assert.Equal({"NAD_1983_UTM_Zone_16N|0"}, Rows(cn, "SELECT * FROM PROJECTION"))
         Assert.Equal({"pub.gse"}, Rows(cn, "SELECT value FROM settings WHERE option = 'GEOCODEPATH'"))
         cn.CloseConnection()
+        ' the chosen toolbar, as 006 reads it
+        Dim settings As New IxtaVik.Shared5.clsXGSettings With {.XG = True, .XGDocument = pubDir & "\map.pmf.gss", .PMFDocument = pubDir & "\map.pmf"}
+        settings.ReadSettings()
+        Assert.Equal(toolbar, settings.CustomToolbar)
     End Sub
 
     <Fact>
@@ -580,7 +595,8 @@ Public Class AddInTests
         End Using
         Assert.True(cn.ConnectADO_Access(gss))
         AddRows(cn, {({"settings", "option", "ZOOMCLOSE", "value", "2000|4000"}), ({"settings", "option", "ASIST DB", "value", "YES"}), ({"settings", "option", "WEBBROWSER", "value", "NO"}),
-                         ({"settings", "option", "GeoCodeDbOrigPath", "value", gse}), ({"admin_password", "password", "pw1"})})
+                         ({"settings", "option", "GeoCodeDbOrigPath", "value", gse}), ({"settings", "option", "Authentication", "value", "Users|tblLogin|UserName|Pwd"}),
+                         ({"admin_password", "password", "pw1"})})
         cn.CloseConnection()
         Using frm As New ExporttoGsGo.frmXGPub41
             frm.SetApplication(m_App)
@@ -588,8 +604,25 @@ Public Class AddInTests
             Raise(frm, "OnActivated")
             Dim shown = DialogsOf(Sub() frm.Button9.PerformClick(), gss)
             Assert.Equal({"Import Layer Settings?"}, shown)
-            Assert.Equal({gss, "2000|4000", gse, "pw1"}, {frm.txtPickFile.Text, frm.txtZoomClose.Text, frm.txtGeoSearch.Text, frm.txtPwd.Text})
+            Assert.Equal({gss, "2000|4000", gse, "pw1", "Users|tblLogin|UserName|Pwd"}, {frm.txtPickFile.Text, frm.txtZoomClose.Text, frm.txtGeoSearch.Text, frm.txtPwd.Text, frm.txtAuth.Text})
             Assert.Equal({"asist db"}, frm.ListView1.CheckedItems.Cast(Of ListViewItem)().Select(Function(i) i.Name).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub XGPublisherConnectsToTheLoginTableOfADsn()
+        Dim db = NewGeoSearchDB("Users.mdb"), cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(db))
+        Assert.True(cn.RunQuery("CREATE TABLE tblLogin (UserName VARCHAR(50), Pwd VARCHAR(50))"))
+        AddRows(cn, {({"tblLogin", "UserName", "Ann", "Pwd", "pw"})})
+        cn.CloseConnection()
+        DeclareDsn("Users", db)
+        Using frm As New ExporttoGsGo.frmXGPub41
+            frm.SetApplication(m_App)
+            frm.Show()
+            frm.TabControl1.SelectedTab = frm.TabPage3
+            frm.txtAuth.Text = "Users|tblLogin|UserName|Pwd"
+            Assert.Equal({"Connected"}, DialogsOf(Sub() frm.Button31.PerformClick()))
         End Using
     End Sub
 

@@ -66,10 +66,12 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub ReadSettingsLoadsTheXGDocument()
-        ReadDocument()
+        ' the document's path with "/", as the README gives it
+        m_S.XG = True : m_S.XGDocument = m_Folder & "/map.pmf.gss" : m_S.PMFDocument = m_Folder & "/map.pmf"
+        m_S.ReadSettings()
         Assert.True(m_S.GeoCode)
         ' the search database is looked for in XGSearchEngine beside the map document
-        Assert.EndsWith("xgsearchengine\city.gse", m_S.GeoCodePath)
+        Assert.Equal(m_Folder & "/xgsearchengine\city.gse", m_S.GeoCodePath)
         Assert.Equal("secret", m_S.AdminPassword)
         Assert.Equal(2, m_S.XGMaptipsCnt)
         Assert.Equal("PARCELS|OWNER|Owner|", m_S.GetXGMaptipbyIndex(0))
