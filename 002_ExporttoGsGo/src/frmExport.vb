@@ -1520,8 +1520,8 @@ L0:
         Dim output As String = m_Root & "\" & TextBox1.Text
         Dim s3 As List(Of String) = New List(Of String)
         For Each alvi As ListViewItem In ListView1.CheckedItems
-            Dim dspath As String = alvi.SubItems(5).Text.ToLower
-            Dim dsname As String = alvi.SubItems(6).Text.ToLower
+            Dim dspath As String = alvi.SubItems(5).Text
+            Dim dsname As String = alvi.SubItems(6).Text
             If alvi.Text.Contains("<ShapeFile>") Then
                 If s3.IndexOf(dspath & "\" & dsname & ".shp") = -1 Then
                     s3.Add(dspath & "\" & dsname & ".shp")
@@ -1548,9 +1548,9 @@ L0:
             Dim nm As String
             Dim p As String
             GetFileName(s, nm, p)
-            If nm.EndsWith(".gdb") Then
+            If nm.ToLower.EndsWith(".gdb") Then
                 newdr("type") = "Folder"
-            ElseIf nm.EndsWith(".mdb") Then
+            ElseIf nm.ToLower.EndsWith(".mdb") Then
                 newdr("type") = "File"
             Else
                 newdr("type") = "File"

@@ -49,7 +49,7 @@ Public Class frmGDBTools
         ' Add any initialization after the InitializeComponent() call.
         Try
             ' The gps2gis folder is created only when its parent folder already exists. Any
-            ' failure is ignored, and the text box then falls back to "c:\".
+            ' failure is ignored, and the text box then falls back to "c:\", made if missing.
             If System.IO.Directory.Exists(IO.Path.GetFullPath("c:\_xgpersonallayers")) Then
                 If System.IO.Directory.Exists(IO.Path.GetFullPath("c:\_xgpersonallayers\gps2gis")) = False Then
                     System.IO.Directory.CreateDirectory(IO.Path.GetFullPath("c:\_xgpersonallayers\gps2gis"))
@@ -62,6 +62,7 @@ Public Class frmGDBTools
             txtFolder.Text = IO.Path.GetFullPath("c:\_xgpersonallayers\gps2gis")
         Else
             txtFolder.Text = IO.Path.GetFullPath("c:\")
+            System.IO.Directory.CreateDirectory(txtFolder.Text)
         End If
     End Sub
 

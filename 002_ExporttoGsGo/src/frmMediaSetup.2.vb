@@ -40,8 +40,8 @@ Partial Public Class frmMediaSetup
         Else
             TextBox1.Text = m_MediaSourcePath
             ' The file name is joined with no separator, so the path must already end in "\". For
-            ' example, "C:\Media\" gives "C:\Media\xgmediasources.mdb".
-            m_MediaSourceDB = m_MediaSourcePath & "xgmediasources.mdb"
+            ' example, "C:\Media\" gives "C:\Media\XGMediaSources.mdb".
+            m_MediaSourceDB = m_MediaSourcePath & "XGMediaSources.mdb"
         End If
         ' Runs in both branches, so it may be called while m_MediaSourceDB is empty.
         Call GetSources()

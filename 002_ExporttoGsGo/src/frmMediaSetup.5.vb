@@ -621,11 +621,11 @@ Partial Public Class frmMediaSetup
             ' it in the per-user registry for later sessions.
             m_MediaSourcePath = fDialog.SelectedPath
             m_MediaSourcePath = CheckforSlash(m_MediaSourcePath)
-            SaveSetting("GeoSyncXGTools", "MediaManager", "MediaSourcePath", m_MediaSourcePath)
+            SaveSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath", m_MediaSourcePath)
             TextBox1.Text = m_MediaSourcePath
             ' m_MediaSourceDB must be set before GetSources runs, because every link handler opens
             ' this file.
-            m_MediaSourceDB = m_MediaSourcePath & "xgmediasources.mdb"
+            m_MediaSourceDB = m_MediaSourcePath & "XGMediaSources.mdb"
 
             ' update the media sources to the current settings
             GetSources()

@@ -614,6 +614,8 @@ Partial Class frmMediaSetup
         Me.LinkLabelGeoSearchHelp.Size = New System.Drawing.Size(60, 21)
         Me.TabPage6.Controls.Add(Me.LinkLabelGeoSearchHelp)
         Me.SplitContainer2.Orientation = System.Windows.Forms.Orientation.Horizontal
+        Me.TabPage4.Size = New System.Drawing.Size(813, 512)
+        Me.SplitContainer2.SplitterDistance = 160
         Me.SplitContainer1.SplitterDistance = 260
         Me.panInfo.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(820, 560)

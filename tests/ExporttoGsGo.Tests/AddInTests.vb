@@ -454,18 +454,33 @@ Public Class AddInTests
     Public Sub ExportFormSavesTheDeployTemplateOfTheCheckedLayers()
         ' (in the documents folder, which Mono takes from the home the runner started with; an unsaved map takes the name of the last template, Normal.mxt)
         Dim deploy = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "GeoSync Go", "Deployments", "normal.mxt.deploy.xml")
+        ' a shapefile and a file geodatabase under a capitalised folder
+        Directory.CreateDirectory(Path.Combine(m_Dir, "Data", "Wells.GDB"))
+        Call New ESRI.ArcGIS.DataSourcesGDB.FileGDBWorkspaceFactory().OpenFromFile(Path.Combine(m_Dir, "Data", "Wells.GDB"), 0)
+        Dim layers = {NewLayer(Path.Combine("Data", "Parcels"), {"NAME"}, {At(600200, 4200100), "p-1"}), NewLayer(Path.Combine("Data", "Wells.GDB", "wells"), {"NAME"}, {At(600300, 4200100), "w-1"})}
         Try
+            For Each layer In layers
+                m_App.MxDocument.FocusMap.AddLayer(layer)
+            Next
             Using frm As New ExporttoGsGo.frmExport
                 frm.Show()
-                frm.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "roads<ShapeFile>").Checked = True
+                For Each item In {"Parcels<ShapeFile>", "wells<FileGDB>"}
+                    frm.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = item).Checked = True
+                Next
                 Assert.StartsWith("Deploy file created.", DialogsOf(Sub() frm.butSaveTemplate.PerformClick()).Single())
             End Using
             Dim ds As New DataSet
             ds.ReadXml(deploy, XmlReadMode.ReadSchema)
-            Assert.Equal({"File|roads.shp", "File|roads.dbf", "File|roads.shx", "File|roads.prj"},
-                         ds.Tables("deploy").Rows.Cast(Of DataRow)().Select(Function(r) r("type") & "|" & r("name")).ToArray())
+            Dim rows = ds.Tables("deploy").Rows.Cast(Of DataRow)()
+            Assert.Equal({"File|Parcels.dbf", "File|Parcels.prj", "File|Parcels.shp", "File|Parcels.shx", "Folder|Wells.GDB"},
+                         rows.Select(Function(r) r("type") & "|" & r("name")).OrderBy(Function(r) r).ToArray())
+            ' each where the deployment tool finds it
+            Assert.All(rows, Sub(r) Assert.True(File.Exists(CStr(r("path"))) OrElse Directory.Exists(CStr(r("path"))), CStr(r("path"))))
         Finally
             File.Delete(deploy)
+            For Each layer In layers
+                m_App.MxDocument.FocusMap.DeleteLayer(layer)
+            Next
         End Try
     End Sub
 
@@ -637,36 +652,54 @@ Public Class AddInTests
     End Sub
     <Fact>
     Public Sub MediaSetupAddsALayersDatasetUnderItsWorkspaceWithAMediaFolder()
-        ' the media source folder: the empty sources database shipped with the add-in and a template of a dataset's media folder
-        Dim sources = Path.Combine(m_Dir, "mediasources")
-        Directory.CreateDirectory(Path.Combine(sources, "_MediaTemplate"))
-        File.WriteAllText(Path.Combine(sources, "_MediaTemplate", "media.txt"), "")
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates", "XGMediaSources.mdb"), Path.Combine(sources, "XGMediaSources.mdb"))
-        SaveSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath", sources)
-        Dim tree As String() = Nothing
-        Using frm As New ExporttoGsGo.frmXGPub41
-            frm.SetApplication(m_App)
-            frm.Show()
-            Drive(Of ExporttoGsGo.frmMediaSetup)(Sub() frm.butMediaSetup.PerformClick(),
-                Sub(setup)
-                    setup.ToolStripButtonAdd.PerformClick()
-                    tree = setup.TreeView1.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).Select(Function(n) n.Text).ToArray()
-                End Sub,
-                Function(dlg)
-                    ' the list of the map's layers: the user picks sites
-                    Dim list = TryCast(dlg, ExporttoGsGo.frmList)
-                    If list Is Nothing Then Return False
-                    list.ListBox1.SelectedItem = "sites"
-                    list.Button2.PerformClick()
-                    Return True
-                End Function)
-        End Using
-        Assert.Equal({m_Dir, "sites(sites)"}, tree)
+        ' the media source folder, browsed to: the empty sources database and the template of a dataset's media folder
+        ' as shipped with the add-in
+        Dim sources = Path.Combine(m_Dir, "Media Sources"), templates = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates")
+        FileIO.FileSystem.CopyDirectory(Path.Combine(templates, "_MediaTemplate"), Path.Combine(sources, "_MediaTemplate"))
+        File.Copy(Path.Combine(templates, "XGMediaSources.mdb"), Path.Combine(sources, "XGMediaSources.mdb"))
+        SaveSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath", m_Dir)
+        Dim trees As New List(Of String()), shown = False
+        Dim treeOf = Function(setup As ExporttoGsGo.frmMediaSetup) setup.TreeView1.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).Select(Function(n) n.Text).ToArray()
+        ' browse and add in one window; close it, open it again and browse again
+        For Each reopen In {False, True}
+            Using frm As New ExporttoGsGo.frmXGPub41
+                frm.SetApplication(m_App)
+                frm.Show()
+                Drive(Of ExporttoGsGo.frmMediaSetup)(Sub() frm.butMediaSetup.PerformClick(),
+                    Sub(setup)
+                        If reopen Then trees.Add(treeOf(setup))
+                        setup.butBrowse.PerformClick()
+                        If Not reopen Then setup.ToolStripButtonAdd.PerformClick()
+                        trees.Add(treeOf(setup))
+                        ' the tree's rows and the dataset settings' boxes fit in the window as it opens
+                        shown = setup.TreeView1.ClientSize.Height >= 2 * setup.TreeView1.ItemHeight AndAlso setup.TabControl1.DisplayRectangle.Width >= setup.butImageBrowse.Right
+                    End Sub,
+                    Function(dlg)
+                        If dlg.Text = "Browse For Folder" Then
+                            ' (Mono's folder dialog: the folder given, then OK)
+                            Dim owner = dlg.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dlg)
+                            owner.GetType().GetField("selectedPath", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(owner, sources)
+                            dlg.DialogResult = DialogResult.OK
+                            Return True
+                        End If
+                        ' the list of the map's layers: the user picks sites
+                        Dim list = TryCast(dlg, ExporttoGsGo.frmList)
+                        If list Is Nothing Then Return False
+                        list.ListBox1.SelectedItem = "sites"
+                        list.Button2.PerformClick()
+                        Return True
+                    End Function)
+            End Using
+        Next
+        Assert.Equal(Enumerable.Repeat({m_Dir, "sites(sites)"}, 3), trees)
+        Assert.True(shown)
         Dim cn As New dotNetDataConnection5.clsGsConn5
         Assert.True(cn.ConnectADO_Access(Path.Combine(sources, "XGMediaSources.mdb")))
         Dim guid = Rows(cn, "SELECT datasourcepath, featureclass, sourceguid FROM qryMediaSources").Single(Function(r) r.StartsWith(m_Dir & "|sites|")).Split("|"c).Last()
+        ' the dataset's media folder: its media database stamped with the dataset
+        Assert.True(cn.ConnectADO_Access(Path.Combine(sources, "sites(" & guid & ")", "xgArcMediaLib", "xgimagedb_41.XGD")))
+        Assert.StartsWith("sites|" & guid & "|", Rows(cn, "SELECT value FROM tblsettingsxg WHERE option1 = 'ARCSOURCE'").Single())
         cn.CloseConnection()
-        Assert.True(File.Exists(Path.Combine(sources, "sites(" & guid & ")", "media.txt")))
     End Sub
     <Fact>
     Public Sub ExportFormBuildsTheMissingMuidGValuesOfACheckedLayer()
@@ -1173,8 +1206,8 @@ Public Class AddInTests
 
     <Fact>
     Public Sub GeodatabaseToolsCopyIntoTheirDefaultFolder()
+        ' (an empty working folder: no c:\_xgpersonallayers, so the tools fall back to c:\)
         Dim work = InWorkingFolder(Sub()
-                                       Directory.CreateDirectory(Path.Combine("c:", "_xgpersonallayers"))
                                        Using frm As New ExporttoGsGo.frmGDBTools
                                            frm.Show()
                                            frm.lsvLayers.Items.Cast(Of ListViewItem)().First(Function(i) i.Text.StartsWith("roads")).Checked = True
@@ -1182,7 +1215,7 @@ Public Class AddInTests
                                            DialogsOf(Sub() frm.butRunTool.PerformClick())
                                        End Using
                                    End Sub)
-        Dim gdb = New ESRI.ArcGIS.DataSourcesGDB.FileGDBWorkspaceFactory().OpenFromFile(Path.Combine(work, "c:", "_xgpersonallayers", "gps2gis", "copy.gdb"), 0)
+        Dim gdb = New ESRI.ArcGIS.DataSourcesGDB.FileGDBWorkspaceFactory().OpenFromFile(Path.Combine(work, "c:", "copy.gdb"), 0)
         Assert.Equal(2, CType(gdb, ESRI.ArcGIS.Geodatabase.IFeatureWorkspace).OpenFeatureClass("roads").FeatureCount(Nothing))
     End Sub
 
@@ -1210,8 +1243,7 @@ Public Class AddInTests
         Dim sources = "", folders As String() = Nothing
         Dim work = InWorkingFolder(Sub()
                                        sources = Path.GetFullPath(Path.Combine("C:", "_xgpersonallayers", "XGMediaSources"))
-                                       Directory.CreateDirectory(Path.Combine(sources, "_MediaTemplate"))
-                                       File.WriteAllText(Path.Combine(sources, "_MediaTemplate", "media.txt"), "")
+                                       FileIO.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates", "_MediaTemplate"), Path.Combine(sources, "_MediaTemplate"))
                                        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates", "XGMediaSources.mdb"), Path.Combine(sources, "XGMediaSources.mdb"))
                                        Using frm As New ExporttoGsGo.frmXGPub41
                                            frm.SetApplication(m_App)
@@ -1237,7 +1269,7 @@ Public Class AddInTests
         Assert.True(cn.ConnectADO_Access(Path.Combine(sources, "XGMediaSources.mdb")))
         Dim guid = Rows(cn, "SELECT datasourcepath, featureclass, sourceguid FROM qryMediaSources").Single(Function(r) r.StartsWith(m_Dir & "|sites|")).Split("|"c).Last()
         cn.CloseConnection()
-        Assert.True(File.Exists(Path.Combine(sources, "sites(" & guid & ")", "media.txt")))
+        Assert.True(File.Exists(Path.Combine(sources, "sites(" & guid & ")", "xgArcMediaLib", "xgimagedb_41.XGD")))
         Assert.Equal({"sites(" & guid & ")\xgArcMediaLib\"}, folders.Where(Function(f) Not f.Contains("_MediaTemplate")).Select(Function(f) f.Substring(f.LastIndexOf("/") + 1)).ToArray())
     End Sub
 End Class
