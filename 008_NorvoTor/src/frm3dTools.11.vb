@@ -397,9 +397,9 @@ Partial Public Class frm3dTools
         m_ConvertedPath = txtLocalPath.Text
         m_LocalPath = txtLocalLASPath.Text
 
-        ' The default web server path is the lowercased OSGEO path with "osgeo4w64" swapped for
-        ' "server". For example, "c:\gs\osgeo4w64" becomes "c:\gs\server".
-        txtLocalWebPath.Text = GetSetting("GeoSync GO", "AM Tools", "LocalWebServerPath", g_OSGEOPath.ToLower.Replace("osgeo4w64", "server"))
+        ' The default web server path is the OSGEO path with "osgeo4w64" (any case) swapped for
+        ' "server". For example, "c:\Gs\OSGeo4W64" becomes "c:\Gs\server".
+        txtLocalWebPath.Text = GetSetting("GeoSync GO", "AM Tools", "LocalWebServerPath", Replace(g_OSGEOPath, "osgeo4w64", "server", , , CompareMethod.Text))
         m_LocalWebServerPath = txtLocalWebPath.Text
         g_LocalWebPath = m_LocalWebServerPath
 

@@ -26,8 +26,8 @@ Partial Public Class frm3dTools
         Dim sFolder As String = ""
         Dim shareFolder As String = ""
         folder = folder & "\" & argFolder
-        sFolder = folder & "\Points"
-        shareFolder = folder & "\Share"
+        sFolder = folder & "\points"
+        shareFolder = folder & "\share"
 
         ' The share box is checked only if Share holds at least one file. An empty Share folder
         ' leaves it unchecked.
@@ -212,7 +212,7 @@ Partial Public Class frm3dTools
         Dim sFolder As String = ""
 
         folder = folder & "\" & argFolder
-        sFolder = folder & "\Points"
+        sFolder = folder & "\points"
 
 
         ' Only the children of the category nodes are cleared. The top-level nodes keyed "las",

@@ -146,7 +146,7 @@ Partial Public Class frm3dTools
                     nRw("meta_hor") = .txtHor.Text
                     nRw("meta_vert") = .txtVert.Text
                     nRw("meta_details") = .txtDetails.Text
-                    nRw("notes") = .txtNotes.Text
+                    nRw("meta_notes") = .txtNotes.Text
                 Catch ex As Exception
                 End Try
                 Try
@@ -159,7 +159,7 @@ Partial Public Class frm3dTools
                     mSelRow("meta_hor") = .txtHor.Text
                     mSelRow("meta_vert") = .txtVert.Text
                     mSelRow("meta_details") = .txtDetails.Text
-                    mSelRow("notes") = .txtNotes.Text
+                    mSelRow("meta_notes") = .txtNotes.Text
                 Catch ex As Exception
                 End Try
                 nRw("minx") = ulx
@@ -421,7 +421,7 @@ Partial Public Class frm3dTools
                         msGis = m_SelRow("name") & "|" & Date.Now.ToLongDateString
                         ' Writes "name|long date" into the source folder as a marker. Failures
                         ' here are ignored and do not stop publishing.
-                        File.WriteAllText(modGsGOAM.GetLocalSourcPath + "\" & m_SelRow("folder") & "\DO_NOT_DELETE.valreren", msGis)
+                        File.WriteAllText(modGsGOAM.GetLocalSourcPath + "\" & m_SelRow("folder") & "\do_not_delete.valreren", msGis)
                     End If
                 Catch ex As Exception
                 End Try

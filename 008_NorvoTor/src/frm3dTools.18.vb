@@ -56,9 +56,8 @@ Partial Public Class frm3dTools
         End If
 
         aSet = New DataSet
-        ' The file name follows the server box text, e.g. "Cloud" reads Cloud_3d_db.xml from
-        ' m_GOUIDPath.
-        sFile = m_GOUIDPath & "\" & Me.cboCloudLocalServer.Text & "_3d_db.xml"
+        ' Cloud_3d_db.xml from m_GOUIDPath, whatever the server box says.
+        sFile = m_GOUIDPath & "\Cloud_3d_db.xml"
         aSet.ReadXml(sFile, XmlReadMode.ReadSchema)
 
         Me.DataGridView2.DataSource = aSet.Tables(0)

@@ -735,7 +735,7 @@ Partial Public Class frm3dTools
 
         Try
             'Save a local copy of the scene map link
-            Dim m_Folder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO\gsgo3d\mapexport"
+            Dim m_Folder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync GO\gsgo3d\mapexport"
             CreateFolder(m_Folder)
             m_Folder &= "\scenes"
             CreateFolder(m_Folder)

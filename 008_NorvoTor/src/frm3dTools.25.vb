@@ -471,7 +471,7 @@ Partial Public Class frm3dTools
 
     Private Sub linkOpenRecentlyPub_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles linkOpenRecentlyPub.LinkClicked
 
-        Dim strPathExport As String = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO\valreren3d\mapexport\scenes"
+        Dim strPathExport As String = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync GO\gsgo3d\mapexport\scenes"
 
         Dim startInfoP As New ProcessStartInfo()
         startInfoP.UseShellExecute = True

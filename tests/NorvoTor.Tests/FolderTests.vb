@@ -209,6 +209,7 @@ Public Class FolderTests
                                          Assert.Equal("Site site1", dlg.txtName.Text)
                                          dlg.txtName.Text = "Library"
                                          dlg.txtDescription.Text = "north wing"
+                                         dlg.txtNotes.Text = "Keys At The Desk"
                                          dlg.Button1.PerformClick()
                                      End Sub)
         Invoke(frm, "butEdit_Click", frm, EventArgs.Empty)
@@ -217,6 +218,8 @@ Public Class FolderTests
         Dim xml As New DataSet
         xml.ReadXml(Path.Combine(root, "working", "site1", "3dviewer", "xml", "site1", "3d_data.xml"), XmlReadMode.ReadSchema)
         Assert.Equal("north wing", xml.Tables(0).Rows(0)("description"))
+        Assert.Equal("Keys At The Desk", xml.Tables(0).Rows(0)("meta_notes"))
+        Assert.Equal("Keys At The Desk", CType(Field(frm, "m_Data"), DataSet).Tables(0).Rows(0)("meta_notes"))
         Dim dl As String = Path.Combine(root, "dl")
         Directory.CreateDirectory(dl)
         g_Blob.Download3DTo("3dviewer", "Cloud_3d_db.xml", dl, "")
@@ -301,7 +304,7 @@ Public Class FolderTests
         Dim pts As String = Path.Combine(root, "source", g_Acct, "site1", "points")
         Directory.CreateDirectory(pts)
         WriteLas(Path.Combine(pts, "a.las"), 10)
-        WriteLas(Path.Combine(pts, "b.las"), 20)
+        WriteLas(Path.Combine(pts, "B.LAS"), 20)
         Dim listed As String() = Nothing
         WhenShown(Of frmRePublish)(Sub(dlg)
                                        ' the list is filled when the window is activated (Xvfb has no window manager to do it)
@@ -312,7 +315,7 @@ Public Class FolderTests
                                        dlg.Button2.PerformClick()
                                    End Sub)
         Invoke(frm, "butRePublish_Click", frm, EventArgs.Empty)
-        Assert.Equal({"a.las 1.2 10", "b.las 1.2 20"}, listed)
+        Assert.Equal({"a.las 1.2 10", "B.LAS 1.2 20"}, listed)
 
         Assert.True(WaitFor(Function() frm.lsvJobs.Items.Count = 1 AndAlso frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 40))
         Dim dl As String = Path.Combine(root, "dl")
@@ -353,8 +356,11 @@ Public Class FolderTests
     Public Sub DatabaseGridMakesTheSelectedFolderActive()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1", "site2")
-        ShowTabOf(frm.treeGroup)
+        ChooseFolder(frm, "site1")
+        ' the grid's Refresh reads the saved catalogue, also with "Cloud + Local"
+        frm.cboCloudLocalServer.Text = "Cloud + Local"
         ShowTabOf(frm.DataGridView2)
+        Invoke(frm, "butRefreshDb_Click", frm, EventArgs.Empty)
         Dim row As DataGridViewRow = frm.DataGridView2.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells("folder").Value.ToString = "site2")
         frm.DataGridView2.ClearSelection()
         row.Selected = True

@@ -204,6 +204,8 @@ Public Class JobTests
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
         ChooseFolder(frm, "site1")
+        Dim scenemap As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync GO", "gsgo3d", "mapexport", "scenes", "Site site1(site1).scenemap")
+        If File.Exists(scenemap) Then File.Delete(scenemap)
         Invoke(frm, "butPublishSceneMap_Click", frm, EventArgs.Empty)
 
         Dim names = g_Blob.QueryBlobs3DList("3dviewer/xml/site1")
@@ -212,6 +214,9 @@ Public Class JobTests
         Next
         Assert.Equal(3, frm.lsvSceneLayers.Items.Count)
         Assert.True(CType(Field(frm, "m_Data"), DataSet).Tables(0).Rows(0)("hasmap"))
+        ' listed in Recently Published
+        Invoke(frm, "butRefreshHistory_Click", frm, EventArgs.Empty)
+        Assert.Contains(scenemap, frm.lsvHistory.Items.Cast(Of ListViewItem).Select(Function(i) i.Name))
         CloseForm(frm)
     End Sub
 

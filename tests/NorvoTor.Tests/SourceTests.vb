@@ -27,6 +27,10 @@ Public Class SourceTests
         ' a dropped JPG is kept as an image beside them
         Assert.Equal(New Size(40, 30), Image.FromFile(Path.Combine(src, "mb_door.jpg")).Size)
         Assert.NotNull(frm.lsvSources.Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Text = "report.pdf"))
+        Assert.NotNull(frm.lsvSources.Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Text = "scan.las"))
+        ' Edit folder leaves the folder's marker, archived with the sources
+        WhenShown(Of frmAdd3dFolder)(Sub(dlg) dlg.Button1.PerformClick())
+        Invoke(frm, "butEdit_Click", frm, EventArgs.Empty)
 
         WhenShown(Of frmBackupLocation)(Sub(dlg) dlg.Button2.PerformClick())
         WhenShown(Of frmManageFiles)(Sub(dlg)
@@ -38,7 +42,10 @@ Public Class SourceTests
         Invoke(frm, "butUploadSources_Click", frm, EventArgs.Empty)
         Assert.Equal("Archive", frm.lsvJobs.Items(0).Text)
         Assert.True(WaitFor(Function() frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 30))
-        Assert.Contains("3dviewer/archive/site1/source/report.pdf", g_Blob.QueryBlobs3DList("3dviewer/archive/site1/source"))
+        Dim archived = g_Blob.QueryBlobs3DList("3dviewer/archive/site1/source")
+        For Each f In {"report.pdf", "scan_1.laz", "do_not_delete.valreren"}
+            Assert.Contains("3dviewer/archive/site1/source/" & f, archived)
+        Next
         Assert.True(g_Blob.QueryGoUser(g_Acct, g_GoUID).UsedStorage > 0)
         CloseForm(frm)
     End Sub
@@ -209,6 +216,9 @@ Public Class SourceTests
         Assert.True(WaitFor(Function() frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 30))
         Dim share As String = Path.Combine(root, "source", g_Acct, "site1", "share")
         Assert.Equal({"plan.pdf"}, Directory.GetFiles(share).Select(Function(f) Path.GetFileName(f)))
+        ' the sources' Refresh sees the shared files
+        Invoke(frm, "butRefreshSources_Click", frm, EventArgs.Empty)
+        Assert.True(frm.chkHasShareData.Checked)
         CloseForm(frm)
     End Sub
 

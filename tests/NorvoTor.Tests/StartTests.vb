@@ -43,4 +43,17 @@ Public Class StartTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub LocalWebServerFolderDefaultsToTheServerFolderBesideOSGeo()
+        Dim root As String = NewRoot()
+        SaveSetting("GeoSync GO", "AM Tools", "OSGEO", root & "\OSGeo4W64")
+        Try
+            Dim frm As New NorvoTor.frm3dTools
+            Assert.Equal(root & "\server", frm.txtLocalWebPath.Text)
+            frm.Dispose()
+        Finally
+            DeleteSetting("GeoSync GO", "AM Tools", "OSGEO")
+        End Try
+    End Sub
+
 End Class
