@@ -25,7 +25,7 @@ Public Class Form1
     Private Function CheckforAMTools() As Boolean
         Dim filename As String
         ' The product is looked for only under the 32-bit Program Files folder.
-        filename = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86) + "\ixtavik\gsgo am\galbevel.exe"
+        filename = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86) + "\ixtavik\gsgo am\GalbeVel.exe"
         If System.IO.File.Exists(filename) = True Then
             Return True
         End If
@@ -125,7 +125,7 @@ Public Class Form1
 
         Call InstallManager()
 
-        ' The msiexec exit code is not read. The presence of galbevel.exe is the only proof that
+        ' The msiexec exit code is not read. The presence of GalbeVel.exe is the only proof that
         ' the product installed.
         If CheckforAMTools() = False Then
             m_Error = "GeoSync GO Install Not Found."
@@ -388,7 +388,7 @@ Public Class Form1
 
         Dim strProg As String
 
-        strProg = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86) + "\ixtavik\gsgo am\norvotor.exe"
+        strProg = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86) + "\ixtavik\gsgo am\NorvoTor.exe"
 
         ' Nothing starts if the publisher is not at the expected path.
         If System.IO.File.Exists(strProg) = False Then Exit Sub

@@ -46,7 +46,7 @@ Public Class InstallerTests
         Directory.CreateDirectory(Path.Combine(m_Root, "home"))
         File.Copy(Path.Combine(bin, "GsGOAM64Installer.Tests.exe"), Path.Combine(inst, "GsGOAM64Installer.Tests.exe"))
         File.Copy(Path.Combine(bin, "installers", "QGIS-OSGeo4W-3.0.3-1-Setup-x86_64.exe"), Path.Combine(pkg, "QGIS-OSGeo4W-3.0.3-1-Setup-x86_64.exe"))
-        MakeZip(Path.Combine(pkg, "setupgsgoam.msi"), "ixtavik/gsgo am/galbevel.exe", "ixtavik/gsgo am/norvotor.exe")
+        MakeZip(Path.Combine(pkg, "setupgsgoam.msi"), "ixtavik/gsgo am/GalbeVel.exe", "ixtavik/gsgo am/NorvoTor.exe")
         MakeZip(Path.Combine(pkg, "OSGeo4W64.zip"), "OSGeo4W64/bin/pdal.exe")
         MakeZip(Path.Combine(pkg, "cloudcompare.zip"), "CloudCompare/CloudCompare.exe")
         MakeZip(Path.Combine(pkg, "gsviewer.zip"), "gsviewer/gsviewer.exe")
@@ -55,7 +55,7 @@ Public Class InstallerTests
         MakeZip(Path.Combine(pkg, "grids.zip"), "ky.gsb")
         MakeZip(Path.Combine(pkg, "exporttoxmlformat.zip"), "a.xml")
         File.WriteAllText(Path.Combine(pkg, "exporttogsgo.esriaddin"), "add-in")
-        If File.Exists(ProductFolder & "/norvotor.exe.ran") Then File.Delete(ProductFolder & "/norvotor.exe.ran")
+        If File.Exists(ProductFolder & "/NorvoTor.exe.ran") Then File.Delete(ProductFolder & "/NorvoTor.exe.ran")
 
         Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(inst, "GsGOAM64Installer.Tests.exe") & """")
         psi.WorkingDirectory = m_Root
@@ -75,10 +75,10 @@ Public Class InstallerTests
         Assert.Equal(data, File.ReadAllText(m_LocalFolderFile))
         Assert.Equal("/S" & vbLf, File.ReadAllText(Path.Combine(pkg, "QGIS-OSGeo4W-3.0.3-1-Setup-x86_64.exe.log")))
         For i As Integer = 1 To 50 ' the publisher runs detached
-            If File.Exists(ProductFolder & "/norvotor.exe.ran") Then Exit For
+            If File.Exists(ProductFolder & "/NorvoTor.exe.ran") Then Exit For
             Threading.Thread.Sleep(100)
         Next
-        Assert.True(File.Exists(ProductFolder & "/norvotor.exe.ran"), "the publisher was not started")
+        Assert.True(File.Exists(ProductFolder & "/NorvoTor.exe.ran"), "the publisher was not started")
         Assert.Equal("add-in", File.ReadAllText(Path.Combine(data, "PlugIns", "exporttogsgo.esriaddin")))
         For Each unpacked As String In {"PlugIns/exporttoxmlformat.zip", "OSGeo4W64/bin/pdal.exe", "programs/CloudCompare/CloudCompare.exe",
                                         "programs/gsviewer/gsviewer.exe", "server/libs/potree/potree.js", "programs/gscli/node.exe", "grids/ky.gsb"}
@@ -91,7 +91,7 @@ Public Class InstallerTests
     <Fact>
     Public Sub ShowsAnExistingInstallAndItsDataFolder()
         Directory.CreateDirectory(ProductFolder)
-        If Not File.Exists(ProductFolder & "/galbevel.exe") Then File.WriteAllText(ProductFolder & "/galbevel.exe", "")
+        If Not File.Exists(ProductFolder & "/GalbeVel.exe") Then File.WriteAllText(ProductFolder & "/GalbeVel.exe", "")
         Dim stored As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\IxtaVik\gsgo3d"
         Directory.CreateDirectory(Path.GetDirectoryName(m_LocalFolderFile))
         File.WriteAllText(m_LocalFolderFile, stored)
