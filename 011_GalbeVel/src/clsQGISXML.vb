@@ -232,7 +232,7 @@ Friend Class clsQGISXML
                 ageo.geometry = sGeom
                 Debug.WriteLine(acnt & "  " & ageo.geometry)
                 ageo.type = sType
-                sProp = sProp.Replace(vbCrLf, "")
+                sProp = sProp.Replace(vbCrLf, "").Replace(vbLf, "")
 
                 Dim aProps As Char() = sProp.ToArray
                 Dim aList1 As New List(Of Integer)
@@ -328,7 +328,7 @@ Friend Class clsQGISXML
                             astr &= aal(i) & ":"
                         Next
 
-                        aColVals.Add(astr.TrimEnd(":"))
+                        aColVals.Add(astr.TrimEnd(":").Trim())
                     Else
                         aColVals.Add(aal(1).Trim())
                     End If
@@ -369,7 +369,7 @@ Friend Class clsQGISXML
                                 astr &= aal(i) & ":"
                             Next
 
-                            aColVals.Add(astr.TrimEnd(":"))
+                            aColVals.Add(astr.TrimEnd(":").Trim())
                         Else
                             aColVals.Add(aal(1).Trim())
                         End If

@@ -192,7 +192,7 @@ Public Class frmCloudManager
             ds.ReadXml(fileItem.Name, XmlReadMode.ReadSchema)
 
             pointcloud = ds.Tables(0).Rows(0)("pointcloud")
-            UploadFolder(d1 & "\pointclouds\" & pointcloud.ToLower, _
+            UploadFolder(d1 & "\pointclouds\" & pointcloud, _
                          "pointclouds\" & pointcloud.ToLower)
 
             ds.Dispose() : ds = Nothing
@@ -369,7 +369,7 @@ Public Class frmCloudManager
             ag.UpdateGeoSyncPointcloud(q)
 
             ag.CreateGeoSyncContainer(m_Account)
-            ag.UploadTo3dPnts("pointclouds/" & pointcloud, nSel.Name, "", "", False)
+            ag.UploadTo3dPnts("pointclouds/" & pointcloud.ToLower, nSel.Name, "", "", False)
 
         End If
         ds.Dispose() : ds = Nothing

@@ -1178,7 +1178,7 @@ Public Class frmKYZTileDownload
             GetFileName(strIn, strName, strExt)
             Dim strOrig As String = ".laz"
             Dim strNew As String = ".laz"
-            Dim strLAS As String = strOut + "\" + strName.ToLower.Replace(strOrig, strNew)
+            Dim strLAS As String = strOut + "\" + Replace(strName, strOrig, strNew, Compare:=CompareMethod.Text)
             ' An existing output in grnd is kept and PDAL is not run for this file.
             If Not File.Exists(strLAS) Then
                 strJSON = strJSON.Replace("<LAS>", txtFolder.Text & "\" & strName)
@@ -1517,10 +1517,9 @@ Public Class frmKYZTileDownload
                 Dim lst() As String = Directory.GetFiles(txtFolder.Text, "*.laz")
                 For Each f2 As String In lst
                     For Each item2 As ListViewItem In ListView1.CheckedItems
-                        ' The leading "\" anchors the match at the start of the file name. For
-                        ' example, "n225e004" matches "...\n225e004.laz" but not
-                        ' "...\xn225e004.laz".
-                        If f2.ToLower.Contains("\" & item2.Text.ToLower & ".laz") Then
+                        ' The whole file name is compared, ignoring case. For example, "n225e004"
+                        ' matches "...\N225E004.laz" but not "...\xn225e004.laz".
+                        If Path.GetFileName(f2).ToLower = item2.Text.ToLower & ".laz" Then
                             ' Files for which IsLAS12 is false go through ProcessLAZ14 before any
                             ' ground filtering.
                             Dim bFormat As Boolean = IsLAS12(f2)

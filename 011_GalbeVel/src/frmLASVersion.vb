@@ -244,7 +244,7 @@ Public Class frmLASVersion
                         If drv.Text.ToLower.EndsWith(".laz") Then
                             'decompress
                             process1.StartInfo.FileName = LAZIP
-                            lassource2 = lassource.ToLower.Replace(".laz", ".las")
+                            lassource2 = Replace(lassource, ".laz", ".las", Compare:=CompareMethod.Text)
                             DeleteFile2(lassource2)
                             process1.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                             process1.StartInfo.Arguments = "-i """ & lassource & """ -o """ & lassource2 & """"
@@ -302,7 +302,7 @@ Public Class frmLASVersion
                     If str.ToLower.EndsWith(".las") Then
                         'compress
                         process1.StartInfo.FileName = LAZIP
-                        Dim lassource2 = str.ToLower.Replace(".las", ".laz")
+                        Dim lassource2 = Replace(str, ".las", ".laz", Compare:=CompareMethod.Text)
                         DeleteFile2(lassource2)
 
                         process1.StartInfo.WindowStyle = ProcessWindowStyle.Hidden

@@ -304,7 +304,7 @@ Partial Public Class frmMain
             Dim tBin As String = ""
             Dim tQGIS As String = ""
             If g_isStandAlone Then
-                txtOSGEO.Text = System.Windows.Forms.Application.StartupPath & "\osgeo4w64"
+                txtOSGEO.Text = System.Windows.Forms.Application.StartupPath & "\OSGeo4W64"
             End If
             If chkIs64Bit.Checked Then
                 If IO.Directory.Exists(txtOSGEO.Text) Then

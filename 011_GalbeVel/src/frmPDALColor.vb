@@ -266,12 +266,12 @@ Public Class frmPDALColor
                             sQuery = sQuery.Replace("<HEIGHT>", CInt(result))
                             useURL &= sQuery
                             Dim sTIFFile As String
-                            ' The image sits beside the tile with the same base name in lowercase.
+                            ' The image sits beside the tile with the same base name.
                             ' That is where the Raster check below and Process look for it.
                             If sName.ToLower.EndsWith(".laz") Then
-                                sTIFFile = sFile.ToLower.Replace(".laz", ".tif")
+                                sTIFFile = Replace(sFile, ".laz", ".tif", Compare:=CompareMethod.Text)
                             Else
-                                sTIFFile = sFile.ToLower.Replace(".las", ".tif")
+                                sTIFFile = Replace(sFile, ".las", ".tif", Compare:=CompareMethod.Text)
                             End If
                             ' Removing the old image first means a request that fails before
                             ' writing leaves no earlier TIF to be reported as found below.

@@ -301,9 +301,9 @@ Public Class frmReproject
                 ' at _2, so this keeps them from picking up a stale result.
                 For i As Integer = 1 To 5
                     If SubItem.Text.ToLower.EndsWith(".las") Then
-                        Call DeleteFile2(Me.txtFolder.Text & "\" & SubItem.Text.ToLower.Replace(".las", "_" & i.ToString & ".laz"))
+                        Call DeleteFile2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".las", "_" & i.ToString & ".laz", Compare:=CompareMethod.Text))
                     Else
-                        Call DeleteFile2(Me.txtFolder.Text & "\" & SubItem.Text.ToLower.Replace(".laz", "_" & i.ToString & ".laz"))
+                        Call DeleteFile2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".laz", "_" & i.ToString & ".laz", Compare:=CompareMethod.Text))
                     End If
 
                 Next
@@ -315,22 +315,22 @@ Public Class frmReproject
                     ' and nothing is reprojected.
                     If Not Me.CheckBox1.Checked Then
                         If SubItem.Text.ToLower.EndsWith(".las") Then
-                            Call RunReproject2(Me.txtFolder.Text & "\" & SubItem.Text.ToLower.Replace(".las", "_1.laz"), Me.txtOut.Text, strCodeIn, strCodeOut)
+                            Call RunReproject2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".las", "_1.laz", Compare:=CompareMethod.Text), Me.txtOut.Text, strCodeIn, strCodeOut)
                         Else
-                            Call RunReproject2(Me.txtFolder.Text & "\" & SubItem.Text.ToLower.Replace(".laz", "_1.laz"), Me.txtOut.Text, strCodeIn, strCodeOut)
+                            Call RunReproject2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".laz", "_1.laz", Compare:=CompareMethod.Text), Me.txtOut.Text, strCodeIn, strCodeOut)
                         End If
                     End If
                 Else
                     If SubItem.Text.ToLower.EndsWith(".las") Then
-                        Call TranslateLAS(Me.txtFolder.Text & "\" & SubItem.Text.ToLower.Replace(".las", "_1.laz"))
+                        Call TranslateLAS(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".las", "_1.laz", Compare:=CompareMethod.Text))
                     Else
-                        Call TranslateLAS(Me.txtFolder.Text & "\" & SubItem.Text.ToLower.Replace(".laz", "_1.laz"))
+                        Call TranslateLAS(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".laz", "_1.laz", Compare:=CompareMethod.Text))
                     End If
                     If Not Me.CheckBox1.Checked Then
                         If SubItem.Text.ToLower.EndsWith(".las") Then
-                            Call RunReproject2(Me.txtFolder.Text & "\" & SubItem.Text.ToLower.Replace(".las", "_2.laz"), Me.txtOut.Text, strCodeIn, strCodeOut)
+                            Call RunReproject2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".las", "_2.laz", Compare:=CompareMethod.Text), Me.txtOut.Text, strCodeIn, strCodeOut)
                         Else
-                            Call RunReproject2(Me.txtFolder.Text & "\" & SubItem.Text.ToLower.Replace(".laz", "_2.laz"), Me.txtOut.Text, strCodeIn, strCodeOut)
+                            Call RunReproject2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".laz", "_2.laz", Compare:=CompareMethod.Text), Me.txtOut.Text, strCodeIn, strCodeOut)
                         End If
                     End If
                 End If
@@ -344,9 +344,9 @@ Public Class frmReproject
                     Call TranslateLAS(Me.txtFolder.Text & "\" & SubItem.Text)
                     If Not Me.CheckBox1.Checked Then
                         If SubItem.Text.ToLower.EndsWith(".las") Then
-                            Call RunReproject2(Me.txtFolder.Text & "\" & SubItem.Text.ToLower.Replace(".las", "_1.laz"), Me.txtOut.Text, strCodeIn, strCodeOut)
+                            Call RunReproject2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".las", "_1.laz", Compare:=CompareMethod.Text), Me.txtOut.Text, strCodeIn, strCodeOut)
                         Else
-                            Call RunReproject2(Me.txtFolder.Text & "\" & SubItem.Text.ToLower.Replace(".laz", "_1.laz"), Me.txtOut.Text, strCodeIn, strCodeOut)
+                            Call RunReproject2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".laz", "_1.laz", Compare:=CompareMethod.Text), Me.txtOut.Text, strCodeIn, strCodeOut)
                         End If
                     End If
 

@@ -557,6 +557,7 @@ out1:
             response = req.GetResponse()
             Dim reader As StreamReader = New StreamReader(response.GetResponseStream())
             js = reader.ReadToEnd
+            reader.Close() : response.Close()
             data = js.Split(",")
             Debug.WriteLine(js)
             Dim isValue As Boolean = False

@@ -13,16 +13,16 @@ Partial Public Class ZToolsTests
         Dim tc = acct.CreateCloudTableClient
 
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
-            ' A published point cloud "site": its publish XML (saved by the publisher) and its potree folder.
+            ' A published point cloud "SiteNorth": its publish XML (saved by the publisher) and its potree folder, in the name's case.
             HostTool(frm, "standard_publisher...")
             Dim pub As GalbeVel.frmPublisher = ToolForm(Of GalbeVel.frmPublisher)(frm)
             Dim viewer As String = Path.Combine(Site, "3dviewer")
-            GetType(GalbeVel.frmPublisher).GetMethod("Create3dXML", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pub, New Object() {"site", viewer & "\site", "100", "200", "Test cloud"})
+            GetType(GalbeVel.frmPublisher).GetMethod("Create3dXML", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pub, New Object() {"SiteNorth", viewer & "\SiteNorth", "100", "200", "Test cloud"})
             Raise(pub, "cboInFile_DropDown")
-            pub.cboInFile.SelectedItem = "site.publish.xml"
+            pub.cboInFile.SelectedItem = "SiteNorth.publish.xml"
             pub.txtPoints.Text = "1.5"
             pub.butSave.PerformClick()
-            Dim cloud As String = Path.Combine(m_Root, "server", "pointclouds", "site")
+            Dim cloud As String = Path.Combine(m_Root, "server", "pointclouds", "SiteNorth")
             Directory.CreateDirectory(Path.Combine(cloud, "data", "r"))
             File.WriteAllText(Path.Combine(cloud, "cloud.js"), "{}")
             File.WriteAllText(Path.Combine(cloud, "data", "r", "r.bin"), "pts")
@@ -50,10 +50,11 @@ Partial Public Class ZToolsTests
                 Application.DoEvents()
             End While
 
+            ' The cloud and its publish file under one lower-case prefix.
             Dim container = acct.CreateCloudBlobClient.GetContainerReference(account)
-            Assert.Equal("pts", container.GetBlobReference("pointclouds/site/data/r/r.bin").DownloadText)
-            Assert.Equal("{}", container.GetBlobReference("pointclouds/site/cloud.js").DownloadText)
-            Assert.Contains("Test cloud", container.GetBlobReference("pointclouds/site/site.publish.xml").DownloadText)
+            Assert.Equal("pts", container.GetBlobReference("pointclouds/sitenorth/data/r/r.bin").DownloadText)
+            Assert.Equal("{}", container.GetBlobReference("pointclouds/sitenorth/cloud.js").DownloadText)
+            Assert.Contains("Test cloud", container.GetBlobReference("pointclouds/sitenorth/SiteNorth.publish.xml").DownloadText)
             Dim row As GalbeVel.PointCloud = tc.GetDataServiceContext.CreateQuery(Of GalbeVel.PointCloud)("pointclouds").
                 Where(Function(p) p.PartitionKey = account).ToList.Single
             Assert.Equal("ws1", row.Workspace)

@@ -37,6 +37,7 @@ Partial Public Class ZToolsTests
         Next
     End Sub
 
+    ''' <summary>KY LAZ tiles of a range fetched over FTP (one already there is kept), then again with Ground ticked.</summary>
     <Fact>
     Public Sub KYTileDownload_FetchesTheLAZTilesOfTheRangeOverFTP()
         Dim ftpRoot As String = Path.Combine(m_Root, "ftp")
@@ -57,6 +58,8 @@ Partial Public Class ZToolsTests
                 Directory.CreateDirectory(Path.Combine(m_Root, "grids"))
                 grid.WriteXml(Path.Combine(m_Root, "grids", "KYAPED_Dems.shp.gse.xml"), XmlWriteMode.WriteSchema)
 
+                frm.txtOSGEO.Text = OSGeoStubs
+                PlacePotreeTools()
                 Dim tool As Panel = HostTool(frm, "ky_ztile_download...")
                 Find(Of ComboBox)(tool, "cboType").SelectedItem = "LAZ"
                 Find(Of RadioButton)(tool, "RadioButton2").Checked = True
@@ -75,6 +78,15 @@ Partial Public Class ZToolsTests
                 Click(tool, "butGetFeatures")
                 Assert.Equal(kept, File.ReadAllBytes(Path.Combine(downloads, "N225E004.laz")))
                 Assert.Equal(kept, File.ReadAllBytes(Path.Combine(downloads, "N225E005.laz")))
+                ' Ground ticked: each tile goes through pdal's ground filter (its stand-in writes point format 2) and
+                ' takes the filtered tile's place; grnd is left empty.
+                Find(Of CheckBox)(tool, "chkFilterGround").Checked = True
+                Click(tool, "butGetFeatures")
+                For Each t In {"N225E004", "N225E005"}
+                    Dim las() As Byte = File.ReadAllBytes(Path.Combine(downloads, t & ".laz"))
+                    Assert.Equal({2UI, 4UI}, {CUInt(las(104)), BitConverter.ToUInt32(las, 107)})
+                Next
+                Assert.Empty(Directory.GetFiles(Path.Combine(downloads, "grnd")))
             End Using
         Finally
             server.Kill()

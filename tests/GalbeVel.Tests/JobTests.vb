@@ -60,9 +60,10 @@ Partial Public Class ZToolsTests
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
             Dim json As String = Path.Combine(Site, "z_tools", "json", "layer")
             Directory.CreateDirectory(json)
+            ' The last property a web address (its value holds ":"), as a grid's tileurl.
             File.WriteAllText(Path.Combine(json, "wells.geojson"), "{""type"":""FeatureCollection"",""features"":[" &
-                "{""type"":""Feature"",""properties"":{""name"":""W1""},""geometry"":{""type"":""Point"",""coordinates"":[-84.5,38.0]}}," &
-                "{""type"":""Feature"",""properties"":{""name"":""W2""},""geometry"":{""type"":""Point"",""coordinates"":[-84.4,38.1]}}]}")
+                "{""type"":""Feature"",""properties"":{""name"":""W1"",""tileurl"":""http://tiles.example:8080/W1.zip""},""geometry"":{""type"":""Point"",""coordinates"":[-84.5,38.0]}}," &
+                "{""type"":""Feature"",""properties"":{""name"":""W2"",""tileurl"":""http://tiles.example:8080/W2.zip""},""geometry"":{""type"":""Point"",""coordinates"":[-84.4,38.1]}}]}")
             Dim tool As Panel = HostTool(frm, "json_to_xml...")
             Click(tool, "Button2")
             Find(Of ListView)(tool, "ListView1").Items(0).Checked = True
@@ -70,6 +71,7 @@ Partial Public Class ZToolsTests
             Dim ds As New DataSet
             ds.ReadXml(Path.Combine(json, "xml", "wells.geojson.shp.gse.xml"), XmlReadMode.ReadSchema)
             Assert.Equal({"W1", "W2"}, ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("name").ToString))
+            Assert.Equal({"http://tiles.example:8080/W1.zip", "http://tiles.example:8080/W2.zip"}, ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("tileurl").ToString))
             Assert.Equal("point", ds.Tables(1).Rows(0)("geometrytype").ToString.ToLower)
         End Using
     End Sub
@@ -277,6 +279,61 @@ Partial Public Class ZToolsTests
             Dim out As String = Path.Combine(folder, "out")
             Assert.Equal({"a.laz", "b.laz", "out_merge.laz"}, Directory.GetFiles(out).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
             Assert.Equal(17UI, BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(out, "out_merge.laz")), 107))
+        End Using
+    End Sub
+
+    ''' <summary>LAS Version to 1.2, compressed: a 1.4 LAZ unzipped beside itself and converted, a 1.2 LAS copied, each output .las made a .laz.</summary>
+    <Fact>
+    Public Sub LASVersion_To12CompressedLeavesEachFileAsLAZ()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            PlacePotreeTools()
+            Dim folder As String = Path.Combine(Site, "z_tools", "output_las")
+            WriteLas(Path.Combine(folder, "SiteNorth.las"), 6)
+            Dim scan() As Byte = File.ReadAllBytes(WriteLas(Path.Combine(folder, "Scan14.laz"), 4))
+            scan(25) = 4
+            File.WriteAllBytes(Path.Combine(folder, "Scan14.laz"), scan)
+            Dim tool As Panel = HostTool(frm, "las_version...")
+            Find(Of TextBox)(tool, "txtFolder").Text = folder
+            Click(tool, "Button2")
+            For Each item As ListViewItem In Find(Of ListView)(tool, "ListView1").Items
+                item.Checked = True
+            Next
+            Find(Of CheckBox)(tool, "CheckBox1").Checked = True
+            Click(tool, "butGetFeatures")
+            Dim out As String = Path.Combine(folder, "out")
+            Assert.Equal({"Scan14.laz", "SiteNorth.laz"}, Directory.GetFiles(out).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
+            ' las2las converted the 1.4 file from the .las laszip unzipped beside it, which is gone.
+            Assert.Equal(4UI, BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(out, "Scan14.laz")), 107))
+            Assert.Equal(6UI, BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(out, "SiteNorth.laz")), 107))
+            Assert.False(File.Exists(Path.Combine(folder, "Scan14.las")))
+        End Using
+    End Sub
+
+    ''' <summary>Reproject of a LAS with a Z scale, then with a Z shift alone: each step's _1 file (las2las) is what pdal reprojects.</summary>
+    <Fact>
+    Public Sub Reproject_ScalesOrShiftsTheCloudBeforeReprojecting()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            frm.txtOSGEO.Text = OSGeoStubs
+            PlacePotreeTools()
+            Dim folder As String = Path.Combine(Site, "z_tools", "output_las")
+            WriteLas(Path.Combine(folder, "SiteNorth.las"), 5)
+            Dim tool As Panel = HostTool(frm, "reproject_las...")
+            Find(Of TextBox)(tool, "txtFolder").Text = folder
+            Click(tool, "Button2")
+            Find(Of ListView)(tool, "ListView1").Items.Cast(Of ListViewItem).Single.Checked = True
+            For Each name In {"cboProj4", "cboProj4Out"}
+                Dim cbo As ComboBox = Find(Of ComboBox)(tool, name)
+                cbo.SelectedIndex = cbo.Items.Add("Geographic(4326) | +proj=longlat +datum=WGS84 +no_defs")
+            Next
+            ' Z times 2 (10 becomes 20), then Z plus 5 (15).
+            For Each run In {New With {.Scale = "2", .Shift = "0", .Z = 20.0}, New With {.Scale = "1", .Shift = "5", .Z = 15.0}}
+                Find(Of TextBox)(tool, "txtScaleZ").Text = run.Scale
+                Find(Of TextBox)(tool, "txtTranslateZ").Text = run.Shift
+                Click(tool, "butGetFeatures")
+                Dim las() As Byte = File.ReadAllBytes(Path.Combine(folder, "reproject", "sitenorth_1_reprj.laz"))
+                Assert.Equal(5UI, BitConverter.ToUInt32(las, 107))
+                Assert.Equal(run.Z, BitConverter.ToDouble(las, 211), 3)
+            Next
         End Using
     End Sub
 
@@ -573,29 +630,52 @@ Partial Public Class ZToolsTests
         End Using
     End Sub
 
+    ''' <summary>Colorize: each tile by the raster of its name beside it, then by the NAIP raster the listing fetches for it.</summary>
     <Fact>
     Public Sub Colorize_ColorsEachTileFromTheRasterOfItsName()
-        Using frm As GalbeVel.frmMain = NewMainBehindGate()
-            frm.txtOSGEO.Text = OSGeoStubs
-            PlacePotreeTools()
-            Dim folder As String = Path.Combine(Site, "z_tools", "tile_downloads")
-            WriteLas(Path.Combine(folder, "Tile1.las"), 7)
-            WriteLas(Path.Combine(folder, "tile2.las"), 3)
-            WriteAsc(Path.Combine(folder, "Tile1.asc"))
-            Process.Start("gdal_translate", "-q """ & Path.Combine(folder, "Tile1.asc") & """ """ & Path.Combine(folder, "Tile1.tif") & """").WaitForExit()
-            Dim tool As Panel = HostTool(frm, "colorize_lidar...")
-            ' The folder as the folder picker sets it.
-            Find(Of TextBox)(tool, "txtFolder").Text = folder
-            Find(Of TextBox)(tool, "txtOut").Text = folder & "\rgb"
-            Directory.CreateDirectory(Path.Combine(folder, "rgb"))
-            Click(tool, "Button2")
-            Dim tiles As ListView = Find(Of ListView)(tool, "ListView1")
-            Assert.Equal({"Tile1.tif", "Not Found"}, tiles.Items.Cast(Of ListViewItem).OrderBy(Function(i) i.Text).Select(Function(i) i.SubItems(5).Text))
-            tiles.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Tile1.las").Checked = True
-            Click(tool, "butGetFeatures")
-            ' pdal's colorization pipeline wrote the coloured tile.
-            Assert.Equal(7UI, BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(folder, "rgb", "tile1_rgb.las")), 107))
-        End Using
+        ' The national NAIP service: its exportImage answer is a GeoTIFF.
+        Dim web As String = Path.Combine(m_Root, "web", "USGSNAIPImagery", "ImageServer")
+        WriteAsc(Path.Combine(m_Root, "naip.asc"))
+        Directory.CreateDirectory(web)
+        Process.Start("gdal_translate", "-q """ & Path.Combine(m_Root, "naip.asc") & """ """ & Path.Combine(web, "exportImage") & """").WaitForExit()
+        Dim keep As String = GalbeVel.My.Settings.USGSServicesRoot
+        GalbeVel.My.Settings.USGSServicesRoot = ServeFolder(Path.Combine(m_Root, "web"))
+        Try
+            Using frm As GalbeVel.frmMain = NewMainBehindGate()
+                frm.txtOSGEO.Text = OSGeoStubs
+                PlacePotreeTools()
+                Dim folder As String = Path.Combine(Site, "z_tools", "tile_downloads")
+                WriteLas(Path.Combine(folder, "Tile1.las"), 7)
+                WriteLas(Path.Combine(folder, "Tile2.las"), 3)
+                WriteAsc(Path.Combine(folder, "Tile1.asc"))
+                Process.Start("gdal_translate", "-q """ & Path.Combine(folder, "Tile1.asc") & """ """ & Path.Combine(folder, "Tile1.tif") & """").WaitForExit()
+                Dim tool As Panel = HostTool(frm, "colorize_lidar...")
+                ' The folder as the folder picker sets it.
+                Find(Of TextBox)(tool, "txtFolder").Text = folder
+                Find(Of TextBox)(tool, "txtOut").Text = folder & "\rgb"
+                Directory.CreateDirectory(Path.Combine(folder, "rgb"))
+                Click(tool, "Button2")
+                Dim tiles As ListView = Find(Of ListView)(tool, "ListView1")
+                Assert.Equal({"Tile1.tif", "Not Found"}, tiles.Items.Cast(Of ListViewItem).OrderBy(Function(i) i.Text).Select(Function(i) i.SubItems(5).Text))
+                tiles.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Tile1.las").Checked = True
+                Click(tool, "butGetFeatures")
+                ' pdal's colorization pipeline wrote the coloured tile.
+                Assert.Equal(7UI, BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(folder, "rgb", "tile1_rgb.las")), 107))
+
+                ' NAIP from the national server in a chosen projection: listing fetches each tile's raster under its name.
+                Find(Of RadioButton)(tool, "chkNAIP").Checked = True
+                Find(Of ComboBox)(tool, "cboState").SelectedIndex = 0
+                Dim prj As ComboBox = Find(Of ComboBox)(tool, "cboProj4")
+                prj.SelectedIndex = prj.Items.Add("Web Mercator(3857) | +proj=merc +a=6378137 +b=6378137 +lon_0=0 +k=1 +x_0=0 +y_0=0 +units=m +no_defs")
+                Click(tool, "Button2")
+                Assert.Equal({"Tile1.tif", "Tile2.tif"}, tiles.Items.Cast(Of ListViewItem).OrderBy(Function(i) i.Text).Select(Function(i) i.SubItems(5).Text))
+                tiles.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Tile2.las").Checked = True
+                Click(tool, "butGetFeatures")
+                Assert.Equal(3UI, BitConverter.ToUInt32(File.ReadAllBytes(Path.Combine(folder, "rgb", "tile2_rgb.las")), 107))
+            End Using
+        Finally
+            GalbeVel.My.Settings.USGSServicesRoot = keep
+        End Try
     End Sub
 
     <Fact>

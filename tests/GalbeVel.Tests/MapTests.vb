@@ -12,7 +12,7 @@ Partial Public Class ZToolsTests
         Directory.CreateDirectory(Path.Combine(web, "Ky_DEM_KYAPED_5FT", "ImageServer"))
         File.WriteAllText(Path.Combine(web, "Ky_DEM_KYAPED_5FT", "ImageServer", "identify"), "{""objectId"":0,""name"":""Pixel"",""value"":""712.5""}")
         Dim keep As String = GalbeVel.My.Settings.KYElevationRoot
-        GalbeVel.My.Settings.KYElevationRoot = ServeFolder(web)
+        GalbeVel.My.Settings.KYElevationRoot = ServeFolder(web, True)
         Try
             Using frm As GalbeVel.frmMain = NewMainBehindGate()
                 GalbeVel.modFeaturestoPointCloud.g_ZMapLat = 38.0
@@ -28,8 +28,8 @@ Partial Public Class ZToolsTests
                     Click(tool, "Button2")
                 Next
                 Dim list As ListView = Find(Of ListView)(tool, "ListView1")
-                Assert.Equal(3, list.Items.Count)
-                Assert.Equal("712.5", list.Items(0).SubItems(3).Text)
+                ' Each point its elevation (the third asked for once two answers were read).
+                Assert.Equal({"712.5", "712.5", "712.5"}, list.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(3).Text))
                 ' The picks lie around the map centre, the third below the first two.
                 Assert.True(Val(list.Items(2).SubItems(1).Text) < Val(list.Items(0).SubItems(1).Text))
 

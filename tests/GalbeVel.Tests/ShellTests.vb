@@ -9,8 +9,11 @@ Partial Public Class ZToolsTests
         target.GetType.GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, New Object() {Nothing, If(e, EventArgs.Empty)})
     End Sub
 
-    ''' <summary>A loopback web server of the files of argFolder (GET by path); returns its base address.</summary>
-    Private Shared Function ServeFolder(ByVal argFolder As String) As String
+    ''' <summary>
+    ''' A loopback web server of the files of argFolder (GET by path); returns its base address. With argLength, each
+    ''' answer carries its Content-Length, so that the connection stays open for the next request, as most servers do.
+    ''' </summary>
+    Private Shared Function ServeFolder(ByVal argFolder As String, Optional ByVal argLength As Boolean = False) As String
         Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         probe.Start()
         Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
@@ -24,6 +27,7 @@ Partial Public Class ZToolsTests
                                               Dim f As String = Path.Combine(argFolder, Uri.UnescapeDataString(ctx.Request.Url.AbsolutePath).TrimStart("/"c))
                                               If File.Exists(f) Then
                                                   Dim b() As Byte = File.ReadAllBytes(f)
+                                                  If argLength Then ctx.Response.ContentLength64 = b.Length
                                                   ctx.Response.OutputStream.Write(b, 0, b.Length)
                                               Else
                                                   ctx.Response.StatusCode = 404
