@@ -819,7 +819,7 @@ out1:
         DeleteFile2(dest)
 
         strCmd = strCmd.Replace("<IN>", source)
-        strCmd = strCmd.Replace("<OUT>", dest)
+        strCmd = strCmd.Replace("<OUT>", dest & "\" & lname & ".shp")
         Try
             Dim myPDAflatten As New Process
 
