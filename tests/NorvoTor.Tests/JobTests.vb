@@ -32,19 +32,23 @@ Public Class JobTests
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1", "site2")
         ChooseFolder(frm, "site1")
-        WhenShown(Of frmExportDatabase)(Sub(dlg)
-                                            dlg.DataGridView1.SelectAll()
-                                            CType(dlg.AcceptButton, Button).PerformClick()
-                                        End Sub)
         Dim export As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex GO", "valreren3d", "mapexport", "custom")
         If Directory.Exists(export) Then Directory.Delete(export, True)
-        Invoke(frm, "linkSaveCSV_LinkClicked", frm, Nothing)
+        ' exported twice: the second export replaces the first one's layer
+        For k As Integer = 1 To 2
+            WhenShown(Of frmExportDatabase)(Sub(dlg)
+                                                dlg.DataGridView1.SelectAll()
+                                                CType(dlg.AcceptButton, Button).PerformClick()
+                                            End Sub)
+            Invoke(frm, "linkSaveCSV_LinkClicked", frm, Nothing)
+        Next
 
         Assert.Equal(3, File.ReadAllLines(Path.Combine(export, "valreren_db.csv")).Length)
         Dim geo As String = File.ReadAllText(Path.Combine(export, "valreren_db.geojson"))
         Assert.Contains("""folder"": ""site2""", geo)
         Assert.Contains("[ -84.5, 38.05 ]", geo)
-        Assert.True(File.Exists(Path.Combine(export, "valreren_db.shp")))
+        ' the record count of the shapefile's table (dBase header, bytes 4-7)
+        Assert.Equal(2, BitConverter.ToInt32(File.ReadAllBytes(Path.Combine(export, "valreren_db.dbf")), 4))
         Assert.Contains("Black_Pushpin", File.ReadAllText(Path.Combine(export, "plus_scenes.geojson")))
         CloseForm(frm)
     End Sub

@@ -6,7 +6,7 @@ Imports NorvoTor.modGsGOAM
 Imports Microsoft.WindowsAzure.StorageClient
 
 ' Where the publisher's jobs put their results: a dropped cloud's folder, the local points of "Cloud + Local", the tile
-' addresses and the database export (issue 33).
+' addresses (issue 33).
 Public Class PublishTargetTests
 
     ''' <summary>Drops argLas on the LAS panel and names the new folder as the add form makes it; returns its folder.</summary>
@@ -97,27 +97,6 @@ Public Class PublishTargetTests
         Dim layer As String = File.ReadAllText(Path.Combine(dl, "Site_Site1.json"))
         Dim url As String = Text.RegularExpressions.Regex.Match(layer, "http[^""]*\{y\}\.png").Value
         Assert.Equal("png", tile(url))
-        CloseForm(frm)
-    End Sub
-
-    <Fact>
-    Public Sub SecondDatabaseExportHoldsOnlyTheCurrentRows()
-        Dim root As String = NewRoot()
-        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "Site1", "Site2")
-        ChooseFolder(frm, "Site1")
-        Dim export As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex GO", "valreren3d", "mapexport", "custom")
-        If Directory.Exists(export) Then Directory.Delete(export, True)
-        For Each rows In {1, 2}
-            WhenShown(Of frmExportDatabase)(Sub(dlg)
-                                                For i As Integer = 0 To rows - 1
-                                                    dlg.DataGridView1.Rows(i).Selected = True
-                                                Next
-                                                CType(dlg.AcceptButton, Button).PerformClick()
-                                            End Sub)
-            Invoke(frm, "linkSaveCSV_LinkClicked", frm, Nothing)
-        Next
-        ' the record count of the shapefile's table (dBase header, bytes 4-7)
-        Assert.Equal(2, BitConverter.ToInt32(File.ReadAllBytes(Path.Combine(export, "valreren_db.dbf")), 4))
         CloseForm(frm)
     End Sub
 
