@@ -162,15 +162,17 @@ Public Class GeoCodeTests
         Dim rs = m_GC.RunGeoSearchQuery("select * from inter")
         Assert.Equal("MAIN ST", rs.Fields("street1").Value)
         Assert.Equal({"KY_CITY HALL_510_30"}, m_GC.GetPlaces(m_Gse))
-        ' a place the builder wrote with no city, county, state or zip matched
+        ' a place the builder wrote with only its name matched (no address, city, county, state or zip)
         Dim cn As New dotNetDataConnection5.clsGsConn5
         Assert.True(cn.ConnectADO_Access(m_Gse))
-        Assert.True(cn.RunQuery("insert into addresslayer (sessionid, add_num, fullname, fulladd, placename, x1, y1, minx, miny, maxx, maxy) values (1, 200, 'MAIN ST', '200 MAIN ST', 'TOWN PARK', 3000, 30, 3000, 30, 3000, 30)"))
+        Assert.True(cn.RunQuery("insert into addresslayer (sessionid, placename, x1, y1, minx, miny, maxx, maxy) values (1, 'TOWN PARK', 3000, 30, 3000, 30, 3000, 30)"))
         cn.CloseConnection()
         m_GC.SearchPlaceName("park")
         Assert.Equal("TOWN PARK", Results().Last().FullStreet)
+        Dim n = m_GC.ResultsCnt
         m_GC.FindXY(3000, 25, 20)
-        Assert.Equal("200 MAIN ST", Results().Last().FullStreet)
+        Assert.Equal(n + 1, m_GC.ResultsCnt)
+        Assert.Equal("PLACE", Results().Last().FeatureType)
     End Sub
 
     <Fact>
