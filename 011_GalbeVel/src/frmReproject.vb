@@ -298,7 +298,8 @@ Public Class frmReproject
             If Me.txtScaleX.Text <> "1" Or Me.txtScaleY.Text <> "1" Or Me.txtScaleZ.Text <> "1" Then
                 ' Removes derived copies from earlier runs (for "tile.las", tile_1.laz to
                 ' tile_5.laz). The steps below expect the scaled file at _1 and the shifted file
-                ' at _2, so this keeps them from picking up a stale result.
+                ' at _1_1 (las2las adds _1 to the scaled file's name), so this keeps them from
+                ' picking up a stale scaled file.
                 For i As Integer = 1 To 5
                     If SubItem.Text.ToLower.EndsWith(".las") Then
                         Call DeleteFile2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".las", "_" & i.ToString & ".laz", Compare:=CompareMethod.Text))
@@ -328,9 +329,9 @@ Public Class frmReproject
                     End If
                     If Not Me.CheckBox1.Checked Then
                         If SubItem.Text.ToLower.EndsWith(".las") Then
-                            Call RunReproject2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".las", "_2.laz", Compare:=CompareMethod.Text), Me.txtOut.Text, strCodeIn, strCodeOut)
+                            Call RunReproject2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".las", "_1_1.laz", Compare:=CompareMethod.Text), Me.txtOut.Text, strCodeIn, strCodeOut)
                         Else
-                            Call RunReproject2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".laz", "_2.laz", Compare:=CompareMethod.Text), Me.txtOut.Text, strCodeIn, strCodeOut)
+                            Call RunReproject2(Me.txtFolder.Text & "\" & Replace(SubItem.Text, ".laz", "_1_1.laz", Compare:=CompareMethod.Text), Me.txtOut.Text, strCodeIn, strCodeOut)
                         End If
                     End If
                 End If
@@ -418,7 +419,7 @@ Public Class frmReproject
     End Sub
     ''' <summary>
     ''' Shifts Z by the typed amount with las2las. No -o is given, so las2las picks the output name,
-    ''' which callers expect to be the input name plus "_1" or "_2".
+    ''' the input name plus "_1" (for a scaled "tile_1.laz", "tile_1_1.laz").
     ''' </summary>
     Private Sub TranslateLAS(ByVal argLASFile As String)
         g_Form.Cursor = Cursors.WaitCursor

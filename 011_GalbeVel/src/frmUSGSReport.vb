@@ -62,6 +62,7 @@ Friend Class frmUSGSReport
         response = request.GetResponse() 'Assigns the response (the page) to the WebResponse object  
         Dim sReader As StreamReader = New StreamReader(response.GetResponseStream()) 'to readout the   response.       
         Dim results As String = sReader.ReadToEnd()
+        sReader.Close() : response.Close()
 
         Dim objectIDsSection = results
 
@@ -90,6 +91,7 @@ Friend Class frmUSGSReport
 
             sReader = New StreamReader(response.GetResponseStream()) 'to readout the   response.       
             results = sReader.ReadToEnd()
+            sReader.Close() : response.Close()
 
             ' InStr is 1-based, so Substring(pt) starts one character after the 'a' of
             ' "attributes"; if the word is absent, pt is 0 and the whole text is kept. The text
@@ -179,6 +181,7 @@ Friend Class frmUSGSReport
         response = request.GetResponse() 'Assigns the response (the page) to the WebResponse object  
         Dim sReader As StreamReader = New StreamReader(response.GetResponseStream()) 'to readout the   response.       
         Dim results As String = sReader.ReadToEnd()
+        sReader.Close() : response.Close()
 
         Dim objectIDsSection = results
 
@@ -201,6 +204,7 @@ Friend Class frmUSGSReport
 
             sReader = New StreamReader(response.GetResponseStream()) 'to readout the   response.       
             results = sReader.ReadToEnd()
+            sReader.Close() : response.Close()
 
             Dim pt = InStr(results, "attributes")
             Dim src As String = results.Substring(pt)

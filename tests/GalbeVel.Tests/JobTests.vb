@@ -309,7 +309,7 @@ Partial Public Class ZToolsTests
         End Using
     End Sub
 
-    ''' <summary>Reproject of a LAS with a Z scale, then with a Z shift alone: each step's _1 file (las2las) is what pdal reprojects.</summary>
+    ''' <summary>Reproject of two LAS with a Z scale, with a Z shift alone, then with both: pdal reprojects each step's file (las2las adds _1 to its input's name).</summary>
     <Fact>
     Public Sub Reproject_ScalesOrShiftsTheCloudBeforeReprojecting()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
@@ -317,22 +317,28 @@ Partial Public Class ZToolsTests
             PlacePotreeTools()
             Dim folder As String = Path.Combine(Site, "z_tools", "output_las")
             WriteLas(Path.Combine(folder, "SiteNorth.las"), 5)
+            WriteLas(Path.Combine(folder, "SiteSouth.las"), 5)
             Dim tool As Panel = HostTool(frm, "reproject_las...")
             Find(Of TextBox)(tool, "txtFolder").Text = folder
             Click(tool, "Button2")
-            Find(Of ListView)(tool, "ListView1").Items.Cast(Of ListViewItem).Single.Checked = True
+            For Each item As ListViewItem In Find(Of ListView)(tool, "ListView1").Items
+                item.Checked = True
+            Next
             For Each name In {"cboProj4", "cboProj4Out"}
                 Dim cbo As ComboBox = Find(Of ComboBox)(tool, name)
                 cbo.SelectedIndex = cbo.Items.Add("Geographic(4326) | +proj=longlat +datum=WGS84 +no_defs")
             Next
-            ' Z times 2 (10 becomes 20), then Z plus 5 (15).
-            For Each run In {New With {.Scale = "2", .Shift = "0", .Z = 20.0}, New With {.Scale = "1", .Shift = "5", .Z = 15.0}}
+            ' Z times 2 (10 becomes 20), Z plus 5 (15), then Z times 2 plus 10 (30).
+            For Each run In {New With {.Scale = "2", .Shift = "0", .Z = 20.0, .Out = "_1_reprj.laz"}, New With {.Scale = "1", .Shift = "5", .Z = 15.0, .Out = "_1_reprj.laz"},
+                             New With {.Scale = "2", .Shift = "10", .Z = 30.0, .Out = "_1_1_reprj.laz"}}
                 Find(Of TextBox)(tool, "txtScaleZ").Text = run.Scale
                 Find(Of TextBox)(tool, "txtTranslateZ").Text = run.Shift
                 Click(tool, "butGetFeatures")
-                Dim las() As Byte = File.ReadAllBytes(Path.Combine(folder, "reproject", "sitenorth_1_reprj.laz"))
-                Assert.Equal(5UI, BitConverter.ToUInt32(las, 107))
-                Assert.Equal(run.Z, BitConverter.ToDouble(las, 211), 3)
+                For Each name In {"sitenorth", "sitesouth"}
+                    Dim las() As Byte = File.ReadAllBytes(Path.Combine(folder, "reproject", name & run.Out))
+                    Assert.Equal(5UI, BitConverter.ToUInt32(las, 107))
+                    Assert.Equal(run.Z, BitConverter.ToDouble(las, 211), 3)
+                Next
             Next
         End Using
     End Sub

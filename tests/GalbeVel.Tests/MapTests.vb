@@ -107,17 +107,17 @@ Partial Public Class ZToolsTests
     ''' <summary>The map's Check for LiDAR: the elevation availability report from the USGS index and elevation services.</summary>
     <Fact>
     Public Sub Map_CheckForLidar_ReportsTheDEMAndLidarAtTheMapCentre()
-        ' Each service answers its id query and its record query with one pretty-printed reply.
+        ' Each service answers its id query and its record query with one pretty-printed reply; the index lists three ids.
         Dim web As String = Path.Combine(m_Root, "web")
         Directory.CreateDirectory(Path.Combine(web, "3DEPElevationIndex", "MapServer", "8"))
         File.WriteAllText(Path.Combine(web, "3DEPElevationIndex", "MapServer", "8", "query"),
-            "{" & vbLf & " ""objectIds"": [7]," & vbLf & " ""features"": [{ ""attributes"": {" & vbLf & "  ""project_id"": ""KY_Statewide_2019""," & vbLf &
+            "{" & vbLf & " ""objectIds"": [7, 9, 11]," & vbLf & " ""features"": [{ ""attributes"": {" & vbLf & "  ""project_id"": ""KY_Statewide_2019""," & vbLf &
             "  ""refsys"": ""6473""," & vbLf & "  ""quality"": ""QL2""," & vbLf & "  ""state"": ""KY""" & vbLf & " }}]" & vbLf & "}")
         Directory.CreateDirectory(Path.Combine(web, "3DEPElevation", "ImageServer"))
         File.WriteAllText(Path.Combine(web, "3DEPElevation", "ImageServer", "query"),
             "{" & vbLf & " ""objectIds"": [3]," & vbLf & " ""features"": [{ ""attributes"": {" & vbLf & "  ""name"": ""USGS 1/3 arc-second n39w085""," & vbLf &
             "  ""url"": ""https://tiles.example/n39w085.zip""," & vbLf & "  ""resolution_x"": 10," & vbLf & "  ""centerx"": -84.5," & vbLf & "  ""centery"": 38.5" & vbLf & " }}]" & vbLf & "}")
-        Dim server As String = ServeFolder(web)
+        Dim server As String = ServeFolder(web, True)
         Dim keep() As String = {GalbeVel.My.Settings.USGSIndexRoot, GalbeVel.My.Settings.USGSElevationRoot}
         GalbeVel.My.Settings.USGSIndexRoot = server
         GalbeVel.My.Settings.USGSElevationRoot = server
@@ -137,8 +137,9 @@ Partial Public Class ZToolsTests
                                                        End Sub)
                 Raise(ToolForm(Of GalbeVel.frmZMap)(frm), "linkCheckforLidar_Click")
                 Assert.Equal("USGS 1/3 arc-second n39w085|https://tiles.example/n39w085.zip", dem)
-                ' Project, the map centre asked about, reference system, date, quality.
-                Dim row() As String = lidar.Split("|"c)
+                ' One row per id: project, the map centre asked about, reference system, date, quality.
+                Assert.Equal(3, lidar.Split(";"c).Length)
+                Dim row() As String = lidar.Split(";"c)(2).Split("|"c)
                 Assert.Equal("KY_Statewide_2019", row(0))
                 Assert.Equal(38.0, Val(row(1).Split(","c)(1)), 3)
                 Assert.Equal({"6473", "QL2"}, {row(2), row(4)})
