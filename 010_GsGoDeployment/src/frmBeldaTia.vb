@@ -616,6 +616,7 @@ ExitTheTry:
                         g_RootMediaMapFolder = xRootMedia
                         g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\LM"
                     Else
+                        g_RootMediaMapFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync Go\GsGo"
                         g_RootMediaMapFolder &= "\" & m_pubblob.GoUID & "\LM"
                     End If
                 Else

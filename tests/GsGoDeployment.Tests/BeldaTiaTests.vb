@@ -67,6 +67,8 @@ Public Class BeldaTiaTests
             f.txtWebID.Text = usr(0)
             f.txtPwd.Text = "pw"
             f.butConnect.PerformClick()
+            ' Connect again, as after the window signed in by itself (its folder already the account's)
+            f.butConnect.PerformClick()
             f.GetMediaFiles("muid2")
             f.cboOption.SelectedIndex = 1
             Storage.WhenFileDialogShown(sSource & "/moved.jpg")
@@ -76,6 +78,7 @@ Public Class BeldaTiaTests
             f.butAddFiles.PerformClick()
             Assert.Equal({"copied.pdf", "moved.jpg"}, f.ListView2.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(x) x))
         End Using
+        Assert.True(File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/GsGo/" & usr(1) & "/LM/muid2/moved.jpg"))
         Assert.False(File.Exists(sSource & "/moved.jpg"))
         Assert.True(File.Exists(sSource & "/copied.pdf"))
         Assert.Equal(sSource, GetSetting("GalveRio", "Linked Media", "FileSource", "").TrimEnd("/"c))
