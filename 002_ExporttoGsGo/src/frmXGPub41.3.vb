@@ -397,6 +397,8 @@ Partial Friend Class frmXGPub41
             txtProjection.Text = .XGProjection
             txtZoomClose.Text = m_ZoomClose
             txtGeoSearch.Text = m_GeoSearchPath
+            txtToolbar.Text = .CustomToolbar
+            If txtToolbar.Text.ToUpper = "NONE" Then txtToolbar.Text = ""
             labProjection.Text = "Projection: "
             If m_GeoSearchPath <> "" Then
                 ' A missing or mismatched GeoSearch file only raises a warning; the path is kept.

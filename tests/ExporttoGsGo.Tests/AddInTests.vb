@@ -600,7 +600,7 @@ Public Class AddInTests
     <Fact>
     Public Sub XGPublisherImportsTheSettingsOfAnEarlierGssFile()
         ' an XG settings document as the publisher writes one beside its .pmf
-        Dim gss = Path.Combine(m_Dir, "old.pmf.gss"), gse = NewGeoSearchDB("old.gse")
+        Dim gss = Path.Combine(m_Dir, "old.pmf.gss"), gse = NewGeoSearchDB("old.gse"), toolbar = Path.Combine(m_Dir, "Old Tools.xtf")
         Dim cn As New dotNetDataConnection5.clsGsConn5
         Assert.True(cn.ConnectADO_Access(gse))
         AddRows(cn, {({"settings", "option", "PROJECTION", "value", "NAD_1983_UTM_Zone_16N"})})
@@ -610,7 +610,7 @@ Public Class AddInTests
         End Using
         Assert.True(cn.ConnectADO_Access(gss))
         AddRows(cn, {({"settings", "option", "ZOOMCLOSE", "value", "2000|4000"}), ({"settings", "option", "ASIST DB", "value", "YES"}), ({"settings", "option", "WEBBROWSER", "value", "NO"}),
-                         ({"settings", "option", "GeoCodeDbOrigPath", "value", gse}), ({"settings", "option", "Authentication", "value", "Users|tblLogin|UserName|Pwd"}),
+                         ({"settings", "option", "GeoCodeDbOrigPath", "value", gse}), ({"settings", "option", "Authentication", "value", "Users|tblLogin|UserName|Pwd"}), ({"settings", "option", "CUSTOMTOOLBAR", "value", toolbar}),
                          ({"admin_password", "password", "pw1"})})
         cn.CloseConnection()
         Using frm As New ExporttoGsGo.frmXGPub41
@@ -619,9 +619,17 @@ Public Class AddInTests
             Raise(frm, "OnActivated")
             Dim shown = DialogsOf(Sub() frm.Button9.PerformClick(), gss)
             Assert.Equal({"Import Layer Settings?"}, shown)
-            Assert.Equal({gss, "2000|4000", gse, "pw1", "Users|tblLogin|UserName|Pwd"}, {frm.txtPickFile.Text, frm.txtZoomClose.Text, frm.txtGeoSearch.Text, frm.txtPwd.Text, frm.txtAuth.Text})
+            Assert.Equal({gss, "2000|4000", gse, "pw1", "Users|tblLogin|UserName|Pwd", toolbar}, {frm.txtPickFile.Text, frm.txtZoomClose.Text, frm.txtGeoSearch.Text, frm.txtPwd.Text, frm.txtAuth.Text, frm.txtToolbar.Text})
             Assert.Equal({"asist db"}, frm.ListView1.CheckedItems.Cast(Of ListViewItem)().Select(Function(i) i.Name).ToArray())
+            ' published again: the toolbar kept
+            frm.TabControl1.SelectedTab = frm.TabPage4
+            frm.txtPubPath.Text = m_Dir.Replace("/", "\") & "\again.pmf"
+            frm.butPublish.Enabled = True
+            DialogsOf(Sub() frm.butPublish.PerformClick())
         End Using
+        Dim settings As New IxtaVik.Shared5.clsXGSettings With {.XG = True, .XGDocument = m_Dir & "\again.pmf.gss", .PMFDocument = m_Dir & "\again.pmf"}
+        settings.ReadSettings()
+        Assert.Equal(toolbar, settings.CustomToolbar)
     End Sub
 
     <Fact>
@@ -1273,11 +1281,15 @@ Public Class AddInTests
             DeleteSetting("DalneRexXGTools", "MediaManager", "MediaSourcePath")
         Catch ex As ArgumentException
         End Try
-        Dim sources = "", folders As String() = Nothing
+        Dim sources = "", folders As String() = Nothing, layer = "sites", roadsTab As String() = Nothing, cn As New dotNetDataConnection5.clsGsConn5
         Dim work = InWorkingFolder(Sub()
                                        sources = Path.GetFullPath(Path.Combine("C:", "_xgpersonallayers", "XGMediaSources"))
                                        FileIO.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates", "_MediaTemplate"), Path.Combine(sources, "_MediaTemplate"))
                                        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates", "XGMediaSources.mdb"), Path.Combine(sources, "XGMediaSources.mdb"))
+                                       ' a category in the template, so in each dataset's media database
+                                       Assert.True(cn.ConnectADO_Access(Path.Combine(sources, "_MediaTemplate", "xgArcMediaLib", "xgimagedb_41.XGD")))
+                                       AddRows(cn, {({"tblCategoryPath", "categoryguid", "c1", "category", "Photos", "cat_type", "_URL"})})
+                                       cn.CloseConnection()
                                        Using frm As New ExporttoGsGo.frmXGPub41
                                            frm.SetApplication(m_App)
                                            frm.Show()
@@ -1288,21 +1300,29 @@ Public Class AddInTests
                                                    Dim dataset = setup.TreeView1.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = m_Dir).Nodes(0)
                                                    Raise(setup.TreeView1, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(dataset, MouseButtons.Left, 1, 0, 0))
                                                    folders = setup.cboMediaFolder.Items.Cast(Of String)().ToArray()
+                                                   ' its media field saved; then a second dataset added and chosen: its own tab
+                                                   setup.cboMediaFields.Text = "NAME"
+                                                   setup.butMediaUpdate.PerformClick()
+                                                   layer = "roads"
+                                                   setup.ToolStripButtonAdd.PerformClick()
+                                                   dataset = setup.TreeView1.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = m_Dir).Nodes(1)
+                                                   Raise(setup.TreeView1, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(dataset, MouseButtons.Left, 1, 0, 0))
+                                                   roadsTab = {setup.cboMediaFolder.Text, setup.cboMediaFields.Text, setup.txtBoxMediaWS.Text}.Concat(setup.TreeView2.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text)).ToArray()
                                                End Sub,
                                                Function(dlg)
                                                    Dim list = TryCast(dlg, ExporttoGsGo.frmList)
                                                    If list Is Nothing Then Return False
-                                                   list.ListBox1.SelectedItem = "sites"
+                                                   list.ListBox1.SelectedItem = layer
                                                    list.Button2.PerformClick()
                                                    Return True
                                                End Function)
                                        End Using
                                    End Sub)
-        Dim cn As New dotNetDataConnection5.clsGsConn5
         Assert.True(cn.ConnectADO_Access(Path.Combine(sources, "XGMediaSources.mdb")))
         Dim guid = Rows(cn, "SELECT datasourcepath, featureclass, sourceguid FROM qryMediaSources").Single(Function(r) r.StartsWith(m_Dir & "|sites|")).Split("|"c).Last()
         cn.CloseConnection()
         Assert.True(File.Exists(Path.Combine(sources, "sites(" & guid & ")", "xgArcMediaLib", "xgimagedb_41.XGD")))
         Assert.Equal({"sites(" & guid & ")\xgArcMediaLib\"}, folders.Where(Function(f) Not f.Contains("_MediaTemplate")).Select(Function(f) f.Substring(f.LastIndexOf("/") + 1)).ToArray())
+        Assert.Equal({Path.Combine(work, "C:\_xgpersonallayers\XGMediaSources\roads(" & guid & ")\xgArcMediaLib\"), "", "", "Photos"}, roadsTab)
     End Sub
 End Class
