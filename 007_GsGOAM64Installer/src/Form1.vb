@@ -393,7 +393,7 @@ Public Class Form1
         ' Nothing starts if the publisher is not at the expected path.
         If System.IO.File.Exists(strProg) = False Then Exit Sub
 
-        System.Diagnostics.Process.Start(strProg)
+        System.Diagnostics.Process.Start(New ProcessStartInfo(strProg) With {.WorkingDirectory = System.IO.Path.GetDirectoryName(strProg)})
 
     End Sub
 

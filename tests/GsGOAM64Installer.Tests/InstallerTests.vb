@@ -21,9 +21,9 @@ Public Class InstallerTests
         If File.Exists(m_LocalFolderFile) Then m_LocalFolderBefore = File.ReadAllText(m_LocalFolderFile)
     End Sub
 
-    ''' <summary>Each entry is a small script that, when started, leaves "name.ran" beside itself.</summary>
+    ''' <summary>Each entry is a small script that, when started, leaves "name.ran" beside itself, holding the folder it runs in.</summary>
     Private Shared Sub MakeZip(ByVal zipFile As String, ParamArray entries() As String)
-        Dim script As Byte() = Text.Encoding.ASCII.GetBytes("#!/bin/sh" & vbLf & "touch ""$0.ran""" & vbLf)
+        Dim script As Byte() = Text.Encoding.ASCII.GetBytes("#!/bin/sh" & vbLf & "pwd >""$0.pwd"" && mv ""$0.pwd"" ""$0.ran""" & vbLf)
         Using zs As New ZipOutputStream(File.Create(zipFile))
             For Each name As String In entries
                 zs.PutNextEntry(New ZipEntry(name) With {.HostSystem = HostSystemID.Unix, .ExternalFileAttributes = &H81ED << 16})
@@ -78,7 +78,7 @@ Public Class InstallerTests
             If File.Exists(ProductFolder & "/NorvoTor.exe.ran") Then Exit For
             Threading.Thread.Sleep(100)
         Next
-        Assert.True(File.Exists(ProductFolder & "/NorvoTor.exe.ran"), "the publisher was not started")
+        Assert.Equal(ProductFolder & vbLf, File.ReadAllText(ProductFolder & "/NorvoTor.exe.ran")) ' the publisher ran, in its own folder
         Assert.Equal("add-in", File.ReadAllText(Path.Combine(data, "PlugIns", "exporttogsgo.esriaddin")))
         For Each unpacked As String In {"PlugIns/exporttoxmlformat.zip", "OSGeo4W64/bin/pdal.exe", "programs/CloudCompare/CloudCompare.exe",
                                         "programs/gsviewer/gsviewer.exe", "server/libs/potree/potree.js", "programs/gscli/node.exe", "grids/ky.gsb"}
