@@ -127,8 +127,8 @@ Partial Public Class frm3dTools
 
     ''' <summary>
     ''' Adds a new 3D folder: frmAdd3dFolder in add mode (named after a dropped LAS file), then the folder's working
-    ''' directory with a new 3d_data.xml, its catalogue row and its node in the folder tree; a dropped point cloud is
-    ''' then published into it.
+    ''' directory with a new 3d_data.xml, its catalogue row and its node in the folder tree, selected; a dropped point cloud
+    ''' is then published into it.
     ''' </summary>
     Private Sub AddNewFolder()
         Dim mFrm As New frmAdd3dFolder
@@ -165,7 +165,11 @@ Partial Public Class frm3dTools
         Else
             FillTreeGroup()
         End If
-        ' a dropped point cloud is published into the new folder (under Mono, Nodes.Clear above raised AfterSelect on another folder)
+        ' the new folder's node is selected, so AfterSelect sets the form to it (Nodes.Clear above left it on another folder),
+        ' and a dropped point cloud is published into the new folder
+        Dim sKey As String = mFrm.txtFolder.Text
+        If cboView.SelectedIndex = 1 Then sKey = mFrm.cboGroup.Text & "|" & mFrm.cboReference.Text & "|" & sKey
+        MakeActive(sKey)
         m_FolderName = mFrm.txtFolder.Text
         If m_IsDragDropLas And m_DragDropLASFile <> "" Then Publish_Button(m_DragDropLASFile)
         m_IsDragDropLas = False

@@ -3,7 +3,6 @@ Imports Xunit
 Imports NorvoTor
 Imports NorvoTor.GalveRio
 Imports NorvoTor.modGsGOAM
-Imports Microsoft.WindowsAzure.StorageClient
 
 ' Where the publisher's jobs put their results: a dropped cloud's folder, the local points of "Cloud + Local", the tile
 ' addresses (issue 33).
@@ -37,6 +36,28 @@ Public Class PublishTargetTests
         ' the other folders keep their clouds
         Assert.Empty(g_Blob.QueryBlobsPnts("pointclouds/Site1"))
         Assert.Empty(g_Blob.QueryBlobsPnts("pointclouds/Site2"))
+
+        ' View 3D and Save go on in the new folder: each folder keeps its own 3d_data.xml and catalogue row
+        frm.chkUseDefaultBrowser.Checked = False
+        GalbeVel.modFeaturestoPointCloud.g_GsViewerEXE = ""
+        Invoke(frm, "tlView3DDoc_Click", frm, EventArgs.Empty)
+        Invoke(frm, "butSaveXML_Click", frm, EventArgs.Empty)
+        For Each f In {"Site1", "Site2", folder}
+            Assert.True(g_Blob.Download3DTo("3dviewer/xml/" & f, "3d_data.xml", dl, ""))
+            Assert.Contains("<folder>" & f & "</folder>", File.ReadAllText(Path.Combine(dl, "3d_data.xml")))
+        Next
+        ' and all are listed at the next start of the publisher
+        CloseForm(frm)
+        frm = OpenSignedIn("gold-3d-zt1-pc1", root, g_Blob.GoUser)
+        WhenShown(Of frmStartOptions)(Sub(dlg) CType(dlg.AcceptButton, Button).PerformClick())
+        Invoke(frm, "butStart_Click", frm, EventArgs.Empty)
+        Assert.True(WaitFor(Function() frm.m_Started))
+        Assert.True(g_Blob.Download3DTo("3dviewer", "Cloud_3d_db.xml", dl, ""))
+        Dim data As New DataSet
+        data.ReadXml(Path.Combine(dl, "Cloud_3d_db.xml"))
+        Dim listed = Function(names As IEnumerable(Of String)) names.Select(Function(n) n.ToLower).OrderBy(Function(n) n).ToArray
+        Assert.Equal(listed({folder, "Site1", "Site2"}), listed(data.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("folder").ToString)))
+        Assert.Equal(listed({folder, "Site1", "Site2"}), listed(frm.treeGroup.Nodes.Cast(Of TreeNode).Select(Function(n) n.Name)))
         CloseForm(frm)
     End Sub
 
@@ -67,7 +88,7 @@ Public Class PublishTargetTests
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "Site1")
         ChooseFolder(frm, "Site1")
-        ' a tile cache published by the XYZ Tiles job, in a container readable by a map
+        ' a tile cache published by the XYZ Tiles job
         Dim f As String = Path.Combine(root, "Tiles", "2", "3", "1.png")
         Directory.CreateDirectory(Path.GetDirectoryName(f))
         File.WriteAllText(f, "png")
@@ -77,7 +98,6 @@ Public Class PublishTargetTests
                                     End Sub)
         DropFiles(frm, "panDropXYZ_DragDrop", Path.Combine(root, "Tiles"))
         Assert.True(WaitFor(Function() frm.lsvJobs.Items(0).SubItems(1).Text = "Completed", 30))
-        g_Blob.cloudaccount.CreateCloudBlobClient.GetContainerReference(g_GoUID & "-pub").SetPermissions(New BlobContainerPermissions With {.PublicAccess = BlobContainerPublicAccessType.Blob})
         Dim tile = Function(address As String) New Net.WebClient().DownloadString(address.Replace("{z}/{x}/{y}", "2/3/1"))
         ' the address shown by the job, then by the scene map tab
         Assert.Equal("png", tile(frm.txtXYZTilesURL.Text & "/{z}/{x}/{y}.png"))

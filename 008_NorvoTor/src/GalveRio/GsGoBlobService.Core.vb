@@ -312,12 +312,14 @@ Partial Friend Class GsGoBlobService
     Friend Function Create3dPntsContainer() As Boolean
         Return CreateContainer(cloudPntsContainer)
     End Function
+    ''' <summary>The "-pub" container, its blobs readable by anyone: maps fetch its tiles by their plain address.</summary>
     Friend Function CreatePubContainer() As Boolean
-        Return CreateContainer(cloudContainerPub)
+        Return CreateContainer(cloudContainerPub, BlobContainerPublicAccessType.Blob)
     End Function
-    Private Function CreateContainer(ByVal argContainer As CloudBlobContainer) As Boolean
+    Private Function CreateContainer(ByVal argContainer As CloudBlobContainer, Optional ByVal argAccess As BlobContainerPublicAccessType = BlobContainerPublicAccessType.Off) As Boolean
         Try
             argContainer.CreateIfNotExist()
+            If argAccess <> BlobContainerPublicAccessType.Off Then argContainer.SetPermissions(New BlobContainerPermissions With {.PublicAccess = argAccess})
             Return True
         Catch ex As Exception
             m_LastErrorEx = ex
