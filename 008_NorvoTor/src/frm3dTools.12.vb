@@ -623,6 +623,7 @@ Partial Public Class frm3dTools
             RadioButton1.Enabled = False
             RadioButton2.Enabled = False
 
+            treeGroup.SelectedNode = Nothing
             m_Data = Nothing
             m_Group = "Default"
             m_Reference = "Default"

@@ -237,6 +237,7 @@ Partial Public Class frm3dTools
         tlButtonMap.Enabled = False
         RadioButton1.Enabled = False
         RadioButton2.Enabled = False
+        treeGroup.SelectedNode = Nothing
         m_Data = Nothing
         m_Group = "Default"
         m_Reference = "Default"

@@ -51,6 +51,13 @@ Public Class FolderTests
         ' the catalogue goes back to the cloud
         Assert.Contains("3dviewer/Cloud_3d_db.xml", g_Blob.QueryBlobs3DList("3dviewer"))
         Assert.NotEmpty(frm.treeGroup.Nodes.Find("site1", True))
+        ' started again from the toolbar with the first folder chosen: each folder listed once
+        ChooseFolder(frm, "site1")
+        frm.m_Started = False
+        WhenShown(Of frmStartOptions)(Sub(dlg) CType(dlg.AcceptButton, Button).PerformClick())
+        Invoke(frm, "tlStart3DTools_Click", frm, EventArgs.Empty)
+        Assert.True(WaitFor(Function() frm.m_Started))
+        Assert.Equal({"site1", "site2"}, frm.treeGroup.Nodes.Cast(Of TreeNode).Select(Function(n) n.Name).OrderBy(Function(s) s).ToArray)
         CloseForm(frm)
     End Sub
 

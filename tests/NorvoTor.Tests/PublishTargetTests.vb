@@ -46,9 +46,8 @@ Public Class PublishTargetTests
             Assert.True(g_Blob.Download3DTo("3dviewer/xml/" & f, "3d_data.xml", dl, ""))
             Assert.Contains("<folder>" & f & "</folder>", File.ReadAllText(Path.Combine(dl, "3d_data.xml")))
         Next
-        ' and all are listed at the next start of the publisher
-        CloseForm(frm)
-        frm = OpenSignedIn("gold-3d-zt1-pc1", root, g_Blob.GoUser)
+        ' and all are listed when Start is pressed again, the new folder still selected
+        frm.m_Started = False
         WhenShown(Of frmStartOptions)(Sub(dlg) CType(dlg.AcceptButton, Button).PerformClick())
         Invoke(frm, "butStart_Click", frm, EventArgs.Empty)
         Assert.True(WaitFor(Function() frm.m_Started))

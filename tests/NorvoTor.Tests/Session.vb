@@ -39,8 +39,8 @@ Friend Module Session
         Return root
     End Function
 
-    Friend Function OpenSignedIn(ByVal plan As String, ByVal root As String, Optional ByVal user As GoContainerEntity = Nothing) As frm3dTools
-        If user Is Nothing Then user = NewUser(plan)
+    Friend Function OpenSignedIn(ByVal plan As String, ByVal root As String) As frm3dTools
+        Dim user As GoContainerEntity = NewUser(plan)
         Dim frm As New frm3dTools
         Assert.False(frm.TabControl1.Enabled)
         g_Blob = New GsGoBlobService
