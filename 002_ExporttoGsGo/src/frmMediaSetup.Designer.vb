@@ -333,7 +333,7 @@ Partial Class frmMediaSetup
         Me.ToolStripButtonLoadGrid.Name = "ToolStripButtonLoadGrid"
         Me.ToolStripButtonLoadGrid.Text = "Load"
         Me.Button4.Name = "Button4"
-        Me.Button4.Text = "Write Image DB"
+        Me.Button4.Text = "..."
         Me.butSearch.Name = "butSearch"
         Me.butSearch.Text = "Search"
         Me.txtSearch.Name = "txtSearch"
@@ -457,9 +457,6 @@ Partial Class frmMediaSetup
         Me.txtBoxSourcePath.Location = New System.Drawing.Point(124, 62)
         Me.txtBoxSourcePath.Size = New System.Drawing.Size(220, 21)
         Me.Panel2.Controls.Add(Me.txtBoxSourcePath)
-        Me.butDSBrowse.Location = New System.Drawing.Point(350, 62)
-        Me.butDSBrowse.Size = New System.Drawing.Size(30, 23)
-        Me.Panel2.Controls.Add(Me.butDSBrowse)
         Me.Label5.Location = New System.Drawing.Point(8, 89)
         Me.Label5.Size = New System.Drawing.Size(110, 21)
         Me.Panel2.Controls.Add(Me.Label5)
@@ -484,6 +481,9 @@ Partial Class frmMediaSetup
         Me.cboMediaFolder.Location = New System.Drawing.Point(124, 35)
         Me.cboMediaFolder.Size = New System.Drawing.Size(220, 21)
         Me.Panel3.Controls.Add(Me.cboMediaFolder)
+        Me.Button4.Location = New System.Drawing.Point(350, 35)
+        Me.Button4.Size = New System.Drawing.Size(30, 23)
+        Me.Panel3.Controls.Add(Me.Button4)
         Me.Label8.Location = New System.Drawing.Point(8, 62)
         Me.Label8.Size = New System.Drawing.Size(110, 21)
         Me.Panel3.Controls.Add(Me.Label8)
@@ -502,9 +502,9 @@ Partial Class frmMediaSetup
         Me.txtBoxImagePath.Location = New System.Drawing.Point(124, 116)
         Me.txtBoxImagePath.Size = New System.Drawing.Size(220, 21)
         Me.Panel3.Controls.Add(Me.txtBoxImagePath)
-        Me.butImageBrowse.Location = New System.Drawing.Point(350, 116)
-        Me.butImageBrowse.Size = New System.Drawing.Size(30, 23)
-        Me.Panel3.Controls.Add(Me.butImageBrowse)
+        Me.butBrowseImage2.Location = New System.Drawing.Point(350, 116)
+        Me.butBrowseImage2.Size = New System.Drawing.Size(30, 23)
+        Me.Panel3.Controls.Add(Me.butBrowseImage2)
         Me.butMediaUpdate.Location = New System.Drawing.Point(8, 143)
         Me.butMediaUpdate.Size = New System.Drawing.Size(90, 23)
         Me.Panel3.Controls.Add(Me.butMediaUpdate)
@@ -520,9 +520,9 @@ Partial Class frmMediaSetup
         Me.txtBoxLinkDS.Location = New System.Drawing.Point(124, 35)
         Me.txtBoxLinkDS.Size = New System.Drawing.Size(220, 21)
         Me.panInfo.Controls.Add(Me.txtBoxLinkDS)
-        Me.butBrowseImage2.Location = New System.Drawing.Point(350, 35)
-        Me.butBrowseImage2.Size = New System.Drawing.Size(30, 23)
-        Me.panInfo.Controls.Add(Me.butBrowseImage2)
+        Me.butDSBrowse.Location = New System.Drawing.Point(350, 35)
+        Me.butDSBrowse.Size = New System.Drawing.Size(30, 23)
+        Me.panInfo.Controls.Add(Me.butDSBrowse)
         Me.Label12.Location = New System.Drawing.Point(8, 62)
         Me.Label12.Size = New System.Drawing.Size(110, 21)
         Me.panInfo.Controls.Add(Me.Label12)
@@ -553,6 +553,9 @@ Partial Class frmMediaSetup
         Me.txtBoxLinkImage.Location = New System.Drawing.Point(124, 170)
         Me.txtBoxLinkImage.Size = New System.Drawing.Size(220, 21)
         Me.panInfo.Controls.Add(Me.txtBoxLinkImage)
+        Me.butImageBrowse.Location = New System.Drawing.Point(350, 170)
+        Me.butImageBrowse.Size = New System.Drawing.Size(30, 23)
+        Me.panInfo.Controls.Add(Me.butImageBrowse)
         Me.Label20.Location = New System.Drawing.Point(8, 197)
         Me.Label20.Size = New System.Drawing.Size(110, 21)
         Me.panInfo.Controls.Add(Me.Label20)
@@ -604,9 +607,6 @@ Partial Class frmMediaSetup
         Me.butSearch.Location = New System.Drawing.Point(350, 89)
         Me.butSearch.Size = New System.Drawing.Size(90, 23)
         Me.TabPage6.Controls.Add(Me.butSearch)
-        Me.Button4.Location = New System.Drawing.Point(8, 116)
-        Me.Button4.Size = New System.Drawing.Size(90, 23)
-        Me.TabPage6.Controls.Add(Me.Button4)
         Me.Button5.Location = New System.Drawing.Point(104, 116)
         Me.Button5.Size = New System.Drawing.Size(90, 23)
         Me.TabPage6.Controls.Add(Me.Button5)
@@ -617,8 +617,9 @@ Partial Class frmMediaSetup
         Me.TabPage4.Size = New System.Drawing.Size(813, 512)
         Me.SplitContainer2.SplitterDistance = 160
         Me.SplitContainer1.SplitterDistance = 260
+        Me.SplitContainer3.Panel1MinSize = 220
         Me.panInfo.AutoScroll = True
-        Me.ClientSize = New System.Drawing.Size(820, 560)
+        Me.ClientSize = New System.Drawing.Size(940, 560)
         Me.Name = "frmMediaSetup"
         Me.Text = "Media Setup"
     End Sub

@@ -710,10 +710,28 @@ Public Class AddInTests
                     Sub(setup)
                         If reopen Then trees.Add(treeOf(setup))
                         setup.butBrowse.PerformClick()
-                        If Not reopen Then setup.ToolStripButtonAdd.PerformClick()
+                        If Not reopen Then
+                            setup.ToolStripButtonAdd.PerformClick()
+                            ' two linked-table buttons of the dataset, each filled and updated
+                            Raise(setup.TreeView1, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(setup.TreeView1.Nodes(0).Nodes(0), MouseButtons.Left, 1, 0, 0))
+                            setup.TabControl1.SelectedTab = setup.TabPage3
+                            For Each link In {({"Permits", "permit", "permitno"}), ({"Inspections", "inspection", "inspector"})}
+                                setup.ToolStripButtonLinkAdd.PerformClick()
+                                setup.ListBox1.SelectedIndex = setup.ListBox1.Items.Count - 1
+                                setup.txtBoxLinkName.Text = link(0)
+                                setup.txtBoxLinkDS.Text = "permits.mdb"
+                                setup.cboLinkTable.Text = link(1)
+                                setup.cboLinkFieldName.Text = "site"
+                                setup.cboLinkShpField.Text = "NAME"
+                                setup.cboDefLinkField.Text = link(2)
+                                setup.txtBoxLinkImage.Text = link(0) & "\"
+                                setup.CheckBox1.Checked = True
+                                setup.butLinkUpdate.PerformClick()
+                            Next
+                        End If
                         trees.Add(treeOf(setup))
-                        ' the tree's rows and the dataset settings' boxes fit in the window as it opens
-                        shown = setup.TreeView1.ClientSize.Height >= 2 * setup.TreeView1.ItemHeight AndAlso setup.TabControl1.DisplayRectangle.Width >= setup.butImageBrowse.Right
+                        ' the tree's rows, the dataset settings' boxes and the linked tables' buttons fit in the window as it opens
+                        shown = setup.TreeView1.ClientSize.Height >= 2 * setup.TreeView1.ItemHeight AndAlso setup.TabControl1.DisplayRectangle.Width >= setup.butBrowseImage2.Right AndAlso setup.ToolStripButtonLinkDown.Placement = ToolStripItemPlacement.Main
                     End Sub,
                     Function(dlg)
                         If dlg.Text = "Browse For Folder" Then
@@ -740,6 +758,9 @@ Public Class AddInTests
         ' the dataset's media folder: its media database stamped with the dataset
         Assert.True(cn.ConnectADO_Access(Path.Combine(sources, "sites(" & guid & ")", "xgArcMediaLib", "xgimagedb_41.XGD")))
         Assert.StartsWith("sites|" & guid & "|", Rows(cn, "SELECT value FROM tblsettingsxg WHERE option1 = 'ARCSOURCE'").Single())
+        Assert.True(cn.ConnectADO_Access(Path.Combine(sources, "XGMediaSources.mdb")))
+        Assert.Equal({"Permits|permits.mdb|permit|site|NAME|permitno|Permits\|True", "Inspections|permits.mdb|inspection|site|NAME|inspector|Inspections\|True"},
+                     Rows(cn, "SELECT button, rel_database, rel_table, rel_field, shp_field, defaultfield, image_path, [update] FROM tbllinkedtables ORDER BY b_order"))
         cn.CloseConnection()
     End Sub
     <Fact>

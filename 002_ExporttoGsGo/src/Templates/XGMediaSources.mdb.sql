@@ -12,9 +12,10 @@ CREATE TABLE tblmediadb (sourceguid VARCHAR(50) COLLATE NOCASE, featureguid VARC
   mediafield VARCHAR(255) COLLATE NOCASE DEFAULT '');
 CREATE TABLE tblsettings (settingname VARCHAR(255) COLLATE NOCASE, settingvalue VARCHAR(255) COLLATE NOCASE);
 CREATE TABLE tbllinkedtables (sourceguid VARCHAR(50) COLLATE NOCASE, button VARCHAR(255) COLLATE NOCASE, b_order INTEGER,
-  rel_database VARCHAR(255) COLLATE NOCASE, rel_table VARCHAR(255) COLLATE NOCASE, rel_field VARCHAR(255) COLLATE NOCASE,
-  defaultfield VARCHAR(255) COLLATE NOCASE, image_path VARCHAR(255) COLLATE NOCASE, [update] BIT DEFAULT 0,
-  allowadd BIT DEFAULT 0, allowdelete BIT DEFAULT 0, shp_field VARCHAR(255) COLLATE NOCASE);
+  rel_database VARCHAR(255) COLLATE NOCASE DEFAULT '', rel_table VARCHAR(255) COLLATE NOCASE DEFAULT '',
+  rel_field VARCHAR(255) COLLATE NOCASE DEFAULT '', defaultfield VARCHAR(255) COLLATE NOCASE DEFAULT '',
+  image_path VARCHAR(255) COLLATE NOCASE DEFAULT '', [update] BIT DEFAULT 0, allowadd BIT DEFAULT 0,
+  allowdelete BIT DEFAULT 0, shp_field VARCHAR(255) COLLATE NOCASE DEFAULT '');
 -- a dataset's media: its media library folder is its link
 CREATE VIEW qryMediaSources AS SELECT d.datasourcepath, d.datasourcetype, m.sourceguid, m.featureguid, m.featureclass,
   m.imagepath, m.mediadb AS medialink, m.mediaws, m.mediafield FROM tbldatasources d INNER JOIN tblmediadb m ON
