@@ -298,6 +298,7 @@ Partial Public Class frm3dTools
                 chkStart3.Checked = False
                 GroupBox7.Visible = False
                 Me.Enabled = True
+                If m_frmStartProgress IsNot Nothing Then m_frmStartProgress.Close()
 
                 If m_3dUser = "" Then
                     Dim msg As String = "User license not available. "

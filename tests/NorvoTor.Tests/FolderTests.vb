@@ -58,6 +58,7 @@ Public Class FolderTests
         Invoke(frm, "tlStart3DTools_Click", frm, EventArgs.Empty)
         Assert.True(WaitFor(Function() frm.m_Started))
         Assert.Equal({"site1", "site2"}, frm.treeGroup.Nodes.Cast(Of TreeNode).Select(Function(n) n.Name).OrderBy(Function(s) s).ToArray)
+        Assert.Empty(Application.OpenForms.OfType(Of frmStarting3dTools))
         CloseForm(frm)
     End Sub
 
