@@ -72,6 +72,7 @@ namespace gscloud
                 }
 
                 Current.Shutdown();
+                return;
             }
 
             //now create your own theme and add it to the ThemeManager
