@@ -10,7 +10,7 @@ namespace gsviewer
         public override bool ProcessRequestAsync(IRequest request, ICallback callback)
         {
             Uri myUri = new Uri(request.Url);
-            string file_name = myUri.AbsolutePath.Replace("%20", " ");
+            string file_name = Uri.UnescapeDataString(myUri.AbsolutePath);
 
 
             Task.Run(() =>
