@@ -34,8 +34,8 @@ namespace gsviewer
 
         private static bool IsLocalPath(string p)
         {
-            var uri = new Uri(p);
-            return uri.IsFile;
+            Uri uri;
+            return Uri.TryCreate(p, UriKind.Absolute, out uri) && uri.IsFile;
         }
 
         public MainWindow()
