@@ -49,13 +49,12 @@ namespace gscloud
                 {
                     if (process.Id != current.Id)
                     {
-                        System.IntPtr window = System.IntPtr.Zero;
-                        window = process.MainWindowHandle;
+                        System.IntPtr window = process.MainWindowHandle;
 
                         string file = "https://viewer.example";
                         if (e.Args.Length > 0)
                         {
-                            file = e.Args[0].ToString();
+                            file = e.Args[0];
                         }
 
                         int byteCount = System.Text.Encoding.Default.GetBytes(file).Length;
@@ -65,7 +64,7 @@ namespace gscloud
                         cds.cbData = byteCount + 1;
 
                         SendMessage(window, 74, IntPtr.Zero, ref cds); // WM_COPYDATA
-                        ShowWindowAsync(new HandleRef(null, window), 9); //force restore if minimized 
+                        ShowWindowAsync(new HandleRef(null, window), SW_RESTORE); //force restore if minimized 
                         App.SetForegroundWindow(process.MainWindowHandle);
                         break;
                     }
@@ -106,7 +105,7 @@ namespace gscloud
             ViewerURL = "https://viewer.example";
             if (e.Args.Length > 0)
             {
-                ViewerURL = e.Args[0].ToString();
+                ViewerURL = e.Args[0];
             }
            
             // let the base Application class do what it needs
