@@ -328,9 +328,9 @@ Public Class frmBuildSearch
   Private Function TestSearch(ByVal argVal As String, ByVal argSearch As String)
     ' Comparisons ignore case. Stored search values are already upper-case.
     If Me.RadioButton1.Checked Then
-      Return argVal.ToString.ToLower.StartsWith(argSearch.ToLower)
+      Return argVal.ToLower.StartsWith(argSearch.ToLower)
     Else
-      Return argVal.ToString.ToLower.Contains(argSearch.ToLower)
+      Return argVal.ToLower.Contains(argSearch.ToLower)
     End If
   End Function
   Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click

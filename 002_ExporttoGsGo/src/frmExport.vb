@@ -1208,9 +1208,9 @@ L0:
                                         arow(lyrname) = valu
                                     End If
                                 Else
-                                    If valu.ToString.ToLower = "true" Then
+                                    If valu.ToLower = "true" Then
                                         valu = "1"
-                                    ElseIf valu.ToString.ToLower = "false" Then
+                                    ElseIf valu.ToLower = "false" Then
                                         valu = "0"
                                     End If
                                     Try

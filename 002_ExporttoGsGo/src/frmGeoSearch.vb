@@ -409,9 +409,9 @@ Public Class frmGeoSearch
     Private Function TestSearch(ByVal argVal As String, ByVal argSearch As String)
         'only search the first element of the row
         If RadioButton1.Checked Then
-            Return argVal.ToString.ToLower.StartsWith(argSearch.ToLower)
+            Return argVal.ToLower.StartsWith(argSearch.ToLower)
         Else
-            Return argVal.ToString.ToLower.Contains(argSearch.ToLower)
+            Return argVal.ToLower.Contains(argSearch.ToLower)
         End If
     End Function
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
