@@ -419,8 +419,7 @@ L0:
             Else
                 m_SpatialRef = Nothing
             End If
-            Dim c As Integer = dq.FeatureCount(qf)
-            Return c
+            Return dq.FeatureCount(qf)
 
         Catch ex As Exception
             Return -1

@@ -166,9 +166,7 @@ Public Class frmGetXY
         Dim pixelColumn As Integer = raster2.ToPixelColumn(xMap)
         Dim pixelRow As Integer = raster2.ToPixelRow(yMap)
 
-        Dim pixelValue As Double = CDbl(raster2.GetPixelValue(0, pixelColumn, pixelRow))
-
-        Return pixelValue
+        Return CDbl(raster2.GetPixelValue(0, pixelColumn, pixelRow))
 
     End Function
     ''' <summary>
