@@ -79,7 +79,7 @@ Partial Friend Class clsXGGeoCodeDB
         myGSConn.Password = "<db-password>"
         Dim TrueOrFalse As Boolean = myGSConn.ConnectADO_Access(mvartxtDB.Text)
         If TrueOrFalse = True Then
-            myRS = CType(myGSConn.GetRecordset("select * from pnts"), ADODB.Recordset)
+            myRS = myGSConn.GetRecordset("select * from pnts")
             ' Whether pnts has a Sessionid field decides whether Pnts rows are deleted along with
             ' an overwritten session.
             blnIsSQLite = myGSConn.FieldExists(myRS, "Sessionid")
@@ -122,7 +122,7 @@ Partial Friend Class clsXGGeoCodeDB
                     End If
                 End If
             End If
-            myRS = CType(myGSConn.GetRecordset("RoadsSessions"), ADODB.Recordset)
+            myRS = myGSConn.GetRecordset("RoadsSessions")
             ' Date and Time receive the same instant.
             dtmNow = Now()
             myRS.AddNew()

@@ -294,7 +294,7 @@ Public Class clsXGMapTools
             Dim lngCount As Integer = 0
             AConn.Password = "<database-password>"
             If AConn.ConnectADO_Access(strSourcePath) = True Then
-                ARecordLinkedFiles = CType(AConn.GetRecordset("select * from vwwslinks order by cat_type, filename"), ADODB.Recordset)
+                ARecordLinkedFiles = AConn.GetRecordset("select * from vwwslinks order by cat_type, filename")
                 If ARecordLinkedFiles Is Nothing = False Then
                     If ARecordLinkedFiles.EOF = False Then
                         ' Adding one keeps the last step below 100. Example: 4 records report 20,
