@@ -419,8 +419,7 @@ L0:
             Else
                 m_SpatialRef = Nothing
             End If
-            Dim c As Integer = dq.FeatureCount(qf)
-            Return c
+            Return dq.FeatureCount(qf)
 
         Catch ex As Exception
             Return -1
@@ -1208,9 +1207,9 @@ L0:
                                         arow(lyrname) = valu
                                     End If
                                 Else
-                                    If valu.ToString.ToLower = "true" Then
+                                    If valu.ToLower = "true" Then
                                         valu = "1"
-                                    ElseIf valu.ToString.ToLower = "false" Then
+                                    ElseIf valu.ToLower = "false" Then
                                         valu = "0"
                                     End If
                                     Try
