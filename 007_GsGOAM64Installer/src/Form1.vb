@@ -106,12 +106,10 @@ Public Class Form1
         Dim installfolder As String
         Dim projectfolder As String
 
-        Dim t1 = txtProjectfolder.Text
-
         ' The constructor reads this file back on the next start to preselect the folder option.
         ' It is written before any install step runs, so a failed or cancelled run still records
         ' the choice.
-        System.IO.File.WriteAllText(foldername + "\localfolder.txt", t1)
+        System.IO.File.WriteAllText(foldername + "\localfolder.txt", txtProjectfolder.Text)
 
         '------------------------------------
 
@@ -416,9 +414,8 @@ Public Class Form1
         Dim myfiles() As String
 
         Try
-            Dim folder As String = argFolder
             ' A missing folder makes GetFiles throw, and the catch turns that into a no-op.
-            myfiles = IO.Directory.GetFiles(folder)
+            myfiles = IO.Directory.GetFiles(argFolder)
             For Each strFile In myfiles
                 DeleteFile2(strFile)
             Next
@@ -435,8 +432,7 @@ Public Class Form1
 
             Dim p As New Process
 
-            Dim location As String = Application.StartupPath
-            Dim dataloc As String = location + "\packages\setupgsgoam.msi"
+            Dim dataloc As String = Application.StartupPath + "\packages\setupgsgoam.msi"
 
             ' StartupPath may contain spaces, so the msi path is quoted for msiexec.
             dataloc = Chr(34) + dataloc + Chr(34)
@@ -578,8 +574,6 @@ Public Class Form1
     Private Function IsUserAnAdmin() As Boolean
 
         Try
-
-            Dim adchk As New AdminCheck
 
             If AdminCheck.IsRunningAsAdmin() = True Then
 
@@ -744,8 +738,6 @@ Public Class Form1
 
         ' Checking this here fires CheckBox1_CheckedChanged, so Install is enabled from the start.
         CheckBox1.Checked = True
-
-        Dim strGo4w As String
 
         If CheckforAMTools() = True Then labExisting.Visible = True
 
