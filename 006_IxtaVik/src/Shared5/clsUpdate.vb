@@ -94,10 +94,10 @@ ErrorTrap:
 
         gvarErr.Clear()
 
-        Dim szdt As String = ""
-        Dim sdt As String = ""
-        Dim idt As Integer
-        Dim ddt As Date
+        Dim sFrequency As String = ""
+        Dim sLastCheck As String = ""
+        Dim iFrequency As Integer
+        Dim dLastCheck As Date
         Dim key As Microsoft.Win32.RegistryKey
         Dim subkey As Microsoft.Win32.RegistryKey
         key = Microsoft.Win32.Registry.LocalMachine
@@ -108,35 +108,33 @@ ErrorTrap:
             subkey = key.CreateSubKey("Software\\IxtaVik\Updates\" & GUID & "\")
         End If
         ' CStr of a missing value gives "", which the checks below treat as not set.
-        szdt = CStr(subkey.GetValue("UpdateFrequency"))
-        sdt = CStr(subkey.GetValue("LastCheck"))
+        sFrequency = CStr(subkey.GetValue("UpdateFrequency"))
+        sLastCheck = CStr(subkey.GetValue("LastCheck"))
 
-        Debug.Print(szdt)
-        Debug.Print(sdt)
+        Debug.Print(sFrequency)
+        Debug.Print(sLastCheck)
 
         ' A missing frequency is stored as 0, so later reads find a value. Non-numeric text makes
         ' Convert.ToInt32 fail into the error trap.
-        If szdt <> "" Then
-            idt = Convert.ToInt32(szdt)
+        If sFrequency <> "" Then
+            iFrequency = Convert.ToInt32(sFrequency)
         Else
-            idt = 0
-            subkey.SetValue("UpdateFrequency", idt)
+            iFrequency = 0
+            subkey.SetValue("UpdateFrequency", iFrequency)
         End If
-        If sdt <> "" Then
+        If sLastCheck <> "" Then
             ' The stored text is written and parsed with the current culture, so changing the
             ' culture between runs can make this parse fail.
-            ddt = Convert.ToDateTime(sdt)
+            dLastCheck = Convert.ToDateTime(sLastCheck)
 
         Else
-            ddt = Date.Today
-            subkey.SetValue("LastCheck", ddt.Date.ToString)
+            dLastCheck = Date.Today
+            subkey.SetValue("LastCheck", dLastCheck.Date.ToString)
 
         End If
 
-        Dim udt As Date = Date.Today
-
-        Debug.Print(ddt.ToString)
-        Debug.Print(idt.ToString)
+        Debug.Print(dLastCheck.ToString)
+        Debug.Print(iFrequency.ToString)
         Return Nothing
 
 ErrorTrap:
