@@ -1374,7 +1374,7 @@ pro_error:
         Dim sOpt As String
         Dim sID As String
         Dim sTable As String
-        Dim magicOpt As clsXGAppSettings
+        Dim xgAppSetting As clsXGAppSettings
         Dim xgLayer As clsXGLayer
         Dim xgAppLayer As clsXGLayer
         Dim xgTab As clsXGLayerTab
@@ -1433,23 +1433,23 @@ pro_error:
                                         Case "APPLICATIONNAME"
                                             If IsDBNull(rs.Fields("xgvalue").Value) = False Then .AppName = rs.Fields("xgvalue").Value
                                         Case "TOOL"
-                                            magicOpt = .AddTool
-                                            magicOpt.XGOption = sOpt
-                                            If IsDBNull(rs.Fields("xgvalue").Value) = False Then magicOpt.XGValue = rs.Fields("xgvalue").Value
-                                            magicOpt.TableTool = rs.Fields("tools").Value
-                                            magicOpt.AppID = rs.Fields("id").Value
+                                            xgAppSetting = .AddTool
+                                            xgAppSetting.XGOption = sOpt
+                                            If IsDBNull(rs.Fields("xgvalue").Value) = False Then xgAppSetting.XGValue = rs.Fields("xgvalue").Value
+                                            xgAppSetting.TableTool = rs.Fields("tools").Value
+                                            xgAppSetting.AppID = rs.Fields("id").Value
                                         Case "CUSTOMTOOL"
-                                            magicOpt = .AddCustomTool
-                                            magicOpt.XGOption = sOpt
-                                            If IsDBNull(rs.Fields("xgvalue").Value) = False Then magicOpt.XGValue = rs.Fields("xgvalue").Value
-                                            If IsDBNull(rs.Fields("xgalias").Value) = False Then magicOpt.XGAlias = rs.Fields("xgalias").Value
-                                            If IsDBNull(rs.Fields("xglayername").Value) = False Then magicOpt.XGLayer = rs.Fields("xglayername").Value
-                                            magicOpt.AppID = rs.Fields("id").Value
+                                            xgAppSetting = .AddCustomTool
+                                            xgAppSetting.XGOption = sOpt
+                                            If IsDBNull(rs.Fields("xgvalue").Value) = False Then xgAppSetting.XGValue = rs.Fields("xgvalue").Value
+                                            If IsDBNull(rs.Fields("xgalias").Value) = False Then xgAppSetting.XGAlias = rs.Fields("xgalias").Value
+                                            If IsDBNull(rs.Fields("xglayername").Value) = False Then xgAppSetting.XGLayer = rs.Fields("xglayername").Value
+                                            xgAppSetting.AppID = rs.Fields("id").Value
                                         Case "SYNC"
-                                            magicOpt = .AddSyncTable
-                                            magicOpt.XGOption = sOpt
-                                            If IsDBNull(rs.Fields("xgvalue").Value) = False Then magicOpt.XGValue = rs.Fields("xgvalue").Value
-                                            magicOpt.AppID = rs.Fields("id").Value
+                                            xgAppSetting = .AddSyncTable
+                                            xgAppSetting.XGOption = sOpt
+                                            If IsDBNull(rs.Fields("xgvalue").Value) = False Then xgAppSetting.XGValue = rs.Fields("xgvalue").Value
+                                            xgAppSetting.AppID = rs.Fields("id").Value
                                         Case "CONNECT"
                                             If IsDBNull(rs.Fields("xgvalue").Value) = False Then
                                                 .Connection = rs.Fields("xgvalue").Value
@@ -1478,27 +1478,27 @@ pro_error:
                                     If IsDBNull(rs.Fields("xgoption").Value) = False Then sOpt = rs.Fields("xgoption").Value
                                     Select Case sOpt.ToUpper
                                         Case "TABLE"
-                                            magicOpt = .AddTable
-                                            magicOpt.XGOption = sOpt
-                                            If IsDBNull(rs.Fields("xgvalue").Value) = False Then magicOpt.XGValue = rs.Fields("xgvalue").Value
-                                            magicOpt.AppID = rs.Fields("id").Value
-                                            If IsDBNull(rs.Fields("xgtype").Value) = False Then magicOpt.XGType = rs.Fields("xgtype").Value
-                                            If IsDBNull(rs.Fields("xgalias").Value) = False Then magicOpt.XGAlias = rs.Fields("xgalias").Value
-                                            If IsDBNull(rs.Fields("xglayername").Value) = False Then magicOpt.XGLayer = rs.Fields("xglayername").Value
-                                            If IsDBNull(rs.Fields("addfield").Value) = False Then magicOpt.AddField = rs.Fields("addfield").Value
-                                            If IsDBNull(rs.Fields("addfieldvalue").Value) = False Then magicOpt.AddFieldValue = rs.Fields("addfieldvalue").Value
-                                            If IsDBNull(rs.Fields("addform").Value) = False Then magicOpt.AddForm = rs.Fields("addform").Value
-                                            If IsDBNull(rs.Fields("editform").Value) = False Then magicOpt.EditForm = rs.Fields("editform").Value
-                                            If IsDBNull(rs.Fields("allowadd").Value) = False Then magicOpt.AllowAdd = rs.Fields("allowadd").Value
-                                            If IsDBNull(rs.Fields("view").Value) = False Then magicOpt.TableView = rs.Fields("view").Value
-                                            If IsDBNull(rs.Fields("tools").Value) = False Then magicOpt.TableTool = rs.Fields("tools").Value
-                                            If IsDBNull(rs.Fields("esridataset").Value) = False Then magicOpt.ESRIDataSet = rs.Fields("esridataset").Value
-                                            If IsDBNull(rs.Fields("allowdelete").Value) = False Then magicOpt.AllowDelete = rs.Fields("allowdelete").Value
-                                            If IsDBNull(rs.Fields("allowupdate").Value) = False Then magicOpt.AllowUpdate = rs.Fields("allowupdate").Value
+                                            xgAppSetting = .AddTable
+                                            xgAppSetting.XGOption = sOpt
+                                            If IsDBNull(rs.Fields("xgvalue").Value) = False Then xgAppSetting.XGValue = rs.Fields("xgvalue").Value
+                                            xgAppSetting.AppID = rs.Fields("id").Value
+                                            If IsDBNull(rs.Fields("xgtype").Value) = False Then xgAppSetting.XGType = rs.Fields("xgtype").Value
+                                            If IsDBNull(rs.Fields("xgalias").Value) = False Then xgAppSetting.XGAlias = rs.Fields("xgalias").Value
+                                            If IsDBNull(rs.Fields("xglayername").Value) = False Then xgAppSetting.XGLayer = rs.Fields("xglayername").Value
+                                            If IsDBNull(rs.Fields("addfield").Value) = False Then xgAppSetting.AddField = rs.Fields("addfield").Value
+                                            If IsDBNull(rs.Fields("addfieldvalue").Value) = False Then xgAppSetting.AddFieldValue = rs.Fields("addfieldvalue").Value
+                                            If IsDBNull(rs.Fields("addform").Value) = False Then xgAppSetting.AddForm = rs.Fields("addform").Value
+                                            If IsDBNull(rs.Fields("editform").Value) = False Then xgAppSetting.EditForm = rs.Fields("editform").Value
+                                            If IsDBNull(rs.Fields("allowadd").Value) = False Then xgAppSetting.AllowAdd = rs.Fields("allowadd").Value
+                                            If IsDBNull(rs.Fields("view").Value) = False Then xgAppSetting.TableView = rs.Fields("view").Value
+                                            If IsDBNull(rs.Fields("tools").Value) = False Then xgAppSetting.TableTool = rs.Fields("tools").Value
+                                            If IsDBNull(rs.Fields("esridataset").Value) = False Then xgAppSetting.ESRIDataSet = rs.Fields("esridataset").Value
+                                            If IsDBNull(rs.Fields("allowdelete").Value) = False Then xgAppSetting.AllowDelete = rs.Fields("allowdelete").Value
+                                            If IsDBNull(rs.Fields("allowupdate").Value) = False Then xgAppSetting.AllowUpdate = rs.Fields("allowupdate").Value
                                             If GsConn5.FieldExists(rs, "icon") = True Then
-                                                If IsDBNull(rs.Fields("icon").Value) = False Then magicOpt.Icon = rs.Fields("icon").Value
+                                                If IsDBNull(rs.Fields("icon").Value) = False Then xgAppSetting.Icon = rs.Fields("icon").Value
                                             End If
-                                            xgLayer = GetXGLayerbyName(magicOpt.XGLayer)
+                                            xgLayer = GetXGLayerbyName(xgAppSetting.XGLayer)
                                             Dim GISDatabase As String
                                             ' Linked tabs are matched against the raw connection
                                             ' text, or against this database's path when it is
@@ -1514,19 +1514,19 @@ pro_error:
                                                 ' of the layer whose database and table both match.
                                                 ' That tab then takes its update and key-field
                                                 ' settings from the application row.
-                                                If magicOpt.XGType = "LINKEDTABLE" Then
+                                                If xgAppSetting.XGType = "LINKEDTABLE" Then
                                                     For Each xgTab In xgLayer.XGTabs
                                                         If xgTab.TabConnection.ToUpper = GISDatabase.ToUpper Then
-                                                            If xgTab.TabTable.ToUpper = magicOpt.XGValue.ToUpper Then
-                                                                magicOpt.XGTab = xgTab
-                                                                xgTab.TabUpdate = magicOpt.AllowUpdate
-                                                                xgTab.KeyAddField = magicOpt.AddField
-                                                                xgTab.KeyAddFieldValue = magicOpt.AddFieldValue
+                                                            If xgTab.TabTable.ToUpper = xgAppSetting.XGValue.ToUpper Then
+                                                                xgAppSetting.XGTab = xgTab
+                                                                xgTab.TabUpdate = xgAppSetting.AllowUpdate
+                                                                xgTab.KeyAddField = xgAppSetting.AddField
+                                                                xgTab.KeyAddFieldValue = xgAppSetting.AddFieldValue
                                                                 Exit For
                                                             End If
                                                         End If
                                                     Next
-                                                ElseIf magicOpt.XGType = "XYSOURCE" Then
+                                                ElseIf xgAppSetting.XGType = "XYSOURCE" Then
                                                     ' XYSOURCE applies only to layers whose data source
                                                     ' type is exactly "XY". The new tab joins on muid_g
                                                     ' against a table in the application's DBPath.
@@ -1541,29 +1541,29 @@ pro_error:
                                                         xgTab = New clsXGLayerTab
                                                         xgTab.TabConnection = .DBPath
                                                         xgTab.TabName = xgLayer.XGLayerName
-                                                        xgTab.TabTable = magicOpt.XGValue
+                                                        xgTab.TabTable = xgAppSetting.XGValue
                                                         xgTab.TabShpField = "muid_g"
                                                         xgTab.TabTableField = "muid_g"
                                                         xgTab.TabUpdate = True
                                                         xgAppLayer.AddTab(xgTab)
-                                                        magicOpt.XGTab = xgTab
-                                                        xgTab.TabUpdate = magicOpt.AllowUpdate
-                                                        xgTab.KeyAddField = magicOpt.AddField
-                                                        xgTab.KeyAddFieldValue = magicOpt.AddFieldValue
+                                                        xgAppSetting.XGTab = xgTab
+                                                        xgTab.TabUpdate = xgAppSetting.AllowUpdate
+                                                        xgTab.KeyAddField = xgAppSetting.AddField
+                                                        xgTab.KeyAddFieldValue = xgAppSetting.AddFieldValue
                                                     End If
                                                 End If
 
                                                 ' Dataset names are compared ignoring case.
-                                                If magicOpt.ESRIDataSet.ToUpper = xgLayer.DataSetName.ToUpper Then
-                                                    magicOpt.LayerMatch = True
+                                                If xgAppSetting.ESRIDataSet.ToUpper = xgLayer.DataSetName.ToUpper Then
+                                                    xgAppSetting.LayerMatch = True
                                                 End If
 
                                             End If
                                         Case "REPORT"
-                                            magicOpt = .AddReport
-                                            magicOpt.XGOption = sOpt
-                                            If IsDBNull(rs.Fields("xgvalue").Value) = False Then magicOpt.XGValue = rs.Fields("xgvalue").Value
-                                            magicOpt.AppID = rs.Fields("id").Value
+                                            xgAppSetting = .AddReport
+                                            xgAppSetting.XGOption = sOpt
+                                            If IsDBNull(rs.Fields("xgvalue").Value) = False Then xgAppSetting.XGValue = rs.Fields("xgvalue").Value
+                                            xgAppSetting.AppID = rs.Fields("id").Value
                                         Case Else
                                     End Select
                                     rs.MoveNext()
