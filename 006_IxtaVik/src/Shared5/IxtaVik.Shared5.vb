@@ -340,7 +340,7 @@ Public Class clsdnErr5
         'argProgID - Dll calling this
         'intMsg set to 1 to pop up a message
         Dim strLogErr As String
-        Dim udtFileInf As FileStream
+        Dim fsLog As FileStream
         strLogErr = "" & argProgID & "|"
         ' DateString gives month-day-year with dashes and TimeString gives 24-hour time. The line
         ' reads: progID|source date:time Number = n description.
@@ -359,10 +359,10 @@ Public Class clsdnErr5
             ' sharing. If another process holds the file, File.Open throws, and nothing in LogErr
             ' catches it. The file name is XGApp followed by "_Error.log", so "XG_Error.log" by
             ' default.
-            udtFileInf = File.Open("c:\_xgpersonallayers\common\logs\" & mvarXGApp & "_Error.log", System.IO.FileMode.Append)
-            AddText(udtFileInf, strLogErr)
+            fsLog = File.Open("c:\_xgpersonallayers\common\logs\" & mvarXGApp & "_Error.log", System.IO.FileMode.Append)
+            AddText(fsLog, strLogErr)
 
-            udtFileInf.Close()
+            fsLog.Close()
 
         End If
     End Function

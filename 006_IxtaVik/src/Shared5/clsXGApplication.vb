@@ -406,7 +406,7 @@ Public Class clsXGApplication
     ''' </summary>
     Public Function AddSyncTable() As clsXGAppSettings
         Dim intSize As Integer
-        Dim tmptSyncTable As New clsXGAppSettings
+        Dim tmpSyncTable As New clsXGAppSettings
         If m_SyncTables Is Nothing Then
             intSize = 0
         Else
@@ -414,8 +414,8 @@ Public Class clsXGApplication
         End If
         intSize = intSize + 1
         ReDim Preserve m_SyncTables(intSize - 1)
-        m_SyncTables(intSize - 1) = tmptSyncTable
-        Return tmptSyncTable
+        m_SyncTables(intSize - 1) = tmpSyncTable
+        Return tmpSyncTable
     End Function
 
 #End Region
