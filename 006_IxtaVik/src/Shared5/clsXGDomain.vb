@@ -41,8 +41,7 @@ Public Class clsXGDomain
     Public Function AddCode() As clsCode
         m_CodeCnt = m_CodeCnt + 1
         ReDim Preserve m_Codes(m_CodeCnt - 1)
-        Dim tmpCode As New clsCode
-        m_Codes(m_CodeCnt - 1) = tmpCode
+        m_Codes(m_CodeCnt - 1) = New clsCode
         Return m_Codes(m_CodeCnt - 1)
     End Function
     ''' <summary>

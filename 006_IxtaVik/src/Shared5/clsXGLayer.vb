@@ -299,8 +299,7 @@ Public Class clsXGLayer
     Public Function AddXGDomain() As clsXGDomain
         m_XGDomainCnt = m_XGDomainCnt + 1
         ReDim Preserve m_XGDomains(m_XGDomainCnt - 1)
-        Dim newDomain As New clsXGDomain
-        m_XGDomains(m_XGDomainCnt - 1) = newDomain
+        m_XGDomains(m_XGDomainCnt - 1) = New clsXGDomain
         Return m_XGDomains(m_XGDomainCnt - 1)
     End Function
     Public Function FieldHasDomain(ByVal argField As String, ByRef retDomain As clsXGDomain) As Boolean
