@@ -634,7 +634,7 @@ Public Class frmReport
     ''' </summary>
     Private Sub ReportCreateTabs(ByVal argDS As DataSet)
         Try
-            Dim rd = CType(argDS.Tables(0).CreateDataReader, DataTableReader)
+            Dim rd = argDS.Tables(0).CreateDataReader
             Dim tabindex As Integer = 0
             Dim intTabs As Integer = 0
             intTabs = TabControl2.TabPages.Count
@@ -651,7 +651,7 @@ Public Class frmReport
 
             tabindex = 0
             Do While rd.Read
-                Select Case CStr(rd(2).ToString.ToLower)
+                Select Case rd(2).ToString.ToLower
                     Case "group"
                         TabControl2.TabPages.Add(rd(0), rd(1))
                         TabControl2.TabPages(rd(0)).Tag = tabindex
@@ -724,7 +724,7 @@ Public Class frmReport
             ' id.
             m_ReportHeader.RowKey = p.GetXMLValue2(def.Tables(0), "reportid")
             m_ReportHeader.FormID = p.GetXMLValue2(def.Tables(0), "formid")
-            Dim rd = CType(def.Tables(0).CreateDataReader, DataTableReader)
+            Dim rd = def.Tables(0).CreateDataReader
             ReportCreateTabs(def)
 
         Catch ex As Exception

@@ -797,9 +797,9 @@ Public Class frmExtractbyPolygon
                     ' Any index other than 0, including 2, gives a minimum DEM here. numDTM.Text
                     ' converts to Double implicitly, so non-numeric text throws instead of
                     ' becoming 0.
-                    LAZtoDTM(argFolder & "\" & strMergLAS, numDTM.Text.ToString, numDTM.Text.ToString)
+                    LAZtoDTM(argFolder & "\" & strMergLAS, numDTM.Text, numDTM.Text)
                 Else
-                    LAZtoDEM(argFolder & "\" & strMergLAS, numDTM.Text.ToString, numDTM.Text.ToString, "min")
+                    LAZtoDEM(argFolder & "\" & strMergLAS, numDTM.Text, numDTM.Text, "min")
                 End If
             End If
 

@@ -241,7 +241,7 @@ Public Class frmGravityNodetoLine
 
 
                 'check for something to start with
-                If strDownIDValue <> "" And strDownIDValue.ToString.ToLower <> "null" Then
+                If strDownIDValue <> "" And strDownIDValue.ToLower <> "null" Then
                     ' The lookup is an exact, case-sensitive match against the trimmed name
                     ' values. With duplicate names, the first row wins. -1 means no downstream
                     ' node, and no row is written.

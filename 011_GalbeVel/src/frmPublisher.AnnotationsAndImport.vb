@@ -111,9 +111,9 @@ Partial Public Class frmPublisher
             newRow("xyz") = frm.txtXYZ.Text
 
             'wrap the description in a paragraph
-            Dim m_desc As String = "<p>" & frm.txtDesc.Text.ToString & "</p>"
+            Dim m_desc As String = "<p>" & frm.txtDesc.Text & "</p>"
             ' An empty description stores no paragraph, so the edit parser finds no "</p>".
-            If frm.txtDesc.Text.ToString = "" Then m_desc = ""
+            If frm.txtDesc.Text = "" Then m_desc = ""
 
             If frm.txtImg.Text <> "" Then
                 'insert the image into the description.
@@ -206,8 +206,8 @@ Partial Public Class frmPublisher
                 gDataRow("xyz") = frm.txtXYZ.Text
 
                 'wrap the description in a paragraph
-                Dim m_desc As String = "<p>" & frm.txtDesc.Text.ToString & "</p>"
-                If frm.txtDesc.Text.ToString = "" Then m_desc = ""
+                Dim m_desc As String = "<p>" & frm.txtDesc.Text & "</p>"
+                If frm.txtDesc.Text = "" Then m_desc = ""
 
                 If frm.txtImg.Text <> "" Then
                     'insert the image into the description.

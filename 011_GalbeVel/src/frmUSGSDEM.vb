@@ -1029,7 +1029,7 @@ Public Class frmUSGSDEM
 
 
         Dim sEXEArgs() As String
-        Dim sEXEProjection() As String = CStr(cboProj4.Text).Split("|")
+        Dim sEXEProjection() As String = cboProj4.Text.Split("|")
 
         Dim sTileArgs As String = ""
 
