@@ -332,7 +332,7 @@ Public Class frmUSGSDEM
         Dim sfromServer As String
 
         sfromServer = sRestIn
-        Net.ServicePointManager.SecurityProtocol = 3072
+        Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
 
         ' If the elevation download fails, the image download and TIFtoLAZ are skipped. If the
         ' image download fails, TIFtoLAZ is skipped. Either way the colorize step below still

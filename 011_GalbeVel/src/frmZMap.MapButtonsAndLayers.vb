@@ -287,7 +287,7 @@ Partial Public Class frmZMap
 
         Dim sdst As String = "c:\gsgo3d\output.tif"
         Dim myClient As WebClient = New WebClient()
-        System.Net.ServicePointManager.SecurityProtocol = CType(3072, SecurityProtocolType)
+        System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         myClient.DownloadFile(tsrc, sdst)
         Debugger.Break()
     End Sub
