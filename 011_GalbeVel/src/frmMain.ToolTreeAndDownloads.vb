@@ -23,7 +23,7 @@ Partial Public Class frmMain
 
         If File.Exists(g_rootProjects + "\InactiveTool.lst") = True Then m_ToolActive = File.ReadAllText(g_rootProjects + "\InactiveTool.lst")
 
-        Dim xis As Object
+        Dim toolNode As Object
 
         With TreeView1.Nodes
             .Clear()
@@ -145,9 +145,9 @@ Partial Public Class frmMain
         End With
 
         chkToolList.Items.Clear()
-        For Each xis In TreeView1.Nodes
-            m_ToolList.Add(xis.Name)
-            chkToolList.Items.Add(xis.Name)
+        For Each toolNode In TreeView1.Nodes
+            m_ToolList.Add(toolNode.Name)
+            chkToolList.Items.Add(toolNode.Name)
         Next
 
         Dim pos As Integer = 0
@@ -245,7 +245,7 @@ Partial Public Class frmMain
         Dim filename2 As String
         Dim filename2a As String
         Dim filename2b As String
-        Dim filename444 As String
+        Dim gridsZip As String
 
 
         Dim folderPath As String
@@ -256,16 +256,16 @@ Partial Public Class frmMain
 
             CreateFolder(folderPath)
 
-            filename444 = Application.StartupPath + "\grids\grids.zip.2"
-            File.Copy(filename444, folderPath + "\grids.zip", True)
+            gridsZip = Application.StartupPath + "\grids\grids.zip.2"
+            File.Copy(gridsZip, folderPath + "\grids.zip", True)
 
-            filename444 = folderPath + "\grids.zip"
+            gridsZip = folderPath + "\grids.zip"
             filename1 = folderPath + "\KYAPED_Dems.shp.gse.xml"
             filename2 = folderPath + "\KYAPED_6IN_Aerial.shp.gse.xml"
             filename2a = folderPath + "\KYAPED_1FT_Aerial.shp.gse.xml"
             filename2b = folderPath + "\Kentucky_10K_NAIP.shp.gse.xml"
 
-            ExtractZipFile(filename444, "", folderPath)
+            ExtractZipFile(gridsZip, "", folderPath)
 
             linkgrids.Visible = False
 

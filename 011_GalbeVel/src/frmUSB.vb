@@ -126,7 +126,7 @@ Public Class frmUSB
     Function USBSerialNo(ByVal DriveLetter As String)
         Dim objWMIService, objitems, objitem, objDisk
         Dim PnPDeviceID As String
-        Const HARD_DISK = 2 : Const strComputer = "."
+        Const REMOVABLE_DISK = 2 : Const strComputer = "."
         objWMIService = GetObject("winmgmts:{impersonationLevel=Impersonate}!//" & strComputer)
         objitems = objWMIService.ExecQuery("SELECT Caption, DeviceID,PNPDeviceID FROM Win32_DiskDrive")
         For Each objitem In objitems
@@ -138,7 +138,7 @@ Public Class frmUSB
                     Debug.WriteLine(vol.deviceid.ToString)
                     ' In Win32_LogicalDisk a DriveType of 2 means a removable disk, so only
                     ' removable volumes match.
-                    If vol.deviceid = DriveLetter And vol.DriveType = HARD_DISK Then Return PnPDeviceID
+                    If vol.deviceid = DriveLetter And vol.DriveType = REMOVABLE_DISK Then Return PnPDeviceID
                 Next
             Next
         Next
