@@ -5,7 +5,7 @@ Imports NorvoTor.GalveRio
 Imports NorvoTor.modGsGOAM
 
 ' Where the publisher's jobs put their results: a dropped cloud's folder, the local points of "Cloud + Local", the tile
-' addresses (issue 33).
+' addresses.
 Public Class PublishTargetTests
 
     ''' <summary>Drops argLas on the LAS panel and names the new folder as the add form makes it; returns its folder.</summary>
