@@ -30,8 +30,8 @@ Partial Public Class frm3dTools
             MyDataRow("xyz") = frmAnno.txtXYZ.Text
             ' An empty description leaves no "<p>" block, but an image tag is still added on its
             ' own.
-            Dim mystring As String = "<p>" & frmAnno.txtDesc.Text.ToString & "</p>"
-            If frmAnno.txtDesc.Text.ToString = "" Then mystring = ""
+            Dim mystring As String = "<p>" & frmAnno.txtDesc.Text & "</p>"
+            If frmAnno.txtDesc.Text = "" Then mystring = ""
             If Not frmAnno.txtImg.Text = "" Then
                 mystring = mystring & "<img src='" & frmAnno.txtImg.Text & "' alt='image' height='100%' width='" & frmAnno.txtImgWidth.Text & "'>"
             End If
@@ -105,8 +105,8 @@ Partial Public Class frm3dTools
             If MyDataRow IsNot Nothing Then
                 MyDataRow("title") = frmAnno.txtTitle.Text
                 MyDataRow("xyz") = frmAnno.txtXYZ.Text
-                Dim mystring As String = "<p>" & frmAnno.txtDesc.Text.ToString & "</p>"
-                If frmAnno.txtDesc.Text.ToString = "" Then mystring = ""
+                Dim mystring As String = "<p>" & frmAnno.txtDesc.Text & "</p>"
+                If frmAnno.txtDesc.Text = "" Then mystring = ""
                 If Not frmAnno.txtImg.Text = "" Then
                     mystring = mystring & "<img src='" & frmAnno.txtImg.Text & "' alt='image' height='100%' width='" & frmAnno.txtImgWidth.Text & "'>"
                 End If

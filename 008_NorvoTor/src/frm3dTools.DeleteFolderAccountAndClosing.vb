@@ -571,7 +571,7 @@ Partial Public Class frm3dTools
 
                 If item.Blob.Metadata.Count = 0 Then
                     Dim nvp As New System.Collections.Specialized.NameValueCollection
-                    nvp("gsgodesc") = txtDownloadDesc.Text.ToString
+                    nvp("gsgodesc") = txtDownloadDesc.Text
                     item.Blob.Metadata.Add(nvp)
                     item.Blob.SetMetadata()
 
