@@ -54,8 +54,7 @@ Partial Public Class frm3dTools
 
         'check the version
         'check to see if .go3d file is upto date
-        Dim webGO3Dcontents As String = System.IO.File.ReadAllText(m_tempPackage)
-        lastestVersion = webGO3Dcontents
+        lastestVersion = System.IO.File.ReadAllText(m_tempPackage)
         If lastestVersion > m_checkver Then
 
             DeleteFile2(m_webPackage)
