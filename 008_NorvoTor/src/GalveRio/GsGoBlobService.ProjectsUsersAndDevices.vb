@@ -15,7 +15,7 @@ Partial Friend Class GsGoBlobService
             ' next.
             Dim tableclient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
-            Dim query = CType(tablecontext.CreateQuery(Of GoProjectEntity)("goprojects"), DataServiceQuery(Of GoProjectEntity))
+            Dim query = tablecontext.CreateQuery(Of GoProjectEntity)("goprojects")
             query.Expand("GoContainer").Expand("GoDevice").Expand("GoControl")
             ' Only the row key is matched, so the result can come from any partition. The first
             ' match is returned, or Nothing when none exists.
@@ -34,7 +34,7 @@ Partial Friend Class GsGoBlobService
         Try
             Dim tableclient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
-            Dim query = CType(tablecontext.CreateQuery(Of GoContainerEntity)("gocontainers"), DataServiceQuery(Of GoContainerEntity))
+            Dim query = tablecontext.CreateQuery(Of GoContainerEntity)("gocontainers")
             ' The entity is fetched again through this context because DeleteObject needs an
             ' entity this context tracks. When no row matches, res is Nothing, DeleteObject throws
             ' and the error goes to m_LastErrorEx.
@@ -52,7 +52,7 @@ Partial Friend Class GsGoBlobService
         Try
             Dim tableclient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
-            Dim query = CType(tablecontext.CreateQuery(Of GoProjectEntity)("goprojects"), DataServiceQuery(Of GoProjectEntity))
+            Dim query = tablecontext.CreateQuery(Of GoProjectEntity)("goprojects")
             ' The partition is m_GoUID, so only a project in that partition can be deleted.
             Dim res = (From t In query.AsTableServiceQuery() Where _
                     t.PartitionKey = m_GoUID AndAlso t.RowKey = ProjectID _
@@ -133,7 +133,7 @@ Partial Friend Class GsGoBlobService
         Try
             Dim tableclient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
-            Dim query = CType(tablecontext.CreateQuery(Of GoDeviceEntity)("godevicelist"), DataServiceQuery(Of GoDeviceEntity))
+            Dim query = tablecontext.CreateQuery(Of GoDeviceEntity)("godevicelist")
             ' Returns Nothing when no row has both keys.
             Dim res = (From t In query.AsTableServiceQuery() Where _
                     t.PartitionKey = WebID AndAlso t.RowKey = DeviceID _
@@ -150,7 +150,7 @@ Partial Friend Class GsGoBlobService
         Try
             Dim tableclient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
-            Dim query = CType(tablecontext.CreateQuery(Of GoDeviceLog)("godevicelog"), DataServiceQuery(Of GoDeviceLog))
+            Dim query = tablecontext.CreateQuery(Of GoDeviceLog)("godevicelog")
             Dim res = (From t In query.AsTableServiceQuery() Where _
                     t.PartitionKey = ProjectID AndAlso t.RowKey = LogID _
                     Select t).FirstOrDefault
