@@ -48,10 +48,9 @@ Friend Class clsQGISXML
         Dim outList As New List(Of geo_json)
         Dim geo As String
         Dim j As Integer, prp As String
-        Dim jostr As String = argFile
         Dim escape As Boolean = False
 
-        Dim rawstr As String = File.ReadAllText(jostr)
+        Dim rawstr As String = File.ReadAllText(argFile)
         ' An empty file returns Nothing, which ProcessJSON checks for.
         If rawstr = "" Then Exit Function
 
