@@ -19,10 +19,9 @@ Partial Friend Class GsGoBlobService
             query.Expand("GoContainer").Expand("GoDevice").Expand("GoControl")
             ' Only the row key is matched, so the result can come from any partition. The first
             ' match is returned, or Nothing when none exists.
-            Dim res = (From t In query.AsTableServiceQuery() Where _
+            Return (From t In query.AsTableServiceQuery() Where _
                     t.RowKey = ProjectID _
                     Select t).FirstOrDefault
-            Return res
 
         Catch ex As Exception
             m_LastErrorEx = ex
@@ -135,10 +134,9 @@ Partial Friend Class GsGoBlobService
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
             Dim query = tablecontext.CreateQuery(Of GoDeviceEntity)("godevicelist")
             ' Returns Nothing when no row has both keys.
-            Dim res = (From t In query.AsTableServiceQuery() Where _
+            Return (From t In query.AsTableServiceQuery() Where _
                     t.PartitionKey = WebID AndAlso t.RowKey = DeviceID _
                     Select t).FirstOrDefault
-            Return res
         Catch ex As Exception
             m_LastErrorEx = ex
             Return Nothing
@@ -151,10 +149,9 @@ Partial Friend Class GsGoBlobService
             Dim tableclient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
             Dim query = tablecontext.CreateQuery(Of GoDeviceLog)("godevicelog")
-            Dim res = (From t In query.AsTableServiceQuery() Where _
+            Return (From t In query.AsTableServiceQuery() Where _
                     t.PartitionKey = ProjectID AndAlso t.RowKey = LogID _
                     Select t).FirstOrDefault
-            Return res
         Catch ex As Exception
             m_LastErrorEx = ex
             Return Nothing
