@@ -15,14 +15,13 @@ Partial Friend Class GsGoBlobService
             ' next.
             Dim tableclient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
-            Dim query = CType(tablecontext.CreateQuery(Of GoProjectEntity)("goprojects"), DataServiceQuery(Of GoProjectEntity))
+            Dim query = tablecontext.CreateQuery(Of GoProjectEntity)("goprojects")
             query.Expand("GoContainer").Expand("GoDevice").Expand("GoControl")
             ' Only the row key is matched, so the result can come from any partition. The first
             ' match is returned, or Nothing when none exists.
-            Dim res = (From t In query.AsTableServiceQuery() Where _
+            Return (From t In query.AsTableServiceQuery() Where _
                     t.RowKey = ProjectID _
                     Select t).FirstOrDefault
-            Return res
 
         Catch ex As Exception
             m_LastErrorEx = ex
@@ -34,7 +33,7 @@ Partial Friend Class GsGoBlobService
         Try
             Dim tableclient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
-            Dim query = CType(tablecontext.CreateQuery(Of GoContainerEntity)("gocontainers"), DataServiceQuery(Of GoContainerEntity))
+            Dim query = tablecontext.CreateQuery(Of GoContainerEntity)("gocontainers")
             ' The entity is fetched again through this context because DeleteObject needs an
             ' entity this context tracks. When no row matches, res is Nothing, DeleteObject throws
             ' and the error goes to m_LastErrorEx.
@@ -52,7 +51,7 @@ Partial Friend Class GsGoBlobService
         Try
             Dim tableclient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
-            Dim query = CType(tablecontext.CreateQuery(Of GoProjectEntity)("goprojects"), DataServiceQuery(Of GoProjectEntity))
+            Dim query = tablecontext.CreateQuery(Of GoProjectEntity)("goprojects")
             ' The partition is m_GoUID, so only a project in that partition can be deleted.
             Dim res = (From t In query.AsTableServiceQuery() Where _
                     t.PartitionKey = m_GoUID AndAlso t.RowKey = ProjectID _
@@ -133,12 +132,11 @@ Partial Friend Class GsGoBlobService
         Try
             Dim tableclient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
-            Dim query = CType(tablecontext.CreateQuery(Of GoDeviceEntity)("godevicelist"), DataServiceQuery(Of GoDeviceEntity))
+            Dim query = tablecontext.CreateQuery(Of GoDeviceEntity)("godevicelist")
             ' Returns Nothing when no row has both keys.
-            Dim res = (From t In query.AsTableServiceQuery() Where _
+            Return (From t In query.AsTableServiceQuery() Where _
                     t.PartitionKey = WebID AndAlso t.RowKey = DeviceID _
                     Select t).FirstOrDefault
-            Return res
         Catch ex As Exception
             m_LastErrorEx = ex
             Return Nothing
@@ -150,11 +148,10 @@ Partial Friend Class GsGoBlobService
         Try
             Dim tableclient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tablecontext As TableServiceContext = tableclient.GetDataServiceContext
-            Dim query = CType(tablecontext.CreateQuery(Of GoDeviceLog)("godevicelog"), DataServiceQuery(Of GoDeviceLog))
-            Dim res = (From t In query.AsTableServiceQuery() Where _
+            Dim query = tablecontext.CreateQuery(Of GoDeviceLog)("godevicelog")
+            Return (From t In query.AsTableServiceQuery() Where _
                     t.PartitionKey = ProjectID AndAlso t.RowKey = LogID _
                     Select t).FirstOrDefault
-            Return res
         Catch ex As Exception
             m_LastErrorEx = ex
             Return Nothing
