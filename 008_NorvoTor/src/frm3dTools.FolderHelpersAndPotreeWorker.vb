@@ -2,7 +2,7 @@ Imports System.IO
 Imports NorvoTor.GalveRio
 Imports NorvoTor.modGsGOAM
 
-' Members of frm3dTools that its other parts call and that were written nowhere.
+' Members of frm3dTools that its other parts call.
 Partial Public Class frm3dTools
 
     ''' <summary>

@@ -1,4 +1,4 @@
-' Stand-in for DotSpatial.Projections, written from the calls of 008_NorvoTor (modGeometry, frm3dTools.15) and
+' Stand-in for DotSpatial.Projections, written from the calls of 008_NorvoTor (modGeometry, frm3dTools.AnnotationsAndScanCSV) and
 ' 011_GalbeVel: ProjectionInfo.FromProj4String, KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983,
 ' KnownCoordinateSystems.Projected.StatePlaneNad1983Feet.NAD1983StatePlaneKentuckyFIPS1600Feet and
 ' Reproject.ReprojectPoints. Called members only. The maths is Debian's PROJ library (libproj25) through

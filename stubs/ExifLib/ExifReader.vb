@@ -1,4 +1,4 @@
-' Stand-in for ExifLib, written from the calls of 008_NorvoTor (frm3dTools.19: New ExifReader(path),
+' Stand-in for ExifLib, written from the calls of 008_NorvoTor (frm3dTools.PackageUpdatesAndPackages: New ExifReader(path),
 ' GetTagValue(ExifTags.GPSLatitude/GPSLongitude, Double()), Dispose) and for 011_GalbeVel's photo location and
 ' orientation (GPS latitude/longitude with their N/S, E/W references, Orientation). Called members only; the file
 ' is read by MetadataExtractor.
