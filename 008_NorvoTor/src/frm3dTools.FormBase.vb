@@ -1,4 +1,0 @@
-Partial Class frm3dTools
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class frmPublisher
-    Inherits System.Windows.Forms.Form
-
-End Class
