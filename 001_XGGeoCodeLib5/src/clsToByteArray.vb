@@ -12,13 +12,14 @@ Public Class clsToByteArray
     Friend Function ReadFiletoByteArray(ByVal argFile As String) As Byte()
         ' fils memory stream withh bytes from file
         Try
-            Dim fstream As New FileStream(argFile, FileMode.Open)
+            Using fstream As New FileStream(argFile, FileMode.Open, FileAccess.Read, FileShare.Read)
             Dim bReader As New BinaryReader(fstream)
             Dim bTemp As Byte() = bReader.ReadBytes(CInt(fstream.Length))
             bReader.Close()
             fstream.Close()
             fstream.Dispose()
             Return bTemp
+            End Using
         Catch ex As Exception
             Return Nothing
         End Try
@@ -40,12 +41,13 @@ Public Class clsToByteArray
         Try
             DeleteFile(argFile)
             If Not IO.File.Exists(argFile) Then
-                Dim fstream As New FileStream(argFile, FileMode.Create)
+                Using fstream As New FileStream(argFile, FileMode.Create)
                 Dim w As New BinaryWriter(fstream)
                 w.Write(argBytes)  ' this is where the data is written from byte array
                 w.Close()
                 fstream.Close()
                 fstream.Dispose()
+                End Using
             End If
         Catch ex As Exception
 
