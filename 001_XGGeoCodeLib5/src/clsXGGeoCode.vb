@@ -359,6 +359,8 @@ Error_Handler:
         End If
 
 
+        m_StandardAddress = SearchString
+        m_StandardType = 0
         Select Case arrSpace.Length
             Case 1
                 StandardizeAddress = SearchString
@@ -914,10 +916,10 @@ Error_Handler:
                 objResult = New clsXGGeoCodeResults()
                 objResult.FullStreet = rstSplits.Fields("placename").Value
                 objResult.FeatureType = "PLACE"
-                objResult.City = rstSplits.Fields("city").Value
-                objResult.County = rstSplits.Fields("county").Value
-                objResult.State = rstSplits.Fields("state").Value
-                objResult.ZipCode = rstSplits.Fields("zipcode").Value
+                If IsDBNull(rstSplits.Fields("city").Value) = False Then objResult.City = rstSplits.Fields("city").Value
+                If IsDBNull(rstSplits.Fields("county").Value) = False Then objResult.County = rstSplits.Fields("county").Value
+                If IsDBNull(rstSplits.Fields("state").Value) = False Then objResult.State = rstSplits.Fields("state").Value
+                If IsDBNull(rstSplits.Fields("zipcode").Value) = False Then objResult.ZipCode = rstSplits.Fields("zipcode").Value
 
                 If IsDBNull(rstSplits.Fields("unit").Value) = False Then
                     objResult.Unit = rstSplits.Fields("unit").Value
@@ -1013,28 +1015,29 @@ Error_Handler:
 
                 strSQL = "SELECT *, qryaddsessions.addresslayer_id as id from qryaddsessions "
                 strSQL = strSQL & " where ([X] >= minx - [D] and [X] <= maxx + [D] and [Y] >= miny - [D] and [Y] <= maxy + [D])"
-                strSQL = strSQL.Replace("[X]", argX)
-                strSQL = strSQL.Replace("[Y]", argY)
-                strSQL = strSQL.Replace("[D]", argWidth)
+                strSQL = strSQL.Replace("[X]", argX.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[Y]", argY.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[D]", argWidth.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
             Else
                 sqlPlace = "(SELECT *, qryaddsessions.addresslayer_id as id from qryaddsessions "
                 sqlPlace = sqlPlace & " where placename like '%" & Replace(argSearch, "'", "''") & "%')"
                 strSQL = "select * from " & sqlPlace
                 strSQL = strSQL & " where ([X] >= minx - [D] and [X] <= maxx + [D] and [Y] >= miny - [D] and [Y] <= maxy + [D])"
-                strSQL = strSQL.Replace("[X]", argX)
-                strSQL = strSQL.Replace("[Y]", argY)
-                strSQL = strSQL.Replace("[D]", argWidth)
+                strSQL = strSQL.Replace("[X]", argX.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[Y]", argY.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[D]", argWidth.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
             End If
         Else
             strSQL = "SELECT qryaddsessions.id, qryaddsessions.FULLADD, qryaddsessions.PLACENAME, qryaddsessions.Y1, qryaddsessions.X1, qryaddsessions.LayerName "
+            strSQL = strSQL & ", qryaddsessions.City, qryaddsessions.County, qryaddsessions.State, qryaddsessions.ZipCode, qryaddsessions.Unit "
             strSQL = strSQL & " FROM qryaddsessions "
             strSQL = strSQL & " where X1 > [X1] and X1 < [X2] AND Y1 > [Y1] AND Y1 < [Y2] "
-            strSQL = strSQL.Replace("[X1]", Xstart.ToString)
-            strSQL = strSQL.Replace("[X2]", Xstop.ToString)
-            strSQL = strSQL.Replace("[Y1]", Ystart.ToString)
-            strSQL = strSQL.Replace("[Y2]", Ystop.ToString)
+            strSQL = strSQL.Replace("[X1]", Xstart.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            strSQL = strSQL.Replace("[X2]", Xstop.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            strSQL = strSQL.Replace("[Y1]", Ystart.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            strSQL = strSQL.Replace("[Y2]", Ystop.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
         End If
 
@@ -1059,10 +1062,10 @@ Error_Handler:
                     objResult.FeatureType = "ADDRESS"
 
                 End If
-                objResult.City = rstSplits.Fields("city").Value
-                objResult.County = rstSplits.Fields("county").Value
-                objResult.State = rstSplits.Fields("state").Value
-                objResult.ZipCode = rstSplits.Fields("zipcode").Value
+                If IsDBNull(rstSplits.Fields("city").Value) = False Then objResult.City = rstSplits.Fields("city").Value
+                If IsDBNull(rstSplits.Fields("county").Value) = False Then objResult.County = rstSplits.Fields("county").Value
+                If IsDBNull(rstSplits.Fields("state").Value) = False Then objResult.State = rstSplits.Fields("state").Value
+                If IsDBNull(rstSplits.Fields("zipcode").Value) = False Then objResult.ZipCode = rstSplits.Fields("zipcode").Value
                 If IsDBNull(rstSplits.Fields("unit").Value) = False Then
                     objResult.Unit = rstSplits.Fields("unit").Value
                 End If
@@ -1170,30 +1173,31 @@ Error_Handler:
 
                 strSQL = "SELECT *, qryaddsessions.addresslayer_id as id from qryaddsessions "
                 strSQL = strSQL & " where ([X] >= minx - [W] and [X] <= maxx + [W] and [Y] >= miny - [H] and [Y] <= maxy + [H])"
-                strSQL = strSQL.Replace("[X]", x)
-                strSQL = strSQL.Replace("[Y]", y)
-                strSQL = strSQL.Replace("[H]", d)
-                strSQL = strSQL.Replace("[W]", w)
+                strSQL = strSQL.Replace("[X]", x.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[Y]", y.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[H]", d.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[W]", w.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
             Else
                 sqlPlace = "(SELECT *, qryaddsessions.addresslayer_id as id from qryaddsessions "
                 sqlPlace = sqlPlace & " where placename like '%" & Replace(argSearch, "'", "''") & "%')"
                 strSQL = "select * from " & sqlPlace
                 strSQL = strSQL & " where ([X] >= minx - [W] and [X] <= maxx + [W] and [Y] >= miny - [H] and [Y] <= maxy + [H])"
-                strSQL = strSQL.Replace("[X]", x)
-                strSQL = strSQL.Replace("[Y]", y)
-                strSQL = strSQL.Replace("[H]", d)
-                strSQL = strSQL.Replace("[W]", w)
+                strSQL = strSQL.Replace("[X]", x.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[Y]", y.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[H]", d.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[W]", w.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
             End If
         Else
             strSQL = "SELECT qryaddsessions.id, qryaddsessions.FULLADD, qryaddsessions.PLACENAME, qryaddsessions.Y1, qryaddsessions.X1, qryaddsessions.LayerName "
+            strSQL = strSQL & ", qryaddsessions.City, qryaddsessions.County, qryaddsessions.State, qryaddsessions.ZipCode, qryaddsessions.Unit "
             strSQL = strSQL & " FROM qryaddsessions "
             strSQL = strSQL & " where X1 > [X1] and X1 < [X2] AND Y1 > [Y1] AND Y1 < [Y2] "
-            strSQL = strSQL.Replace("[X1]", Xstart.ToString)
-            strSQL = strSQL.Replace("[X2]", Xstop.ToString)
-            strSQL = strSQL.Replace("[Y1]", Ystart.ToString)
-            strSQL = strSQL.Replace("[Y2]", Ystop.ToString)
+            strSQL = strSQL.Replace("[X1]", Xstart.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            strSQL = strSQL.Replace("[X2]", Xstop.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            strSQL = strSQL.Replace("[Y1]", Ystart.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            strSQL = strSQL.Replace("[Y2]", Ystop.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
         End If
 
@@ -1309,7 +1313,7 @@ Error_Handler:
         strSQL = "Select * from roadslayer where str_name like '" & m_StandardAddress & "%'"
 
         If m_MP > -1 Then
-            strSQL = strSQL & " and " & Format(m_MP, "") & " >= begmp and " & Format(m_MP, "") & " <= endmp"
+            strSQL = strSQL & " and " & m_MP.ToString(System.Globalization.CultureInfo.InvariantCulture) & " >= begmp and " & m_MP.ToString(System.Globalization.CultureInfo.InvariantCulture) & " <= endmp"
         End If
 
         If m_CountySQL <> "" Then
@@ -1341,8 +1345,10 @@ Error_Handler:
                 objResult.y1 = rstSplits.Fields("y1").Value
                 If m_MP > 0 Then
                     Dim objxy As clsXGGeoCodeXY = GetXYbyMP(m_MP, rstSplits.Fields("fid").Value)
-                    objResult.X1 = objxy.X
-                    objResult.y1 = objxy.Y
+                    If objxy Is Nothing = False Then
+                        objResult.X1 = objxy.X
+                        objResult.y1 = objxy.Y
+                    End If
                 End If
                 AddtoResults(objResult)
                 L1 = L1 + 1
@@ -1564,8 +1570,10 @@ Error_Handler:
                     objResult.y1 = rstSplits.Fields("y1").Value
                     If m_AddNum > 0 Then
                         Dim objxy As clsXGGeoCodeXY = GetXYbyAddNum(m_AddNum, rstSplits.Fields("fid").Value)
-                        objResult.X1 = objxy.X
-                        objResult.y1 = objxy.Y
+                        If objxy Is Nothing = False Then
+                            objResult.X1 = objxy.X
+                            objResult.y1 = objxy.Y
+                        End If
                     End If
 
                     AddtoResults(objResult)
@@ -1674,8 +1682,10 @@ Error_Handler:
                     objResult.y1 = rstSplits.Fields("y1").Value
                     If m_AddNum > 0 Then
                         Dim objxy As clsXGGeoCodeXY = GetXYbyAddNum(m_AddNum, rstSplits.Fields("fid").Value)
-                        objResult.X1 = objxy.X
-                        objResult.y1 = objxy.Y
+                        If objxy Is Nothing = False Then
+                            objResult.X1 = objxy.X
+                            objResult.y1 = objxy.Y
+                        End If
                     End If
 
                     AddtoResults(objResult)
@@ -2214,6 +2224,7 @@ Error_Handler:
 
                     rstPlaces.MoveNext()
                 Loop
+                ReDim Preserve retVal(L - 1)
                 rstPlaces = Nothing
                 Return retVal
             Else
@@ -2324,6 +2335,7 @@ Error_Handler:
 
                     rstPlaces.MoveNext()
                 Loop
+                ReDim Preserve retVal(L - 1)
                 rstPlaces = Nothing
                 Return retVal
             Else
@@ -2432,10 +2444,10 @@ Error_Handler:
         strSQL = "SELECT [ID], Y1, X1, LOCATION "
         strSQL = strSQL & " FROM [inter] "
         strSQL = strSQL & " where X1 > [X1] and X1 < [X2] AND Y1 > [Y1] AND Y1 < [Y2] "
-        strSQL = strSQL.Replace("[X1]", curXmin.ToString())
-        strSQL = strSQL.Replace("[X2]", curXmax.ToString())
-        strSQL = strSQL.Replace("[Y1]", curYmin.ToString())
-        strSQL = strSQL.Replace("[Y2]", curYmax.ToString())
+        strSQL = strSQL.Replace("[X1]", curXmin.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        strSQL = strSQL.Replace("[X2]", curXmax.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        strSQL = strSQL.Replace("[Y1]", curYmin.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        strSQL = strSQL.Replace("[Y2]", curYmax.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
 
         rstCalc = m_CN.GetRecordset(strSQL)
@@ -2473,10 +2485,10 @@ Error_Handler:
             strSQL = strSQL & " where X1 > [X1] and X1 < [X2] AND Y1 > [Y1] AND Y1 < [Y2] "
         End If
 
-        strSQL = strSQL.Replace("[X1]", curXmin.ToString())
-        strSQL = strSQL.Replace("[X2]", curXmax.ToString())
-        strSQL = strSQL.Replace("[Y1]", curYmin.ToString())
-        strSQL = strSQL.Replace("[Y2]", curYmax.ToString())
+        strSQL = strSQL.Replace("[X1]", curXmin.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        strSQL = strSQL.Replace("[X2]", curXmax.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        strSQL = strSQL.Replace("[Y1]", curYmin.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        strSQL = strSQL.Replace("[Y2]", curYmax.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
 
         rstCalc = m_CN.GetRecordset(strSQL)
@@ -2553,10 +2565,10 @@ Error_Handler:
         strSQL = strSQL & " ROADSLAYER.LFROM, ROADSLAYER.LTO, ROADSLAYER.RFROM, ROADSLAYER.RTO, ROADSLAYER.BEGMP, ROADSLAYER.ENDMP, ROADSLAYER.REVERSED, roadslayer.length "
         strSQL = strSQL & " FROM PNTS INNER JOIN ROADSLAYER ON PNTS.FID = ROADSLAYER.FID "
         strSQL = strSQL & "WHERE(((PNTS.x1) > [X1] And (PNTS.x1) < [X2]) And ((PNTS.y1) > [Y1] And (PNTS.y1) < [Y2])) Or (((PNTS.x2) > [X1] And (PNTS.x2) < [X2]) And ((PNTS.y2) > [Y1] And (PNTS.y2) < [Y2])) "
-        strSQL = strSQL.Replace("[X1]", curXmin.ToString())
-        strSQL = strSQL.Replace("[X2]", curXmax.ToString())
-        strSQL = strSQL.Replace("[Y1]", curYmin.ToString())
-        strSQL = strSQL.Replace("[Y2]", curYmax.ToString())
+        strSQL = strSQL.Replace("[X1]", curXmin.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        strSQL = strSQL.Replace("[X2]", curXmax.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        strSQL = strSQL.Replace("[Y1]", curYmin.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        strSQL = strSQL.Replace("[Y2]", curYmax.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
         rstCalc = m_CN.GetRecordset(strSQL)
         Debug.WriteLine(strSQL)
@@ -2731,7 +2743,7 @@ Error_Handler:
                 If MP2 > MP1 Then
                     ' There are MPs lets display them.
                     curDist = sta1 - LenO + (((PDP0.X - PD1.X) ^ 2 + (PDP0.Y - PD1.Y) ^ 2) ^ 0.5)
-                    curDist = curDist / 5280
+                    curDist = MP1 + curDist * (MP2 - MP1) / END_FEET
                     m_CalcMP = Format(curDist, "0.00") & " MP - " & Street
                 End If
                 If PickPointLeft(PDP1, PD1, PDP0) = True Then

@@ -77,6 +77,18 @@ Public Class GeoCodeTests
     End Sub
 
     <Fact>
+    Public Sub CalculateAddressCountsTheMilepointFromTheRoadsBeginMilepoint()
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(m_Gse))
+        Assert.True(cn.RunQuery("update roadslayer set begmp = 10, endmp = 10.19 where fid = 1"))
+        cn.CloseConnection()
+        Assert.True(m_GC.InitializeAddressSearch(m_Gse))
+        ' 250 ft along MAIN ST
+        m_GC.CalculateAddress(250, 12, 300)
+        Assert.Equal("10.05 MP - MAIN ST", m_GC.CalcMP)
+    End Sub
+
+    <Fact>
     Public Sub CalculateAddressTakesLevelAndUprightRoads()
         ' south of town: OAK RD level at y -1000, ELM ST sloped below it, PINE ST upright at x 2000
         Dim cn As New dotNetDataConnection5.clsGsConn5
@@ -173,6 +185,20 @@ Public Class GeoCodeTests
         m_GC.FindXY(3000, 25, 20)
         Assert.Equal(n + 1, m_GC.ResultsCnt)
         Assert.Equal("PLACE", Results().Last().FeatureType)
+    End Sub
+
+    <Fact>
+    Public Sub FeaturesNearAPointOrInABoxOnAVersion10Database()
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(m_Gse))
+        Assert.True(cn.RunQuery("update settings set [value] = '10' where [option] = 'VERSION'"))
+        cn.CloseConnection()
+        Assert.True(m_GC.InitializeAddressSearch(m_Gse))
+        m_GC.FindXY(505, 25, 20)
+        Assert.Equal("150 MAIN ST", Results().Single().FullStreet)
+        Assert.Equal("FAYETTE", Results().Single().County)
+        m_GC.FindBox(500, 20, 520, 40)
+        Assert.Equal(2, m_GC.ResultsCnt)
     End Sub
 
     <Fact>
