@@ -194,12 +194,12 @@ Public Class clsXGRouting
         MDBFile = argFileName
         If File.Exists(MDBFile) Then File.Delete(MDBFile)
         f = stmFile.Length
-        ReDim BD(stmFile.Length)
-        Do While f + 1 > 0
+        ReDim BD(stmFile.Length - 1)
+        Do While f > 0
             Result = stmFile.Read(BD, Offset, f)
             If Result = 0 Then Exit Do
-            Offset += 1
-            f -= 1
+            Offset += Result
+            f -= Result
         Loop
         fsMDBFile = New System.IO.FileStream(MDBFile, FileMode.Create)
         fsMDBFile.Write(BD, 0, BD.Length)
@@ -209,6 +209,7 @@ Public Class clsXGRouting
         Exit Function
 
 TrapError:
+        If Not fsMDBFile Is Nothing Then fsMDBFile.Close()
         gvarErr.LogErr(gvarErr.Number, MODULE_NAME & "ExtractMDBResourceNW", 0)
         gvarErr.SetLastError(gvarErr.Number)
 
@@ -402,6 +403,8 @@ TrapError:
             Loop
             GDB.CloseConnection()
             NDB.CloseConnection()
+        Else
+            NDB.CloseConnection()
         End If
         rsL = Nothing
         rsNE = Nothing
@@ -543,6 +546,10 @@ TrapError:
                 oneway = ""
                 arcN = rsL.Fields("shape").Value
                 psf = Me.ReadShape(arcN)
+                If psf Is Nothing OrElse psf.Length = 0 Then
+                    rsL.MoveNext()
+                    Continue Do
+                End If
                 FID = rsL.Fields(argFIDField).Value
                 pnt = New XGPoint2d
                 pnt.X = psf(0).X
@@ -657,6 +664,8 @@ TrapError:
                 rsL.MoveNext()
             Loop
             GDB.CloseConnection()
+            NDB.CloseConnection()
+        Else
             NDB.CloseConnection()
         End If
         rsL = Nothing
@@ -1018,7 +1027,7 @@ TrapError:
                                         m_PBuffer(p).X = m_Nodes(p).X + Dax * (argDist - i) / m_LineDist(p, m)
                                         m_PBuffer(p).Y = m_Nodes(p).Y + Day * (argDist - i) / m_LineDist(p, m)
                                         m_PBufferDist(p) = i
-                                    Else
+                                    ElseIf i >= argDist Then
                                         m_PBuffer(p) = New System.Drawing.PointF
                                         m_PBufferDist(p) = 0
                                     End If
@@ -1116,7 +1125,7 @@ TrapError:
             ' returned points run from destination to start.
             j = t
 
-            If j = t Then
+            If t > 0 Then
                 vst = True
                 p = t
                 ReDim Preserve m_Path(0)
@@ -1227,6 +1236,7 @@ TrapError:
         m_PointsF = Nothing
         If FillLineArray() Then
             g = FindFromNode()
+            m_PrevNodeCnt = 0
             p = g
             m_Dist(g) = 0
             m_Search(g) = True
@@ -1254,7 +1264,7 @@ TrapError:
                     If m_LineArray(p, m) = 0 Then
                         Exit For
                     End If
-                    If m_LineArray(p, m) > 0 Then
+                    If m_LineArray(p, m) > 0 And m_LineDist(p, m) <> -1 Then
                         If m_Dist(m_LineArray(p, m)) = 0 Or m_LineDist(p, m) + i < m_Dist(m_LineArray(p, m)) Then
                             m_Dist(m_LineArray(p, m)) = m_LineDist(p, m) + i
 
@@ -1429,7 +1439,7 @@ TrapError:
                     fn = rs.Fields("fromnode").Value
                     tn = rs.Fields("tonode").Value
                     d = rs.Fields("dist").Value
-                    pDesc = rs.Fields("description").Value
+                    pDesc = rs.Fields("description").Value.ToString
                     If bhasvalve Then
                         If Not IsDBNull(rs.Fields("hasvalve").Value) Then
                             valve = rs.Fields("hasvalve").Value

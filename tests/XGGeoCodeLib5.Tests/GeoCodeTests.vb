@@ -261,6 +261,16 @@ Public Class GeoCodeTests
     End Sub
 
     <Fact>
+    Public Sub RoutingToAPointBeyondEveryRoadFindsNoRoute()
+        Dim rt As New clsXGRouting With {.GeoCodeDB = m_Gse}
+        rt.BuildNetwork()
+        rt.SetFrom(0, 0)
+        rt.SetTo(5000, 5000)
+        Dim pathDesc() As String = Nothing
+        Assert.Null(rt.FindShortestPath(pathDesc))
+    End Sub
+
+    <Fact>
     Public Sub RoutingBuildsTheNetworkFromAGeodatabaseQuery()
         ' a geodatabase table of lines whose shape is a shapefile polyline record
         Dim gdb As String = m_Folder & "\mains.gse"
