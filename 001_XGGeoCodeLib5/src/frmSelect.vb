@@ -32,7 +32,7 @@ Partial Friend Class frmSelect
             Return m_Cancel
         End Get
         Set(ByVal value As Boolean)
-            m_Cancel = True
+            m_Cancel = value
         End Set
     End Property
     Friend Sub SetPlaces(ByVal argStates() As String, ByVal argPlaces() As String)
