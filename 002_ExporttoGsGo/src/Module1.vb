@@ -271,27 +271,12 @@ Module Module1
             nDouble = (points(i).X * points(i + 1).Y - points(i + 1).X * points(i).Y)
             mypt.X += (points(i).X + points(i + 1).X) * nDouble
             mypt.Y += (points(i).Y + points(i + 1).Y) * nDouble
+            totalArea += nDouble
         Next
-        totalArea = GetArea2D(points)
+        totalArea /= 2
 
         mypt.X /= 6 * totalArea
         mypt.Y /= 6 * totalArea
-
-        If mypt.X < 0 Then
-            mypt.X = -mypt.X
-            mypt.Y = -mypt.Y
-        End If
-
-        If points(0).X < 0 And mypt.X > 0 Then
-            mypt.X = -1.0 * mypt.X
-        ElseIf points(0).X > 0 And mypt.X < 0 Then
-            mypt.X = -1.0 * mypt.X
-        End If
-        If points(0).Y < 0 And mypt.Y > 0 Then
-            mypt.Y = -1.0 * mypt.Y
-        ElseIf points(0).Y > 0 And mypt.Y < 0 Then
-            mypt.Y = -1.0 * mypt.Y
-        End If
 
         If Not PointInPolygon2(points, mypt.X, mypt.Y) Then
             mypt.X = points(0).X
