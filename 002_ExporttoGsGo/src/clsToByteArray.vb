@@ -47,15 +47,16 @@ Public Class clsToByteArray
     Friend Function ReadFiletoByteArray(ByVal argFile As String) As Byte()
         Try
             Dim bytes As Byte()
-            Dim fs As New FileStream(argFile, FileMode.Open)
-            Dim br As New BinaryReader(fs)
+            Using fs As New FileStream(argFile, FileMode.Open, FileAccess.Read, FileShare.Read)
+                Dim br As New BinaryReader(fs)
 
-            ' CInt fails for files longer than Int32.MaxValue, and that case returns Nothing.
-            bytes = br.ReadBytes(CInt(fs.Length))
+                ' CInt fails for files longer than Int32.MaxValue, and that case returns Nothing.
+                bytes = br.ReadBytes(CInt(fs.Length))
 
-            br.Close()
-            fs.Close()
-            fs.Dispose()
+                br.Close()
+                fs.Close()
+                fs.Dispose()
+            End Using
 
             Return bytes
 
@@ -81,14 +82,15 @@ Public Class clsToByteArray
             DeleteFile(argFile)
 
             If Not File.Exists(argFile) Then
-                Dim fs As New FileStream(argFile, FileMode.Create)
-                Dim bw As New BinaryWriter(fs)
+                Using fs As New FileStream(argFile, FileMode.Create)
+                    Dim bw As New BinaryWriter(fs)
 
-                bw.Write(argBytes)
+                    bw.Write(argBytes)
 
-                bw.Close()
-                fs.Close()
-                fs.Dispose()
+                    bw.Close()
+                    fs.Close()
+                    fs.Dispose()
+                End Using
             End If
 
         Catch ex As Exception
@@ -109,11 +111,11 @@ Public Class clsToByteArray
             If argType.ToLower = "polyline" Then
                 sTemp = "LINESTRING ("
             Else
-                sTemp = "POLYGON ("
+                sTemp = "POLYGON (("
             End If
 
             For Each p As PointF In argPoints
-                sTemp += p.X & " " & p.Y & ", "
+                sTemp += p.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p.Y.ToString(Globalization.CultureInfo.InvariantCulture) & ", "
             Next
 
             ' Removes the trailing ", " left by the loop. Spaces go first so the comma is at the
@@ -121,6 +123,7 @@ Public Class clsToByteArray
             sTemp = sTemp.TrimEnd(" "c)
             sTemp = sTemp.TrimEnd(","c)
             sTemp += ")"
+            If sTemp.StartsWith("POLYGON") Then sTemp += ")"
 
             Return sTemp
 
