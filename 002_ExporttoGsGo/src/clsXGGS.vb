@@ -228,6 +228,7 @@ Public Class clsXGGs
         Try
             m_RootPath = GetRootPath2()
             m_DBPath = argDBPath
+            m_Initialized = False
             ' A path that does not exist as given is tried again under the root path.
             If Not IO.File.Exists(argDBPath) = True Then
                 m_DBPath = m_RootPath & m_DBPath
@@ -1264,7 +1265,7 @@ Public Class clsXGGs
             dtbl.Columns.Add("Geometry", GetType(System.String))
             dtbl.Columns.Add("GeometryType", GetType(System.String))
             fc = 0
-            If Not m_Results Is Nothing Then
+            If Not m_Results Is Nothing AndAlso m_ResultsCnt > 0 Then
                 For Each Res In m_Results
                     fc = fc + 1
                     With Res
@@ -1283,6 +1284,13 @@ Public Class clsXGGs
                         End If
                         dr = dtbl.Rows.Add()
                         dr("fc99") = (Cnt)
+                        If Not .FInfo Is Nothing AndAlso Not .Info Is Nothing Then
+                            For I = 0 To .FInfo.Length - 1
+                                If Not .FInfo(I) = "" AndAlso I < .Info.Length AndAlso dtbl.Columns.Contains(.FInfo(I)) Then
+                                    dr(.FInfo(I)) = .Info(I)
+                                End If
+                            Next
+                        End If
                         dr("state") = (.State)
                         dr("fullstreet") = (.FullStreet)
                         dr("city") = (.City)
@@ -1472,10 +1480,26 @@ Public Class clsXGGs
                     End If
                     res.FullStreet = rs.Item("placename")
                     res.FeatureType = "PLACE"
-                    res.City = rs.Item("city")
-                    res.County = rs.Item("county")
-                    res.State = rs.Item("state")
-                    res.ZipCode = rs.Item("zipcode")
+                    If Not IsDBNull(rs.Item("city")) Then
+                        res.City = rs.Item("city")
+                    Else
+                        res.City = ""
+                    End If
+                    If Not IsDBNull(rs.Item("county")) Then
+                        res.County = rs.Item("county")
+                    Else
+                        res.County = ""
+                    End If
+                    If Not IsDBNull(rs.Item("state")) Then
+                        res.State = rs.Item("state")
+                    Else
+                        res.State = ""
+                    End If
+                    If Not IsDBNull(rs.Item("zipcode")) Then
+                        res.ZipCode = rs.Item("zipcode")
+                    Else
+                        res.ZipCode = ""
+                    End If
                     If Not IsDBNull(rs.Item("unit")) Then
                         res.Unit = (rs.Item("unit"))
                     Else
@@ -1527,7 +1551,7 @@ Public Class clsXGGs
             SearchString = "Select * from roadslayer where str_name like '" & m_StandardAddress & "%'"
             ' The road's range must cover the mile point: begmp <= MP <= endmp.
             If m_MP > -1 Then
-                SearchString = SearchString & " and " & Format(m_MP, "") & " >= begmp and " & Format(m_MP, "") & " <= endmp"
+                SearchString = SearchString & " and " & m_MP.ToString(Globalization.CultureInfo.InvariantCulture) & " >= begmp and " & m_MP.ToString(Globalization.CultureInfo.InvariantCulture) & " <= endmp"
             End If
             If Not m_CountySQL = "" Then
                 SearchString = SearchString & " and " & m_CountySQL
@@ -1562,8 +1586,10 @@ Public Class clsXGGs
                         ' Coordinates move from the road's own x1/y1 to the interpolated mile
                         ' point position.
                         pt = GetXYbyMP(m_MP, rs.Item("fid"))
-                        res.X1 = pt.X
-                        res.Y1 = pt.Y
+                        If Not pt Is Nothing Then
+                            res.X1 = pt.X
+                            res.Y1 = pt.Y
+                        End If
                     End If
                     AddtoResults(res)
                     I = I + 1
@@ -1836,8 +1862,10 @@ Public Class clsXGGs
                         res.Y1 = rs.Item("y1")
                         If m_AddNum > 0 Then
                             xy = GetXYbyAddNum(m_AddNum, rs.Item("fid"))
-                            res.X1 = xy.X
-                            res.Y1 = xy.Y
+                            If Not xy Is Nothing Then
+                                res.X1 = xy.X
+                                res.Y1 = xy.Y
+                            End If
                         End If
                         AddtoResults(res)
                         I = I + 1
@@ -1937,8 +1965,10 @@ Public Class clsXGGs
                         res.Y1 = rs.Item("y1")
                         If m_AddNum > 0 Then
                             xy = GetXYbyAddNum(m_AddNum, rs.Item("fid"))
-                            res.X1 = xy.X
-                            res.Y1 = xy.Y
+                            If Not xy Is Nothing Then
+                                res.X1 = xy.X
+                                res.Y1 = xy.Y
+                            End If
                         End If
                         AddtoResults(res)
                         I = I + 1
@@ -2156,10 +2186,10 @@ Public Class clsXGGs
             Dim FeatureSearch As String = "SELECT [ID], Y1, X1, LOCATION "
             FeatureSearch = FeatureSearch & " FROM [inter] "
             FeatureSearch = FeatureSearch & " where X1 > [X1] and X1 < [X2] AND Y1 > [Y1] AND Y1 < [Y2] "
-            FeatureSearch = FeatureSearch.Replace("[X1]", t_X1.ToString)
-            FeatureSearch = FeatureSearch.Replace("[X2]", t_X2.ToString)
-            FeatureSearch = FeatureSearch.Replace("[Y1]", t_Y1.ToString)
-            FeatureSearch = FeatureSearch.Replace("[Y2]", t_Y2.ToString)
+            FeatureSearch = FeatureSearch.Replace("[X1]", t_X1.ToString(Globalization.CultureInfo.InvariantCulture))
+            FeatureSearch = FeatureSearch.Replace("[X2]", t_X2.ToString(Globalization.CultureInfo.InvariantCulture))
+            FeatureSearch = FeatureSearch.Replace("[Y1]", t_Y1.ToString(Globalization.CultureInfo.InvariantCulture))
+            FeatureSearch = FeatureSearch.Replace("[Y2]", t_Y2.ToString(Globalization.CultureInfo.InvariantCulture))
             rs = g_CN.modGetOdbcDataReader(m_DBPath, FeatureSearch, "inter", m_Pwd)
             ' This just handles one record of the geocoding.  Most geocode bases returns multiple
             ' records and we will have to do a loop.
@@ -2197,10 +2227,10 @@ Public Class clsXGGs
             FeatureSearch = "SELECT qryaddsessions.id, qryaddsessions.FULLADD, qryaddsessions.PLACENAME, qryaddsessions.Y1, qryaddsessions.X1, qryaddsessions.LayerName, qryaddsessions.MUID_G "
             FeatureSearch = FeatureSearch & " FROM qryaddsessions "
             FeatureSearch = FeatureSearch & " where X1 > [X1] and X1 < [X2] AND Y1 > [Y1] AND Y1 < [Y2] "
-            FeatureSearch = FeatureSearch.Replace("[X1]", t_X1.ToString)
-            FeatureSearch = FeatureSearch.Replace("[X2]", t_X2.ToString)
-            FeatureSearch = FeatureSearch.Replace("[Y1]", t_Y1.ToString)
-            FeatureSearch = FeatureSearch.Replace("[Y2]", t_Y2.ToString)
+            FeatureSearch = FeatureSearch.Replace("[X1]", t_X1.ToString(Globalization.CultureInfo.InvariantCulture))
+            FeatureSearch = FeatureSearch.Replace("[X2]", t_X2.ToString(Globalization.CultureInfo.InvariantCulture))
+            FeatureSearch = FeatureSearch.Replace("[Y1]", t_Y1.ToString(Globalization.CultureInfo.InvariantCulture))
+            FeatureSearch = FeatureSearch.Replace("[Y2]", t_Y2.ToString(Globalization.CultureInfo.InvariantCulture))
             rs = g_CN.modGetOdbcDataReader(m_DBPath, FeatureSearch, "place", m_Pwd)
 
             ' The place search keeps its own running minimum; the road search below resets
@@ -2267,10 +2297,10 @@ Public Class clsXGGs
             FeatureSearch = FeatureSearch & " FROM PNTS INNER JOIN ROADSLAYER ON PNTS.FID = ROADSLAYER.FID "
             FeatureSearch = FeatureSearch & "WHERE(((PNTS.x1) > [X1] And (PNTS.x1) < [X2]) And ((PNTS.y1) > [Y1] And (PNTS.y1) < [Y2])) " & _
                         "Or (((PNTS.x2) > [X1] And (PNTS.x2) < [X2]) And ((PNTS.y2) > [Y1] And (PNTS.y2) < [Y2])) "
-            FeatureSearch = FeatureSearch.Replace("[X1]", t_X1.ToString)
-            FeatureSearch = FeatureSearch.Replace("[X2]", t_X2.ToString)
-            FeatureSearch = FeatureSearch.Replace("[Y1]", t_Y1.ToString)
-            FeatureSearch = FeatureSearch.Replace("[Y2]", t_Y2.ToString)
+            FeatureSearch = FeatureSearch.Replace("[X1]", t_X1.ToString(Globalization.CultureInfo.InvariantCulture))
+            FeatureSearch = FeatureSearch.Replace("[X2]", t_X2.ToString(Globalization.CultureInfo.InvariantCulture))
+            FeatureSearch = FeatureSearch.Replace("[Y1]", t_Y1.ToString(Globalization.CultureInfo.InvariantCulture))
+            FeatureSearch = FeatureSearch.Replace("[Y2]", t_Y2.ToString(Globalization.CultureInfo.InvariantCulture))
             rs = g_CN.modGetOdbcDataReader(m_DBPath, FeatureSearch, "pnts", m_Pwd)
             Debug.WriteLine(FeatureSearch)
 
@@ -2419,12 +2449,13 @@ Public Class clsXGGs
                         Dim segpos As Double
                         ' Mile point of the foot: segsta - RefDist is the station at the
                         ' segment start, and the distance from SegStr to the foot is added.
-                        ' Dividing by 5280 turns feet into miles. With sta 1500, len 500 and
-                        ' the foot 200 from SegStr, 1200 / 5280 gives "0.23 MP - " followed by
+                        ' The distance is scaled by the road's mile point span over its length
+                        ' and added to begmp, as in GetXYbyMP. With begmp 2, endmp 4, length
+                        ' 10560 and a distance of 7920, this gives "3.50 MP - " followed by
                         ' the road name.
                         xtmp = segsta - RefDist + Math.Pow((Math.Pow((SegStr.X - tmpPtD.X), 2) + Math.Pow((SegStr.Y - tmpPtD.Y), 2)), 0.5)
                         outtmpX = xtmp
-                        outtmpX = outtmpX / 5280
+                        outtmpX = BegMP + outtmpX * (EndMP - BegMP) / RoadLen
                         m_CalcMP = Format(outtmpX, "0.00") & " MP - " & FullStreet
                     End If
                     ' This is to calcute the address of the point.
@@ -2631,6 +2662,8 @@ Public Class clsXGGs
         End If
         ' The number of remaining words picks the pattern. Five or more words are kept whole
         ' as free text, type 0.
+        m_StandardAddress = tmpCriteria
+        m_StandardType = 0
         Select Case arrstreet.Length - 1
             Case 0
                 ' no split diection just copy value.
@@ -2940,10 +2973,10 @@ Public Class clsXGGs
                     ' box from 0 to 100 (cx 50, di 50), an extent from 90 to 130 matches
                     ' because 50 >= 40, while one from 120 to 130 does not because 50 < 70.
                     tmpSql = tmpSql & " where ([X] >= minx - [W] and [X] <= maxx + [W] and [Y] >= miny - [H] and [Y] <= maxy + [H])"
-                    tmpSql = tmpSql.Replace("[X]", cx)
-                    tmpSql = tmpSql.Replace("[Y]", cy)
-                    tmpSql = tmpSql.Replace("[H]", dh)
-                    tmpSql = tmpSql.Replace("[W]", di)
+                    tmpSql = tmpSql.Replace("[X]", cx.ToString(Globalization.CultureInfo.InvariantCulture))
+                    tmpSql = tmpSql.Replace("[Y]", cy.ToString(Globalization.CultureInfo.InvariantCulture))
+                    tmpSql = tmpSql.Replace("[H]", dh.ToString(Globalization.CultureInfo.InvariantCulture))
+                    tmpSql = tmpSql.Replace("[W]", di.ToString(Globalization.CultureInfo.InvariantCulture))
 
                 Else
                     ' The text filter is applied in an inner query on placename, matching
@@ -2952,10 +2985,10 @@ Public Class clsXGGs
                     tmpTable = tmpTable & " where placename like '%" & argSearch.Replace("'", "''") & "%')"
                     tmpSql = "select * from " & tmpTable
                     tmpSql = tmpSql & " where ([X] >= minx - [W] and [X] <= maxx + [W] and [Y] >= miny - [H] and [Y] <= maxy + [H])"
-                    tmpSql = tmpSql.Replace("[X]", cx)
-                    tmpSql = tmpSql.Replace("[Y]", cy)
-                    tmpSql = tmpSql.Replace("[H]", dh)
-                    tmpSql = tmpSql.Replace("[W]", di)
+                    tmpSql = tmpSql.Replace("[X]", cx.ToString(Globalization.CultureInfo.InvariantCulture))
+                    tmpSql = tmpSql.Replace("[Y]", cy.ToString(Globalization.CultureInfo.InvariantCulture))
+                    tmpSql = tmpSql.Replace("[H]", dh.ToString(Globalization.CultureInfo.InvariantCulture))
+                    tmpSql = tmpSql.Replace("[W]", di.ToString(Globalization.CultureInfo.InvariantCulture))
                 End If
 
 
@@ -2963,13 +2996,14 @@ Public Class clsXGGs
                 ' Databases at version 10.0 or below have no extent columns. Points strictly
                 ' inside the uncapped argument box are taken, and the size limits read above
                 ' are not applied.
-                tmpSql = "SELECT qryaddsessions.id, qryaddsessions.FULLADD, qryaddsessions.PLACENAME, qryaddsessions.Y1, qryaddsessions.X1, qryaddsessions.LayerName "
+                tmpSql = "SELECT qryaddsessions.id, qryaddsessions.FULLADD, qryaddsessions.PLACENAME, qryaddsessions.Y1, qryaddsessions.X1, qryaddsessions.LayerName, "
+                tmpSql = tmpSql & " qryaddsessions.city, qryaddsessions.county, qryaddsessions.state, qryaddsessions.zipcode, qryaddsessions.unit "
                 tmpSql = tmpSql & " FROM qryaddsessions "
                 tmpSql = tmpSql & " where X1 > [X1] and X1 < [X2] AND Y1 > [Y1] AND Y1 < [Y2] "
-                tmpSql = tmpSql.Replace("[X1]", tmpminx.ToString)
-                tmpSql = tmpSql.Replace("[X2]", tmpmaxx.ToString)
-                tmpSql = tmpSql.Replace("[Y1]", tmpminy.ToString)
-                tmpSql = tmpSql.Replace("[Y2]", tmpmaxy.ToString)
+                tmpSql = tmpSql.Replace("[X1]", tmpminx.ToString(Globalization.CultureInfo.InvariantCulture))
+                tmpSql = tmpSql.Replace("[X2]", tmpmaxx.ToString(Globalization.CultureInfo.InvariantCulture))
+                tmpSql = tmpSql.Replace("[Y1]", tmpminy.ToString(Globalization.CultureInfo.InvariantCulture))
+                tmpSql = tmpSql.Replace("[Y2]", tmpmaxy.ToString(Globalization.CultureInfo.InvariantCulture))
             End If
             rsSearch = g_CN.modGetOdbcDataReader(m_DBPath, tmpSql, "GS", m_Pwd)
             tmpCnt = 0
