@@ -118,6 +118,7 @@ Partial Friend Class clsXGGeoCodeDB
                         mvarForm.Label3.Visible = False
                     ElseIf result = Windows.Forms.DialogResult.Cancel Then
                         Me.mvarForm.Label3.Visible = False
+                        myGSConn.CloseConnection()
                         Exit Sub
                     End If
                 End If
@@ -225,6 +226,7 @@ Partial Friend Class clsXGGeoCodeDB
             Me.mvarForm.Label3.Visible = True
 
             MsgBox(strMsg)
+            myGSConn.CloseConnection()
         Else
             MsgBox("Could not connect to GeoSearch Database.", MsgBoxStyle.Critical, "GeoSync XG Publisher")
             Me.mvarForm.cmdExit.Enabled = True
@@ -397,13 +399,13 @@ Partial Friend Class clsXGGeoCodeDB
                     myRow = dt.Rows(x)
                     If myRow("option").ToString.ToUpper = "VERSION" Then
                         myRow("value") = "10.01"
-                        strTempProj = "10.01"
+                        strTempDesc = "10.01"
                         sqlCommandBldr.GetUpdateCommand()
                         sqlDataAdapter.Update(dataSetSQLite)
                     End If
                 Next
 
-                If strTempProj = "" Then
+                If strTempDesc = "" Then
                     myRow = dt.Rows.Add()
                     myRow("option") = "VERSION"
                     myRow("value") = "10.01"
@@ -531,7 +533,7 @@ Partial Friend Class clsXGGeoCodeDB
 
             ' When no LICENSED row was found, one is added with the current gvarGeoSearch value.
             If BlnIsLicensed = False Then
-                myRS.MoveFirst()
+                If Not (myRS.BOF AndAlso myRS.EOF) Then myRS.MoveFirst()
                 myRS.AddNew()
                 myRS.Fields(0).Value = "LICENSED"
                 If gvarGeoSearch = True Then
@@ -592,6 +594,9 @@ Partial Friend Class clsXGGeoCodeDB
 
         myGC.PrefixList = mvarPrefix
         myGC.SuffixList = mvarSuffix
+        ResultsSet = Nothing
+        myGSConn.CloseConnection()
+        myGSConn = Nothing
 
     End Function
 
