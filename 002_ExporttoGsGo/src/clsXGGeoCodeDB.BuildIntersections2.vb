@@ -10,6 +10,7 @@ Imports ESRI.ArcGIS.Geodatabase
 Imports ESRI.ArcGIS.Geometry
 Imports System.Math
 Imports ADODB
+Imports System.Globalization
 
 Partial Friend Class clsXGGeoCodeDB
 
@@ -30,6 +31,7 @@ Partial Friend Class clsXGGeoCodeDB
             Dim dp As New clsGsConn5()
             Dim pos As Integer = 1
             Dim cnt As Integer = 0
+            Dim added As Integer = 0
             Dim x1, y1, lowX1, lowY1, highX1, highY1 As Double
             Dim mStreet1, mStreet2, location1 As String
             Dim sqlStreet1 As String
@@ -53,6 +55,7 @@ Partial Friend Class clsXGGeoCodeDB
             dp.Password = "<database-password>"
 
             If dp.ConnectADO_Access(mvartxtDB.Text) Then
+                Try
                 roadRS = dp.GetRecordset("select * from roadslayer where sessionid = " & sessionID.ToString)
                 interRS = dp.GetRecordset("select * from inter")
 
@@ -86,11 +89,12 @@ Partial Friend Class clsXGGeoCodeDB
 
                     ' Matches any segment with either endpoint inside a square of side 2 *
                     ' tolerance around this endpoint; with x1 = 100 and tolerance 0.1 the x range
-                    ' is 99.9 to 100.1. The query does not filter on sessionid.
+                    ' is 99.9 to 100.1. The query is limited to this session's segments.
                     sqlStreet1 = "select fid, fullname, x1, y1, x2, y2 " & _
                                  "from roadslayer " & _
-                                 "where (x1 >= " & lowX1 & " and x1 <= " & highX1 & " and y1 >= " & lowY1 & " and y1 <= " & highY1 & ") or " & _
-                                 " (x2 >= " & lowX1 & " and x2 <= " & highX1 & " and y2 >= " & lowY1 & " and y2 <= " & highY1 & ")"
+                                 "where sessionid = " & sessionID.ToString & " and ((x1 >= " & SqlNumber(lowX1) & " and x1 <= " & SqlNumber(highX1) & " and y1 >= " & SqlNumber(lowY1) & " and y1 <= " & SqlNumber(highY1) & ") or " & _
+                                 " (x2 >= " & SqlNumber(lowX1) & " and x2 <= " & SqlNumber(highX1) & " and y2 >= " & SqlNumber(lowY1) & " and y2 <= " & SqlNumber(highY1) & "))"
+                    CloseRecordset(nextStreetrs)
                     nextStreetrs = dp.GetRecordset(sqlStreet1)
 
                     If Not nextStreetrs Is Nothing Then
@@ -114,6 +118,7 @@ Partial Friend Class clsXGGeoCodeDB
                                     ' This counter is not reset here, so it keeps growing across
                                     ' calls.
                                     m_IntersectionCnt += 1
+                                    added += 1
                                     With interRS
                                         .AddNew()
                                         ' muid is the matched segment's fid, but the coordinates
@@ -155,8 +160,9 @@ Partial Friend Class clsXGGeoCodeDB
 
                     sqlStreet1 = "select fid, fullname, x1, y1, x2, y2 " & _
                                 "from roadslayer " & _
-                                "where (x1 >= " & lowX1 & " and x1 <= " & highX1 & " and y1 >= " & lowY1 & " and y1 <= " & highY1 & ") or " & _
-                                 " (x2 >= " & lowX1 & " and x2 <= " & highX1 & " and y2 >= " & lowY1 & " and y2 <= " & highY1 & ")"
+                                "where sessionid = " & sessionID.ToString & " and ((x1 >= " & SqlNumber(lowX1) & " and x1 <= " & SqlNumber(highX1) & " and y1 >= " & SqlNumber(lowY1) & " and y1 <= " & SqlNumber(highY1) & ") or " & _
+                                 " (x2 >= " & SqlNumber(lowX1) & " and x2 <= " & SqlNumber(highX1) & " and y2 >= " & SqlNumber(lowY1) & " and y2 <= " & SqlNumber(highY1) & "))"
+                    CloseRecordset(nextStreetrs)
                     nextStreetrs = dp.GetRecordset(sqlStreet1)
 
                     If Not nextStreetrs Is Nothing Then
@@ -175,6 +181,7 @@ Partial Friend Class clsXGGeoCodeDB
                                 'check to see if this location has already been put into the table.
                                 If gsUnique.Add(location1) = True Then
                                     m_IntersectionCnt += 1
+                                    added += 1
                                     With interRS
                                         .AddNew()
                                         .Fields("muid").Value = nextStreetrs("fid").Value
@@ -199,7 +206,12 @@ Partial Friend Class clsXGGeoCodeDB
 
                 Loop
 
+                CloseRecordset(nextStreetrs)
+                CloseRecordset(roadRS)
+                CloseRecordset(interRS)
+                Finally
                 dp.CloseConnection()
+                End Try
 
             Else
                 MsgBox("Could not connect to " & mvartxtDB.Text)
@@ -210,6 +222,7 @@ Partial Friend Class clsXGGeoCodeDB
             nextStreetrs = Nothing
             interRS = Nothing
             GC.Collect()
+            Return added
         Catch ex As Exception
             ' Errors are only written to the debug output, and rows already written by Update stay
             ' in the table.
@@ -217,6 +230,14 @@ Partial Friend Class clsXGGeoCodeDB
         End Try
 
     End Function
+
+    Private Function SqlNumber(ByVal value As Double) As String
+        Return value.ToString(CultureInfo.InvariantCulture)
+    End Function
+
+    Private Sub CloseRecordset(ByVal rs As ADODB.Recordset)
+        If rs IsNot Nothing AndAlso rs.State <> CInt(ObjectStateEnum.adStateClosed) Then rs.Close()
+    End Sub
 
 #End Region
  

@@ -1071,6 +1071,40 @@ Public Class AddInTests
         cn.CloseConnection()
     End Sub
     <Fact>
+    Public Sub GeoSearchBuilderFindsIntersectionsBySqlAtAPointWhereTheDecimalMarkIsAComma()
+        Dim gse = NewGeoSearchDB("sqlcomma.gse"), culture = Threading.Thread.CurrentThread.CurrentCulture
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+                Sub(frm)
+                    frm.TabControl1.SelectedIndex = 1
+                    Raise(frm.TabControl1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                    frm.txtDB.Text = gse
+                    frm.cboLayers.SelectedIndex = frm.cboLayers.FindStringExact("roads")
+                    Raise(frm.cboLayers, "OnSelectionChangeCommitted")
+                    frm.cmdMatchAll.PerformClick()
+                    frm.cmdWrite2.PerformClick()
+                End Sub,
+                Function(dlg)
+                    ' intersections by SQL, searched at the line ends (a tolerance of 0.1)
+                    Dim options = TryCast(dlg, ExporttoGsGo.frmPickOption)
+                    If options Is Nothing Then Return False
+                    options.CheckBox4.Checked = True
+                    options.ComboBox1.SelectedItem = "POINT"
+                    options.butOK.PerformClick()
+                    Return True
+                End Function)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(gse))
+        Assert.Equal({"MAIN ST & OAK AVE|600500|4200000", "OAK AVE & MAIN ST|600500|4200000"}, Rows(cn, "SELECT LOCATION, X1, Y1 FROM Inter ORDER BY LOCATION"))
+        cn.CloseConnection()
+    End Sub
+    <Fact>
     Public Sub XGPublisherSavesItsWebMapListAndLoadsItAgain()
         Dim list = Path.Combine(m_Dir, "maps.lst"), loaded As String() = Nothing
         Using frm As New ExporttoGsGo.frmXGPub41
