@@ -281,7 +281,7 @@ Partial Friend Class clsXGGeoCodeDB
 
             Else
 
-                If ppc Is Nothing Then
+                If ppc Is Nothing OrElse ppc.PointCount < 2 Then
                     bSourceOK = False
                 Else
                     'See if projected or geographic.
@@ -885,6 +885,8 @@ Error_in_BuildRoadsTable:
             .LogErr(.Number, "clsXGGeoCodeDB.Error_in_BuildRoadsTable", 0)
             .SetLastError(.Number)
         End With
+
+        If Not conn Is Nothing Then conn.CloseConnection()
 
     End Function
 
