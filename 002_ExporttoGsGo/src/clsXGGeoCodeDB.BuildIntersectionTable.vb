@@ -123,6 +123,7 @@ Partial Friend Class clsXGGeoCodeDB
         'the polylines member array
 
         Dim pIdxArray() As Int32
+        Dim sFullNameSpec As String = ""
 
 
         Dim gvarLy As New clsXGLyTools
@@ -234,6 +235,7 @@ Partial Friend Class clsXGGeoCodeDB
                 ' the fields are separated by +  marks.
                 If ghi.SubItems(1).Text.StartsWith("FN$:") = True Then
                    pIdxArray(1) = (-3)
+                   sFullNameSpec = ghi.SubItems(1).Text
 
                 Else
                    Debug.WriteLine(ghi.SubItems(1).Text)
@@ -245,6 +247,7 @@ Partial Friend Class clsXGGeoCodeDB
             If UCase(ghi.Text) = "FULLNAME" Then
                If ghi.SubItems(1).Text.StartsWith("FN$:") = True Then
                   pIdxArray(1) = (-3)
+                  sFullNameSpec = ghi.SubItems(1).Text
                End If
                Exit For
             End If
@@ -362,12 +365,12 @@ Partial Friend Class clsXGGeoCodeDB
                             NameField = ""
                             sStreet1 = ""
                             sStreet2 = ""
-                            ' The composite spec is always read from list row 1, not from the row
-                            ' that set -3. For example, "FN$:PREFIX+NAME+TYPE" loses its
+                            ' The composite spec is read from the FULLNAME row that set -3.
+                            ' For example, "FN$:PREFIX+NAME+TYPE" loses its
                             ' 4-character prefix and splits into PREFIX, NAME and TYPE. Each part
                             ' is looked up by field alias, and an alias that is not found is
                             ' skipped.
-                            m_strfullname = mvarLSVMatch2.Items(1).SubItems(1).Text
+                            m_strfullname = sFullNameSpec
                             m_strfullname = m_strfullname.Remove(0, 4)
                             myStreetData = m_strfullname.Split("+"c)
                             For Each dFld In myStreetData
@@ -476,7 +479,7 @@ Partial Friend Class clsXGGeoCodeDB
                                         Else
                                             ' A null value in the current street leaves this
                                             ' column unwritten.
-                                            If IsDBNull(d1rectFeature.Value(d1Fields.FindField(ghi.SubItems(1).Text))) = False Then
+                                            If ghi.SubItems(1).Text.StartsWith("FN$:") = False AndAlso IsDBNull(d1rectFeature.Value(d1Fields.FindField(ghi.SubItems(1).Text))) = False Then
                                                 dField = d1Fields.Field(d1Fields.FindField(ghi.SubItems(1).Text))
                                                 iFieldPos = d1Fields.FindField(ghi.SubItems(1).Text)
 
@@ -511,7 +514,8 @@ Partial Friend Class clsXGGeoCodeDB
                     ' Get next feature in the search collection
                     d1Feature = d1FeatureCursor.NextFeature
                 Loop
-                If Not d1FeatureCursor Is Nothing Then
+                If Not d1FeatureCursor Is Nothing AndAlso Marshal.IsComObject(d1FeatureCursor) Then
+                    Marshal.ReleaseComObject(d1FeatureCursor)
                 End If
                 d1FeatureCursor = Nothing
 
@@ -586,7 +590,7 @@ Partial Friend Class clsXGGeoCodeDB
                         sStreet1 = ""
                         sStreet2 = ""
                         ' The composite name is parsed the same way as at the start point.
-                        m_strfullname = mvarLSVMatch2.Items(1).SubItems(1).Text
+                        m_strfullname = sFullNameSpec
                         m_strfullname = m_strfullname.Remove(0, 4)
                         myStreetData = m_strfullname.Split("+"c)
                         For Each dFld In myStreetData
@@ -677,7 +681,7 @@ Partial Friend Class clsXGGeoCodeDB
                                         End If
 
                                     Else
-                                        If IsDBNull(d1rectFeature.Value(d1Fields.FindField(ghi.SubItems(1).Text))) = False Then
+                                        If ghi.SubItems(1).Text.StartsWith("FN$:") = False AndAlso IsDBNull(d1rectFeature.Value(d1Fields.FindField(ghi.SubItems(1).Text))) = False Then
                                             dField = d1Fields.Field(d1Fields.FindField(ghi.SubItems(1).Text))
                                             iFieldPos = d1Fields.FindField(ghi.SubItems(1).Text)
 
@@ -710,7 +714,8 @@ Partial Friend Class clsXGGeoCodeDB
 
             End If
 
-            If Not d1FeatureCursor Is Nothing Then
+            If Not d1FeatureCursor Is Nothing AndAlso Marshal.IsComObject(d1FeatureCursor) Then
+                Marshal.ReleaseComObject(d1FeatureCursor)
             End If
             d1FeatureCursor = Nothing
 
@@ -724,7 +729,7 @@ Partial Friend Class clsXGGeoCodeDB
       '
         RaiseEvent ProgressPercent(0, False)
 
-        ' The connection is closed only on this path; the error handler leaves it open.
+        ' The connection is closed here and also by the error handler.
         dcH.CloseConnection()
 
       d1rectFeature = Nothing
@@ -753,6 +758,9 @@ Error_in_BuildIntersectionTable:
          .LogErr(.Number, "clsXGGeoCodeDB.Error_in_BuildIntersectionTable", 0)
          .SetLastError(.Number)
       End With
+      If Not d1FeatureCursor Is Nothing AndAlso Marshal.IsComObject(d1FeatureCursor) Then Marshal.ReleaseComObject(d1FeatureCursor)
+      If Not dFeatureCursor Is Nothing AndAlso Marshal.IsComObject(dFeatureCursor) Then Marshal.ReleaseComObject(dFeatureCursor)
+      If Not dcH Is Nothing Then dcH.CloseConnection()
 
    End Function
 End Class
