@@ -385,6 +385,7 @@ ErrorHandler:
             End If
         Else
             mvarLastLayer = mvarCBOLayers.Text
+            mvarForm.Cursor = Cursors.Default
             Exit Sub
         End If
         mvarForm.Cursor = Cursors.Default
@@ -415,8 +416,8 @@ ErrorHandler:
                         strField = LI.Text.ToUpper
                         For Each sIFields In sFields
                             ' This is a suffix test on the whole entry, which is how an entry
-                            ' ending in this layer field's name is found.
-                            If sIFields.EndsWith(strField) Then
+                            ' whose second part is this layer field's name is found.
+                            If sIFields.EndsWith(";" & strField) Then
                                 sIndFields = sIFields.Split(";"c)
                                 If sIndFields(1) <> "" Then
                                     For Each LI2 In mvarForm.lsvMatch.Items
@@ -467,7 +468,7 @@ ErrorHandler:
                         strField = LI.Text.ToUpper
                         For Each sIFields In sFields
                             ' Same two-pass load as the first tab, against lsvMatch2.
-                            If sIFields.EndsWith(strField) Then
+                            If sIFields.EndsWith(";" & strField) Then
                                 sIndFields = sIFields.Split(";"c)
                                 If sIndFields(1) <> "" Then
                                     For Each LI2 In mvarForm.lsvMatch2.Items
@@ -539,6 +540,7 @@ ErrorHandler:
                 iItem.SubItems.Add(iSubItem)
             Else
                 iItem.SubItems(1).Text = ""
+                If iItem.SubItems.Count = 2 Then iItem.SubItems.Add("")
                 iItem.SubItems(2).Text = ""
                 iItem.ImageIndex = -1
                 iItem.Text = iItem.Text
