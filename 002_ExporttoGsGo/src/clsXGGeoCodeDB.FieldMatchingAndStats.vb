@@ -335,6 +335,7 @@ ProcErr:
             If blnTest Then
                 mvarForm.cmdWrite2.Enabled = False
                 mvarForm.cmdWrite.Enabled = False
+                mvarForm.cmdWrite3.Enabled = False
             Else
                 mvarForm.cmdWrite3.Enabled = True
             End If
