@@ -43,8 +43,8 @@ Partial Friend Class clsXGGeoCodeDB
         Dim strDB As String
         Dim intCount As Integer
 
-        ' Any failure here, including a missing resource stream, is swallowed and the caller gets
-        ' no signal of it.
+        ' Any failure here, including a missing resource stream, is shown to the user and
+        ' returned to the caller as -1.
         Try
             strDB = mvarFileName
 
@@ -65,15 +65,15 @@ Partial Friend Class clsXGGeoCodeDB
             intLen = istreamRead.Length
 
             '--- Prepare input and output byte array.
-            ReDim binreadVW(0 To istreamRead.Length)
+            ReDim binreadVW(0 To istreamRead.Length - 1)
 
             intRead = 0
-            While intLen + 1 > 0
+            While intLen > 0
                 intCount = istreamRead.Read(binreadVW, intRead, intLen)
                 ' Read returns 0 at the end of the stream, which ends the copy loop.
                 If 0 = intCount Then Exit While
-                intRead += 1
-                intLen -= 1
+                intRead += intCount
+                intLen -= intCount
             End While
             '--- Load Write Stream.
 
@@ -84,6 +84,8 @@ Partial Friend Class clsXGGeoCodeDB
             istreamRead = Nothing
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "GeoSync XG Publisher")
+            ExtractSQLiteResource = -1
         End Try
 FitDB:
     End Function
@@ -119,18 +121,18 @@ FitDB:
             intLen = istreamRead.Length
 
             '--- Prepare input and output byte array.
-            ReDim binreadVW(0 To istreamRead.Length)
+            ReDim binreadVW(0 To istreamRead.Length - 1)
 
             intRead = 0
-            While intLen + 1 > 0
+            While intLen > 0
 3213:
                 intCount = istreamRead.Read(binreadVW, intRead, intLen)
 3214:
                 If 0 = intCount Then
                     Exit While
                 End If
-                intRead += 1
-                intLen -= 1
+                intRead += intCount
+                intLen -= intCount
             End While
             '--- Load Write Stream.
 3228:
@@ -216,7 +218,7 @@ Error_in_ExtractMDBResource:
                 ' The extension picks the template: .sqlite gets the SQLite template, anything
                 ' else gets the .gse template.
                 If mvarFileName.ToUpper.EndsWith(".SQLITE") Then
-                    ExtractSQLiteResource()
+                    If ExtractSQLiteResource() <> 0 Then Exit Sub
                     strProj = GetSQLiteProjection
 
 
@@ -235,9 +237,10 @@ Error_in_ExtractMDBResource:
                     End If
                 End If
             Else
-                ' On cancel the steps below still run, with strProj still empty.
+                ' On cancel the current database and its display are left as they are.
                 mvarFileName = ""
                 System.Windows.Forms.Application.DoEvents()
+                Exit Sub
             End If
 
             m_NewTemplate = ""
@@ -475,7 +478,7 @@ Error_in_ReadTextFile:
         Dim mvarXGLayerTools As clsXGLyTools
 
         ' A layer that is not a feature layer fails on the casts below, and that failure, like any
-        ' other, is swallowed by this Try without a message.
+        ' other, is reported by this Try's handler.
         Try
             intCount = 0
             cntr = 0
@@ -487,6 +490,8 @@ Error_in_ReadTextFile:
             pField = Nothing
             pHLC = Nothing
             pHL = Nothing
+            rs = Nothing
+            cn = Nothing
             workfile = ""
             workdir = ""
 300:        pDataset = Nothing
@@ -565,6 +570,7 @@ Error_in_ReadTextFile:
                     End If
 
                     pHLC = Nothing
+                    rs.Close()
 
                     GC.Collect()
 
@@ -586,6 +592,9 @@ Error_in_ReadTextFile:
 795:        mvarcmdWrite3.Enabled = False
 
         Catch ex As Exception
+            If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            If Not cn Is Nothing Then cn.CloseConnection()
+            MsgBox("Export stopped: " & ex.Message, MsgBoxStyle.Critical, "GeoSync XG Publisher")
         End Try
     End Sub
 End Class

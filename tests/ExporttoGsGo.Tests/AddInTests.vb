@@ -868,6 +868,25 @@ Public Class AddInTests
         cn.CloseConnection()
     End Sub
     <Fact>
+    Public Sub GeoSearchBuilderLeavesItsDatabaseAsItWasWhenTheFileDialogIsCancelled()
+        Dim shown As New List(Of String), label = "", afterCancel = ""
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                label = frm.labProjection.Text
+                frm.cmdBrowse.PerformClick()
+                afterCancel = frm.labProjection.Text
+            End Sub,
+            Function(dlg)
+                ' the file dialog is closed: cancelled
+                If dlg.GetType().Name <> "DialogForm" Then shown.Add(TextOf(dlg))
+                Return False
+            End Function)
+        Assert.Empty(shown)
+        Assert.Equal(label, afterCancel)
+    End Sub
+    <Fact>
     Public Sub GeoSearchBuilderWritesRoadsWithAConstantAndACombinedName()
         ' streets whose name is in two fields; a saved (empty) template, which the combined name asks for
         Dim streets = NewLayer("streets", {"STNAME", "STTYPE"}, {New GeometryFactory().CreateLineString({New Coordinate(600000, 4200500), New Coordinate(600500, 4200500)}), "ELM", "STREET"})
