@@ -152,6 +152,7 @@ Partial Friend Class clsXGGeoCodeDB
                 mvarForm = New frmGeoCodeDBBuilder()
             Else
                 mvarForm.Close()
+                mvarForm.Dispose()
                 mvarForm = New frmGeoCodeDBBuilder()
 
             End If
@@ -310,7 +311,7 @@ Partial Friend Class clsXGGeoCodeDB
             End If
 
         Catch ex As Exception
-
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, "GeoSync XG Publisher")
         End Try
 
     End Sub
