@@ -118,7 +118,7 @@ ErrorHandler:
     Do Until pLayer Is Nothing
       pFLayer = CType(pLayer, IFeatureLayer)
       pFClass = pFLayer.FeatureClass
-      If argType = pFClass.ShapeType Then
+      If pFClass IsNot Nothing AndAlso argType = pFClass.ShapeType Then
         ' Names are upper-cased here; GetILayerbyName compares case-insensitively, so the selected
         ' text still finds the layer.
         argCBO.Items.Add(UCase(pLayer.Name))
