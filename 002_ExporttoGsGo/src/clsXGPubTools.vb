@@ -150,7 +150,7 @@ ErrorHandler:
     pEnumLayer.Reset()
     pLayer = pEnumLayer.Next
     While Not pLayer Is Nothing
-      If pLayer.Name = UCase(argName) Then
+      If UCase(pLayer.Name) = UCase(argName) Then
         pDataLayer2 = pLayer
         If TypeOf pDataLayer2.DataSourceName Is ESRI.ArcGIS.GISClient.IIMSServiceDescription Then
           pFoundArcIMSLayer = True
