@@ -85,6 +85,9 @@ Friend Class clsXGStandardize
             lComponents = lTemp.Split(" ")
         End If
 
+        m_StandardAddress = ""
+        m_StandardType = 0
+
         ' This routine sets the standard address to a string in the form like "S|MAIN" where
         ' "S" is the prefix direction and "MAIN" is the
         ' street name in upper case.
@@ -98,7 +101,7 @@ Friend Class clsXGStandardize
             Case 1 ' May be (prefix + street name)  OR (street name + street type)  OR (Street name + street name)
 
                 ' In this branch StandardAddress and StandardType are not assigned and keep the
-                ' values from the previous call.
+                ' empty values set before the Select.
                 If IsNumeric(lComponents(0)) Then 'Drop invalid form
                 Else
                     ' The prefix test runs before the type test, so when the first word is a
