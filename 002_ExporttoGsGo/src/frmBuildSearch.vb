@@ -80,9 +80,11 @@ Public Class frmBuildSearch
           With file
             .ReadXml(Me.g_RootWebIDPath & "\" & layer, XmlReadMode.ReadSchema)
             If DataTableColumnExists(.Tables(0), searchfield) Then
-              ' Only the first description field is checked against the layer's columns. If it is
+              ' Each description field is checked against the layer's columns. If one is
               ' missing it is cleared, so that field is skipped.
               If Not DataTableColumnExists(.Tables(0), descName) Then descName = ""
+              If descName2 <> "" AndAlso Not DataTableColumnExists(.Tables(0), descName2) Then descName2 = ""
+              If descName3 <> "" AndAlso Not DataTableColumnExists(.Tables(0), descName3) Then descName3 = ""
 
               For Each dn In .Tables(0).Rows
 
@@ -189,7 +191,7 @@ Public Class frmBuildSearch
       Me.m_DS = ds.Copy
       Me.m_DS.WriteXml(Me.m_File, XmlWriteMode.WriteSchema)
     Catch ex As Exception
-
+      MessageBox.Show(ex.Message)
     End Try
     Me.Button1.Enabled = True
   End Sub
@@ -315,7 +317,23 @@ Public Class frmBuildSearch
       Me.txtType.Text = ""
       Me.cboLayer.Text = itm.Text
       Me.cboSearchField.Text = itm.SubItems(1).Text
-      Me.cboDesc.Text = itm.SubItems(2).Text
+      Dim parts() As String = itm.SubItems(2).Text.Split(CType("|", Char))
+      Me.cboDesc.Text = parts(0).TrimEnd(CType("^", Char))
+      Me.chkDesc.Checked = parts(0).EndsWith("^")
+      If parts.Length > 1 Then
+        Me.cboDesc2.Text = parts(1).TrimEnd(CType("^", Char))
+        Me.chkDesc2.Checked = parts(1).EndsWith("^")
+      Else
+        Me.cboDesc2.Text = ""
+        Me.chkDesc2.Checked = False
+      End If
+      If parts.Length > 2 Then
+        Me.cbodesc3.Text = parts(2).TrimEnd(CType("^", Char))
+        Me.chkDesc3.Checked = parts(2).EndsWith("^")
+      Else
+        Me.cbodesc3.Text = ""
+        Me.chkDesc3.Checked = False
+      End If
       Me.txtType.Text = itm.SubItems(3).Text
     End If
   End Sub

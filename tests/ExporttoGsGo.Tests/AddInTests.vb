@@ -815,6 +815,44 @@ Public Class AddInTests
         Assert.Equal({"SCHOOL|100 MAIN ST|SITES|37.94|-85.86"}, ds.Tables("Search").Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))).ToArray())
     End Sub
     <Fact>
+    Public Sub QuickSearchBuilderLeavesOutADescriptionFieldThatOneLayerLacks()
+        ' two exported layers; the definitions' second description field, ACRES, is only in parks
+        Dim folder = Path.Combine(m_Dir, "search2")
+        Directory.CreateDirectory(folder)
+        Dim defs As New DataSet, search = defs.Tables.Add("Search"), def = defs.Tables.Add("Definition")
+        For Each c In {"SearchValue", "Description", "Type"}
+            search.Columns.Add(c, GetType(String))
+        Next
+        search.Columns.Add("Latitude", GetType(Double))
+        search.Columns.Add("Longitude", GetType(Double))
+        For Each c In {"Layer", "SearchField", "DescField", "Type"}
+            def.Columns.Add(c, GetType(String))
+        Next
+        For Each name In {"parks", "ponds"}
+            Dim layer As New DataSet, t = layer.Tables.Add("GsLayer")
+            t.Columns.Add("NAME", GetType(String))
+            If name = "parks" Then t.Columns.Add("ACRES", GetType(String))
+            t.Columns.Add("x1", GetType(Double))
+            t.Columns.Add("y1", GetType(Double))
+            Dim row = t.Rows.Add()
+            row("NAME") = name & " one"
+            If name = "parks" Then row("ACRES") = "12"
+            row("x1") = -85.86
+            row("y1") = 37.94
+            layer.WriteXml(Path.Combine(folder, name & ".shp.gse.xml"), XmlWriteMode.WriteSchema)
+            def.Rows.Add(name & ".shp.gse.xml", "NAME", "NAME|ACRES|", name)
+        Next
+        defs.WriteXml(Path.Combine(folder, "GalveRio.search.xml"), XmlWriteMode.WriteSchema)
+        Using frm As New ExporttoGsGo.frmExport
+            frm.Show()
+            frm.txtFolder.Text = folder
+            Drive(Of ExporttoGsGo.frmBuildSearch)(Sub() frm.BuildSearchFileToolStripMenuItem.PerformClick(), Sub(builder) builder.Button1.PerformClick())
+        End Using
+        Dim ds As New DataSet
+        ds.ReadXml(Path.Combine(folder, "GalveRio.search.xml"), XmlReadMode.ReadSchema)
+        Assert.Equal({"PARKS ONE|PARKS ONE|12|PARKS", "PONDS ONE|PONDS ONE|PONDS"}, ds.Tables("Search").Rows.Cast(Of DataRow)().Select(Function(r) r("SearchValue") & "|" & r("Description") & "|" & r("Type")).ToArray())
+    End Sub
+    <Fact>
     Public Sub ExportFormPicksAnAccountsLayerFolderAndDeletesTheCheckedLayerFiles()
         ' a GsGo account's web map folder with two exported layers (in the documents folder, which Mono takes from the home the runner started with)
         Dim name = "acct" & Guid.NewGuid().ToString("N"), account = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "GeoSync Go", "Manager", "GsGo", name)
