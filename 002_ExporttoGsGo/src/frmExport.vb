@@ -222,6 +222,7 @@ L0:
                                 Dim fc4srs As IFeatureClass = GetFeatureClassbyName(GetLayerfromText(mvarlayer.Name))
                                 Dim cursort As IFeatureCursor = fc4srs.Search(Nothing, False)
                                 Dim feat As IFeature = cursort.NextFeature
+                                If System.Runtime.InteropServices.Marshal.IsComObject(cursort) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(cursort)
                                 If feat.Shape.SpatialReference.Name.ToLower = "unknown" Then
                                     isEmptySrs = True
                                 End If
@@ -414,6 +415,7 @@ L0:
 
             End If
             Dim feat As IFeature = feats.NextFeature
+            If System.Runtime.InteropServices.Marshal.IsComObject(feats) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(feats)
             If Not feat Is Nothing Then
                 m_SpatialRef = feat.Shape.SpatialReference
             Else
@@ -679,7 +681,8 @@ L0:
             If s1(4).ToLower() <> s.ToLower Then
 
                 Debug.WriteLine(m_FList.Length)
-                If j > 49 Then
+                If j > UBound(m_FList) Then
+                    If m_FList(0) = s Then m_FList(0) = CStr(m_CBOFields.Items(i))
                 Else
                     m_FList(j) = CStr(m_CBOFields.Items(i))
                 End If
@@ -789,6 +792,7 @@ L0:
 
     Private Sub ExportLayer(ByVal argItem As ListViewItem)
         Dim cnt As Integer = 0
+        Dim feats As IFeatureCursor = Nothing
         Dim lyrname As String
         Try
             CreateFieldList(argItem)
@@ -848,7 +852,7 @@ L0:
                 Dim totalminy As Double = 99999999
                 Dim totalmaxx As Double = -99999999
                 Dim totalmaxy As Double = -99999999
-                Dim feats As IFeatureCursor = Nothing
+                feats = Nothing
                 Dim qf As IQueryFilter = Nothing
                 If chkUseSelection.Checked = True And fsel.SelectionSet.Count > 0 Then
                     fsel.SelectionSet.Search(Nothing, True, feats)
@@ -1027,6 +1031,13 @@ L0:
 
                                 End If
                                 s1 = CStr(arow("geometrytype"))
+                            Else
+                                arow("geometrytype") = "point"
+                                arow("geocnt") = 1
+                                If CDbl(arow("minx")) < totalminx Then totalminx = CDbl(arow("minx"))
+                                If CDbl(arow("miny")) < totalminy Then totalminy = CDbl(arow("miny"))
+                                If CDbl(arow("maxx")) > totalmaxx Then totalmaxx = CDbl(arow("maxx"))
+                                If CDbl(arow("maxy")) > totalmaxy Then totalmaxy = CDbl(arow("maxy"))
                             End If
 
 
@@ -1281,6 +1292,8 @@ L0:
 
             MsgBox(cnt.ToString + " Error: " + ex1.Message)
 
+        Finally
+            If Not feats Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(feats) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(feats)
         End Try
     End Sub
     Private Function GetFeatureClassbyName(ByVal argName As String) As IFeatureClass
@@ -1307,6 +1320,8 @@ L0:
 
     Private Sub CheckMUIDG(ByVal argItem As ListViewItem)
         Dim p As Integer
+        Dim edWksp As IWorkspaceEdit = Nothing
+        Dim editing As Boolean = False
         Try
             Dim fld As IFeatureLayer = Nothing
 
@@ -1329,11 +1344,12 @@ L0:
             fc = flayer.FeatureClass
             Dim ds As IDataset = CType(fc, IDataset)
             Dim wksp As IWorkspace = ds.Workspace
-            Dim edWksp As IWorkspaceEdit = CType(wksp, IWorkspaceEdit)
+            edWksp = CType(wksp, IWorkspaceEdit)
             feats = fc.Search(Nothing, False)
             If edWksp Is Nothing Then
             Else
                 edWksp.StartEditing(False)
+                editing = True
                 edWksp.StartEditOperation()
 
                 Dim totalfeatures As Integer = fc.FeatureCount(Nothing)
@@ -1373,13 +1389,25 @@ L0:
                     feat = feats.NextFeature()
 
                 Loop
+                If System.Runtime.InteropServices.Marshal.IsComObject(feats) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(feats)
                 edWksp.StopEditOperation()
                 System.GC.Collect()
                 edWksp.StopEditing(save)
+                editing = False
 
             End If
         Catch ex As Exception
-
+            If editing Then
+                Try
+                    edWksp.StopEditOperation()
+                Catch ex2 As Exception
+                End Try
+                Try
+                    edWksp.StopEditing(False)
+                Catch ex2 As Exception
+                End Try
+            End If
+            MsgBox("Error: " + ex.Message)
         End Try
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -1733,7 +1761,7 @@ L0:
             psi.FileName = s
             Dim x As Process = Process.Start(psi)
             x.WaitForExit()
-            Return True
+            Return PublishToolExists()
         Catch ex As Exception
 
         End Try

@@ -1285,6 +1285,34 @@ Public Class AddInTests
         Assert.False(layer.Columns.Contains("NOTE"))
     End Sub
     <Fact>
+    Public Sub ExportFormExportsALayerWhoseDisplayFieldIsHidden()
+        Dim outDir = Path.Combine(m_Dir, "tenants")
+        Directory.CreateDirectory(outDir)
+        Dim tenants = NewLayer("tenants", {"TENANT", "ROOM"}, {At(600300, 4200300), "JONES", "12"})
+        ' TENANT, the layer's display field, hidden in the layer's properties
+        Dim fields = DirectCast(tenants, ESRI.ArcGIS.Carto.ILayerFields)
+        fields.FieldInfo(fields.FindField("TENANT")).Visible = False
+        m_App.MxDocument.FocusMap.AddLayer(tenants)
+        Dim shown As List(Of String)
+        Try
+            Using frm As New ExporttoGsGo.frmExport
+                frm.Show()
+                Dim item = frm.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "tenants<ShapeFile>")
+                Assert.Equal("TENANT", item.SubItems(3).Text)
+                item.Checked = True
+                frm.txtFolder.Text = outDir
+                shown = DialogsOf(Sub() frm.butExport2.PerformClick())
+            End Using
+        Finally
+            m_App.MxDocument.FocusMap.DeleteLayer(tenants)
+        End Try
+        Assert.Empty(shown)
+        Dim ds As New DataSet
+        ds.ReadXml(Path.Combine(outDir, "tenants.shp.gse.xml"), XmlReadMode.ReadSchema)
+        Assert.Equal("12", ds.Tables("GsLayer").Rows(0)("ROOM"))
+        Assert.False(ds.Tables("GsLayer").Columns.Contains("TENANT"))
+    End Sub
+    <Fact>
     Public Sub ExportThenGeoSearchBuilderInOneSessionWritesTheLayersOwnCoordinates()
         ' the export takes each feature's point into degrees; the builder after it in the same session gets the layer's
         Dim outDir = Path.Combine(m_Dir, "stops")
