@@ -136,7 +136,8 @@ ErrHandler:
             MsgBox("You must enter a database name or select an existing database.", MsgBoxStyle.Critical, "GPS2GIS")
             Return -1
         End If
-        ' m_IsRunning is cleared only on the path that reaches the end of the export.
+        ' Here m_IsRunning is cleared only on the path that reaches the end of the export; the Run
+        ' button handler clears it after every run.
         m_IsRunning = True
         ' The database name is joined to the folder with a backslash. For example, folder
         ' "c:\data" and "roads.gdb" give "c:\data\roads.gdb".
@@ -234,11 +235,11 @@ ErrHandler:
             End If
             Dim bolFound As Boolean = False
             For ctr = 0 To lsvLayers.CheckedItems.Count - 1
+                bolFound = False
                 pEnumLayer.Reset()
                 pLayer = pEnumLayer.Next
                 Do While Not pLayer Is Nothing
 
-                    bolFound = True
                     If pLayer.Name.ToUpper = lsvLayers.CheckedItems(ctr).Text.ToUpper Then
                         'We can only export feature layers.
                         If TypeOf pLayer Is IFeatureLayer Then
@@ -279,6 +280,16 @@ ErrHandler:
             res = MessageBox.Show("Add the GeoDatabase Layers to the project now?", "Add Layers?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
             ' 6 is DialogResult.Yes.
             If res = 6 Then
+                Dim pOutFWorkspace As IFeatureWorkspace = WorkSpace
+                Dim pNewFLayer As IFeatureLayer
+                For ctr = 0 To lsvLayers.CheckedItems.Count - 1
+                    If GDBFeatureClassExists(pOutFWorkspace, lsvLayers.CheckedItems(ctr).SubItems(2).Text) Then
+                        pNewFLayer = New FeatureLayer
+                        pNewFLayer.FeatureClass = pOutFWorkspace.OpenFeatureClass(lsvLayers.CheckedItems(ctr).SubItems(2).Text)
+                        pNewFLayer.Name = lsvLayers.CheckedItems(ctr).SubItems(2).Text
+                        pMap.AddLayer(pNewFLayer)
+                    End If
+                Next
                 FillListWithLayers()
             Else
                 AddtoLog("Layers not added to project.", 3)
@@ -394,9 +405,8 @@ ErrHandler:
 
         'Set up for cursoring through layers with GetNextLayer.
         pMxDoc = mobjApp.Document
-        ' The active view is cast to IMap, so this requires the data view to be active. A layout
-        ' view is not an IMap and the cast raises an error.
-        pMap = pMxDoc.ActiveView
+        ' The focus map is used, so this works whether the data view or the layout view is active.
+        pMap = pMxDoc.FocusMap
         pUID = New UID
         pUID.Value = "{E156D7E5-22AF-11D3-9F99-00C04F6BC78E}"
         pEnumLayer = pMap.Layers(pUID, True)
@@ -676,8 +686,8 @@ ErrHandler:
         Dim fieldEnumError As IEnumFieldError
         Dim fieldChecker As IFieldChecker = New FieldChecker
 
-        fieldChecker.InputWorkspace = GeoDBWorkSpace
-        fieldChecker.ValidateWorkspace = ShapeWorkSpace
+        fieldChecker.InputWorkspace = ShapeWorkSpace
+        fieldChecker.ValidateWorkspace = GeoDBWorkSpace
 
         fieldEnumError = Nothing
 
@@ -793,6 +803,8 @@ ErrHandler:
                     pNewPointGeometry.X = pPointGeometry.X
                     pNewPointGeometry.Y = pPointGeometry.Y
                     If pGeoDef.HasM Then
+                        Dim pMAwareNewPoint As IMAware = pNewPointGeometry
+                        pMAwareNewPoint.MAware = True
                         pNewPointGeometry.M = pPointGeometry.M
                     End If
                     ' The new point must be made Z aware before its Z value is kept.
@@ -957,9 +969,8 @@ ErrHandler:
         uid = New UID
         uid.Value = "{40A9E885-5533-11d0-98BE-00805F7CED21}" 'Feature Layer
         pMxDoc = mobjApp.Document
-        ' This has the same data view requirement as the export. It runs on Load, so the list only
-        ' fills when a map is the active view.
-        pMap = pMxDoc.ActiveView
+        ' This uses the focus map, as the export does. It runs on Load.
+        pMap = pMxDoc.FocusMap
 
         lsvLayers.Items.Clear()
         pEnumLayer = pMap.Layers(uid, True)
@@ -1131,7 +1142,9 @@ ErrHandler:
 
     Private Sub butRunTool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butRunTool.Click
 
+        If m_IsRunning Then Exit Sub
         ExportShapeFiles(lsvLayers)
+        m_IsRunning = False
 
     End Sub
 

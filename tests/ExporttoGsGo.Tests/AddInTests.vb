@@ -558,6 +558,37 @@ Public Class AddInTests
     End Sub
 
     <Fact>
+    Public Sub GeodatabaseToolsAddTheCopiedLayerToTheMapWhenAnsweredYes()
+        Dim gdbDir = Path.Combine(m_Dir, "gdbyes")
+        Directory.CreateDirectory(gdbDir)
+        Dim map = m_App.MxDocument.FocusMap
+        map.AddLayer(NewLayer("wells", {"WELLID"}, {At(600200, 4200200), "W-1"}))
+        Dim wells = Function() Enumerable.Range(0, map.LayerCount).Select(Function(i) map.Layer(i)).Where(Function(l) l.Name = "wells").ToList()
+        Try
+            Using frm As New ExporttoGsGo.frmGDBTools, answer As New Timer With {.Interval = 100}
+                ' (the question answered Yes)
+                AddHandler answer.Tick, Sub()
+                                            For Each dlg In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                                Dim yes = AllControls(dlg).OfType(Of System.Windows.Forms.Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
+                                                If yes Is Nothing Then dlg.Close() Else yes.PerformClick()
+                                            Next
+                                        End Sub
+                frm.Show()
+                frm.lsvLayers.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "wells").Checked = True
+                frm.txtFolder.Text = gdbDir
+                frm.cboName.Text = "yes"
+                answer.Start()
+                frm.butRunTool.PerformClick()
+            End Using
+            ' the map's own layer and the geodatabase's copy of it
+            Assert.Equal(2, wells().Count)
+            Assert.Equal(1, wells().Select(Function(l) DirectCast(l, ESRI.ArcGIS.Carto.IFeatureLayer).FeatureClass.FeatureCount(Nothing)).Distinct().Single())
+        Finally
+            wells().ForEach(Sub(l) map.DeleteLayer(l))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub GeoSearchBuilderDeletesTheChosenSessionOnly()
         ' a GeoSearch database with one roads session and one locations session
         Dim gse = NewGeoSearchDB("sessions.gse")

@@ -112,9 +112,13 @@ Namespace Geometry
         Property ZAware As Boolean
     End Interface
 
+    Public Interface IMAware
+        Property MAware As Boolean
+    End Interface
+
     ''' <summary>What every geometry here shares: its spatial reference and its projection.</summary>
     Public MustInherit Class GeometryBase
-        Implements IGeometry, IZAware, IProximityOperator, esriSystem.IClone
+        Implements IGeometry, IZAware, IMAware, IProximityOperator, esriSystem.IClone
 
         Private m_SR As ISpatialReference
         Private m_ZAware As Boolean
@@ -149,6 +153,8 @@ Namespace Geometry
                 m_ZAware = value
             End Set
         End Property
+
+        Public Property MAware As Boolean Implements IMAware.MAware
 
         ''' <summary>The vertices, as the geometry's own objects (projection moves them in place).</summary>
         Friend MustOverride Function AllPoints() As List(Of Point)
