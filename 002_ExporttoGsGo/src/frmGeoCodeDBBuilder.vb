@@ -168,8 +168,9 @@ Public Class frmGeoCodeDBBuilder
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
 
 
+        Dim myConn As New dotNetDataConnection5.clsGsConn5
+        Dim connOpen As Boolean = False
         Try
-            Dim myConn As New dotNetDataConnection5.clsGsConn5
             Dim projectservers As ADODB.Recordset
             Dim tempRS As ADODB.Recordset
             Dim newRS As ADODB.Recordset
@@ -208,6 +209,7 @@ Public Class frmGeoCodeDBBuilder
 
             myConn.Password = "YOUR_DB_PASSWORD"
             If myConn.ConnectADO_Access(txtDB.Text) = True Then
+                connOpen = True
 
                 tempRS = myConn.GetRecordset("select * from roadanalysis")
                 ' If the table cannot be opened, nothing is deleted and no analysis runs.
@@ -278,9 +280,9 @@ Public Class frmGeoCodeDBBuilder
                                 currenty2 = nexty
                             End If
 
-                            ' Zero marks the first segment. Its values become the baseline, and
+                            ' A count of one marks the first segment. Its values become the baseline, and
                             ' currlow keeps that first low for the summary row.
-                            If startlow = 0 Then
+                            If counter = 1 Then
                                 startlow = newRS.Fields("high").Value
                                 currlow = newRS.Fields("low").Value
                                 currhigh = startlow
@@ -351,6 +353,7 @@ Public Class frmGeoCodeDBBuilder
 
                             newRS.MoveNext()
                         End While
+                        newRS.Close()
                         ' One summary row per distinct road name, written after all its segments
                         ' are read. Low is the first segment's low, high is the last segment's
                         ' high, and segments is the count.
@@ -406,6 +409,7 @@ Public Class frmGeoCodeDBBuilder
                 End If
                 ' The connection is closed only when it was opened.
                 myConn.CloseConnection()
+                connOpen = False
             Else
                 MsgBox("Could not connect")
 
@@ -418,6 +422,7 @@ Public Class frmGeoCodeDBBuilder
 
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            If connOpen Then myConn.CloseConnection()
             MsgBox("Error: " & ex.Message)
             Me.Cursor = Cursors.Default
         End Try
