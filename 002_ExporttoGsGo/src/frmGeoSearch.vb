@@ -17,6 +17,7 @@ Public Class frmGeoSearch
     Dim m_GeoPnt As IPoint = Nothing
     Dim m_GeoText As String = ""
     Dim m_DS As DataSet = Nothing
+    Dim m_DSFile As String = ""
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim folderBrowser As New System.Windows.Forms.FolderBrowserDialog
@@ -137,7 +138,7 @@ Public Class frmGeoSearch
                             xGGs.GoProjection = "kynz.txt"
                         Case "nad_1983_stateplane_kentucky_fips_1600_feet_prj"
                             xGGs.GoProjection = "ky1z.txt"
-                        Case "nad_1983_statelane_tennessee_fips_4100_feet_prj"
+                        Case "nad_1983_stateplane_tennessee_fips_4100_feet_prj"
                             xGGs.GoProjection = "tn1z.txt"
 
                     End Select
@@ -416,11 +417,13 @@ Public Class frmGeoSearch
     End Function
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim idx As Integer
-        ' The quick search file is read on the first Go only. Later clicks reuse this DataSet
-        ' whichever file is chosen then.
-        If m_DS Is Nothing Then
+        ' The quick search file is read again only when a different file is chosen or the
+        ' last read did not complete. Otherwise later clicks reuse this DataSet.
+        If m_DS Is Nothing OrElse m_DSFile <> txtQuickSearchFolder.Text & "\" & cboQuickSearchFile.Text Then
             m_DS = New DataSet
+            m_DSFile = ""
             m_DS.ReadXml(txtQuickSearchFolder.Text & "\" & cboQuickSearchFile.Text, XmlReadMode.ReadSchema)
+            m_DSFile = txtQuickSearchFolder.Text & "\" & cboQuickSearchFile.Text
         End If
         Dim itms As IEnumerable(Of Object)
         Dim nde As TreeNode

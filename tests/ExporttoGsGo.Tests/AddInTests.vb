@@ -542,6 +542,35 @@ Public Class AddInTests
     End Sub
 
     <Fact>
+    Public Sub QuickSearchReadsTheFileChosenForEachSearch()
+        ' two quick search files as the search builder writes them
+        For Each f In {({"parks.search.xml", "PARK"}), ({"ponds.search.xml", "POND"})}
+            Dim ds As New DataSet, t = ds.Tables.Add("Search")
+            For Each c In {"SearchValue", "Description", "Type"}
+                t.Columns.Add(c, GetType(String))
+            Next
+            t.Columns.Add("Latitude", GetType(Double))
+            t.Columns.Add("Longitude", GetType(Double))
+            t.Rows.Add(f(1), "", "places", 37.94, -85.86)
+            ds.WriteXml(Path.Combine(m_Dir, f(0)), XmlWriteMode.WriteSchema)
+        Next
+        Using gs As New ExporttoGsGo.frmGeoSearch
+            gs.Show()
+            gs.TabControl1.SelectedTab = gs.TabPage2
+            gs.txtQuickSearchFolder.Text = m_Dir
+            Raise(gs.cboQuickSearchFile, "OnDropDown")
+            gs.TextBox1.Text = "p"
+            Dim found = Function(file As String)
+                            gs.cboQuickSearchFile.SelectedIndex = gs.cboQuickSearchFile.FindStringExact(file)
+                            gs.Button3.PerformClick()
+                            Return gs.TreeView1.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray()
+                        End Function
+            Assert.Equal({"PARK"}, found("parks.search.xml"))
+            Assert.Equal({"POND"}, found("ponds.search.xml"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GeodatabaseToolsCopyACheckedShapefileLayerIntoANewFileGeodatabase()
         Dim gdbDir = Path.Combine(m_Dir, "gdb")
         Directory.CreateDirectory(gdbDir)
