@@ -174,6 +174,7 @@ Public Class frmGetXY
     ''' behind. Returns the found parts joined with "|", or "" on any exception.
     ''' </summary>
     Private Function GetLocationText(ByVal argX As Double, ByVal argY As Double) As String
+        Dim GeoCode As XGGeoCodeLib5.clsXGGeoCode = Nothing
         Try
             Dim strGeocode As String = ""
             m_Address = ""
@@ -187,7 +188,7 @@ Public Class frmGetXY
             Dim minxyDistance As Double = 9999999
             Dim intersection As String = ""
 
-            Dim GeoCode As New XGGeoCodeLib5.clsXGGeoCode
+            GeoCode = New XGGeoCodeLib5.clsXGGeoCode
             If g_XGSettings.GeoCode = True Then
                 If GeoCode.InitializeAddressSearch(g_XGSettings.GeoCodePath) = True Then
 
@@ -243,6 +244,7 @@ Public Class frmGetXY
             Return strGeocode
 
         Catch ex As Exception
+            If GeoCode IsNot Nothing Then GeoCode.CloseAddressSearch()
             Return ""
         End Try
     End Function
