@@ -380,10 +380,14 @@ Public Class frmGoMedia
                     GetFileName(aFile, strName, strPath)
                     ' Overwrite is True, so a file of the same name already in the feature folder
                     ' is replaced.
-                    System.IO.File.Copy(aFile, strPath1 & "\" & strName, True)
-                    ' Each copied name is appended with a leading comma, so an empty list plus
-                    ' a.jpg gives ",a.jpg". A file added again is appended again.
-                    strSyncList = strSyncList & "," & strName    ' Used by synch routine to know which directory to scan
+                    Try
+                        System.IO.File.Copy(aFile, strPath1 & "\" & strName, True)
+                        ' Each copied name is appended with a leading comma, so an empty list plus
+                        ' a.jpg gives ",a.jpg". A file added again is appended again.
+                        strSyncList = strSyncList & "," & strName    ' Used by synch routine to know which directory to scan
+                    Catch exCopy As Exception
+                        Debug.WriteLine(exCopy.Message)
+                    End Try
                 Next
             End If
             If strSyncList <> "" Then
@@ -598,6 +602,7 @@ Public Class frmGoMedia
                 Loop
 
                 ifc = Nothing
+                If System.Runtime.InteropServices.Marshal.IsComObject(featureCursor) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(featureCursor)
                 featureCursor = Nothing
                 pLayers = Nothing
                 pLayer = Nothing
@@ -787,7 +792,7 @@ Public Class frmGoMedia
         Dim intCnt As Integer = CInt(stm.Length)
         Dim iBytes As Integer
         Dim intCurPos As Integer = 0
-        Dim data(CInt(stm.Length)) As Byte
+        Dim data(CInt(stm.Length) - 1) As Byte
         '------------------------------------------1---------2---------3---------4---------5---------6---------7---------8
         Do While intCnt + 1 > 0
             iBytes = stm.Read(data, intCurPos, intCnt)
@@ -804,10 +809,12 @@ Public Class frmGoMedia
         fstr.Write(data, 0, data.Length)
         fstr.Close()
         fstr = Nothing
+        stm.Close()
         stm = Nothing
         Exit Function
         '------------------------------------------1---------2---------3---------4---------5---------6---------7---------8
 Err_Handler:
+        If Not stm Is Nothing Then stm.Close()
         With gvarErr
             .LogErr(.Number, "frmGoMedia.Error_in_ExtractMDBResource", 0)
             .SetLastError(.Number)
