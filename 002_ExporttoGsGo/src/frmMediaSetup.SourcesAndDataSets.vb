@@ -626,6 +626,7 @@ nextcheck:
                     If argNode.Parent.Nodes.Count = 1 Then
                         ds.RunQuery("delete * from tbldatasources where idguid = " & Chr(39) & Replace(argNode.Parent.Name, "'", "''") & Chr(39))
                     End If
+                    ds.CloseConnection()
 
                 End If
             End If
@@ -687,7 +688,7 @@ nextcheck:
                 Exit Sub
             Else
                 ' Only nodes without children, the datasets, open the settings tabs.
-                If srcNode.Nodes.Count = 0 Then
+                If srcNode.Nodes.Count = 0 AndAlso srcNode.Parent Is Nothing = False Then
                     CheckforMediaFolder(srcNode.Parent.Name, srcNode.Tag)
 
                     TabControl1.Visible = True
@@ -766,10 +767,10 @@ nextcheck:
     End Function
 
     Private Sub FillLinkTabPanel(ByVal argNode As TreeNode, ByVal argName As String)
+        Dim ds As clsGsConn5 = Nothing
         Try
             Dim sqlstring As String
             Dim tmpRs As ADODB.Recordset
-            Dim ds As clsGsConn5
             Dim tmpDb As String
             Dim tmpInt As String
 
@@ -825,7 +826,9 @@ endmatching:
             flgLinkupdate = False
 
         Catch ex As Exception
-
+            If ds Is Nothing = False Then
+                ds.CloseConnection()
+            End If
         End Try
     End Sub
 
