@@ -62,7 +62,7 @@ Partial Public Class frmMediaSetup
 
             panInfo.Visible = False
 
-            If aGsConn.ConnectADO_Access(m_MediaSourceDB) = True Then
+            If aGsConn.ConnectADO_Access(GetTmpDBPath(m_MediaSourceDB)) = True Then
                 rs = aGsConn.GetRecordset("select * from tbllinkedtables where sourceguid = '" & Replace(argNode.Name, "'", "''") & "' order by b_order")
                 If Not rs Is Nothing Then
                     Do Until rs.EOF
@@ -249,6 +249,8 @@ Partial Public Class frmMediaSetup
             Dim tmpPath As String = ""
             Dim Anode As TreeNode
             Dim Bnode As TreeNode
+
+            Aval = GetTmpDBPath(Aval)
 
 
             AGsConn.Password = "YOUR_DB_PASSWORD"
@@ -463,7 +465,6 @@ Partial Public Class frmMediaSetup
             Dim ArcNode As TreeNode
 
             tmpPath = GetTmpDBPath(m_MediaSourceDB)
-            flgMediaUpdate = False
 
 
             ArcNode = TreeView1.Tag
@@ -489,6 +490,9 @@ Partial Public Class frmMediaSetup
                     End If
 
                     aGsConn.CloseConnection()
+                    flgMediaUpdate = False
+                Else
+                    MsgBox("The media settings were not saved.", MsgBoxStyle.OkOnly, "Media Manager")
                 End If
 
             End If
@@ -497,7 +501,7 @@ Partial Public Class frmMediaSetup
             rs = Nothing
 
         Catch ex As Exception
-
+            MsgBox("The media settings were not saved. " & ex.Message, MsgBoxStyle.OkOnly, "Media Manager")
         End Try
 
     End Sub
