@@ -112,6 +112,7 @@ Partial Public Class frmMediaSetup
             If Not src Is Nothing Then
                 If Not src.Parent Is Nothing Then
                     If clsGscn5.ConnectADO_Access(strMediaDB) = True Then
+                        Try
                         ' go to the Sources table and see if the name has changed
                         rsLink = clsGscn5.GetRecordset("select * from tbllinkedtables where sourceguid = '" & Replace(src.Name, "'", "''") & "' and button = '" & Replace(strSrcName, "'", "''") & "'")
                         If Not rsLink Is Nothing Then
@@ -151,7 +152,9 @@ Partial Public Class frmMediaSetup
 
                             End If
                         End If
-                        clsGscn5.CloseConnection()
+                        Finally
+                            clsGscn5.CloseConnection()
+                        End Try
                     End If
                 End If
 
@@ -161,7 +164,7 @@ Partial Public Class frmMediaSetup
             rsLink = Nothing
 
         Catch ex As Exception
-
+            MsgBox("The link was not saved: " & ex.Message)
         End Try
 
     End Sub
@@ -431,6 +434,7 @@ Partial Public Class frmMediaSetup
             strMediaDB = CheckforSlash(cboMediaFolder.Text) & "xgimagedb_41.xgd"
             Dim clsGscn5 As New dotNetDataConnection5.clsGsConn5
             Dim strNode As String = ""
+            Dim flgSaved As Boolean = False
 
             ' UpdatePath, GetWS and GetPath all open the file returned by GetTmpDBPath, not the
             ' folder path itself.
@@ -445,12 +449,14 @@ Partial Public Class frmMediaSetup
                     If Not rs.EOF Then
                         rs.Fields("basepath").Value = argPath
                         rs.Update()
+                        flgSaved = True
                     End If
                 End If
                 clsGscn5.CloseConnection()
             End If
+            If Not flgSaved Then Throw New Exception("No category path row was updated for this category.")
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -568,7 +574,7 @@ Partial Public Class frmMediaSetup
             MsgBox("Path saved")
 
         Catch ex As Exception
-
+            MsgBox("Path not saved: " & ex.Message)
         End Try
     End Sub
 
