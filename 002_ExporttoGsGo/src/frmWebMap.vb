@@ -92,26 +92,38 @@ Public Class frmWebMap
                 oReadFile.Close()
                 ' The list is cleared only after the whole file has been read, so a failed open or
                 ' read leaves the current list in place.
-                ListView2.Items.Clear()
 
                 ' The list file is one record per "^", with four fields split by "|". For example:
                 ' "Bing Maps|Bing|Bing|GCS_WGS_1984^". The trailing "^" leaves an empty last
                 ' record, which the empty-name check skips. A record with fewer than four fields
-                ' throws after Clear, so the list keeps only the records read before it.
+                ' throws before Clear, so the current list is kept and a message is shown.
                 records = cFileName.Split("^")
+                Dim newItems As New System.Collections.Generic.List(Of ListViewItem)
 
                 For Each rc As String In records
                     records2 = rc.Split("|")
                     If records2(0) <> "" Then
-                        lItem = ListView2.Items.Add(records2(0))
+                        lItem = New ListViewItem(records2(0))
                         lItem.SubItems.Add(records2(1))
                         lItem.SubItems.Add(records2(2))
                         lItem.SubItems.Add(records2(3))
+                        newItems.Add(lItem)
+                    End If
+                Next
+                ListView2.Items.Clear()
+                ListView2.Items.AddRange(newItems.ToArray)
+                For i As Integer = 0 To 3
+                    If i < ListView2.Items.Count Then
+                        TabControl1.TabPages.Item(i).Tag = ListView2.Items(i)
+                        TabControl1.TabPages.Item(i).Text = ListView2.Items(i).Text
+                    Else
+                        TabControl1.TabPages.Item(i).Tag = Nothing
                     End If
                 Next
             End If
 
         Catch ex As Exception
+            MsgBox("Could not import the list: " & ex.Message, MsgBoxStyle.Information, "GeoSync XG Tools")
         End Try
 
     End Sub
@@ -144,6 +156,7 @@ Public Class frmWebMap
                 oReadFile.Close()
             End If
         Catch ex As Exception
+            MsgBox("Could not save the list: " & ex.Message, MsgBoxStyle.Information, "GeoSync XG Tools")
         End Try
     End Sub
     Private Sub AutoLoadSettings()
@@ -257,8 +270,10 @@ Public Class frmWebMap
             Dim litem As ListViewItem
             For Each litem In ListView2.Items
                 'store the listview item as the tag value of the tabpage
-                TabControl1.TabPages.Item(litem.Index).Tag = litem
-                TabControl1.TabPages.Item(litem.Index).Text = litem.Text
+                If litem.Index < 4 Then
+                    TabControl1.TabPages.Item(litem.Index).Tag = litem
+                    TabControl1.TabPages.Item(litem.Index).Text = litem.Text
+                End If
             Next
             Dim cURL As String
             Dim [cType] As String
@@ -268,7 +283,7 @@ Public Class frmWebMap
             litem = TabControl1.SelectedTab.Tag
             If Not litem Is Nothing Then
                 [cType] = litem.SubItems(1).Text
-                If [cType] = "URL" Then
+                If [cType].ToUpper = "URL" Then
 
                     Select Case TabControl1.SelectedIndex
                         Case 1
@@ -687,9 +702,9 @@ Public Class frmWebMap
         litem = TabControl1.SelectedTab.Tag
         If Not litem Is Nothing Then
             [cType] = litem.SubItems(1).Text
-            ' This test is case-sensitive, while GetMap upper-cases the type. Any type other than
-            ' exactly "URL" goes to GetMap, which reads the map extent again on every tab switch.
-            If [cType] = "URL" Then
+            ' This test ignores case, as GetMap does. Any type other than "URL" goes to GetMap,
+            ' which reads the map extent again on every tab switch.
+            If [cType].ToUpper = "URL" Then
 
                 Select Case TabControl1.SelectedIndex
                     Case 1
@@ -768,12 +783,11 @@ Public Class frmWebMap
         latd = 0
         lond = 0
         If pSep.Length > 1 Then
-            ' Val reads only the leading number and always uses "." as the decimal point. Text
-            ' that is not a number becomes 0, so "abc,def" passes the range check as 0,0.
-            lond = Val(pSep(1))
-            latd = Val(pSep(0))
-            ' The check accepts |lat| < 100 and |long| < 360.
-            If Abs(latd) < 100 And Abs(lond) < 360 Then
+            ' Both parts are read with "." as the decimal point. Text that is not a number is
+            ' rejected.
+            Dim validNums As Boolean = Double.TryParse(pSep(1), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, lond) And Double.TryParse(pSep(0), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, latd)
+            ' The check accepts |lat| <= 90 and |long| <= 180.
+            If validNums And Abs(latd) <= 90 And Abs(lond) <= 180 Then
                 'latd is yval, long is X value
                 'valid numbers in degrees lat and long
                 'zoom here
