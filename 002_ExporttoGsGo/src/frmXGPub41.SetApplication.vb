@@ -24,8 +24,8 @@ Partial Friend Class frmXGPub41
     ''' open document, then fills the layer list.
     ''' </summary>
     Friend Function SetApplication(ByVal argApp As ESRI.ArcGIS.Framework.IApplication, Optional ByVal argSettings As clsXGSettings = Nothing)
-        ' Any exception ends setup silently at the failing step. Later steps are skipped,
-        ' including restoring the default cursor at the end.
+        ' Any exception ends setup at the failing step. Later steps are skipped; the default
+        ' cursor is restored and the error is shown.
         Try
             Me.Cursor = Windows.Forms.Cursors.WaitCursor
             Me.Text = Me.Text
@@ -51,7 +51,8 @@ Partial Friend Class frmXGPub41
             RefreshXGLayerswithMedia(m_MxDoc.FocusMap)
             Me.Cursor = Windows.Forms.Cursors.Default
         Catch ex As System.Exception
-
+            Me.Cursor = Windows.Forms.Cursors.Default
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, "GeoSync XG Publisher")
         End Try
     End Function
 
