@@ -664,18 +664,18 @@ Partial Friend Class frmXGPub41
                 System.IO.File.Delete(GSSFile)
             End If
             FileSize = resourceStream.Length
-            data = New Byte(CInt(resourceStream.Length)) {}
-            ' The read loop fills data from offset maxPos, one slot further on each pass, and
-            ' stops once Read returns 0 or the counter, which starts at FileSize + 1, runs out.
-            Dim bytesRead As Integer = FileSize + 1
+            data = New Byte(CInt(resourceStream.Length) - 1) {}
+            ' The read loop fills data from offset maxPos, advancing by the bytes read on each
+            ' pass, and stops once Read returns 0 or all FileSize bytes have been read.
+            Dim bytesRead As Integer = FileSize
             Dim maxPos As Integer = 0
             While (bytesRead > 0)
                 Dim n As Integer = resourceStream.Read(data, maxPos, bytesRead)
                 If (n = 0) Then
                     Exit While
                 End If
-                maxPos = maxPos + 1
-                bytesRead = bytesRead - 1
+                maxPos = maxPos + n
+                bytesRead = bytesRead - n
             End While
             FStream = New FileStream(GSSFile, FileMode.Create)
             FStream.Write(data, 0, data.Length)
@@ -718,16 +718,16 @@ error_handler:
                 System.IO.File.Delete(ToolbarDBPath)
             End If
             FileSize = resourceStream.Length
-            data = New Byte(CInt(resourceStream.Length)) {}
-            Dim bytesRead As Integer = FileSize + 1
+            data = New Byte(CInt(resourceStream.Length) - 1) {}
+            Dim bytesRead As Integer = FileSize
             Dim maxPos As Integer = 0
             While (bytesRead > 0)
                 Dim n As Integer = resourceStream.Read(data, maxPos, bytesRead)
                 If (n = 0) Then
                     Exit While
                 End If
-                maxPos = maxPos + 1
-                bytesRead = bytesRead - 1
+                maxPos = maxPos + n
+                bytesRead = bytesRead - n
             End While
             fstream = New FileStream(ToolbarDBPath, FileMode.Create)
             fstream.Write(data, 0, data.Length)
@@ -782,6 +782,13 @@ error_handler:
         ' The old PMF is moved aside first, so the File.Exists check after publishing only
         ' succeeds if this run wrote the file.
         RenameFile(tmpPMFPath)
+        If File.Exists(tmpPMFPath) Then
+            MsgBox("The existing PMF file could not be moved aside: " & tmpPMFPath, MsgBoxStyle.Critical, "GeoSync XG Publisher")
+            butPublish.Enabled = True
+            Label8.Visible = False
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         ' Any non-empty authentication text turns on the login database option in both PublishMap
         ' calls.
