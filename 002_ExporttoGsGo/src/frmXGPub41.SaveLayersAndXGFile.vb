@@ -211,6 +211,7 @@ Partial Friend Class frmXGPub41
             pFld = Nothing
             GC.Collect()
         Catch ex As Exception
+            MsgBox("Cannot save domains. (" & ex.Message & ")", MsgBoxStyle.Critical, "XG Publisher")
 
         End Try
     End Sub
@@ -323,6 +324,7 @@ Partial Friend Class frmXGPub41
                 pLayer = lyrs.Next
             Loop
         Catch ex As Exception
+            MsgBox("Cannot save layers. (" & ex.Message & ")", MsgBoxStyle.Critical, "XG Publisher")
 
         End Try
 
@@ -407,6 +409,7 @@ Partial Friend Class frmXGPub41
 
 
         Catch ex As Exception
+            MsgBox("Cannot publish search file. (" & ex.Message & ")", MsgBoxStyle.Critical, "XG Publisher")
 
         End Try
     End Sub
@@ -473,6 +476,7 @@ Partial Friend Class frmXGPub41
                         pADO.Update()
                     Else
                         MsgBox("Password is not valid.", MsgBoxStyle.Critical, "DalneRex XG Publisher")
+                        pXGConn.CloseConnection()
                         Exit Sub
                     End If
                 End If
@@ -538,6 +542,7 @@ Error_in_SaveXGFile:
             .LogErr(.Number, "frmXGPub41.Error_in_SaveXGFile", 0)
             .SetLastError(.Number)
         End With
+        pXGConn.CloseConnection()
     End Sub
 
 
@@ -561,7 +566,7 @@ Error_in_SaveXGFile:
                     If pADO.EOF Then
 
                     Else
-                        sVal = pADO.Fields("value").Value
+                        sVal = pADO.Fields("value").Value.ToString
                     End If
                 End If
                 pXGConn.CloseConnection()
@@ -590,7 +595,7 @@ Error_in_SaveXGFile:
                     If pADO.EOF Then
 
                     Else
-                        sVal = pADO.Fields("value").Value
+                        sVal = pADO.Fields("value").Value.ToString
                     End If
                 End If
                 pXGConn.CloseConnection()
