@@ -35,6 +35,7 @@ Partial Friend Class frmXGPub41
                 .IsReadOnly = True
                 .Password = "YOUR_DB_PASSWORD"
                 If .ConnectADO_Access(argGSSFile) Then
+                    Try
 
                     pRs = pConn.GetRecordset(pSQL)
                     If Not pRs Is Nothing Then
@@ -135,7 +136,9 @@ Partial Friend Class frmXGPub41
                         Next
                         pRs = Nothing
                     End If
+                    Finally
                     .CloseConnection()
+                    End Try
                 End If
             End With
             pConn = Nothing
@@ -167,6 +170,7 @@ Partial Friend Class frmXGPub41
                 .IsReadOnly = True
                 .Password = "YOUR_DB_PASSWORD"
                 If .ConnectADO_Access(argGSS) Then
+                    Try
 
                     pRs = pGSConn.GetRecordset("select * from settings")
                     If Not pRs Is Nothing Then
@@ -214,7 +218,9 @@ Partial Friend Class frmXGPub41
                         Loop
 
                     End If
+                    Finally
                     .CloseConnection()
+                    End Try
 
                 End If
             End With
@@ -311,11 +317,14 @@ Partial Friend Class frmXGPub41
                 Next
                 strFile = sfd_Save.FileName
                 aWriter = New StreamWriter(strFile)
-                aWriter.Write(strSave)
-                aWriter.Close()
+                Try
+                    aWriter.Write(strSave)
+                Finally
+                    aWriter.Close()
+                End Try
             End If
         Catch ex As Exception
-
+            MsgBox("Error: " + ex.Message, MsgBoxStyle.Critical, "GeoSync XG Publisher")
         End Try
 
     End Sub
