@@ -178,14 +178,13 @@ Module modXGConstant
     ''' error the layer is returned with whatever was set up to that point.
     ''' </summary>
     Friend Function GetMediaLinkTabs(ByVal argXGLayer As IxtaVik.Shared5.clsXGLayer) As IxtaVik.Shared5.clsXGLayer
+        Dim md As dotNetDataConnection5.clsGsConn5 = Nothing
         Try
 
             Dim mSourceDBFile As String = GetMediaSourcePath()
             Dim mMediaLink As String = ""
             Dim mTab As IxtaVik.Shared5.clsXGLayerTab
             Dim mrst As ADODB.Recordset
-
-            Dim md As dotNetDataConnection5.clsGsConn5
 
             ' The folder may still hold the <PMFPATH> token here. GetTmpDBPath resolves it after
             ' the file name is appended.
@@ -237,7 +236,8 @@ Module modXGConstant
                                 With mTab
 
                                     ' Raw field values are handed to the tab properties. A failure
-                                    ' here jumps to the Catch, keeping tabs already added.
+                                    ' here jumps to the Catch, which closes the connection and
+                                    ' keeps tabs already added.
                                     .TabConnection = mrst.Fields("rel_database").Value
                                     .TabName = mrst.Fields("button").Value
                                     .TabOrder = mrst.Fields("b_order").Value
@@ -270,6 +270,12 @@ Module modXGConstant
             Return argXGLayer
 
         Catch ex As Exception
+            If Not md Is Nothing Then
+                Try
+                    md.CloseConnection()
+                Catch
+                End Try
+            End If
             Return argXGLayer
         End Try
 
@@ -369,7 +375,7 @@ Module modXGConstant
 
         mBaseString = mBaseString.TrimEnd(CChar("\"))
 
-        If argTestPath.ToUpper.StartsWith(mBaseString.ToUpper) Then
+        If mBaseString <> "" AndAlso (argTestPath.ToUpper & "\").StartsWith(mBaseString.ToUpper & "\") Then
             argTestPath = argTestPath.ToUpper.Replace(mBaseString.ToUpper, "<PMFPATH>")
         End If
 
