@@ -236,9 +236,9 @@ sError: 'catch any error
             GetAngleRadians = Math.Atan(DeltaY / DeltaX)
         Else
             If DeltaY < 0 Then
-                GetAngleRadians = -1 * Pi
+                GetAngleRadians = -1 * Pi / 2
             Else
-                GetAngleRadians = Pi
+                GetAngleRadians = Pi / 2
             End If
         End If
     End Function
