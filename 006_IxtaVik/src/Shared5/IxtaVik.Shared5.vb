@@ -228,7 +228,7 @@ Public Class clsdnErr5
     'Err.Number
     Public ReadOnly Property Number() As Integer
         Get
-            Number = mvarNumber
+            Number = If(mvarNumber <> 0, mvarNumber, Err.Number)
         End Get
     End Property
 
@@ -251,6 +251,7 @@ Public Class clsdnErr5
         Err.Raise(argNumber, argSource, argDescription)
 
         mvarLastErr = argNumber
+        mvarNumber = argNumber
         mvarSource = argSource
         mvarDescription = argDescription
     End Sub
@@ -340,7 +341,6 @@ Public Class clsdnErr5
         'argProgID - Dll calling this
         'intMsg set to 1 to pop up a message
         Dim strLogErr As String
-        Dim fsLog As FileStream
         strLogErr = "" & argProgID & "|"
         ' DateString gives month-day-year with dashes and TimeString gives 24-hour time. The line
         ' reads: progID|source date:time Number = n description.
@@ -359,10 +359,10 @@ Public Class clsdnErr5
             ' sharing. If another process holds the file, File.Open throws, and nothing in LogErr
             ' catches it. The file name is XGApp followed by "_Error.log", so "XG_Error.log" by
             ' default.
-            fsLog = File.Open("c:\_xgpersonallayers\common\logs\" & mvarXGApp & "_Error.log", System.IO.FileMode.Append)
+            Using fsLog As FileStream = File.Open("c:\_xgpersonallayers\common\logs\" & mvarXGApp & "_Error.log", System.IO.FileMode.Append)
             AddText(fsLog, strLogErr)
 
-            fsLog.Close()
+            End Using
 
         End If
     End Function
@@ -897,16 +897,16 @@ Public Class clsDrawLabel
             If argX > sngRight Then
                 sngRight = argX
             End If
-            If argY < sngBottom Then
-                sngBottom = argY
-            End If
-            If argY > sngTop Then
+            If argY < sngTop Then
                 sngTop = argY
+            End If
+            If argY > sngBottom Then
+                sngBottom = argY
             End If
             m_Bounds = New System.Drawing.RectangleF
             m_Bounds.X = sngLeft
             m_Bounds.Width = sngRight - sngLeft
-            m_Bounds.Height = sngTop - sngBottom
+            m_Bounds.Height = sngBottom - sngTop
             m_Bounds.Y = sngTop
         End If
     End Sub
@@ -934,7 +934,7 @@ Public Class clsDrawLabel
     ''' <summary>
     ''' Returns the box around the points, with X at the smallest X and Y at the smallest Y, and
     ''' Width and Height taken as absolute spans. For (2,5),(4,1),(3,3),(9,9) the result is X=2,
-    ''' Y=1, Width=2, Height=4, because the scan never reads the last element.
+    ''' Y=1, Width=7, Height=8.
     ''' </summary>
     Public Function GetBoundingRect(ByVal argPnts() As System.Drawing.PointF) As System.Drawing.RectangleF
         'Purpose: This Function returns the bounding rect of Spatialpoints
@@ -960,9 +960,9 @@ Public Class clsDrawLabel
         dblTop = 9.99999999999E+11
         dblRight = -9.99999999999E+11 'Using a massive value large enough
         dblBottom = -99999999999.0#
-        ' Indices run from 0 to Length - 2, so the last point is not examined. With a single point
-        ' the loop does not run, and the starting extremes are returned as the rectangle.
-        For lngCnt = 0 To argPnts.Length - 2
+        ' Indices run from 0 to Length - 1, so every point is examined. With a single point the
+        ' rectangle sits at that point with zero width and height.
+        For lngCnt = 0 To argPnts.Length - 1
             If argPnts(lngCnt).X < dblLeft Then dblLeft = argPnts(lngCnt).X
             If argPnts(lngCnt).Y < dblTop Then dblTop = argPnts(lngCnt).Y
             If argPnts(lngCnt).X > dblRight Then dblRight = argPnts(lngCnt).X
@@ -982,8 +982,8 @@ Public Class clsDrawLabel
         Exit Function
 ErrorHandler:
         With gvarErr
-            .LogErr(.Number, MODULE_NAME & "Error_in_GetBoundingRect")
-            .SetLastError(.Number)
+            .LogErr(Err.Number, MODULE_NAME & "Error_in_GetBoundingRect")
+            .SetLastError(Err.Number)
         End With
 
     End Function
