@@ -77,7 +77,6 @@ Public Class clsXGDomain
                         intCnt = intCnt + 1
                         ReDim Preserve arrReturnValues(intCnt - 1)
                         arrReturnValues(intCnt - 1) = tmpCode.CodeValue.ToString
-                        Return arrReturnValues
                     End If
                 Next
             Case Is = "LEFT"
@@ -87,13 +86,12 @@ Public Class clsXGDomain
                         intCnt = intCnt + 1
                         ReDim Preserve arrReturnValues(intCnt - 1)
                         arrReturnValues(intCnt - 1) = tmpCode.CodeValue.ToString
-                        Return arrReturnValues
                     End If
                 Next
         End Select
 
-        ' Reached when nothing matches or argOp is not "=", "LIKE" or "LEFT". In both cases the
-        ' result is Nothing.
+        ' Reached after a LIKE or LEFT scan, when nothing matches, or when argOp is not "=", "LIKE"
+        ' or "LEFT". The result is Nothing when nothing matched.
         Return arrReturnValues
     End Function
     ''' <summary>
@@ -101,7 +99,7 @@ Public Class clsXGDomain
     ''' is null or nothing matches.
     ''' </summary>
     Public Function GetCodefromCodeValue(ByVal argCodeValue As Object) As String
-        If Not (argCodeValue Is Nothing) Then
+        If Not (argCodeValue Is Nothing) AndAlso Not (m_Codes Is Nothing) Then
             For x = 0 To m_Codes.Length - 1
                 Dim tmpCode As clsCode = m_Codes(x)
                 If tmpCode.CodeValue.ToString.ToUpper = argCodeValue.ToString.ToUpper Then Return tmpCode.Code.ToString
