@@ -807,6 +807,8 @@ pro_error:
             GsConn5.IsReadOnly = True
             If GsConn5.ConnectADO_Access(m_XGDocument) = True Then
                 For Each xgLyr In m_XGLayers
+                    ' Empty slots left by ClearXGLayers are skipped.
+                    If xgLyr Is Nothing Then Continue For
                     ' Cleared per layer so that a link from an earlier load does not survive.
                     xgLyr.XGImageLink = ""
                     rs = GsConn5.GetRecordset("select * from layersettings where layer ='" & Replace(xgLyr.XGLayerName, "'", "''") & "'")
@@ -972,8 +974,8 @@ pro_error:
                     sSQL = sSQL & "XG_FIELDOPTIONS.WORKSPACENAME, XG_FIELDOPTIONS.ESRIDOMAIN, XG_DOMAINS.CODEVALUE, XG_DOMAINS.CODE"
                     sSQL = sSQL & " FROM XG_DOMAINS INNER JOIN XG_FIELDOPTIONS ON (XG_DOMAINS.ESRIDOMAIN = XG_FIELDOPTIONS.ESRIDOMAIN) AND (XG_DOMAINS.WORKSPACENAME = XG_FIELDOPTIONS.WORKSPACENAME) "
                     For Each xgLyr In m_XGLayers
-                        ' Group layers are skipped.
-                        If xgLyr.XGIsGroup = False Then
+                        ' Group layers and empty slots are skipped.
+                        If Not xgLyr Is Nothing AndAlso xgLyr.XGIsGroup = False Then
                             rs = GsConn5.GetRecordset(sSQL & " where XG_FIELDOPTIONS.LAYER = '" & Replace(xgLyr.XGLayerName, "'", "''") & "' " & "order by field")
                             If (Not rs Is Nothing) Then
                                 xgDom = Nothing
@@ -1005,6 +1007,7 @@ pro_error:
         System.GC.Collect()
         Exit Sub
 pro_error:
+        If Not GsConn5 Is Nothing Then GsConn5.CloseConnection()
         With gvarErr
             .LogErr(.Number, "clsXGSettings.Error_in_GetMapLayerSettings", 0)
             .SetLastError(.Number)
@@ -1246,6 +1249,7 @@ pro_error:
         GsConn5 = Nothing
         Exit Sub
 pro_error:
+        If Not GsConn5 Is Nothing Then GsConn5.CloseConnection()
         With gvarErr
             .LogErr(.Number, "clsXGSettings.Error_in_ReadSettings", 0)
             .SetLastError(.Number)
@@ -1503,7 +1507,7 @@ pro_error:
                                             ' Linked tabs are matched against the raw connection
                                             ' text, or against this database's path when it is
                                             ' "ME". The comparison below ignores case.
-                                            If .Connection = "ME" Then
+                                            If UCase(.Connection) = "ME" Then
                                                 GISDatabase = sDBPath
                                             Else
                                                 GISDatabase = .Connection
@@ -1597,6 +1601,7 @@ pro_error:
         Catch ex As Exception
             ' Any failure, including a short folder name or a missing column, is reported only as
             ' False.
+            If Not GsConn5 Is Nothing Then GsConn5.CloseConnection()
             Return False
         End Try
     End Function
