@@ -127,6 +127,10 @@ Public Class Form1
         ' the product installed.
         If CheckforAMTools() = False Then
             m_Error = "GeoSync GO Install Not Found."
+            Me.Cursor = Cursors.Default
+            labRunning.Visible = False
+            Button1.Enabled = CheckBox1.Checked
+            Button2.Enabled = True
             StopMessage()
             Exit Sub
         End If
@@ -138,6 +142,8 @@ Public Class Form1
             Me.Cursor = Cursors.Default
             pbar1.Value = 0
             labRunning.Text = "Cancelled"
+            Button1.Enabled = CheckBox1.Checked
+            Button2.Enabled = True
             Exit Sub
         End If
 
@@ -160,6 +166,8 @@ Public Class Form1
             Me.Cursor = Cursors.Default
             pbar1.Value = 0
             labRunning.Text = "Cancelled"
+            Button1.Enabled = CheckBox1.Checked
+            Button2.Enabled = True
             Exit Sub
         End If
 
@@ -206,7 +214,7 @@ Public Class Form1
         ' ignored.
         Call DeleteFile2(projectfolder + "\osgeo4w64.zip")
 
-        If System.IO.File.Exists(txtProjectfolder.Text + "\cloudcompare\cloudcompare.exe") = False Then
+        If System.IO.File.Exists(txtProjectfolder.Text + "\programs\cloudcompare\cloudcompare.exe") = False Then
 
             Try
                 System.IO.File.Copy(Application.StartupPath + "\packages\cloudcompare.zip", projectfolder + "\cloudcompare.zip", True)
@@ -222,6 +230,9 @@ Public Class Form1
         ' bundled viewer is unpacked fresh each run.
         Try
             My.Computer.FileSystem.DeleteDirectory(txtProjectfolder.Text + "\gsviewer", FileIO.DeleteDirectoryOption.DeleteAllContents)
+        Catch ex As Exception
+        End Try
+        Try
             My.Computer.FileSystem.DeleteDirectory(txtProjectfolder.Text + "\programs\gsviewer", FileIO.DeleteDirectoryOption.DeleteAllContents)
         Catch ex As Exception
         End Try
@@ -257,7 +268,7 @@ Public Class Form1
         Call DeleteFile2(projectfolder + "\server.zip")
 
 
-        If System.IO.File.Exists(txtProjectfolder.Text + "\gscli\node.exe") = False Then
+        If System.IO.File.Exists(txtProjectfolder.Text + "\programs\gscli\node.exe") = False Then
 
             Try
                 System.IO.File.Copy(Application.StartupPath + "\packages\gscli.zip", projectfolder + "\gscli.zip", True)
@@ -759,7 +770,7 @@ Public Class Form1
         Try
             ' GetDirectoryName strips "\gsgo3d", so this reads the same
             ' ProgramData\IxtaVik\localfolder.txt that Button1_Click writes.
-            strLocal = System.IO.File.ReadAllText(IO.Path.GetDirectoryName(fNameUser) + "\localfolder.txt")
+            strLocal = System.IO.File.ReadAllText(IO.Path.GetDirectoryName(fNameUser) + "\localfolder.txt").Split(New String() {vbCr, vbLf}, StringSplitOptions.None)(0)
         Catch ex As Exception
 
         End Try

@@ -65,13 +65,15 @@ Public Class InstallerTests
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         psi.EnvironmentVariables("MONO_PATH") = bin
         psi.EnvironmentVariables("PATH") = Path.Combine(bin, "installers") & ":" & Environment.GetEnvironmentVariable("PATH")
-        Dim said As String
-        Using p As Process = Process.Start(psi)
-            said = p.StandardOutput.ReadToEnd()
-            Assert.True(p.WaitForExit(120000))
-        End Using
+        Dim install As Func(Of String) = Function()
+                                              Using p As Process = Process.Start(psi)
+                                                  Dim said As String = p.StandardOutput.ReadToEnd()
+                                                  Assert.True(p.WaitForExit(120000))
+                                                  Return said
+                                              End Using
+                                          End Function
 
-        Assert.Equal("Would you like to close install dialog and start GeoSync GO Publisher / ZTools?" & vbLf & "installer closed: True" & vbLf, said)
+        Assert.Equal("Would you like to close install dialog and start GeoSync GO Publisher / ZTools?" & vbLf & "installer closed: True" & vbLf, install())
         Assert.Equal(data, File.ReadAllText(m_LocalFolderFile))
         Assert.Equal("/S" & vbLf, File.ReadAllText(Path.Combine(pkg, "QGIS-OSGeo4W-3.0.3-1-Setup-x86_64.exe.log")))
         For i As Integer = 1 To 50 ' the publisher runs detached
@@ -86,6 +88,10 @@ Public Class InstallerTests
         Next
         ' the copied zips are removed (OSGeo4W64.zip is removed as "osgeo4w64.zip": a match on Windows only)
         Assert.Empty(Directory.GetFiles(data, "*.zip").Where(Function(z) Not Path.GetFileName(z).ToLower.Equals("osgeo4w64.zip")))
+        ' a rerun unpacks the bundled viewer afresh
+        MakeZip(Path.Combine(pkg, "gsviewer.zip"), "gsviewer/gsviewer.exe", "gsviewer/gsviewer2.exe")
+        install()
+        Assert.True(File.Exists(Path.Combine(data, "programs/gsviewer/gsviewer2.exe")))
     End Sub
 
     <Fact>
