@@ -85,7 +85,7 @@ Partial Friend Class GsGoBlobService
     End Function
 
     ''' <summary>
-    ''' With matching keys this saves the copied fields in place. Otherwise it moves the record to
+    ''' With matching keys, or no partition key given, this saves the copied fields in place. Otherwise it moves the record to
     ''' argPartionKey, lower-cased, by adding, filling and saving a new record and then deleting the
     ''' old one.
     ''' </summary>
@@ -113,7 +113,7 @@ Partial Friend Class GsGoBlobService
                 .Default2 = argWebMap.Default2
                 .WebID = argWebMap.WebID
             End With
-            If Not argPartionKey = argWebMap.PartitionKey Then
+            If argPartionKey <> "" AndAlso Not argPartionKey = argWebMap.PartitionKey Then
                 'delete item
                 Dim goWeb As GoProjectWeb = Nothing
                 AddGoProjectWeb(argPartionKey.ToLower)
@@ -136,7 +136,7 @@ Partial Friend Class GsGoBlobService
                 End With
                 ' The new record's own keys are passed, so this inner call takes the in-place
                 ' branch and applies the floor of 100 to its ViewLimit.
-                UpdateGoProjectWeb(goWeb, goWeb.PartitionKey, goWeb.RowKey)
+                If Not UpdateGoProjectWeb(goWeb, goWeb.PartitionKey, goWeb.RowKey) Then Return False
                 ' The old record is removed only after the copy has been saved under the new key.
                 DeleteGoProjectWeb(result)
             Else
