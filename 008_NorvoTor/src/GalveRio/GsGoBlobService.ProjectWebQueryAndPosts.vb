@@ -72,7 +72,7 @@ Partial Friend Class GsGoBlobService
             Dim mylist As New List(Of GoPostEntity)
             ' The query runs while it is being enumerated, so server errors surface here. No
             ' matches gives an empty list, and an error gives Nothing.
-            For Each e As GoPostEntity In results
+            For Each e As GoPostEntity In results.AsTableServiceQuery()
                 mylist.Add(e)
             Next
             Return mylist
