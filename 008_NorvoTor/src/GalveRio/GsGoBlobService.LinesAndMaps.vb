@@ -43,7 +43,7 @@ Partial Friend Class GsGoBlobService
             Dim ListResults As New List(Of GoLineEntity)
             ' The query only runs during this enumeration. No rows gives an empty list, and
             ' Nothing always means the call failed.
-            For Each pItem As GoLineEntity In theResult
+            For Each pItem As GoLineEntity In theResult.AsTableServiceQuery()
                 ListResults.Add(pItem)
             Next
 
@@ -146,7 +146,7 @@ Partial Friend Class GsGoBlobService
                  Select t
 
             Dim ListResults As New List(Of GoMaps)
-            For Each pMapsItm As GoMaps In theResult
+            For Each pMapsItm As GoMaps In theResult.AsTableServiceQuery()
                 ListResults.Add(pMapsItm)
             Next
             Return ListResults
