@@ -28,13 +28,8 @@ Partial Friend Class GsGoBlobService
             Dim AccountSize As Double = 0.0
             Dim GoProjects As List(Of GoProjectEntity) = QueryGoProjects(True)
             For Each GoProject As GoProjectEntity In GoProjects
+                ' Project size includes reports, counted at a fixed 10000 each, not by stored length.
                 AccountSize += GetUsedSpacebyProjectID(GoProject.GoProjectID)
-                Dim GoReports As List(Of GoReportEntity)
-                GoReports = QueryGoReports(GoProject.goProjectID)
-                ' Reports are counted at a fixed 10000 each, not by stored length.
-                For Each Report As GoReportEntity In GoReports
-                    AccountSize += 10000.0
-                Next
             Next
             AccountSize += GetAccountStoragea()
             AccountSize += GetAccountStorageb()
@@ -109,11 +104,13 @@ Partial Friend Class GsGoBlobService
                 End If
 
                 Dim fileStream As System.IO.FileStream = System.IO.File.OpenWrite(m_TargetFolder.TrimEnd("\") + "\" + BlobName)
-                SourceBlobRef.DownloadToStream(fileStream, requestOptions)
-
-                fileStream.Close()
-                fileStream.Dispose()
-                fileStream = Nothing
+                Try
+                    SourceBlobRef.DownloadToStream(fileStream, requestOptions)
+                Finally
+                    fileStream.Close()
+                    fileStream.Dispose()
+                    fileStream = Nothing
+                End Try
 
             Next
 
@@ -160,12 +157,15 @@ Partial Friend Class GsGoBlobService
                 Dim requestOptions As New Microsoft.WindowsAzure.StorageClient.BlobRequestOptions()
                 requestOptions.Timeout = TimeSpan.FromMinutes(15.0)
                 Dim thisBlob As CloudBlob = cloudContainer.GetBlobReference(Reference)
-                ' Replacing an existing blob adds nothing to used space: a new 5000-byte file adds
-                ' 5000, while overwriting a blob of any size adds 0.
+                ' Used space changes by the new file's length less the length of any blob it
+                ' replaces: a new 5000-byte file adds 5000.
                 Dim fileLength As Double = (New FileInfo(BlobFile)).Length
-                If thisBlob.DeleteIfExists() Then
-                    fileLength = 0
-                End If
+                Dim oldBlob As CloudBlob = cloudContainer.GetBlobReference(Reference)
+                Try
+                    oldBlob.FetchAttributes()
+                    fileLength -= oldBlob.Properties.Length
+                Catch exMissing As StorageClientException When exMissing.StatusCode = Net.HttpStatusCode.NotFound
+                End Try
                 thisBlob.UploadFile(BlobFile, requestOptions)
                 UpdateUserSpace(fileLength)
                 UpdateProjectBlobFlag(m_ProjectFolder)
@@ -427,7 +427,7 @@ Partial Friend Class GsGoBlobService
         Try
             Dim BlobFolders As List(Of String) = QueryBlobsFolders("b")
             For Each Folder As String In BlobFolders
-                Dim Blobs = QueryBlobs(Folder)
+                Dim Blobs = QueryBlobs("b" + "/" + Folder)
                 For Each BLob As GoCloudBlob In Blobs
                     ProjectSize += BLob.Blob.Properties.Length
                 Next
