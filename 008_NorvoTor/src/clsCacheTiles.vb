@@ -390,8 +390,9 @@ Partial Public Class clsCacheTiles
 
             For Each sLevel As String In m_LevelList
                 ' Level folders on disk are not zero-padded, so "05" becomes "5". A level of
-                ' "0" or "00" trims to empty, and the cache folder itself is listed.
+                ' "0" or "00" trims to empty and is read as folder "0".
                 sLevel = sLevel.TrimStart("0")
+                If sLevel = "" Then sLevel = "0"
                 Dim sDirectories() As String = Directory.GetDirectories(sCacheFolderName & sLevel)
                 For Each ldir As String In sDirectories
                     ' Cancellation is checked before each folder and each file, so a cancel
@@ -420,7 +421,7 @@ Partial Public Class clsCacheTiles
                                 pre = pre.ToLower.Replace(".png", "")
                                 ' The file name without ".png" must be a whole number. Any
                                 ' other name throws, and the outer Catch ends the whole
-                                ' upload, which then completes as not cancelled.
+                                ' upload and keeps the error, shown when it completes.
                                 Dim v As Integer = pre
                                 ' Flips the row between top-origin and bottom-origin
                                 ' numbering. A level has 2^z rows, so at z = 3 row 0 becomes 7
@@ -451,7 +452,7 @@ Partial Public Class clsCacheTiles
             Next
 
         Catch ex As Exception
-
+            lastError = ex
         End Try
     End Sub
 
@@ -460,6 +461,11 @@ Partial Public Class clsCacheTiles
     End Sub
 
     Private Sub pubworker_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles pubworker.RunWorkerCompleted
+        ' A stored error is shown once, then cleared.
+        If lastError IsNot Nothing Then
+            MsgBox("Error occurred:" & lastError.Message)
+            lastError = Nothing
+        End If
         RaiseEvent PubProcessComplete(e.Cancelled)
     End Sub
     Private Sub pubworkerdelete_DoWork(sender As Object, e As DoWorkEventArgs) Handles pubworkerdelete.DoWork
