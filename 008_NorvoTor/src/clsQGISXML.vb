@@ -21,8 +21,8 @@ Friend Class clsQGISXML
             ReDim popTRG(tcnt - 1)
             ctr = 0
             For i = 0 To tokens.Length - 1 Step 3
-                pop.X = tokens(i)
-                pop.Y = tokens(i + 1)
+                pop.X = Double.Parse(tokens(i), System.Globalization.CultureInfo.InvariantCulture)
+                pop.Y = Double.Parse(tokens(i + 1), System.Globalization.CultureInfo.InvariantCulture)
                 popTRG(ctr) = pop
                 ctr = ctr + 1
             Next
@@ -56,9 +56,9 @@ Friend Class clsQGISXML
 
         Dim matches As Integer
         Dim geojson As Newtonsoft.Json.Linq.JObject = Newtonsoft.Json.Linq.JObject.Parse(rawstr)
-        ' The root object's last property is taken as the feature array, so "features" must be the
-        ' final member of the GeoJSON object. Its children are then the feature objects.
-        Dim val As Newtonsoft.Json.Linq.JToken = geojson.Last
+        ' The root object's "features" property is taken as the feature array. Its children are
+        ' then the feature objects.
+        Dim val As Newtonsoft.Json.Linq.JToken = geojson.Property("features")
         Dim featlist As List(Of Newtonsoft.Json.Linq.JToken) = val.Children.ToList
         Dim tflist As List(Of Newtonsoft.Json.Linq.JToken) = featlist.Children.ToList
         Dim geotype As String
@@ -66,9 +66,19 @@ Friend Class clsQGISXML
         For Each JT As Newtonsoft.Json.Linq.JToken In tflist
             Dim flist As Object = JT.SelectToken("geometry")
             geotype = flist.SelectToken("type").ToString
-            geo = flist.SelectToken("coordinates").ToString
+            Dim crd As Newtonsoft.Json.Linq.JContainer = CType(flist.SelectToken("coordinates"), Newtonsoft.Json.Linq.JContainer)
+            Dim posl As New List(Of String)
+            ' Each position is written as x,y,z, with z 0 when absent, so the token count is
+            ' always a multiple of three.
+            For Each ps As Newtonsoft.Json.Linq.JToken In crd.DescendantsAndSelf
+                If ps.Type = JTokenType.Array AndAlso ps.First IsNot Nothing AndAlso ps.First.Type <> JTokenType.Array Then
+                    Dim pa As JArray = CType(ps, JArray)
+                    posl.Add(pa(0).ToString(Newtonsoft.Json.Formatting.None) & "," & pa(1).ToString(Newtonsoft.Json.Formatting.None) & "," & If(pa.Count > 2, pa(2).ToString(Newtonsoft.Json.Formatting.None), "0"))
+                End If
+            Next
+            geo = String.Join(",", posl)
             prp = JT.SelectToken("properties").ToString
-            ' Removing brackets flattens every ring and part into one comma list, so inner rings
+            ' Listing the positions flattens every ring and part into one comma list, so inner rings
             ' and multipart members are joined into a single run of points.
             geo = geo.Replace(" ", "")
             geo = geo.Replace("""", "")
@@ -89,7 +99,7 @@ Friend Class clsQGISXML
                     ' one or two characters after the colon. Only string values are scanned.
                     If cc(k + 1) = """"c Or cc(k + 2) = """"c Then
                         ' The scan starts at the colon and counts quotes. Commas seen before the
-                        ' value's closing quote lie inside it and become underscores, so the later
+                        ' value's closing quote lie inside it and become ChrW(1), so the later
                         ' split on commas keeps the value whole.
                         For j = k To cc.Length - 1
                             If cc(j) = """"c Then matches = matches + 1
@@ -117,7 +127,7 @@ Friend Class clsQGISXML
                     ' Remove then Insert of one character keeps the string length, so the indexes
                     ' gathered from cc stay valid for every later replacement.
                     prp = prp.Remove(jjj, 1)
-                    prp = prp.Insert(jjj, "_")
+                    prp = prp.Insert(jjj, ChrW(1))
                 Next
             End If
             ' The result is "key:value,key:value" with the quotes, the outer braces and every
@@ -214,12 +224,12 @@ Friend Class clsQGISXML
                             Dim nval As String = kflds(0).ToLower
                             If kflds(0).Trim.ToLower.Contains("url") = True Then
                                 Gseflds.Add(kflds(0).Trim)
-                                ' Underscores stood in for commas inside values, and only fields
-                                ' whose name contains "url" get their commas back.
-                                flds.Add(kflds(1).Trim.Replace("_", ","))
+                                ' ChrW(1) stood in for commas inside values, and only fields
+                                ' whose name contains "url" get their commas back; others get underscores.
+                                flds.Add(kflds(1).Trim.Replace(ChrW(1), ","))
                             Else
                                 Gseflds.Add(kflds(0).Trim)
-                                flds.Add(kflds(1).Trim)
+                                flds.Add(kflds(1).Trim.Replace(ChrW(1), "_"))
                             End If
 
                         Catch ex As Exception
@@ -321,9 +331,13 @@ Friend Class clsQGISXML
                             jrow("m_arc") = ""
                             jrow("m_arctype") = ""
                             jrow("geometry") = geoxml
+                        Case Else
+                            ' A type with no case fills no extent slot, so its slot is reused.
+                            recordcnt = recordcnt - 1
                     End Select
                 End If
             Next
+            If recordcnt > 0 AndAlso recordcnt < tglist.Count Then ReDim Preserve csvSHPBs(recordcnt - 1), glattlong(recordcnt - 1)
 
             Dim layerRow As DataRow = m_DS.Tables(1).Rows.Add
             layerRow("projection") = "Geographic"
@@ -364,11 +378,9 @@ Friend Class clsQGISXML
             layerRow("geometry") = pbcC.PointstoXML2(fourPoints, "polygon")
 
         Catch ex As Exception
-
+            Throw
         End Try
-        ' Any failure inside the Try is swallowed. m_DS is a field, so the result may lack the
-        ' layer row, or, if the failure came before it was rebuilt, it may be an earlier call's
-        ' dataset.
+        ' Any failure inside the Try reaches the caller.
         Return m_DS
     End Function
     Friend Function ProcessCSV(ByVal argFile As String) As DataSet
@@ -399,6 +411,9 @@ Friend Class clsQGISXML
                     ff = dc.Caption.ToLower
                     Select Case ff
                         Case "x1", "y1", "minx", "maxx", "miny", "maxy", "m_arc", "m_arctype", "geometry", "geometrytype", "gslength", "gsarea", "flagreview", "geocnt"
+                        Case "muid_g"
+                            If DataTableColumnExists(csvDS.Tables(0), "muid_g") = True AndAlso IsDBNull(drow1.Item("muid_g")) = False Then drow.Item(dc.Caption) = drow1.Item("muid_g")
+                            If drow.Item(dc.Caption).ToString = "" Then drow.Item(dc.Caption) = Guid.NewGuid.ToString
                         Case Else
                             ' Quotes are stripped from text values, and DBNull values leave the
                             ' cell empty.
@@ -481,7 +496,7 @@ Friend Class clsQGISXML
 
 
         Catch ex As Exception
-
+            Throw
         End Try
         Return m_DS
     End Function
@@ -540,8 +555,9 @@ Friend Class clsQGISXML
         Dim pname As String = ""
         Dim geoType As String = ""
 
-        ' One slot per feature: ppx holds max corners and ppy holds min corners.
+        ' One slot per feature with geometry: ppx holds max corners and ppy holds min corners.
         Dim ppx(rows.Length - 2), ppy(rows.Length - 2), pt As PNT2D
+        Dim gaps As Integer = 0
         Dim lr As DataRow
         Dim xx, yy As Double
         For ctr As Integer = 1 To rows.Length - 1
@@ -582,9 +598,9 @@ Friend Class clsQGISXML
                             Else
                                 If flds.MaxLength > 0 Then
                                     If pname.Length > flds.MaxLength Then
-                                        ' Substring keeps MaxLength - 1 characters, so with
-                                        ' MaxLength 10 a 12-character value keeps 9.
-                                        lr(flds.Caption) = pname.Substring(0, flds.MaxLength - 1)
+                                        ' Substring keeps MaxLength characters, so with
+                                        ' MaxLength 10 a 12-character value keeps 10.
+                                        lr(flds.Caption) = pname.Substring(0, flds.MaxLength)
                                     Else
                                         lr(flds.Caption) = pname
                                     End If
@@ -620,8 +636,8 @@ Friend Class clsQGISXML
                     lr("maxy") = yy
                     pt.X = xx
                     pt.Y = yy
-                    ppy(ctr - 1) = pt
-                    ppx(ctr - 1) = pt
+                    ppy(ctr - 1 - gaps) = pt
+                    ppx(ctr - 1 - gaps) = pt
                     lr("geometrytype") = "point"
                     lr("gslength") = 0
                     lr("gsarea") = 0
@@ -642,13 +658,13 @@ Friend Class clsQGISXML
                     lr("x1") = ptrg.X
                     lr("y1") = ptrg.Y
                     ptrg = ppbc.GetMaxXY(pops)
-                    ppx(ctr - 1) = ptrg
+                    ppx(ctr - 1 - gaps) = ptrg
                     lr("maxx") = ptrg.X
                     lr("maxy") = ptrg.Y
                     ptrg = ppbc.GetMinXY(pops)
                     lr("minx") = ptrg.X
                     lr("miny") = ptrg.Y
-                    ppy(ctr - 1) = ptrg
+                    ppy(ctr - 1 - gaps) = ptrg
                     lr("geometrytype") = "polygon"
                     lr("gslength") = MeasureDistanceLL2(pops)
                     lr("gsarea") = GetArea2LL2(pops)
@@ -676,13 +692,13 @@ Friend Class clsQGISXML
                     lr("x1") = ptrg.X
                     lr("y1") = ptrg.Y
                     ptrg = ppbc.GetMaxXY(pops)
-                    ppx(ctr - 1) = ptrg
+                    ppx(ctr - 1 - gaps) = ptrg
                     lr("maxx") = ptrg.X
                     lr("maxy") = ptrg.Y
                     ptrg = ppbc.GetMinXY(pops)
                     lr("minx") = ptrg.X
                     lr("miny") = ptrg.Y
-                    ppy(ctr - 1) = ptrg
+                    ppy(ctr - 1 - gaps) = ptrg
                     lr("geometrytype") = "polyline"
                     lr("gslength") = MeasureDistanceLL2(pops)
                     lr("gsarea") = GetArea2LL2(pops)
@@ -691,8 +707,11 @@ Friend Class clsQGISXML
                     lr("m_arc") = ""
                     lr("m_arctype") = ""
                     lr("geometry") = geoxml
+                Case Else
+                    gaps = gaps + 1
             End Select
         Next
+        If gaps > 0 AndAlso gaps < rows.Length - 1 Then ReDim Preserve ppx(rows.Length - 2 - gaps), ppy(rows.Length - 2 - gaps)
 
         ' There is no Try in this routine, so any parse failure reaches the caller.
         Dim layerRow As DataRow = m_DS.Tables(1).Rows.Add
