@@ -9,10 +9,10 @@ Friend Class clsSearchDirs
     End Property
     Friend Sub SearchDirs(sDir As String)
         Try
+            For Each s As String In Directory.GetFiles(sDir)
+                m_DirList.Add(s)
+            Next s
             For Each d As String In Directory.GetDirectories(sDir)
-                For Each s As String In Directory.GetFiles(d)
-                    m_DirList.Add(s)
-                Next s
                 SearchDirs(d)
             Next d
         Catch ex As Exception
