@@ -1,5 +1,6 @@
 Imports System.Drawing.Drawing2D
 Imports System.IO
+Imports System.Globalization
 
 
 Public Class clsToByteArray
@@ -7,7 +8,7 @@ Public Class clsToByteArray
     Friend Function ReadFiletoByteArray(ByVal argFile As String) As Byte()
         Try
 
-            Dim fs As New FileStream(argFile, FileMode.Open)
+            Using fs As New FileStream(argFile, FileMode.Open, FileAccess.Read)
             Dim br As New BinaryReader(fs)
             ' CInt limits this to files under 2 GB. A missing or unreadable file returns Nothing.
             Dim bytes As Byte() = br.ReadBytes(CInt(fs.Length))
@@ -15,6 +16,7 @@ Public Class clsToByteArray
             fs.Close()
             fs.Dispose()
             Return bytes
+            End Using
         Catch ex As Exception
             Return Nothing
         End Try
@@ -35,14 +37,14 @@ Public Class clsToByteArray
             ' could not be removed.
             DeleteFile(argFile)
             If System.IO.File.Exists(argFile) = False Then
-                Dim fs As System.IO.FileStream
                 Dim bw As BinaryWriter
-                fs = New System.IO.FileStream(argFile, FileMode.Create)
+                Using fs As New System.IO.FileStream(argFile, FileMode.Create)
                 bw = New BinaryWriter(fs)
                 bw.Write(argBytes)
                 bw.Close()
                 fs.Close()
                 fs.Dispose()
+                End Using
 
 
             End If
@@ -60,18 +62,18 @@ Public Class clsToByteArray
             If argType.ToLower = "polyline" Then
                 strList = "LINESTRING ("
             Else
-                strList = "POLYGON ("
+                strList = "POLYGON (("
             End If
             For Each item As PointF In argPoints
-                ' Coordinates are converted with the current culture, so the decimal separator
-                ' depends on the machine's settings.
-                strList = strList & item.X & " " & item.Y & ", "
+                ' Coordinates are converted with the invariant culture, so the decimal separator
+                ' is always a period.
+                strList = strList & item.X.ToString(CultureInfo.InvariantCulture) & " " & item.Y.ToString(CultureInfo.InvariantCulture) & ", "
             Next
             ' This strips the trailing ", ". With no points, it also strips the space before "(",
             ' giving "LINESTRING()".
             strList = strList.TrimEnd(" "c)
             strList = strList.TrimEnd(","c)
-            strList = strList & ")"
+            If argType.ToLower = "polyline" Then strList = strList & ")" Else strList = strList & "))"
             Return strList
         Catch ex As Exception
             Return ""
@@ -83,11 +85,11 @@ Public Class clsToByteArray
             If argType.ToLower = "polyline" Then
                 strList = "LINESTRING ("
             Else
-                ' The polygon ring is wrapped in double parentheses, unlike in PointstoList.
+                ' The polygon ring is wrapped in double parentheses, as in PointstoList.
                 strList = "POLYGON (("
             End If
             For Each item As PNT2D In argPoints
-                strList = strList & item.X & " " & item.Y & ", "
+                strList = strList & item.X.ToString(CultureInfo.InvariantCulture) & " " & item.Y.ToString(CultureInfo.InvariantCulture) & ", "
             Next
             strList = strList.TrimEnd(" "c)
             strList = strList.TrimEnd(","c)
