@@ -9,6 +9,7 @@ Public Class frm3dAuthorize
     Private Sub butConnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butConnect.Click
         Me.Cursor = Cursors.WaitCursor
         butConnect.Enabled = False
+        Try
         Label2.Text = "Not Connected"
         Label2.ForeColor = Color.Red
         g_Connected = False
@@ -75,8 +76,10 @@ Public Class frm3dAuthorize
                 Label2.ForeColor = Color.Green
             End If
         End If
+        Finally
         Me.Cursor = Cursors.Default
         butConnect.Enabled = True
+        End Try
     End Sub
 
     Public Sub New()
