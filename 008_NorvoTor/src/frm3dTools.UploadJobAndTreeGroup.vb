@@ -34,7 +34,11 @@ Partial Public Class frm3dTools
                 Dim cnt = GetCloudPoints(wuid)
                 statusJobs.Text = "Paused..."
                 statusJobs.ForeColor = Color.Green
-                lsvI.SubItems(1).Text = "Completed"
+                If e.Error IsNot Nothing Then
+                    lsvI.SubItems(1).Text = "Failed"
+                Else
+                    lsvI.SubItems(1).Text = "Completed"
+                End If
                 lsvI.SubItems(5).Text = Date.Now.ToShortTimeString
                 m_JobRunning = False
             End If
@@ -152,10 +156,10 @@ Partial Public Class frm3dTools
         Dim nval = cboLAS2.Text
         Dim results() = nval.Split(".")
         ' Only names with exactly one dot update the output name, so scan.v2.las leaves it
-        ' unchanged. .laz and .ply inputs both get _1.laz.
+        ' unchanged. Every input gets _1.laz, the name las2las -olaz writes.
         If results.Length = 2 Then
             If cboLAS2.Text.ToLower.EndsWith(".las") Then
-                txtOutFile.Text = results(0) & "_1.las"
+                txtOutFile.Text = results(0) & "_1.laz"
             Else
                 txtOutFile.Text = results(0) & "_1.laz"
             End If
