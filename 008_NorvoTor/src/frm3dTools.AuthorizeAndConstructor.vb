@@ -351,7 +351,7 @@ Partial Public Class frm3dTools
             modFeaturestoPointCloud.CreateFolder(ixtaVikPath)
             localFolder = ""
             Try
-                localFolder = File.ReadAllText(ixtaVikPath & "\localfolder.txt")
+                localFolder = File.ReadAllText(ixtaVikPath & "\localfolder.txt").Split(New String() {vbCr, vbLf}, StringSplitOptions.None)(0)
             Catch ex As Exception
 
             End Try
