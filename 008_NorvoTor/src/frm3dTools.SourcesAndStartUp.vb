@@ -113,11 +113,10 @@ Partial Public Class frm3dTools
                         node.SubItems.Add(Format(fiPt.Length / 1000000, "0.00"))
                         node.SubItems.Add(fiPt.LastWriteTime.ToString)
                         node.ImageIndex = 3
-                        ' Matching is a case-insensitive substring test, so any blob path
-                        ' containing the file name marks it as archived. For example, a blob
-                        ' ending "data.las" also marks a local "a.las".
+                        ' Matching is case-insensitive on the last path segment, so only a
+                        ' blob whose name ends in "/" plus the file name marks it as archived.
                         For Each q As String In lista2d
-                            If q.ToLower.Contains(nm.ToLower) Then
+                            If q.ToLower.EndsWith("/" & nm.ToLower) Then
                                 node.ImageIndex = 1
                             End If
                         Next
@@ -278,7 +277,7 @@ Partial Public Class frm3dTools
                         node = node.Nodes.Add(file, nm)
                         node.ImageIndex = 3
                         For Each q As String In lista2d
-                            If q.ToLower.Contains(nm.ToLower) Then
+                            If q.ToLower.EndsWith("/" & nm.ToLower) Then
                                 node.ImageIndex = 1
                             End If
                         Next
@@ -573,6 +572,7 @@ Partial Public Class frm3dTools
         f.ShowDialog()
 
         If f.Cancel Then
+            f.Dispose()
         Else
             If f.RadioButton2.Checked Then
                 ScanType = "quick"
@@ -646,11 +646,17 @@ Partial Public Class frm3dTools
             statusRunning.Text = "Starting..."
             statusRunning.ForeColor = System.Drawing.Color.Red
 
-            ' If the local web folder is missing, no worker starts. The controls disabled above
-            ' then stay disabled and the wait cursor stays.
+            ' If the local web folder is missing, no worker starts. The start button, the cursor
+            ' and the status are then restored and the progress form is closed.
             If chkUseLocalWebServer.Checked Then
                 If Directory.Exists(txtLocalWebPath.Text) Then
                     m_workertools.RunWorkerAsync("countpointslocal")
+                Else
+                    tlStart3DTools.Enabled = True
+                    Me.Cursor = Cursors.Default
+                    m_frmStartProgress.Close()
+                    statusRunning.Text = "Paused"
+                    statusRunning.ForeColor = Color.Black
                 End If
 
             Else
