@@ -72,10 +72,9 @@ Partial Public Class frm3dTools
 
                 Try
                     For Each item As GoCloudBlob In g_Blob.QueryBlobs3d("3dviewer")
-                        ' This matches the folder name anywhere in the blob name, not only as a
-                        ' path prefix. It picks up every remaining blob under 3dviewer that the
-                        ' prefix queries above did not cover.
-                        If item.Name.Contains(m_FolderName) Then
+                        ' The blobs directly under 3dviewer are the viewer pages; only this
+                        ' folder's own pages ("<folder>.html", "<folder>-15.html") are deleted.
+                        If NameHasFolder(item.Name, m_FolderName) Then
                             item.Blob.Delete()
                         End If
                     Next
@@ -162,9 +161,9 @@ Partial Public Class frm3dTools
 
             Try
                 For Each item As GoCloudBlob In g_Blob.QueryBlobs3d("3dviewer")
-                    ' This sweep also removes the sources, reports and other blobs that
-                    ' DeleteGlobal does not query by prefix.
-                    If item.Name.Contains(argFolder) Then
+                    ' This sweep also removes the folder's viewer pages, which DeleteGlobal does
+                    ' not query by prefix.
+                    If NameHasFolder(item.Name, argFolder) Then
                         item.Blob.Delete()
                     End If
                 Next
@@ -204,6 +203,10 @@ Partial Public Class frm3dTools
         m_workertools.RunWorkerAsync("offsetcloud")
     End Sub
 
+
+    Private Function NameHasFolder(ByVal argName As String, ByVal argFolder As String) As Boolean
+        Return argName = argFolder & ".html" OrElse argName = argFolder & "-15.html"
+    End Function
 
     Private Sub SetStandardMode()
         Panel7.Enabled = False
@@ -430,12 +433,15 @@ Partial Public Class frm3dTools
 
         If m_3dUser Is Nothing = False Then
             If m_3dUser <> "" Then
-                Dim active As GoActiveUsers = g_Blob.QueryGoActiveUser(g_Acct, m_3dUser)
-                ' This writes a fixed past date instead of the current time, so the heartbeat for
-                ' this user is older than any live one.
-                active.Heartbeat = "1/1/2000"
-                active.ComputerName = My.Computer.Name
-                g_Blob.UpdateGoActiveUser(active)
+                Try
+                    Dim active As GoActiveUsers = g_Blob.QueryGoActiveUser(g_Acct, m_3dUser)
+                    ' This writes a fixed past date instead of the current time, so the heartbeat for
+                    ' this user is older than any live one.
+                    active.Heartbeat = "1/1/2000"
+                    active.ComputerName = My.Computer.Name
+                    g_Blob.UpdateGoActiveUser(active)
+                Catch ex As Exception
+                End Try
             End If
         End If
 
@@ -453,10 +459,13 @@ Partial Public Class frm3dTools
 
         If m_3dProUser Is Nothing = False Then
             If m_3dProUser <> "" Then
-                Dim active As GoActiveUsers = g_Blob.QueryGoActiveUser(g_Acct, m_3dProUser)
-                active.Heartbeat = "1/1/2000"
-                active.ComputerName = My.Computer.Name
-                g_Blob.UpdateGoActiveUser(active)
+                Try
+                    Dim active As GoActiveUsers = g_Blob.QueryGoActiveUser(g_Acct, m_3dProUser)
+                    active.Heartbeat = "1/1/2000"
+                    active.ComputerName = My.Computer.Name
+                    g_Blob.UpdateGoActiveUser(active)
+                Catch ex As Exception
+                End Try
             End If
         End If
 
@@ -520,9 +529,9 @@ Partial Public Class frm3dTools
                             "3d" & _
                             "&s=<FOLDER>&n=<FILE>&c=<GOUID>"
             ' For example, file "a.pdf" in folder "Site1" gives "...&s=Site1&n=a.pdf&c=" followed
-            ' by the GoUID. The values are inserted without URL encoding.
-            strlink = strlink.Replace("<FILE>", i.Text)
-            strlink = strlink.Replace("<FOLDER>", m_FolderName)
+            ' by the GoUID. The file and folder values are URL encoded.
+            strlink = strlink.Replace("<FILE>", Uri.EscapeDataString(i.Text))
+            strlink = strlink.Replace("<FOLDER>", Uri.EscapeDataString(m_FolderName))
             strlink = strlink.Replace("<GOUID>", g_Blob.GoUID)
             txtUploadedFileLink.Text = strlink
 
@@ -589,10 +598,11 @@ Partial Public Class frm3dTools
                         End If
                         item.Blob.SetMetadata()
                     Catch ex As Exception
+                        Continue For
                     End Try
                 End If
 
-                ' The list view takes the new description even if the metadata update failed in
+                ' The list view takes the new description only if the metadata update succeeded in
                 ' the Try above.
                 i.SubItems(2).Text = txtDownloadDesc.Text
             End If

@@ -304,6 +304,23 @@ Public Class FolderTests
     End Sub
 
     <Fact>
+    Public Sub DeleteFolderRemovesItsViewerPageButNotThoseOfFoldersNamedAlike()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1", "site10")
+        For Each page In {"site1.html", "site10.html"}
+            File.WriteAllText(Path.Combine(root, page), "<html/>")
+            Assert.True(g_Blob.UploadTo3d("3dviewer", Path.Combine(root, page), "", "text/html", ""))
+        Next
+        ChooseFolder(frm, "site1")
+        WhenShown(Of IxtaVik.frmMessage)(Sub(dlg) dlg.Button2.PerformClick())
+        Invoke(frm, "butDeleteFolder_Click", frm, EventArgs.Empty)
+        Dim names As List(Of String) = g_Blob.QueryBlobs3DList("3dviewer")
+        Assert.DoesNotContain("3dviewer/site1.html", names)
+        Assert.Contains("3dviewer/site10.html", names)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub RePublishConvertsThePointsFolderAndUploadsIt()
         PlaceTools()
         Dim root As String = NewRoot()
