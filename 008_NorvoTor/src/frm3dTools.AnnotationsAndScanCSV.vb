@@ -96,8 +96,9 @@ Partial Public Class frm3dTools
             Dim MyDataRow As DataRow = Nothing
             ' Rows are matched on title and xyz together, so if two rows share both, the first one
             ' is edited.
-            For Each MyDataRow In MyDT.Rows
-                If MyDataRow("title") = dgr.Cells("title").Value And MyDataRow("xyz") = dgr.Cells("xyz").Value Then
+            For Each myRow As DataRow In MyDT.Rows
+                If myRow.RowState <> DataRowState.Deleted AndAlso (myRow("title") = dgr.Cells("title").Value And myRow("xyz") = dgr.Cells("xyz").Value) Then
+                    MyDataRow = myRow
                     Exit For
                 End If
             Next
@@ -128,8 +129,9 @@ Partial Public Class frm3dTools
         Dim dgr As DataGridViewRow = Me.DataGridView1.SelectedRows(0)
         Dim MyTable As DataTable = Me.DataGridView1.DataSource
         Dim MyDataRow As DataRow = Nothing
-        For Each MyDataRow In MyTable.Rows
-            If MyDataRow("title") = dgr.Cells("title").Value And MyDataRow("xyz") = dgr.Cells("xyz").Value Then
+        For Each myRow As DataRow In MyTable.Rows
+            If myRow.RowState <> DataRowState.Deleted AndAlso (myRow("title") = dgr.Cells("title").Value And myRow("xyz") = dgr.Cells("xyz").Value) Then
+                MyDataRow = myRow
                 Exit For
             End If
         Next
@@ -173,6 +175,8 @@ Partial Public Class frm3dTools
                 frmStartChoice.RadioButton2.Enabled = True
                 frmStartChoice.ShowDialog()
                 If frmStartChoice.Cancel Then
+                    frmStartChoice.Dispose()
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 Else
                     If frmStartChoice.RadioButton2.Checked = True Then myscanopt = "quick"
@@ -335,6 +339,7 @@ Partial Public Class frm3dTools
         Try
             System.IO.File.WriteAllText(mypath, txtProj4.Text)
         Catch ex As Exception
+            ShowMessage(ex.Message)
         End Try
 
     End Sub
@@ -520,6 +525,7 @@ Partial Public Class frm3dTools
         Dim myurl As String = txtURL.Text
         Dim myline As String = ""
         Dim mydt As DataTable = DataGridView3.DataSource
+        If mydt Is Nothing Then Exit Sub
         ' The output is tab-separated with CRLF line ends, and the header comes from the column
         ' captions.
         For Each dc As DataColumn In mydt.Columns
