@@ -129,7 +129,7 @@ Partial Public Class frm3dTools
 
                 Dim myFolders = g_Blob.QueryBlobsFolders3d("3dviewer/pointclouds/" & inFolder & "/data/r")
                 For Each fld In myFolders
-                    myPaths = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & fld & "/data/r/" & fld)
+                    myPaths = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & inFolder & "/data/r/" & fld)
                     For Each bl In myPaths
                         bl.Blob.Delete()
                     Next
@@ -282,11 +282,10 @@ Partial Public Class frm3dTools
 
                     For Each xx As DataRow In m_Data.Tables(0).Rows
                         If xx.Item("folder") = objW Then
-                            Dim ipts As Integer = 0
+                            Dim ipts As Double = 0
                             If Not (IsDBNull(xx.Item("count"))) Then
                                 ' Val reads the leading number of a stored count such as "12.34
-                                ' M". Assigning it to an Integer rounds it to 12, so 12,000,000
-                                ' points are removed from the total here.
+                                ' M", so 12,340,000 points are removed from the total here.
                                 ipts = Val(xx.Item("count"))
                                 ipts *= 1000000
                                 m_TotalPTs -= ipts
@@ -327,11 +326,15 @@ Partial Public Class frm3dTools
                             Dim myLocalData As New DataSet
                             Dim Layer As String = txtLocalPath.Text & "\" & objW & "\3dviewer"
                             Layer = Layer & "\xml\" & objW
-                            myLocalData.ReadXml(Layer & "\3d_data.xml", XmlReadMode.ReadSchema)
+                            Try
+                                myLocalData.ReadXml(Layer & "\3d_data.xml", XmlReadMode.ReadSchema)
 
-                            myLocalData.Tables(0).Rows(0).Item("count") = Format((Val(l_points) / 1000000), "0.00 M")
-                            myLocalData.Tables(0).Rows(0).Item("createdby") = xx.Item("createdby").ToString
-                            myLocalData.WriteXml(Layer & "\3d_data.xml", XmlWriteMode.WriteSchema)
+                                myLocalData.Tables(0).Rows(0).Item("count") = Format((Val(l_points) / 1000000), "0.00 M")
+                                myLocalData.Tables(0).Rows(0).Item("createdby") = xx.Item("createdby").ToString
+                                myLocalData.WriteXml(Layer & "\3d_data.xml", XmlWriteMode.WriteSchema)
+                            Catch ex As Exception
+                                AddGsGOErr("frm3dTools", "m_worker3dpulishjob_RunWorkerCompleted", ex.Message)
+                            End Try
                             ' The shared database is saved and uploaded only when the account
                             ' folder exists locally.
                             If Directory.Exists(m_GOUIDPath) Then
@@ -340,7 +343,7 @@ Partial Public Class frm3dTools
 
                             End If
 
-                            item.SubItems(1).Text = "Completed"
+                            item.SubItems(1).Text = If(e.Error Is Nothing, "Completed", "Failed")
                             item.SubItems(5).Text = DateTime.Now.ToLongTimeString
                             Exit For
                         End If
