@@ -66,7 +66,7 @@ Partial Public Class frm3dTools
 
     Private Sub LinkLabel1_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
 
-        Clipboard.SetText(Me.txtBaseURL.Text)
+        If Not String.IsNullOrEmpty(Me.txtBaseURL.Text) Then Clipboard.SetText(Me.txtBaseURL.Text)
 
     End Sub
 
@@ -100,9 +100,9 @@ Partial Public Class frm3dTools
             lsv.SubItems.Add(aSet.Tables(0).Rows(0).Item("description"))
 
             For Each sString In aList
-                ' This is a substring test against full converted paths, so a cloud shows checked
-                ' when its folder name appears anywhere in one of those paths.
-                If sString.Contains(aSet.Tables(0).Rows(0).Item("folder")) Then
+                ' The last part of each converted path is compared with the folder name, so a cloud
+                ' shows checked only when a converted folder of that name exists.
+                If String.Equals(IO.Path.GetFileName(sString), aSet.Tables(0).Rows(0).Item("folder").ToString, StringComparison.OrdinalIgnoreCase) Then
                     lsv.Checked = True
 
                 End If
@@ -280,7 +280,7 @@ Partial Public Class frm3dTools
                     aNode = aChildNode.Nodes(sRow)
                     If aNode Is Nothing Then
                         aNode = aChildNode.Nodes.Add(sRow, aRow.Item("name").ToString)
-                        If aRow.Item("count") <> "" Then
+                        If aRow.Item("count").ToString <> "" Then
                             aNode.ImageIndex = 1
 
                         End If
@@ -316,14 +316,18 @@ Partial Public Class frm3dTools
         ' Checked items are added and unchecked ones deleted. Because AddGlobal skips existing
         ' folders, pressing this again repeats no additions.
         For Each aItem In Me.lsvGlobal.Items
-            If aItem.checked = True Then
-                Call AddGlobal(aItem.subitems(1).text)
+            Try
+                If aItem.checked = True Then
+                    Call AddGlobal(aItem.subitems(1).text)
 
-            Else
+                Else
 
-                Call DeleteGlobal(aItem.subitems(1).text)
+                    Call DeleteGlobal(aItem.subitems(1).text)
 
-            End If
+                End If
+            Catch ex As Exception
+                Debug.WriteLine(ex.Message)
+            End Try
         Next
 
         Me.Cursor = Cursors.Default
@@ -407,25 +411,24 @@ Partial Public Class frm3dTools
                 sSuffix = sSuffix.Trim("\")
                 sSuffix = sSuffix.Replace("\", "/")
                 sSuffix = "3d/" & m_FolderName & "/tour/" & sSuffix
-                ' Extension tests use the original casing, so ".JPG" falls through to the empty
-                ' content type.
-                If aFile.EndsWith(".css") Then
+                ' Extension tests ignore casing, so ".JPG" gets the jpeg content type.
+                If aFile.ToLower.EndsWith(".css") Then
                     g_Blob.UploadToPub(sSuffix, aFile, "", "text/css", "")
 
-                ElseIf aFile.EndsWith(".svg") Then
+                ElseIf aFile.ToLower.EndsWith(".svg") Then
                     g_Blob.UploadToPub(sSuffix, aFile, "", "image/svg+xml", "")
 
-                ElseIf aFile.EndsWith(".jpg") Then
+                ElseIf aFile.ToLower.EndsWith(".jpg") Then
                     g_Blob.UploadToPub(sSuffix, aFile, "", "image/jpeg", "")
 
-                ElseIf aFile.EndsWith(".jpeg") Then
+                ElseIf aFile.ToLower.EndsWith(".jpeg") Then
                     g_Blob.UploadToPub(sSuffix, aFile, "", "image/jpeg", "")
 
 
-                ElseIf aFile.EndsWith(".html") Then
+                ElseIf aFile.ToLower.EndsWith(".html") Then
                     g_Blob.UploadToPub(sSuffix, aFile, "", "text/html", "")
 
-                ElseIf aFile.EndsWith(".htm") Then
+                ElseIf aFile.ToLower.EndsWith(".htm") Then
                     g_Blob.UploadToPub(sSuffix, aFile, "", "text/html", "")
 
 
@@ -509,19 +512,24 @@ Partial Public Class frm3dTools
             ' A checked item is first removed and then appended, so it appears once, at the end of
             ' the comma list.
             Me.txtPointCloudList.Text = txtPointCloudList.Text.TrimEnd(",")
-            Me.txtPointCloudList.Text = Me.txtPointCloudList.Text.Replace(e.Item.Text, "")
+            Me.txtPointCloudList.Text = RemoveListEntry(Me.txtPointCloudList.Text, e.Item.Text)
             Me.txtPointCloudList.Text = Me.txtPointCloudList.Text.Trim(",")
             txtPointCloudList.Text = txtPointCloudList.Text & "," & e.Item.Text
 
         Else
-            txtPointCloudList.Text = txtPointCloudList.Text.Replace(e.Item.Text & ",", "")
-            txtPointCloudList.Text = txtPointCloudList.Text.Replace(e.Item.Text, "")
+            txtPointCloudList.Text = RemoveListEntry(txtPointCloudList.Text, e.Item.Text)
 
         End If
 
         txtPointCloudList.Text = txtPointCloudList.Text.Trim(",")
 
     End Sub
+
+    Private Function RemoveListEntry(sList As String, sEntry As String) As String
+        Dim aEntries As New List(Of String)(sList.Split(","c))
+        aEntries.RemoveAll(Function(s) s = sEntry)
+        Return String.Join(",", aEntries)
+    End Function
 
     Private Sub butPaste_Click(sender As System.Object, e As System.EventArgs) Handles butPaste.Click
         Dim sText As String
@@ -560,7 +568,7 @@ Partial Public Class frm3dTools
                     dVal2 = Val(aParts(1))
                     dVal3 = Val(aParts(2))
 
-                    sView = dVal.ToString & "," & dVal2.ToString & "," & dVal3.ToString
+                    sView = dVal.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & dVal2.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & dVal3.ToString(System.Globalization.CultureInfo.InvariantCulture)
                     txtCamPosition.Text = sView.Replace(" ", "")
 
                 End If
@@ -570,7 +578,7 @@ Partial Public Class frm3dTools
                     dVal2 = Val(aParts2(1))
                     dVal3 = Val(aParts2(2))
 
-                    sTarget = dVal.ToString & "," & dVal2.ToString & "," & dVal3.ToString
+                    sTarget = dVal.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & dVal2.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & dVal3.ToString(System.Globalization.CultureInfo.InvariantCulture)
                     txtCamTarget.Text = sTarget.Replace(" ", "")
 
                 End If
