@@ -38,10 +38,8 @@ Partial Public Class frm3dTools
             strDalneRexID = strParts(3)
 
         Catch ex As Exception
-            If File.Exists(txtPackageFile.Text) = False Then
-                ShowMessage("Unable to process.", False)
-                Exit Sub
-            End If
+            ShowMessage("Unable to process.", False)
+            Exit Sub
         End Try
 
 
@@ -228,7 +226,7 @@ Partial Public Class frm3dTools
 
                 statusJobs.Text = "Paused..."
                 statusJobs.ForeColor = Drawing.Color.Green
-                lvi.SubItems(1).Text = "Completed"
+                lvi.SubItems(1).Text = If(e.Error Is Nothing, "Completed", "Failed")
                 lvi.SubItems(5).Text = DateTime.Now.ToShortTimeString
                 m_JobRunning = False
 
@@ -276,7 +274,7 @@ Partial Public Class frm3dTools
     End Sub
 
     Private Sub LinkLabel4_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel4.LinkClicked
-        Clipboard.SetText(txtPackageEmail.Text)
+        If Not String.IsNullOrEmpty(txtPackageEmail.Text) Then Clipboard.SetText(txtPackageEmail.Text)
     End Sub
 
 
@@ -418,13 +416,13 @@ Partial Public Class frm3dTools
     End Sub
 
     Private Sub LinkLabel5_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel5.LinkClicked
-        Clipboard.SetText(txtOwnershipCode.Text)
+        If Not String.IsNullOrEmpty(txtOwnershipCode.Text) Then Clipboard.SetText(txtOwnershipCode.Text)
     End Sub
 
     Private Sub butTransferOwner_Click(sender As Object, e As EventArgs) Handles butTransferOwner.Click
         Dim share As NorvoTor.GalveRio.Go3DShare
         share = modGsGOAM.g_Blob.QueryGo3DShare(m_FolderName, modGsGOAM.g_Blob.GoUser.GoUID)
-        share = modGsGOAM.g_Blob.QueryGo3DShare(m_FolderName, share.Owner)
+        If share IsNot Nothing Then share = modGsGOAM.g_Blob.QueryGo3DShare(m_FolderName, share.Owner)
 
         If share IsNot Nothing Then
             If share.TransferCode = txtTransferCode.Text Then
@@ -545,7 +543,7 @@ Partial Public Class frm3dTools
 
                         Dim res As Double = img.Width / img.Height
                         Dim b As String = "mb_" & b1
-                        If b1.ToLower.Contains(".360.jpg") = False Then
+                        If b1.ToLower.Contains(".360.jpeg") = False Then
                             If res > 1.9 And res < 2.5 Then b = "mb_" & b1.ToLower.Replace(".jpeg", ".360.jpeg")
                         End If
 
