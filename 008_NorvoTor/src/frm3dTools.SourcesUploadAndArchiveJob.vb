@@ -42,7 +42,7 @@ Partial Public Class frm3dTools
                     Dim x1 As Double = Val(arrayPt(0))
                     Dim y1 As Double = Val(arrayPt(1))
                     Dim z1 As Double = Val(arrayPt(2))
-                    camerPosition = x1.ToString & "," & y1.ToString & "," & z1.ToString
+                    camerPosition = x1.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & y1.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & z1.ToString(System.Globalization.CultureInfo.InvariantCulture)
                     camerPosition = camerPosition.Replace(" ", "")
                     txtCameraPosition.Text = camerPosition
                 End If
@@ -52,7 +52,7 @@ Partial Public Class frm3dTools
                     Dim x1 As Double = Val(arrayPt(0))
                     Dim y1 As Double = Val(arrayPt(1))
                     Dim z1 As Double = Val(arrayPt(2))
-                    cameratarget = x1.ToString & "," & y1.ToString & "," & z1.ToString
+                    cameratarget = x1.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & y1.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & z1.ToString(System.Globalization.CultureInfo.InvariantCulture)
                     cameratarget = cameratarget.Replace(" ", "")
                     txtCameraTarget.Text = cameratarget
                 End If
@@ -195,8 +195,8 @@ Partial Public Class frm3dTools
                             Me.Cursor = Cursors.WaitCursor
                             Dim LocalFolder As String = ""
 
-                            ' The destination is the opposite of the active source. If looking up
-                            ' the network path throws, LocalFolder stays empty.
+                            ' The destination is the opposite of the active source. If the path
+                            ' lookup fails (it then gives ""), nothing is copied.
                             If radNetwork.Checked = True Then
                                 LocalFolder = GetLocalSourcPath()
                             Else
@@ -205,6 +205,13 @@ Partial Public Class frm3dTools
                                 Catch ex As Exception
 
                                 End Try
+                            End If
+                            If LocalFolder = "" Then
+                                Me.Cursor = Cursors.Default
+                                ShowMessage("Unable to process.", False)
+                                frmManageFile.Dispose()
+                                frmBackup.Dispose()
+                                Exit Sub
                             End If
                             LocalFolder = LocalFolder & "\" & m_FolderName
                             CreateFolder(LocalFolder)
@@ -329,14 +336,14 @@ Partial Public Class frm3dTools
 
     Private Sub m_workerarchivejob_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workerarchivejob.RunWorkerCompleted
         For Each lvi As ListViewItem In lsvJobs.Items
-            ' Only the row whose key matches the running job is marked completed, and the running
-            ' flag is cleared there.
+            ' Only the row whose key matches the running job is marked completed (or failed), and
+            ' the running flag is cleared there.
             If lvi.Name = m_Job Then
                 Dim groupFolder As String = lvi.SubItems(2).Text
                 Dim numpoitns As Long = GetCloudPoints(groupFolder)
                 statusJobs.Text = "Paused..."
                 statusJobs.ForeColor = Color.Green
-                lvi.SubItems(1).Text = "Completed"
+                lvi.SubItems(1).Text = If(e.Error Is Nothing, "Completed", "Failed")
                 lvi.SubItems(5).Text = DateTime.Now.ToShortTimeString
                 m_JobRunning = False
             End If
@@ -485,11 +492,11 @@ Partial Public Class frm3dTools
     End Sub
 
     Private Sub LinkLabel7_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel7.LinkClicked
-        Clipboard.SetText(txtUploadedFileLink.Text)
+        If Not String.IsNullOrEmpty(txtUploadedFileLink.Text) Then Clipboard.SetText(txtUploadedFileLink.Text)
     End Sub
 
     Private Sub butOpenUploadFileURL_Click(sender As System.Object, e As System.EventArgs) Handles butOpenUploadFileURL.Click
-        If txtURL.Text = "" Then Exit Sub
+        If txtUploadedFileLink.Text = "" Then Exit Sub
         Try
             Dim startinf As New ProcessStartInfo
             If m_FolderName <> "" Then
@@ -510,10 +517,10 @@ Partial Public Class frm3dTools
         Dim strlist As String = "FILE" & vbTab & "LinkURL" & vbCrLf
         For Each downloadlvi As ListViewItem In lsvDownloads.CheckedItems
             ' For example, folder "P1", file "a.jpg" and GoUID "G" give ...s=P1&n=a.jpg&c=G.
-            ' Values are inserted as they are.
+            ' Folder and file values are URL-encoded.
             Dim urlstr As String = "https://media.example/view?/media?p=3d&s=<FOLDER>&n=<FILE>&c=<GOUID>"
-            urlstr = urlstr.Replace("<FILE>", downloadlvi.Text)
-            urlstr = urlstr.Replace("<FOLDER>", m_FolderName)
+            urlstr = urlstr.Replace("<FILE>", Uri.EscapeDataString(downloadlvi.Text))
+            urlstr = urlstr.Replace("<FOLDER>", Uri.EscapeDataString(m_FolderName))
             urlstr = urlstr.Replace("<GOUID>", g_Blob.GoUID)
             strlist = strlist & downloadlvi.Text & vbTab & urlstr & vbCrLf
         Next
@@ -533,7 +540,7 @@ Partial Public Class frm3dTools
     Private Sub Button19_Click(sender As System.Object, e As System.EventArgs) Handles Button19.Click
         Dim fileName As String = "G:\ProjectData\GoPro Fusion\360_Photos_annotations.csv"
         Dim fileContents As String = System.IO.File.ReadAllText(fileName)
-        Dim lines() As String = fileContents.Split(Chr(13))
+        Dim lines() As String = fileContents.Split(New String() {vbCrLf, vbLf, vbCr}, StringSplitOptions.None)
         Dim cnt As Integer = 0
         For Each line As String In lines
             If cnt > 0 And line.Trim <> "" Then
