@@ -131,7 +131,7 @@ Partial Public Class frm3dTools
                 ' The ring runs (minx,miny), (minx,maxy), (maxx,maxy), (maxx,miny) and back to the
                 ' first corner to close it. For example, pt3 (-85.1, 37.2) and pt4 (-85, 37.3)
                 ' give "POLYGON ((-85.1 37.2,-85.1 37.3,-85 37.3,-85 37.2,-85.1 37.2))".
-                m_BaseLayers = "POLYGON ((" & pt3.x.ToString & " " & pt3.y.ToString & "," & pt3.x.ToString & " " & pt4.y.ToString & "," & pt4.x.ToString & " " & pt4.y.ToString & "," & pt4.x.ToString & " " & pt3.y.ToString & "," & pt3.x & " " & pt3.y & "))"
+                m_BaseLayers = String.Format(System.Globalization.CultureInfo.InvariantCulture, "POLYGON (({0} {1},{0} {3},{2} {3},{2} {1},{0} {1}))", pt3.x, pt3.y, pt4.x, pt4.y)
                 ' The WKT holds commas, so it is wrapped in double quotes to stay one CSV field.
                 ' Each "" inside the literal is one quote character.
                 m_CSV &= "3d Bound,""" & m_BaseLayers & """" & vbCrLf
@@ -747,8 +747,10 @@ Partial Public Class frm3dTools
 
         End Try
 
+        Dim m_HadMap As Object = Nothing
         Try
 
+            m_HadMap = m_SelRow("hasmap")
             ' AcceptChanges marks the updated row unchanged after hasmap is set.
             m_SelRow("hasmap") = True
             m_SelRow.AcceptChanges()
@@ -760,7 +762,11 @@ Partial Public Class frm3dTools
 
 
         Catch ex As Exception
-
+            If m_HadMap IsNot Nothing Then
+                m_SelRow("hasmap") = m_HadMap
+                m_SelRow.AcceptChanges()
+            End If
+            ShowMessage("Publishing the scene map failed: " & ex.Message)
         End Try
 
         Cursor = Cursors.Default
