@@ -155,11 +155,11 @@ Partial Public Class frm3dTools
             Dim fn2 As String
             Dim p As String
             GetFileName(fn, fn2, p)
-            ' The name is lowercased first, then the color code and the suffix go before
-            ' ".geojson". With "roads.geojson", field "name", red and line, this gives
-            ' "roadsr(name)r_l.geojson". With "auto" the color code is empty, giving
+            ' The name is lowercased first, then e2 (which already holds the color code and the
+            ' suffix) goes before ".geojson". With "roads.geojson", field "name", red and line,
+            ' this gives "roads(name)r_l.geojson". With "auto" the color code is empty, giving
             ' "roads(name)_l.geojson".
-            fn2 = fn2.ToLower.Replace(".geojson", c & e2 & ".geojson")
+            fn2 = fn2.ToLower.Replace(".geojson", e2 & ".geojson")
             Dim fol As String = g_RootData & "\_temp"
             File.Copy(fn, fol & "\" & fn2, True)
             g_Blob.UploadTo3d("3dviewer/xml/" & m_FolderName & "/sources", fol & "\" & fn2, "", "", "")
@@ -261,12 +261,12 @@ Partial Public Class frm3dTools
 
     Private Sub butEditSceneLayers_Click(sender As System.Object, e As System.EventArgs) Handles butEditSceneLayers.Click
         'download layers, label them correctly and open tool for editing
-        Dim fol As String = g_LocalSourcePath & "\" & g_Blob.GoUser.WebID & "\" & m_FolderName & "\scenemap"
-        CreateFolder(fol)
-        ClearFolder(fol)
         ' Only one editor may be open at a time. m_MapEditor returns to Nothing only in its
         ' FormClosed handler.
         If m_MapEditor Is Nothing = False Then Exit Sub
+        Dim fol As String = g_LocalSourcePath & "\" & g_Blob.GoUser.WebID & "\" & m_FolderName & "\scenemap"
+        CreateFolder(fol)
+        ClearFolder(fol)
         'download layers first
 
         For Each Item In lsvSceneLayers.Items
@@ -297,8 +297,8 @@ Partial Public Class frm3dTools
                             ' "roads.geojson.shp.gse.xml".
                             ds2.WriteXml(fol & "\" & Item.text & ".shp.gse.xml", XmlWriteMode.WriteSchema)
                             ' Dots become underscores, so "points.geojson" gives "points_geojson".
-                            ' SaveSceneLayer turns every underscore back into a dot, so the name
-                            ' comes back unchanged only when it has no underscore of its own.
+                            ' SaveSceneLayer finds the downloaded file whose name matches this
+                            ' form, so the original name comes back.
                             ExportXMLtoCSV(fol, Item.text.ToString.Replace(".", "_"), ds2.Tables(0), True, True)
                         End If
 
@@ -318,13 +318,13 @@ Partial Public Class frm3dTools
 
     Private Sub butSceneMapExport_Click(sender As System.Object, e As System.EventArgs) Handles butSceneMapExport.Click
 
-        Dim fol As String = g_LocalSourcePath & "\" & g_Blob.GoUser.WebID & "\" & m_FolderName & "\scenemap"
-        CreateFolder(fol)
-        ClearFolder(fol)
-
         ' Export uses the same scenemap folder as the editor, so it does not run while the editor
         ' is open.
         If m_MapEditor Is Nothing = False Then Exit Sub
+
+        Dim fol As String = g_LocalSourcePath & "\" & g_Blob.GoUser.WebID & "\" & m_FolderName & "\scenemap"
+        CreateFolder(fol)
+        ClearFolder(fol)
         'download layers first
 
         For Each Item In lsvSceneLayers.Items
@@ -394,23 +394,24 @@ Partial Public Class frm3dTools
             ' as 0.
             Dim scale As Double = Val(item.SubItems(4).Text)
             Dim min As Double = Val(item.SubItems(5).Text)
-            n &= scale.ToString & "," & min.ToString & "," & """" & item.Tag & """"c & vbNewLine
+            n &= scale.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & min.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & """" & item.Tag & """"c & vbNewLine
         Next
         File.WriteAllText(fol & "\" & argLayer & ".csv", n)
 
 
         ' The csv is turned back into the geojson with dots restored, e.g. "points_geojson"
         ' becomes "points.geojson".
-        ProcessCSVtoGeoJSON(fol & "\" & argLayer & ".csv", fol & "\" & argLayer.Replace("_", "."), "-select name,label,comment,url")
+        Dim lyr As String = SceneLayerFileName(fol, argLayer)
+        ProcessCSVtoGeoJSON(fol & "\" & argLayer & ".csv", fol & "\" & lyr, "-select name,label,comment,url")
 
         Dim fol2 As String = g_RootData & "\_temp"
-        File.Copy(fol & "\" & argLayer.Replace("_", "."), fol2 & "\" & argLayer.Replace("_", "."), True)
-        g_Blob.UploadTo3d("3dviewer/xml/" & argFolder & "/sources", fol2 & "\" & argLayer.Replace("_", "."), "", "", "")
+        File.Copy(fol & "\" & lyr, fol2 & "\" & lyr, True)
+        g_Blob.UploadTo3d("3dviewer/xml/" & argFolder & "/sources", fol2 & "\" & lyr, "", "", "")
 
         If argMakeText = True Then
             ' The label copy takes its name from the layer name, so "points_geojson" gives
             ' "points(label)_t.geojson". "_t" is the same text-layer suffix that Button21 uses.
-            File.Copy(fol & "\" & argLayer.Replace("_", "."), fol2 & "\" & argLayer.Replace("_geojson", "(label)_t.geojson"), True)
+            File.Copy(fol & "\" & lyr, fol2 & "\" & argLayer.Replace("_geojson", "(label)_t.geojson"), True)
             g_Blob.UploadTo3d("3dviewer/xml/" & argFolder & "/sources", fol2 & "\" & argLayer.Replace("_geojson", "(label)_t.geojson"), "", "", "")
             Try
                 ' The old entry for the label layer is removed before it is added again, so it is
@@ -442,6 +443,14 @@ Partial Public Class frm3dTools
         End Select
 
     End Sub
+
+    Private Function SceneLayerFileName(argFolder As String, argLayer As String) As String
+        For Each f As String In Directory.GetFiles(argFolder)
+            Dim nm As String = Path.GetFileName(f)
+            If nm.Replace(".", "_") = argLayer Then Return nm
+        Next
+        Return argLayer.Replace("_", ".")
+    End Function
 
     Private Sub but360Pth_Click(sender As System.Object, e As System.EventArgs) Handles but360Pth.Click
         Dim frm As New FolderBrowserDialog
