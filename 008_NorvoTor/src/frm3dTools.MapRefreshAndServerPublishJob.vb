@@ -28,6 +28,7 @@ Partial Public Class frm3dTools
     Private Sub linkSetZoom_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles linkSetZoom.LinkClicked
         'bulk set zoom references...
         Dim strZoom As String = InputBox("Enter new search zoom for checked items...", "Layer Search Zoom...", "", Left + 400, Top + 200)
+        If strZoom = "" Then Exit Sub
         For Each item In lsvSceneLayers.CheckedItems
             'make sure in the right filename grouop
             Dim strName = item.text
@@ -48,11 +49,9 @@ Partial Public Class frm3dTools
         strTempPath = g_RootData & "\" & "_temp"
         Dim strList As List(Of String)
         strList = g_Blob.QueryBlobsFoldersPub("tile/" & m_FolderName)
-        ' This only ever sets the box. A folder with no tiles leaves the previous state in place.
-        If strList.Count > 0 Then
-            'scene tile layer found.
-            chkSceneTilesFound.Checked = True
-        End If
+        ' The box is checked when the folder has tiles and cleared when it has none.
+        'scene tile layer found.
+        chkSceneTilesFound.Checked = (strList.Count > 0)
         Dim sources As String
         lsvSceneLayers.Items.Clear()
         sources = "https://maps.example/maps/<GOUID>-3d?id=<FOLDER>"
@@ -271,7 +270,7 @@ Partial Public Class frm3dTools
                     'get subs...
                     strDirList = g_Blob.QueryBlobsFolders3d("3dviewer/pointclouds/" & strFolder & "/data/r")
                     For Each folder In strDirList
-                        strItemList = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & folder & "/data/r/" & folder)
+                        strItemList = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & strFolder & "/data/r/" & folder)
                         For Each strItem As GoCloudBlob In strItemList
                             strItem.Blob.Delete()
                         Next
@@ -371,7 +370,7 @@ Partial Public Class frm3dTools
             If item.Name = m_Job Then
                 Dim strFolder As String = item.SubItems(2).Text
                 Dim intCnt = GetCloudPoints(strFolder)
-                item.SubItems(1).Text = "Completed"
+                item.SubItems(1).Text = If(e.Error Is Nothing, "Completed", "Failed")
                 item.SubItems(5).Text = Date.Now.ToLongTimeString
                 Exit For
             End If
