@@ -56,7 +56,7 @@ Partial Public Class frm3dTools
 
     Private Sub LinkLabel9_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel9.LinkClicked
         'put the text in the clipboard
-        Clipboard.SetText(txtXYZTilesURL.Text)
+        If Not String.IsNullOrEmpty(txtXYZTilesURL.Text) Then Clipboard.SetText(txtXYZTilesURL.Text)
     End Sub
 
     Private Sub Label78_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label78.Click
