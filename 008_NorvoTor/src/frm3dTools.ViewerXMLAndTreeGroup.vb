@@ -335,7 +335,7 @@ Partial Public Class frm3dTools
                 If bolValid Then
 
                     rowNode = treeGroup.Nodes.Add(strFull, rowCur.Item("name").ToString)
-                    If rowCur.Item("count") <> "" Then
+                    If rowCur.Item("count").ToString <> "" Then
                         rowNode.ImageIndex = 1
                     End If
 
@@ -443,7 +443,7 @@ Partial Public Class frm3dTools
                     If rowSub2 Is Nothing Then
                         rowSub2 = rowSub.Nodes.Add(strFull, rowCur.Item("name").ToString)
                         ' Image 1 marks folders whose count is not empty.
-                        If rowCur.Item("count") <> "" Then
+                        If rowCur.Item("count").ToString <> "" Then
                             rowSub2.ImageIndex = 1
                         End If
                     End If
