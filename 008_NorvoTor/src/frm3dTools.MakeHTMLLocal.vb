@@ -90,7 +90,7 @@ Partial Public Class frm3dTools
         sHTML = sHTML.Replace("<POINTSIZE>", txtPointSize.Text)
         sHTML = sHTML.Replace("<POINTSIZETYPE>", cboSizeType.Text)
         ' The spinner holds a percentage, so 75 becomes 0.75.
-        sHTML = sHTML.Replace("<OPACITY>", (NumericUpDown3.Value / 100).ToString())
+        sHTML = sHTML.Replace("<OPACITY>", (NumericUpDown3.Value / 100).ToString(System.Globalization.CultureInfo.InvariantCulture))
         Try
             sHTML = sHTML.Replace("<HTMIN>", txtHtMin.Text)
             sHTML = sHTML.Replace("<HTMAX>", txtHtMax.Text)
@@ -244,7 +244,7 @@ Partial Public Class frm3dTools
                     sHTMLPC = sHTMLPC.Replace("<POINTSIZE>", drPointCloudUserSettings("pointsize").ToString())
                     sHTMLPC = sHTMLPC.Replace("<POINTSIZETYPE>", drPointCloudUserSettings("sizetype").ToString())
                     ' The stored opacity is also a percentage, e.g. 50 gives 0.5.
-                    sHTMLPC = sHTMLPC.Replace("<OPACITY>", (drPointCloudUserSettings("opacity") / 100))
+                    sHTMLPC = sHTMLPC.Replace("<OPACITY>", CDbl(drPointCloudUserSettings("opacity") / 100).ToString(System.Globalization.CultureInfo.InvariantCulture))
                     Try
                         ' A missing column throws out of the DataRow indexer, so the Catch fills
                         ' the defaults. Placeholders already replaced before the throw keep their
