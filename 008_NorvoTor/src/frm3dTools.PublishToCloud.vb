@@ -287,13 +287,11 @@ Partial Public Class frm3dTools
                 ElseIf lDir.EndsWith("cloud.js") Then
                     g_Blob.UploadTo3d(cloudName22, lDir, "", "", "")
                     If g_Ver = 2 Then
-                        Stop
                         g_Blob.UploadTo3dPnts(cloudName22, lDir, "", "", False)
                     End If
                 ElseIf lDir.EndsWith("sources.json") Then
                     g_Blob.UploadTo3d(cloudName22, lDir, "", "", "")
                     If g_Ver = 2 Then
-                        Stop
                         g_Blob.UploadTo3dPnts(cloudName22, lDir, "", "", False)
                     End If
                 Else
@@ -301,7 +299,6 @@ Partial Public Class frm3dTools
                     If g_Ver = 1 Then
                         g_Blob.UploadTo3d(cloudName22, lDir, "", "", "")
                     ElseIf g_Ver = 2 Then
-                        Stop
                         g_Blob.UploadTo3dPnts(cloudName22, lDir, "", "", False)
                     End If
 
@@ -546,10 +543,9 @@ Partial Public Class frm3dTools
                             If nF.Contains("points") Then
                                 Dim nvals = nF.Split(":")
 
-                                ' A value that isn't numeric or exceeds the Integer range throws
-                                ' here. The outer Catch then skips the rest of this folder's
-                                ' files, while the count keeps what it had already added.
-                                pntCounts += CInt(nvals(1))
+                                ' Val reads the leading number and ignores trailing characters;
+                                ' the value is kept as a Long.
+                                pntCounts += CLng(Val(nvals(1)))
                             End If
                         Next
 
@@ -573,20 +569,22 @@ Partial Public Class frm3dTools
         Dim nFilesJ As String()
         'copy project files
         For Each pntFolder In nxmlFolders
+            Dim nXmlName As String = IO.Path.GetFileName(pntFolder)
+            CreateFolder(nTempDir & "\" & nXmlName)
             Try
-                IO.File.Copy(m_LocalWebServerPath & "\3dviewer\xml\" & pntFolder & "\3d_annotations.xml", nTempDir & "\" & pntFolder & "\" & "3d_annotations.xml")
+                IO.File.Copy(m_LocalWebServerPath & "\3dviewer\xml\" & nXmlName & "\3d_annotations.xml", nTempDir & "\" & nXmlName & "\" & "3d_annotations.xml")
             Catch ex As Exception
 
             End Try
 
             Try
-                IO.File.Copy(m_LocalWebServerPath & "\3dviewer\xml\" & pntFolder & "\3d_settings.xml", nTempDir & "\" & pntFolder & "\" & "3d_settings.xml")
+                IO.File.Copy(m_LocalWebServerPath & "\3dviewer\xml\" & nXmlName & "\3d_settings.xml", nTempDir & "\" & nXmlName & "\" & "3d_settings.xml")
             Catch ex As Exception
 
             End Try
 
             Try
-                IO.File.Copy(m_LocalWebServerPath & "\3dviewer\xml\" & pntFolder & "\3d_data.xml", nTempDir & "\" & pntFolder & "\" & "3d_data.xml")
+                IO.File.Copy(m_LocalWebServerPath & "\3dviewer\xml\" & nXmlName & "\3d_data.xml", nTempDir & "\" & nXmlName & "\" & "3d_data.xml")
             Catch ex As Exception
 
             End Try
@@ -631,15 +629,14 @@ Partial Public Class frm3dTools
                 CreateFolder(nTempDir & "\" & argFolder)
                 ff.Blob.DownloadToFile(nTempDir & "\" & argFolder & "\" & "cloud.js")
                 ' cloud.js is parsed by splitting on commas and colons. Every segment containing
-                ' "points" adds its second field, so ` "points": 1200` adds 1200. Surrounding
-                ' spaces are accepted by Convert.ToInt64, but a non-numeric value throws out of
-                ' this function.
+                ' "points" adds its second field, so ` "points": 1200` adds 1200. Val reads the
+                ' leading number and ignores surrounding spaces and trailing characters.
                 Dim nFiles2 As String() = nFile.Split(",")
                 For Each nF In nFiles2
                     If nF.Contains("points") Then
                         Dim nvals = nF.Split(":")
 
-                        pntCounts += Convert.ToInt64(nvals(1))
+                        pntCounts += CLng(Val(nvals(1)))
                     End If
                 Next
             End If
