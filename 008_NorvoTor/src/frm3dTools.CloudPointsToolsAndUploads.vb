@@ -59,11 +59,11 @@ Partial Public Class frm3dTools
                                 ' Only projects absent from g_GlobalCloudList add to SumPts, but
                                 ' every folder still counts in PntCnt. Each token containing
                                 ' "points" adds its number after the colon. For example, "points":
-                                ' 1500000 gives parts(1) = " 1500000", and CInt turns that into
-                                ' 1500000. Each value has to fit in Integer range. A value that
-                                ' does not convert throws, and the Catch skips the rest of that
-                                ' cloud.js.
-                                If g_GlobalCloudList.IndexOf(pp) < 0 Then SumPts = SumPts + CInt(parts(1))
+                                ' 1500000 gives parts(1) = " 1500000", and CLng(Val(...)) turns that
+                                ' into 1500000, ignoring any trailing characters. Each value has to
+                                ' fit in Long range. A value that does not convert throws, and the
+                                ' Catch skips the rest of that cloud.js.
+                                If g_GlobalCloudList.IndexOf(pp) < 0 Then SumPts = SumPts + CLng(Val(parts(1)))
                             End If
                         Next
                     Catch ex As Exception
@@ -292,7 +292,7 @@ Partial Public Class frm3dTools
 
                 LabelStart1.ForeColor = Color.Black
                 LabelStart2.ForeColor = Color.Black
-                LabelStart2.ForeColor = Color.Black
+                LabelStart3.ForeColor = Color.Black
                 chkStart1.Checked = False
                 chkStart2.Checked = False
                 chkStart3.Checked = False
