@@ -68,7 +68,7 @@ Public Class frmAddAnno
                     x = Val(ar(0))
                     y = Val(ar(1))
                     z = Val(ar(2))
-                    camTrg = x.ToString & "," & y.ToString & "," & z.ToString
+                    camTrg = x.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & y.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & z.ToString(System.Globalization.CultureInfo.InvariantCulture)
                     txtCameraPosition.Text = camTrg.Replace(" ", "") ' tried paste this before and has tabs?
                 End If
                 ar = camPos.Split(",")
@@ -77,7 +77,7 @@ Public Class frmAddAnno
                     x = Val(ar(0))
                     y = Val(ar(1))
                     z = Val(ar(2))
-                    camPos = x.ToString & "," & y.ToString & "," & z.ToString
+                    camPos = x.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & y.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & z.ToString(System.Globalization.CultureInfo.InvariantCulture)
                     txtCameraTarget.Text = camPos.Replace(" ", "")
                 End If
             End If
