@@ -17,6 +17,7 @@ Public Class frmStorageReport
     ''' what it finds itself.
     ''' </summary>
     Private Sub butRun_Click(sender As System.Object, e As System.EventArgs) Handles butRun.Click
+        If m_Worker.IsBusy Then Exit Sub
         statusRunning.Text = "Running..."
         statusRunning.ForeColor = System.Drawing.Color.Red
         m_SData = Nothing
@@ -158,9 +159,9 @@ Public Class frmStorageReport
             Else
                 nRow("cloud") = "NO"
             End If
-            ' Formatting and then parsing rounds to two decimals, for example 1,234,567 bytes
+            ' Rounding to two decimals, for example 1,234,567 bytes
             ' becomes 1.23.
-            nRow("csize") = Val(Format(cloudSize / 1000000, "0.00"))
+            nRow("csize") = Math.Round(cloudSize / 1000000, 2, MidpointRounding.AwayFromZero)
             ' "count" holds the cloud blob count, while "files" holds the local file count.
             nRow("count") = rCnt
             m_BacTotal += cloudSize
@@ -221,7 +222,7 @@ Public Class frmStorageReport
                 Else
                     nRow("cloud") = "NO"
                 End If
-                nRow("csize") = Val(Format(cloudSize / 1000000, "0.00"))
+                nRow("csize") = Math.Round(cloudSize / 1000000, 2, MidpointRounding.AwayFromZero)
                 nRow("count") = rCnt
                 m_BacTotal += cloudSize
             End If
@@ -229,7 +230,8 @@ Public Class frmStorageReport
 
     End Sub
     Private Sub SearchSourceFolders()
-        If m_Data Is Nothing Then Exit Sub
+        ' A missing source root (no source kept yet) has no local folders to list.
+        If m_Data Is Nothing OrElse Not IO.Directory.Exists(m_src) Then Exit Sub
 
         ' Only the direct subfolders of the source root are checked against the published list.
         Dim tFolders() As String = IO.Directory.GetDirectories(m_src)
@@ -298,6 +300,12 @@ Public Class frmStorageReport
     ''' for example 1,500,000,000 bytes shows as "1.50".
     ''' </summary>
     Private Sub m_Worker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_Worker.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            statusRunning.Text = "Waiting..."
+            statusRunning.ForeColor = System.Drawing.Color.Black
+            MessageBox.Show(e.Error.Message)
+            Exit Sub
+        End If
         DataGridView1.DataSource = m_SData.Tables(0)
         statusBackupMB.Text = Format(m_BacTotal / 1000000000, "0.00")
         statusSrcMB.Text = Format(m_SrcTotal / 1000000000, "0.00")

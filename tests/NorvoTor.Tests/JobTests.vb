@@ -127,6 +127,20 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub StorageReportRunPressedAgainWhileRunningKeepsTheRunningReport()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        Invoke(frm, "linkStorageReport_LinkClicked", frm, Nothing)
+        Dim report As frmStorageReport = Field(frm, "m_frmStorage")
+        Invoke(report, "butRun_Click", report, EventArgs.Empty)
+        Invoke(report, "butRun_Click", report, EventArgs.Empty)
+        Assert.True(WaitFor(Function() report.statusRunning.Text = "Waiting..."))
+        Assert.Equal({"site1"}, CType(report.DataGridView1.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("folder").ToString))
+        report.Close()
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub AnnotationsAreAddedDeletedSavedAndPublishedInTheViewerPage()
         PlaceTools()
         Dim root As String = NewRoot()
