@@ -289,6 +289,7 @@ Module modGeometry
         Dim cy As Double = 0
         Dim A2 As Double
         Dim factor As Double = 0
+        Dim signedSum As Double = 0
         ' Only consecutive pairs are summed, with no closing edge, so the ring must end with a
         ' copy of its first point. GetArea2 closes the ring itself, so that copy only adds a
         ' zero-length edge there.
@@ -296,6 +297,7 @@ Module modGeometry
             factor = points(iPoint).X * points(iPoint + 1).Y - points(iPoint + 1).X * points(iPoint).Y
             cx += (points(iPoint).X + points(iPoint + 1).X) * factor
             cy += (points(iPoint).Y + points(iPoint + 1).Y) * factor
+            signedSum += factor
         Next iPoint
 
 
@@ -305,9 +307,9 @@ Module modGeometry
         cx /= (6 * A2)
         cy /= (6 * A2)
 
-        ' GetArea2 is absolute, so a ring in the opposite orientation makes cx and cy both
-        ' negative; flipping both restores them only while the true centroid has a positive X.
-        If (cx < 0) Then
+        ' GetArea2 is absolute, so a ring in the opposite orientation (negative signed sum)
+        ' gives cx and cy the wrong sign; flipping both restores them.
+        If (signedSum < 0) Then
             ' Negate negative values.
             cx = -cx
             cy = -cy
@@ -320,48 +322,19 @@ Module modGeometry
         Dim cy As Double = 0
         Dim A2 As Double
         Dim factor As Double = 0
-        ' Working on absolute values lets a ring lying in one quadrant, such as one with negative
-        ' longitudes, be computed with positive coordinates. The copy leaves the caller's points
-        ' unchanged.
-        Dim PointsCOPY(points.Length - 1) As PNT2D
-        For iPoint As Integer = 0 To points.Length - 1
-            PointsCOPY(iPoint).X = points(iPoint).X
-            PointsCOPY(iPoint).Y = points(iPoint).Y
-            If PointsCOPY(iPoint).X < 0 Then PointsCOPY(iPoint).X = PointsCOPY(iPoint).X * -1
-            If PointsCOPY(iPoint).Y < 0 Then PointsCOPY(iPoint).Y = PointsCOPY(iPoint).Y * -1
-        Next
         ' Only consecutive pairs are summed, with no edge from the last point back to the first,
         ' so the ring must end with a copy of its first point.
-        For iPoint As Integer = 0 To PointsCOPY.Length - 2
-            factor = PointsCOPY(iPoint).X * PointsCOPY(iPoint + 1).Y - PointsCOPY(iPoint + 1).X * PointsCOPY(iPoint).Y
-            cx += (PointsCOPY(iPoint).X + PointsCOPY(iPoint + 1).X) * factor
-            cy += (PointsCOPY(iPoint).Y + PointsCOPY(iPoint + 1).Y) * factor
+        For iPoint As Integer = 0 To points.Length - 2
+            factor = points(iPoint).X * points(iPoint + 1).Y - points(iPoint + 1).X * points(iPoint).Y
+            cx += (points(iPoint).X + points(iPoint + 1).X) * factor
+            cy += (points(iPoint).Y + points(iPoint + 1).Y) * factor
+            A2 += factor
         Next iPoint
-        A2 = GetArea2D(PointsCOPY)
-        cx /= (6 * A2)
-        cy /= (6 * A2)
+        ' A2 is the signed sum, twice the signed area, so the ring's orientation and the signs of
+        ' its coordinates cancel out.
+        cx /= (3 * A2)
+        cy /= (3 * A2)
         Dim retpnt As PNT2D
-        ' GetArea2D is absolute while the sums carry the ring's orientation, so a reversed ring
-        ' makes cx and cy both negative; with all coordinates made positive the true centroid is
-        ' positive, so flipping both restores it.
-        If (cx < 0) Then
-            ' Negate negative values.
-            cx = -cx
-            cy = -cy
-        End If
-        ' Signs come back from the first vertex alone, so the result holds only when every vertex
-        ' shares the signs of points(0). Example: a ring near X = -85 is computed near 85 and
-        ' negated back. A first-vertex coordinate of exactly 0 leaves that sign as computed.
-        If points(0).X < 0 And cx > 0 Then
-            cx = -1 * cx
-        ElseIf points(0).X > 0 And cx < 0 Then
-            cx = -1 * cx
-        End If
-        If points(0).Y < 0 And cy > 0 Then
-            cy = -1 * cy
-        ElseIf points(0).Y > 0 And cy < 0 Then
-            cy = -1 * cy
-        End If
         retpnt.X = cx
         retpnt.Y = cy
 
@@ -1174,10 +1147,10 @@ Module modGeometry
             Dim b1 As Double   ' intercept of first line
             Dim b2 As Double   ' intercept of perpendicular line
 
-            ' The vertical test comes first so the slope below never divides by a near-zero X
-            ' difference; X values within 0.01 units count as vertical and the foot takes
+            ' The vertical test comes first so the slope below never divides by a zero X
+            ' difference; only equal X values count as vertical and the foot takes
             ' LinePt1.X.
-            If Math.Abs(LinePt1.X - LinePt2.X) < 0.01 Then
+            If LinePt1.X = LinePt2.X Then
                 'first line is vertical
                 RetX = LinePt1.X
                 RetY = PickPt.Y
@@ -1360,7 +1333,7 @@ Module modGeometry
         If Format(Minutes, "0") = "60" Then Minutes = 0 : Degrees = Degrees + 1        'Fix rounding issue
         If Negative Then Degrees = -1 * Degrees  'will need to decide further later 
         intDegrees = CInt(Degrees)
-        DegtoDMS = CStr(intDegrees) & CStr(Chr(176))
+        DegtoDMS = If(Negative AndAlso intDegrees = 0, "-", "") & CStr(intDegrees) & CStr(Chr(176))
         DegtoDMS = DegtoDMS & Format(CInt(Minutes), "00") & Chr(39)
         DegtoDMS = DegtoDMS & Format(Seconds, "0.000") & Chr(34)
     End Function
@@ -1379,7 +1352,7 @@ Module modGeometry
         Hours = Int(dHours)
         Minutes = (dHours - Hours) * 60
         Seconds = (Minutes - Int(Minutes)) * 60
-        If Format(Seconds, "0.000") = "60.000" Then Seconds = 0 : Minutes = Minutes + 1        'Fix rounding issue
+        If Format(Seconds, "00") = "60" Then Seconds = 0 : Minutes = Minutes + 1        'Fix rounding issue
         Minutes = Int(Minutes)
         If Format(Minutes, "0") = "60" Then Minutes = 0 : Hours = Hours + 1        'Fix rounding issue
         If Negative Then Hours = -1 * Hours     'will need to decide further later 
