@@ -236,11 +236,11 @@ Public Class Form1
 
                             End If
                         Case "folder"
-                            If FI.Directory.Exists Then
+                            If Directory.Exists(fPath) Then
                                 Dim lv As ListViewItem = ListView1.Items.Add(DR("type"))
 
                                 lv.SubItems.Add(DR("name"))
-                                lv.SubItems.Add(FI.Directory.LastWriteTime)
+                                lv.SubItems.Add(Directory.GetLastWriteTime(fPath))
                                 lv.SubItems.Add(CalculateFolderSize(FI.FullName) / 1000000)
                                 lv.SubItems.Add(DR("path").ToString.Replace("<relative>", TextBox1.Text))
                                 lv.BackColor = Color.LightGreen
@@ -514,7 +514,7 @@ Public Class Form1
                 Application.DoEvents()
 
                 Select Case lv.Text.ToLower
-                    Case "file"
+                    Case "file", "shp"
                         Label6.Visible = True
                         Label6.Text = lv.SubItems(1).Text
                         Application.DoEvents()
@@ -546,7 +546,7 @@ Public Class Form1
             Next
 
         Catch ex As Exception
-
+            MsgBox("Deployment failed: " & ex.Message)
         End Try
         TabControl1.Enabled = True
         ProgressBar1.Value = 0
@@ -623,7 +623,7 @@ Public Class Form1
             templateDS.WriteXml(templatePath, XmlWriteMode.WriteSchema)
 
         Catch ex As Exception
-
+            MsgBox("Template was not saved: " & ex.Message)
         End Try
     End Sub
 

@@ -75,6 +75,37 @@ Public Class Form1Tests
         End Try
     End Sub
 
+    ''' <summary>A row added with the shapefile type (SHP) is deployed as a file row is.</summary>
+    <Fact>
+    Public Sub Deploy_UploadsShapefileRow()
+        Dim usr() As String = Storage.AddUser("pw")
+        Dim sData As String = "/tmp/GsGo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Directory.CreateDirectory(sData & "/folder1")
+        File.WriteAllText(sData & "/a.txt", "file row")
+        File.WriteAllText(sData & "/roads.shp", "shape row")
+        Dim sName As String = "Shp" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Directory.CreateDirectory(m_Root.Replace("\", "/") & "/Deployments")
+        Dim sTemplate As String = m_Root & "\Deployments\" & sName & ".deploy.xml"
+        WriteTemplate(sTemplate, sData)
+        Dim dsIn As New DataSet
+        dsIn.ReadXml(sTemplate, XmlReadMode.ReadSchema)
+        dsIn.Tables("deploy").Rows.Add("SHP", "roads.shp", Date.Now, 0, sData & "/roads.shp", "muid-shp")
+        dsIn.WriteXml(sTemplate, XmlWriteMode.WriteSchema)
+        Try
+            Using f As New Form1
+                f.Show()
+                f.txtWebID.Text = usr(0)
+                f.txtPwd.Text = "pw"
+                f.butConnect.PerformClick()
+                f.ComboBox1.SelectedItem = sName & ".deploy.xml"
+                f.Button2.PerformClick()
+                Assert.Contains("muid-shp/roads.shp", Storage.BlobNames(usr(1)))
+            End Using
+        Finally
+            File.Delete(sTemplate)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub NewTemplate_AddFileAndFolder_RemoveChecked_Save()
         Dim usr() As String = Storage.AddUser("pw")
