@@ -378,7 +378,9 @@ Public Class frmXGGsGO
       For Each lFileName As String In m_FileList
         If lFileName.ToLower.EndsWith(".gse.xml") Then
           AddMsg(lFileName)
-          m_PubBlob.DownloadTo(m_ProjectID, lFileName, l_ProjectPath)
+          If m_PubBlob.DownloadTo(m_ProjectID, lFileName, l_ProjectPath) = False Then
+            AddMsg("Download Failed: " & lFileName)
+          End If
 
         End If
 
@@ -386,7 +388,7 @@ Public Class frmXGGsGO
       Next
 
     Catch ex As Exception
-
+      AddMsg("Error: " & ex.Message)
     End Try
 
     'Build the xml files for the stroke messages
@@ -544,6 +546,7 @@ Public Class frmXGGsGO
         .County = argPost.County
         .Country = argPost.Country
         .ZipCode = argPost.ZipCode
+        .MessageDate = argPost.MessageDate
 
       End With
       m_PubBlob.UpdateGoPost(lPost)
@@ -826,7 +829,7 @@ Public Class frmXGGsGO
       End If
     End If
   End Sub
-  Friend Sub LaunchReportForm(ByVal argLat As String, ByVal argLong As String, ByVal argLinkID As String, ByVal argFlds As String, ByVal argVals As String)
+  Friend Sub LaunchReportForm(ByVal argLat As String, ByVal argLong As String, ByVal argLinkID As String, ByVal argFlds As String, ByVal argVals As String, Optional ByVal argMsgFirst As Boolean = False)
     Try
       m_PubBlob.SetProjectID(TextBox1.Text)
       m_PubBlob.SetGoUID(txtGoUID.Text)
@@ -835,11 +838,18 @@ Public Class frmXGGsGO
       l_Ds.Tables.Add("results")
       l_Ds.Tables(0).Columns.Add("Field", GetType(String))
       l_Ds.Tables(0).Columns.Add("Value", GetType(String))
-      ' Fields and values are parallel comma lists. A value containing a comma shifts the pairs.
-      ' For example, message "a, b" with date d gives UserMsg "a" and PntDate " b". Fewer values
-      ' than fields throws, and the report form is not shown.
+      ' Fields and values are parallel comma lists. For a user point (argMsgFirst) surplus commas
+      ' are kept in its message, the first value: message "a, b" with date d gives UserMsg "a, b"
+      ' and PntDate d. Fewer values than fields throws, and the report form is not shown.
       Dim lFlds() As String = argFlds.Split(",")
       Dim lVals() As String = argVals.Split(",")
+      If argMsgFirst AndAlso lVals.Length > lFlds.Length Then
+        Dim lExtra As Integer = lVals.Length - lFlds.Length
+        Dim lMerged(lFlds.Length - 1) As String
+        lMerged(0) = String.Join(",", lVals, 0, lExtra + 1)
+        Array.Copy(lVals, lExtra + 1, lMerged, 1, lFlds.Length - 1)
+        lVals = lMerged
+      End If
       Dim l_Fld As String
       For l As Integer = 0 To lFlds.Length - 1
         l_Fld = lFlds(l)
@@ -1010,7 +1020,7 @@ Public Class frmXGGsGO
 
         ' SubItems 3, 4 and 5 are latitude, longitude and muid_g, in the column order set in
         ' RefreshUserPoints. The point's muid_g becomes the report LinkID.
-        LaunchReportForm(.SubItems(3).Text, .SubItems(4).Text, .SubItems(5).Text, "UserMsg,PntDate", .Text & "," & .SubItems(1).Text)
+        LaunchReportForm(.SubItems(3).Text, .SubItems(4).Text, .SubItems(5).Text, "UserMsg,PntDate", .Text & "," & .SubItems(1).Text, True)
       End With
 
     End If

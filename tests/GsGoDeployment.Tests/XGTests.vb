@@ -124,6 +124,37 @@ Public Class XGTests
         Assert.Equal({"pt1", "f1", "source=XG", "38.5"}, {value("linkid"), value("formid"), value("linkinfo"), value("latitude")})
     End Sub
 
+    ''' <summary>A user point whose message holds a comma: the new report gets the whole message and the point's date.</summary>
+    <Fact>
+    Public Sub ReportOnUserPoint_MessageWithComma_FillsMessageAndDate()
+        Dim usr() As String = Storage.AddUser("pw")
+        File.WriteAllText(Root & "/gosettings.txt", usr(0) & "|" & usr(1) & "|" & m_Prj)
+        AddUserPoint("Broken, bent sign", "pt1")
+        Dim ds As New DataSet("goform")
+        ds.Tables.Add("form").Columns.AddRange({New DataColumn("FormID"), New DataColumn("FormName"), New DataColumn("FormDefinition")})
+        ds.Tables(0).Rows.Add("f1", "Sign inspection", FormDefinition())
+        ds.WriteXml(Root & "/" & m_Prj & "/Forms/f1.goform.xml", XmlWriteMode.WriteSchema)
+
+        Dim sMsg As String = "", sDate As String = "", sCreated As String = ""
+        Using f As New frmXGGsGO
+            f.Show()
+            f.TabControl1.SelectedTab = f.TabPage1
+            f.ListView1.Items(0).Selected = True
+            sCreated = f.ListView1.Items(0).SubItems(1).Text
+            Storage.WhenShown(Of frmReport)(
+                Sub(r)
+                    r.butNewReport.PerformClick()
+                    Dim cells As List(Of Control) = r.TableLayoutPanel1.Controls.Cast(Of Control).Where(Function(c) r.TableLayoutPanel1.GetColumn(c) = 1).OrderBy(Function(c) r.TableLayoutPanel1.GetRow(c)).ToList
+                    sMsg = cells(1).Text
+                    sDate = cells(2).Text
+                    r.Close()
+                End Sub)
+            f.butReports.PerformClick()
+        End Using
+        Assert.Equal("Broken, bent sign", sMsg)
+        Assert.Equal(sCreated, sDate)
+    End Sub
+
     ''' <summary>A snap the XG product leaves in the project's insp folder (one row; line snaps add the geometry).</summary>
     Private Sub WriteSnap(ByVal argType As String, ByVal argMUIDG As String, ByVal argSubject As String)
         Dim ds As New DataSet("snap")
@@ -218,6 +249,30 @@ Public Class XGTests
         Assert.Contains("lm/pt9/photo.jpg", Storage.BlobNames(usr(1)))
         Assert.Empty(Directory.GetFiles(Root & "/Pending"))
         Assert.Equal("cloud media", File.ReadAllText(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/GsGo/" & usr(1) & "/LM/pt8/cloud.jpg"))
+    End Sub
+
+    ''' <summary>A point snap sent by the sync keeps its own date in the cloud post.</summary>
+    <Fact>
+    Public Sub Sync_SendsPointSnapWithItsDate()
+        Dim usr() As String = Storage.AddUser("pw")
+        Storage.AddRow("gopdevices", New clsPublicBlob.GoPDeviceEntity(m_Prj, "xg-" & My.Computer.Name.ToLower))
+        File.WriteAllText(Root & "/gosettings.txt", usr(0) & "|" & usr(1) & "|" & m_Prj)
+        WriteSnap("point", "snap-pt", "Sign down")
+        Using f As New frmXGGsGO
+            f.Show()
+            f.txtWebID.Text = usr(0)
+            f.txtGoUID.Text = usr(1)
+            Storage.WhenShown(Of frmPickList)(Sub(p) p.Close())
+            f.Button1.PerformClick()
+            Dim sw As Stopwatch = Stopwatch.StartNew
+            Do Until f.TextBox2.Text.Contains("Sync Complete") OrElse sw.ElapsedMilliseconds > 60000
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+        End Using
+        Dim ctx As TableServiceContext = Storage.Account.CreateCloudTableClient.GetDataServiceContext
+        Dim post As GoPostEntity = (From p In ctx.CreateQuery(Of GoPostEntity)("goposts") Where p.PartitionKey = m_Prj AndAlso p.RowKey = "snap-pt" Select p).Single
+        Assert.Equal(2024, post.MessageDate.Year)
     End Sub
 
     ''' <summary>Media added to a feature in the linked media window are listed by the report form's Feature Media.</summary>
