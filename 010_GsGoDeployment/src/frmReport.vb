@@ -205,10 +205,14 @@ Public Class frmReport
                     Case "guid" ' add GUID
                         t = New TextBox
                         t.ReadOnly = True
-                        ' argValue is not used here. Each build shows a fresh GUID, and
+                        ' A stored value is kept. An empty one gets a fresh GUID, and
                         ' UpdateReportDS writes it back when the tab is left or the report is
                         ' saved.
-                        t.Text = Guid.NewGuid.ToString
+                        If argValue IsNot Nothing AndAlso argValue.ToString <> "" Then
+                            t.Text = argValue.ToString
+                        Else
+                            t.Text = Guid.NewGuid.ToString
+                        End If
                         t.Dock = DockStyle.Top
                         t.Visible = True
                         .Controls.Add(t, 1, .RowCount - 1)
@@ -548,6 +552,7 @@ Public Class frmReport
                 Dim fn As String
                 Dim fp As String
                 GetFileName(fs, fn, fp)
+                Try
                 If fn.ToLower.EndsWith(".goreport.xml") Then
                     r = New DataSet
 
@@ -555,9 +560,8 @@ Public Class frmReport
                     r.ReadXml(fs)
                     If r.Tables.Count <> 0 Then
                         Dim formid As String = c.GetXMLValue2(r.Tables(0), "formid")
-                        ' Only the active form's id is lower-cased, so a file whose formid
-                        ' contains capitals is not listed.
-                        If formid = m_ActiveForm.FormID.ToLower Then
+                        ' Both ids are compared lower-cased.
+                        If formid.ToLower = m_ActiveForm.FormID.ToLower Then
                             Dim row = dt.Rows.Add()
                             row(1) = fn
 
@@ -588,6 +592,9 @@ Public Class frmReport
                     r.Dispose()
                     r = Nothing
                 End If
+                Catch exFile As Exception
+                    Debug.WriteLine(exFile.Message)
+                End Try
             Next
 
             DataGridView1.DataSource = Nothing
@@ -947,7 +954,7 @@ Public Class frmReport
             ClearForm()
 
         Catch ex As Exception
-
+            MsgBox("Error SaveReport: " + ex.Message)
         End Try
 
     End Sub

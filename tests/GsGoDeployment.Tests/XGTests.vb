@@ -155,6 +155,45 @@ Public Class XGTests
         Assert.Equal(sCreated, sDate)
     End Sub
 
+    ''' <summary>A form whose id has capitals, with a guid field: its saved report is listed and reopens with the guid it was saved with.</summary>
+    <Fact>
+    Public Sub ReportOfFormWithCapitalID_IsListed_ReopensWithItsGuid()
+        Dim usr() As String = Storage.AddUser("pw")
+        File.WriteAllText(Root & "/gosettings.txt", usr(0) & "|" & usr(1) & "|" & m_Prj)
+        AddUserPoint("Broken sign", "pt1")
+        Dim def As New DataSet
+        def.ReadXml(New StringReader(FormDefinition()))
+        Dim rowGuid As DataRow = def.Tables(0).NewRow
+        rowGuid.ItemArray = {"inspid", "Inspection id", "guid", ""}
+        def.Tables(0).Rows.InsertAt(rowGuid, 4)
+        Dim ds As New DataSet("goform")
+        ds.Tables.Add("form").Columns.AddRange({New DataColumn("FormID"), New DataColumn("FormName"), New DataColumn("FormDefinition")})
+        ds.Tables(0).Rows.Add("Sign1", "Sign inspection", def.GetXml)
+        ds.WriteXml(Root & "/" & m_Prj & "/Forms/Sign1.goform.xml", XmlWriteMode.WriteSchema)
+
+        Dim sOpened As String = ""
+        Using f As New frmXGGsGO
+            f.Show()
+            f.TabControl1.SelectedTab = f.TabPage1
+            f.ListView1.Items(0).Selected = True
+            Storage.WhenShown(Of frmReport)(
+                Sub(r)
+                    r.butNewReport.PerformClick()
+                    r.butSave.PerformClick()
+                    r.DataGridView1.CurrentCell = r.DataGridView1.Rows(0).Cells(1)
+                    r.butOpenReport.PerformClick()
+                    sOpened = r.TableLayoutPanel1.GetControlFromPosition(1, 4).Text
+                    r.Close()
+                End Sub)
+            f.butReports.PerformClick()
+        End Using
+        Dim report As New DataSet
+        report.ReadXml(Directory.GetFiles(Root & "/" & m_Prj & "/insp", "*.goreport.xml").Single, XmlReadMode.ReadSchema)
+        Dim sSaved As String = report.Tables(0).Select("key='inspid'")(0)("value").ToString
+        Assert.NotEqual("", sSaved)
+        Assert.Equal(sSaved, sOpened)
+    End Sub
+
     ''' <summary>A snap the XG product leaves in the project's insp folder (one row; line snaps add the geometry).</summary>
     Private Sub WriteSnap(ByVal argType As String, ByVal argMUIDG As String, ByVal argSubject As String)
         Dim ds As New DataSet("snap")
