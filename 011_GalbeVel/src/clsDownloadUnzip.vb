@@ -31,7 +31,7 @@ Public Class clsDownloadUnzip
         Next
     End Sub
     ''' <summary>
-    ''' The archive path is argInFile plus ".zip", and argInFile itself is not read. An existing
+    ''' The archive path is argInFile plus ".zip", and argInFile is added to it. An existing
     ''' archive at that path is replaced.
     ''' </summary>
     Friend Function ZipFile(ByVal argInFile As String, ByVal outFolder As String) As String
@@ -47,7 +47,11 @@ Public Class clsDownloadUnzip
                0, 0, 0, 0, _
                0, 0}
         FileIO.FileSystem.WriteAllBytes(MyZipFile, bytes, False)
-        ExtractZipFile(MyZipFile, "", outFolder)
+        Using z As New SharpZipLib.Zip.ZipFile(MyZipFile)
+            z.BeginUpdate()
+            z.Add(argInFile, Path.GetFileName(argInFile))
+            z.CommitUpdate()
+        End Using
         Return MyZipFile
     End Function
     Friend Sub UnzipFiles(ByVal Infolder As String, ByVal OutFolder As String)
