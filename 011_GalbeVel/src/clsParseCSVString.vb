@@ -23,7 +23,7 @@ Friend Class clsParseCSVString
         Try
             lineString = fileReader.ReadFields()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
