@@ -223,10 +223,10 @@ Public Class clsRotationMatrix
         GetMatrix.a1 = Cos(by) * Cos(cz)
         GetMatrix.a2 = Cos(cz) * Sin(ax) * Sin(by) - Cos(ax) * Sin(cz)
         GetMatrix.a3 = Cos(ax) * Cos(cz) * Sin(by) + Sin(ax) * Sin(cz)
-        GetMatrix.b1 = Cos(by) * Cos(cz)
+        GetMatrix.b1 = Cos(by) * Sin(cz)
         GetMatrix.b2 = Cos(ax) * Cos(cz) + Sin(ax) * Sin(by) * Sin(cz)
         GetMatrix.b3 = -Cos(cz) * Sin(ax) + Cos(ax) * Sin(by) * Sin(cz)
-        GetMatrix.c1 = Sin(by)
+        GetMatrix.c1 = -Sin(by)
         GetMatrix.c2 = Cos(by) * Sin(ax)
         GetMatrix.c3 = Cos(ax) * Cos(by)
         GetMatrix.tx = 0
