@@ -104,7 +104,7 @@ Public Class frm3dSources
                     ni.Name = strDirectory
                     ' A marker without a "|" has no second part, so the subtitle node is skipped.
                     Try
-                        ni.Nodes.Add(arr(1))
+                        ni.Nodes.Add(strDirectory, arr(1))
                     Catch ex As Exception
 
                     End Try
