@@ -208,6 +208,7 @@ Public Class frmCloudManager
 
     Private Sub m_workerPotreeUpload_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workerPotreeUpload.RunWorkerCompleted
         tlUploadPointClouds.Enabled = True
+        If e.Error IsNot Nothing Then MessageBox.Show(e.Error.Message)
         ProgressBar1.Value = 0
         labWaiting.Text = "Waiting..."
         labWaiting.ForeColor = Color.Black
@@ -234,9 +235,10 @@ Public Class frmCloudManager
         'add pointclouds to listview 
         '=====================================
         For n As Integer = 0 To m_Projects.Count - 1
-            ' This matches "|name" anywhere in the entry and does not check the workspace. The
-            ' last match wins, and "global" stays when nothing matches.
-            If m_Projects(n).ToLower.Contains("|" + cboProject.Text.ToLower) Then
+            ' This matches the workspace and project name of the entry, as shown in the project
+            ' drop-down. "global" stays when nothing matches.
+            Dim projectNames() As String = m_Projects(n).Split("|")
+            If projectNames(0).ToLower = cboWorkspace.Text.ToLower AndAlso projectNames(1).ToLower = cboProject.Text.ToLower Then
                 project_id = m_PIds(n)
             End If
         Next
@@ -340,6 +342,7 @@ Public Class frmCloudManager
         ' Disabled so a second upload cannot start while the worker is busy. RunWorkerCompleted
         ' enables it again, also when DoWork threw.
         tlUploadPointClouds.Enabled = False
+        Try
         Dim ag As New clsGeoSyncCloud
         ag.ConnecttoGeoSyncAzure()
 
@@ -380,6 +383,10 @@ Public Class frmCloudManager
         m_workerPotreeUpload.WorkerSupportsCancellation = True
         m_workerPotreeUpload.WorkerReportsProgress = True
         m_workerPotreeUpload.RunWorkerAsync(fileList)
+        Catch
+            tlUploadPointClouds.Enabled = True
+            Throw
+        End Try
 
     End Sub
 End Class

@@ -66,4 +66,37 @@ Partial Public Class ZToolsTests
             Assert.False(frm.butDeploy.Enabled)
         End Using
     End Sub
+
+    ''' <summary>Two workspaces each hold a project "Roads": the cloud manager lists the point clouds of the chosen workspace's one.</summary>
+    <Fact>
+    Public Sub CloudManager_ListsThePointCloudsOfTheChosenWorkspacesProject()
+        Dim account As String = "acct" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        PutUser(account, "ann", True, "ws1,ws2")
+        Dim acct = Microsoft.WindowsAzure.CloudStorageAccount.Parse("UseDevelopmentStorage=true")
+        Dim container = acct.CreateCloudBlobClient.GetContainerReference(account)
+        container.CreateIfNotExist()
+        For Each p As String() In {({"ws1", "pid-1"}), ({"ws2", "pid-2"})}
+            Dim b = container.GetBlobReference("projects/" & p(1) & ".xml")
+            b.UploadText("<project/>")
+            b.Metadata("workspace") = p(0) : b.Metadata("name") = "Roads" : b.Metadata("id") = p(1)
+            b.SetMetadata()
+        Next
+        Dim ctx = acct.CreateCloudTableClient.GetDataServiceContext
+        acct.CreateCloudTableClient.CreateTableIfNotExist("pointclouds")
+        ctx.AddObject("pointclouds", New GalbeVel.PointCloud(account, "north") With {.Name = "North", .Workspace = "ws1", .Project = "pid-1"})
+        ctx.SaveChangesWithRetries()
+
+        Directory.CreateDirectory(Path.Combine(m_Root, "Projects"))
+        GalbeVel.modFeaturestoPointCloud.g_rootProjects = Path.Combine(m_Root, "Projects")
+        Using cm As New GalbeVel.frmCloudManager
+            cm.SetAccountUser(account, "ann")
+            cm.LoadWorkspacesProjects()
+            cm.Show()
+            Raise(cm, "cboWorkspace_DropDown")
+            cm.cboWorkspace.SelectedItem = "ws1"
+            Raise(cm, "cboProject_DropDown")
+            cm.cboProject.SelectedItem = "Roads"
+            Assert.Equal({"North"}, cm.ListView2.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        End Using
+    End Sub
 End Class
