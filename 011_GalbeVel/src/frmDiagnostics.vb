@@ -8,7 +8,9 @@ Friend Class frmDiagnostics
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        Clipboard.SetText(TextBox1.Text)
+        If TextBox1.Text <> "" Then
+            Clipboard.SetText(TextBox1.Text)
+        End If
     End Sub
 
     ''' <summary>
@@ -62,7 +64,11 @@ Friend Class frmDiagnostics
             Dim myWebClient As New System.Net.WebClient
 
             strSource = strDownloadURL
-            myWebClient.DownloadFile(strSource, strZipFile)
+            Try
+                myWebClient.DownloadFile(strSource, strZipFile)
+            Finally
+                myWebClient.Dispose()
+            End Try
 
             myWebClient = Nothing
 
@@ -119,7 +125,11 @@ Friend Class frmDiagnostics
             Dim myWebClient As New System.Net.WebClient
 
             strSource = strDownloadURL
-            myWebClient.DownloadFile(strSource, strZipFile)
+            Try
+                myWebClient.DownloadFile(strSource, strZipFile)
+            Finally
+                myWebClient.Dispose()
+            End Try
 
             myWebClient = Nothing
             Try
@@ -181,7 +191,11 @@ Friend Class frmDiagnostics
             Dim myWebClient As New System.Net.WebClient
 
             strSource = strDownloadURL
-            myWebClient.DownloadFile(strSource, strZipFile)
+            Try
+                myWebClient.DownloadFile(strSource, strZipFile)
+            Finally
+                myWebClient.Dispose()
+            End Try
 
             myWebClient = Nothing
 
@@ -236,7 +250,11 @@ Friend Class frmDiagnostics
             Dim myWebClient As New System.Net.WebClient
 
             strSource = strDownloadURL
-            myWebClient.DownloadFile(strSource, strZipFile)
+            Try
+                myWebClient.DownloadFile(strSource, strZipFile)
+            Finally
+                myWebClient.Dispose()
+            End Try
 
             myWebClient = Nothing
             Try
