@@ -15,9 +15,8 @@ Public Class frmDownloadTiles
         myOpenFile.Filter = "Xml Export Files|*.xml"
         If myOpenFile.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
             GetFileName(myOpenFile.FileName, fname, fname1)
-            ' File.Copy without overwrite throws if a file of that name is already in the output
-            ' folder.
-            File.Copy(myOpenFile.FileName, txtFolder.Text & "\" & fname.Replace(" ", "_"))
+            ' A file of that name already in the output folder is replaced.
+            File.Copy(myOpenFile.FileName, txtFolder.Text & "\" & fname.Replace(" ", "_"), True)
         End If
         myOpenFile.Dispose()
         myOpenFile = Nothing
