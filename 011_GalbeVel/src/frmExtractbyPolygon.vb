@@ -81,7 +81,7 @@ Public Class frmExtractbyPolygon
         strtype = dr2("geometrytype").ToString.ToLower
 
         If strtype = "point" Then
-            strtype2 = "point (" & dr2("x1").ToString & " " & dr2("y1").ToString & ")"
+            strtype2 = "point (" & Convert.ToString(dr2("x1"), Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(dr2("y1"), Globalization.CultureInfo.InvariantCulture) & ")"
 
         ElseIf strtype = "polyline" Then
             strtype2 = dr2("geometry")
@@ -519,7 +519,7 @@ Public Class frmExtractbyPolygon
         For Each dr2 As DataRow In ds2.Tables(0).Rows
             strtype = dr2("geometrytype").ToString.ToLower
             If strtype = "point" Then
-                strtype2 = "point (" & dr2("x1").ToString & " " & dr2("y1").ToString & ")"
+                strtype2 = "point (" & Convert.ToString(dr2("x1"), Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(dr2("y1"), Globalization.CultureInfo.InvariantCulture) & ")"
 
             ElseIf strtype = "polyline" Then
                 strtype2 = dr2("geometry")
@@ -752,6 +752,7 @@ Public Class frmExtractbyPolygon
             p.WaitForExit()
             ciInfo = Nothing
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -1263,7 +1264,7 @@ Public Class frmExtractbyPolygon
 
             strtype = dr2("geometrytype").ToString.ToLower
             If strtype = "point" Then
-                strtype2 = "point (" & dr2("x1").ToString & " " & dr2("y1").ToString & ")"
+                strtype2 = "point (" & Convert.ToString(dr2("x1"), Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(dr2("y1"), Globalization.CultureInfo.InvariantCulture) & ")"
 
             ElseIf strtype = "polyline" Then
                 strtype2 = dr2("geometry")
@@ -1562,6 +1563,7 @@ Public Class frmExtractbyPolygon
 
             End If
         Next
+        Me.Cursor = Cursors.Default
     End Sub
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
@@ -1640,9 +1642,8 @@ Public Class frmExtractbyPolygon
         Dim lineCount As Integer = 0
         Dim lines As IEnumerable(Of String) = File.ReadLines(argFile)
         For Each line In lines
-            ' The first line is always skipped as a header, whether or not MergeTxtFiles wrote
-            ' "X,Y,Z".
-            If lineCount > 0 Then
+            ' The first line is skipped as a header only when MergeTxtFiles wrote "X,Y,Z".
+            If lineCount > 0 Or Not chkBoxXYZHeader.Checked Then
                 Dim s() As String = line.Split(",")
                 ' X and Y are the first two comma fields. For example, "10,20,5" becomes
                 ' "10,20,5,point (10 20)".
@@ -1678,17 +1679,19 @@ Public Class frmExtractbyPolygon
 
         If chkBoxXYZHeader.Checked Then outStream.WriteLine("X,Y,Z")
 
-        ' The line counter runs across all files and is never reset, so only the first line of the
-        ' first file is skipped as a header. Every later file's first line is copied as data.
+        ' The first line of every file is skipped as a header. The line counter runs across all
+        ' files and is never reset.
         For Each file As String In s
             Dim lines As IEnumerable(Of String) = System.IO.File.ReadLines(file)
+            Dim fileLine As Long = 0
             For Each l In lines
-                If line > 0 Then
+                If fileLine > 0 Then
                     Dim ts() As String = l.Split(",")
                     ' Only the first three comma fields are kept, so RGB columns are dropped. A
                     ' line with fewer than three fields throws and ends the merge.
                     outStream.WriteLine(ts(0) & "," & ts(1) & "," & ts(2))
                 End If
+                fileLine += 1
                 line += 1
             Next
         Next
@@ -1696,8 +1699,8 @@ Public Class frmExtractbyPolygon
         outStream.Dispose()
         outStream = Nothing
 
-        ' The name counts every line read, including the skipped first one. For example, two files
-        ' of 101 lines each write 201 rows to master_202.txt. File.Copy does not overwrite, so an
+        ' The name counts every line read, including each skipped first line. For example, two files
+        ' of 101 lines each write 200 rows to master_202.txt. File.Copy does not overwrite, so an
         ' existing file of the same name throws.
         System.IO.File.Copy(dirO & "\master.txt", dirO & "\master_" & line.ToString & ".txt")
         DeleteFile2(dirO & "\master.txt")
@@ -1830,6 +1833,7 @@ Public Class frmExtractbyPolygon
                 End If
             Next
         End If
+        If Me.cboProj4.Items.Count = 0 Then Me.cboProj4.Items.Add(g_ProjectionDefault)
         Me.cboProj4.SelectedIndex = 0
     End Sub
 

@@ -489,6 +489,35 @@ Partial Public Class ZToolsTests
         End Using
     End Sub
 
+    ''' <summary>The clipped text files of two tiles (each with its X,Y,Z line) are merged into one master file: one X,Y,Z line, then every point.</summary>
+    <Fact>
+    Public Sub ExtractByPolygon_MergesTheClippedTilesIntoOneMasterFile()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            frm.txtOSGEO.Text = OSGeoStubs
+            PlacePotreeTools()
+            GalbeVel.modFeaturestoPointCloud.g_Project = "Site1"
+            WriteLas(Path.Combine(Site, "z_tools", "tile_downloads", "tile1.las"), 8)
+            WriteLas(Path.Combine(Site, "z_tools", "tile_downloads", "tile2.las"), 5)
+            WritePolygonLayer("area", -84.48, 38.02, -84.42, 38.02, -84.45, 38.08)
+            Dim tool As Panel = HostTool(frm, "extract_by_polygon...")
+            Find(Of RadioButton)(tool, "RadioButton2").Checked = True
+            Click(tool, "Button2")
+            For Each it As ListViewItem In Find(Of ListView)(tool, "ListView1").Items
+                it.Checked = True
+            Next
+            Raise(ToolForm(Of GalbeVel.frmExtractbyPolygon)(frm), "cboXML_DropDown")
+            Find(Of ComboBox)(tool, "cboXML").SelectedItem = "area.shp.gse.xml"
+            Dim prj As ComboBox = Find(Of ComboBox)(tool, "cboProj4")
+            prj.Items.Add("Geographic(4326) | +proj=longlat +datum=WGS84 +no_defs")
+            prj.SelectedIndex = prj.Items.Count - 1
+            Click(tool, "butGetFeatures")
+            Dim master() As String = File.ReadAllLines(Directory.GetFiles(Path.Combine(Site, "z_tools", "output_las"), "master_*.txt").Single)
+            Assert.Equal("X,Y,Z", master(0))
+            Assert.Equal(13, master.Skip(1).Count(Function(l) Char.IsDigit(l(0))))
+            Assert.Equal(14, master.Length)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PointFeaturesToLAS_PutsTheSymbolCloudAtEachFeature()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
