@@ -62,6 +62,7 @@ ErrorTrap:
         Return Nothing
 
 ErrorTrap:
+        If Not myfile Is Nothing Then myfile.Close()
         With gvarErr
             .LogErr(.Number, MODULE_NAME & "Error_in_CheckWebSiteForAvailableUpdate", 0)
             .SetLastError(.Number)
