@@ -117,9 +117,8 @@ Partial Public Class frm3dTools
             Try
                 Dim coll As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer")
                 For Each blob In coll
-                    ' This is a substring match anywhere in the blob name, not a path prefix
-                    ' match.
-                    If blob.Name.Contains(folder) Then
+                    ' Only the folder's own viewer pages are deleted.
+                    If NameHasFolder(blob.Name, folder) Then
                         blob.Blob.Delete()
                     End If
                 Next
@@ -174,12 +173,11 @@ Partial Public Class frm3dTools
                 Dim nTotalPoints As Long = GetCloudPoints(PC_Name)
                 For Each row As DataRow In m_Data.Tables(0).Rows
                     If row("folder") = PC_Name Then
-                        Dim nCount As Integer = 0
+                        Dim nCount As Double = 0
                         If Not IsDBNull(row("count")) Then
-                            ' Stored counts look like "12.34 M". Val reads 12.34, CInt rounds it
-                            ' to 12, and 12,000,000 is subtracted, so the fraction of a million is
-                            ' lost. A count of 2,148 M or more overflows Integer on the multiply.
-                            nCount = CInt(Val(row("count")))
+                            ' Stored counts look like "12.34 M". Val reads 12.34, so 12,340,000
+                            ' is subtracted.
+                            nCount = Val(row("count"))
                             nCount = (nCount * 1000000)
                             m_TotalPTs = m_TotalPTs - nCount
                             ' The total is shown in billions. For example, 1,234,000,000 is shown
@@ -218,7 +216,7 @@ Partial Public Class frm3dTools
                             g_Blob.UploadTo3d("3dviewer", m_GOUIDPath + "\Cloud_3d_db.xml", "", "", "")
                         End If
 
-                        LstItem.SubItems(1).Text = "Completed"
+                        LstItem.SubItems(1).Text = If(e.Error Is Nothing, "Completed", "Failed")
                         LstItem.SubItems(5).Text = Date.Now.ToLongTimeString
                         Debug.WriteLine(m_TotalPTs.ToString())
                         ' Only the first row matching the folder is updated.
@@ -425,7 +423,7 @@ Partial Public Class frm3dTools
                 statusJobs.Text = "Paused..."
                 statusJobs.ForeColor = Color.Green
 
-                LstItem.SubItems(1).Text = "Completed"
+                LstItem.SubItems(1).Text = If(e.Error Is Nothing, "Completed", "Failed")
                 LstItem.SubItems(5).Text = Date.Now.ToShortTimeString
                 m_JobRunning = False
             End If
