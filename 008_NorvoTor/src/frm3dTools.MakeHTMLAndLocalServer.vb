@@ -95,7 +95,7 @@ Partial Public Class frm3dTools
         strHTML = strHTML.Replace("<POINTSIZE>", txtPointSize.Text)
         strHTML = strHTML.Replace("<POINTSIZETYPE>", cboSizeType.Text)
         ' The control holds a percent and the page needs a fraction; 75 becomes 0.75.
-        strHTML = strHTML.Replace("<OPACITY>", (NumericUpDown3.Value / 100).ToString)
+        strHTML = strHTML.Replace("<OPACITY>", (NumericUpDown3.Value / 100).ToString(System.Globalization.CultureInfo.InvariantCulture))
 
         Try
             strHTML = strHTML.Replace("<HTMIN>", txtHtMin.Text)
@@ -255,7 +255,7 @@ Partial Public Class frm3dTools
                     pcList = pcList.Replace("<POINTSIZE>", dr3dsetting("pointsize").ToString)
                     pcList = pcList.Replace("<POINTSIZETYPE>", dr3dsetting("sizetype").ToString)
                     ' Opacity is stored as a percent, as on the form.
-                    pcList = pcList.Replace("<OPACITY>", dr3dsetting("opacity") / 100)
+                    pcList = pcList.Replace("<OPACITY>", CDbl(dr3dsetting("opacity") / 100).ToString(System.Globalization.CultureInfo.InvariantCulture))
                     ' Settings files without these columns fall back to defaults. Replace on an
                     ' already-filled placeholder does nothing, so the fallback only fills what is
                     ' still left.
