@@ -55,7 +55,7 @@ Partial Public Class frm3dTools
             If lFilter = True Then
                 ' Rows with a count go to both the combo and the list view. Rows without a count
                 ' appear only in the combo, and only when they are the current folder.
-                If oItem("count") <> "" Then
+                If oItem("count").ToString <> "" Then
                     cboPointCloud.Items.Add(oItem("folder"))
                     x = lsvPointClouds.Items.Add(oItem("folder"))
                     x.SubItems.Add(oItem("name"))
