@@ -231,8 +231,8 @@ Partial Public Class frm3dTools
     End Sub
 
     Private Sub LinkLabel8_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel8.LinkClicked
-        ' SetText rejects an empty string, so a scene map link must already be built.
-        Clipboard.SetText(txtSceneMapLink.Text)
+        ' SetText rejects an empty string, so nothing is copied before a scene map link is built.
+        If Not String.IsNullOrEmpty(txtSceneMapLink.Text) Then Clipboard.SetText(txtSceneMapLink.Text)
     End Sub
 
 #Region " Drag and Drop files into XYZ "
