@@ -51,6 +51,34 @@ Public Class SourceTests
     End Sub
 
     <Fact>
+    Public Sub SourceArchivedAgainAfterItGrewAddsOnlyTheGrowthToUsedStorage()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Dim drop As String = Path.Combine(root, "drop")
+        Directory.CreateDirectory(drop)
+        File.WriteAllBytes(Path.Combine(drop, "report.pdf"), New Byte(99) {})
+        DropFiles(frm, "panSrcDrop_DragDrop", Path.Combine(drop, "report.pdf"))
+        Dim used As Double
+        For Each size In {100, 5000}
+            File.WriteAllBytes(Path.Combine(root, "source", g_Acct, "site1", "report.pdf"), New Byte(size - 1) {})
+            used = g_Blob.QueryGoUser(g_Acct, g_GoUID).UsedStorage
+            WhenShown(Of frmBackupLocation)(Sub(dlg) dlg.Button2.PerformClick())
+            WhenShown(Of frmManageFiles)(Sub(dlg)
+                                             For Each lvi As ListViewItem In dlg.ListView1.Items
+                                                 lvi.Checked = True
+                                             Next
+                                             CType(dlg.AcceptButton, Button).PerformClick()
+                                         End Sub)
+            Invoke(frm, "butUploadSources_Click", frm, EventArgs.Empty)
+            Assert.True(WaitFor(Function() frm.lsvJobs.Items.Cast(Of ListViewItem).All(Function(i) i.SubItems(1).Text = "Completed"), 30))
+        Next
+        ' the 5000-byte backup replaces the 100-byte one: 4900 bytes more are in use
+        Assert.Equal(used + 4900, g_Blob.QueryGoUser(g_Acct, g_GoUID).UsedStorage)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub NetworkSourcesAreListedWithPointCloudsMovedIntoPoints()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")

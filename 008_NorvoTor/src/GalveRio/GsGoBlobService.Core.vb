@@ -420,7 +420,7 @@ Partial Friend Class GsGoBlobService
 
     ''' <summary>
     ''' Uploads argFile as argPrefix/name (name = argBlobName, or the file's own name) with the content type given, and
-    ''' adds the new bytes to the account's used storage (a replaced blob adds nothing, as the upload worker counts).
+    ''' adds the new bytes, less those of a blob it replaces, to the account's used storage, as the upload worker counts.
     ''' With argOverwrite False an existing blob of that name is kept and the call returns False.
     ''' </summary>
     Friend Function UploadToContainer(ByVal argContainer As CloudBlobContainer, ByVal argPrefix As String, ByVal argFile As String, ByVal argContentType As String, ByVal argBlobName As String, Optional ByVal argOverwrite As Boolean = True) As Boolean
@@ -432,7 +432,12 @@ Partial Friend Class GsGoBlobService
             Dim thisBlob As CloudBlob = argContainer.GetBlockBlobReference(reference)
             Dim fileLength As Double = (New FileInfo(argFile)).Length
             If Not argOverwrite AndAlso ListNames(argContainer, reference).Contains(reference) Then Return False
-            If thisBlob.DeleteIfExists() Then fileLength = 0
+            Dim oldBlob As CloudBlob = argContainer.GetBlobReference(reference)
+            Try
+                oldBlob.FetchAttributes()
+                fileLength -= oldBlob.Properties.Length
+            Catch exMissing As StorageClientException When exMissing.StatusCode = Net.HttpStatusCode.NotFound
+            End Try
             If argContentType <> "" Then thisBlob.Properties.ContentType = argContentType
             thisBlob.UploadFile(argFile, requestOptions)
             UpdateUserSpace(fileLength)
