@@ -402,7 +402,7 @@ Module modFeaturestoPointCloud
                         Dim pnts() As PNT2D
                         Select Case dr.Item("geometrytype").ToString.ToLower
                             Case "point"
-                                wkt = "point (" & dr("x1").ToString & " " & dr("y1").ToString & ")"
+                                wkt = "point (" & Convert.ToString(dr("x1"), Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(dr("y1"), Globalization.CultureInfo.InvariantCulture) & ")"
                             Case "polyline"
                                 wkt = dr("geometry")
                                 pnts = GetPNTF(wkt)
@@ -1287,9 +1287,9 @@ out1:
                 For cnt = 0 To argPoints.Length - 1
                     p = argPoints(cnt)
                     If cnt = argPoints.Length - 1 Then
-                        sb.Append(p.X & " " & p.Y)
+                        sb.Append(p.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p.Y.ToString(Globalization.CultureInfo.InvariantCulture))
                     Else
-                        sb.Append(p.X & " " & p.Y & ", ")
+                        sb.Append(p.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p.Y.ToString(Globalization.CultureInfo.InvariantCulture) & ", ")
 
                     End If
 
