@@ -859,7 +859,7 @@ Public Class frmPlane
                 Select Case tmpGeomFld
 
                     Case "point"
-                        cntGeom = "point (" & .Item("x1").ToString & " " & .Item("y1").ToString & ")"
+                        cntGeom = "point (" & Convert.ToString(.Item("x1"), Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(.Item("y1"), Globalization.CultureInfo.InvariantCulture) & ")"
 
                     Case "polyline"
                         cntGeom = .Item("geometry")
