@@ -514,7 +514,7 @@ Public Class frmPDALColor
 
         Select Case oRow.Item("geometrytype").ToString.ToLower
             Case "point"
-                sWKT = "point (" & oRow.Item("x1").ToString & " " & oRow.Item("y1").ToString & ")"
+                sWKT = "point (" & Convert.ToString(oRow.Item("x1"), Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(oRow.Item("y1"), Globalization.CultureInfo.InvariantCulture) & ")"
 
             Case "polyline"
                 sWKT = oRow.Item("geometry")
