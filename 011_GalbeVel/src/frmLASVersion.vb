@@ -132,7 +132,7 @@ Public Class frmLASVersion
                     p4 = PROJ4toNAD83(p4.X, p4.Y, cboProj4.Text)
 
                 End If
-                Dim wkt = "polygon ((" & p1.X.ToString & " " & p1.Y.ToString & ", " & p2.X.ToString & " " & p2.Y.ToString & ", " & p3.X.ToString & " " & p3.Y.ToString & ", " & p4.X.ToString & " " & p4.Y.ToString & ", " & p1.X.ToString & " " & p1.Y.ToString & "))"
+                Dim wkt = "polygon ((" & p1.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p1.Y.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & p2.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p2.Y.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & p3.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p3.Y.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & p4.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p4.Y.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & p1.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p1.Y.ToString(Globalization.CultureInfo.InvariantCulture) & "))"
                 ' The WKT is wrapped in quotes because it contains commas.
                 Dim s1 = tileName & "," & fileStr & "," & version & "," & count & ",""" & wkt & """"
 
