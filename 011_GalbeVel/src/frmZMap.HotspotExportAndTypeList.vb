@@ -84,7 +84,7 @@ Partial Public Class frmZMap
 
                                 End If
                             Next
-                            Dim sWkt As String = "point (" & xval.ToString & " " & yval.ToString & ")"
+                            Dim sWkt As String = "point (" & xval.ToString(Globalization.CultureInfo.InvariantCulture) & " " & yval.ToString(Globalization.CultureInfo.InvariantCulture) & ")"
                             filestring = filestring & sWkt & ","
                             For Each rc As System.Data.DataColumn In dt.Columns
                                 If rc.Caption.ToLower = "image" Then
@@ -176,7 +176,7 @@ Partial Public Class frmZMap
                             End Try
                         End If
                     End If
-                    Dim sWkt As String = "point (" & xval.ToString & " " & yval.ToString & ")"
+                    Dim sWkt As String = "point (" & xval.ToString(Globalization.CultureInfo.InvariantCulture) & " " & yval.ToString(Globalization.CultureInfo.InvariantCulture) & ")"
                     filestring = filestring & sWkt & ","
                     For Each rc As System.Data.DataColumn In dt.Columns
                         filestring = filestring & r(rc.Caption).ToString & ","
