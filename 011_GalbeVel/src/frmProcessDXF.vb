@@ -80,7 +80,7 @@ Public Class frmProcessDXF
     End Sub
     ''' <summary>
     ''' The LAZ is meshed with a best-fit Delaunay triangulation, and triangle edges are limited to
-    ''' argLength. Errors are swallowed and the call blocks until CloudCompare exits.
+    ''' argLength. Errors are shown and the call blocks until CloudCompare exits.
     ''' </summary>
     Private Sub DelauneyProcess(ByVal argLAZ As String, ByVal argLength As String)
         Dim p As String = g_CCexe
@@ -94,6 +94,7 @@ Public Class frmProcessDXF
             proc.WaitForExit()
             startInfo = Nothing
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     ''' <summary>
