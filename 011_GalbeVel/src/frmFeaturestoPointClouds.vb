@@ -107,8 +107,8 @@ Public Class frmFeaturestoPointClouds
         Dim sPath As String = Nothing
         If OpenFileDialog1.ShowDialog <> DialogResult.Cancel Then
             GetFileName(OpenFileDialog1.FileName, sOrigName, sPath)
-            ' The copy does not overwrite, so importing a name already in the xml folder throws.
-            File.Copy(OpenFileDialog1.FileName, txtFolder.Text & "\xml\" & sOrigName)
+            ' A file of that name already in the xml folder is replaced.
+            File.Copy(OpenFileDialog1.FileName, txtFolder.Text & "\xml\" & sOrigName, True)
 
         End If
         OpenFileDialog1.Dispose()
