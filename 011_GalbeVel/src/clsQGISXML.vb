@@ -37,8 +37,8 @@ Friend Class clsQGISXML
             Dim N As Integer = 0
 
             For i As Integer = 0 To aStr.Length - 1 Step 3
-                aPNT.X = aStr(i)
-                aPNT.Y = aStr(i + 1)
+                aPNT.X = Val(aStr(i))
+                aPNT.Y = Val(aStr(i + 1))
                 aLst(N) = aPNT
                 N += 1
             Next
@@ -52,8 +52,8 @@ Friend Class clsQGISXML
                 ReDim aLst(aCnt - 1)
                 N = 0
                 For i As Integer = 0 To aStr.Length - 1 Step 2
-                    aPNT.X = aStr(i)
-                    aPNT.Y = aStr(i + 1)
+                    aPNT.X = Val(aStr(i))
+                    aPNT.Y = Val(aStr(i + 1))
                     aLst(N) = aPNT
                     N += 1
                 Next
@@ -68,8 +68,8 @@ Friend Class clsQGISXML
 
             Dim N As Integer = 0
             For i As Integer = 0 To aStr.Length - 1 Step 2
-                aPNT.X = aStr(i)
-                aPNT.Y = aStr(i + 1)
+                aPNT.X = Val(aStr(i))
+                aPNT.Y = Val(aStr(i + 1))
                 aLst(N) = aPNT
                 N += 1
             Next
@@ -206,7 +206,7 @@ Friend Class clsQGISXML
         ' An empty file gives an empty list without parsing.
         If ajson = "" Then Return aList
         aObj = JObject.Parse(ajson)
-        Dim xx As JToken = aObj.Last
+        Dim xx As JToken = aObj.Property("features")
         onelinejson = xx
         onelinechildren = onelinejson.Children().ToList
         allfeatures = onelinechildren.Children.ToList
@@ -301,9 +301,8 @@ Friend Class clsQGISXML
         Dim strType As String
         Dim aLayerType As String
 
-        ' With no features the current m_DS is returned unchanged, which is Nothing on a fresh
-        ' instance.
-        If aList.Count = 0 Then Return m_DS
+        ' With no features Nothing is returned, not an earlier call's dataset.
+        If aList.Count = 0 Then Return Nothing
         Try
 
             Dim aColNames As New Generic.List(Of String)
@@ -481,9 +480,12 @@ Friend Class clsQGISXML
                     r("m_arctype") = ""
                     r("geometry") = aGeom
 
+                Else
+                    N -= 1
                 End If
 
             Next
+            If N > 0 AndAlso N < aList.Count Then ReDim Preserve aGPts(N - 1), aMINMAX(N - 1)
             ' Summary row: default zoom 1 to 19, at most 500 drawn features, and a search prompt
             ' built from the first column's caption.
             Dim R2 As DataRow = m_DS.Tables(1).Rows.Add
@@ -528,7 +530,7 @@ Friend Class clsQGISXML
             R2("geometry") = aclass2.PointstoXML2(aPolygon, "polygon")
 
         Catch ex As Exception
-
+            Throw
         End Try
         Return m_DS
     End Function
@@ -566,6 +568,9 @@ Friend Class clsQGISXML
                 For Each F As DataColumn In m_DS.Tables(0).Columns
                     Select Case F.Caption.ToLower
                         Case "x1", "y1", "minx", "maxx", "miny", "maxy", "m_arc", "m_arctype", "geometry", "geometrytype", "gslength", "gsarea", "flagreview", "geocnt"
+                        Case "muid_g"
+                            If DataTableColumnExists(aDS.Tables(0), "muid_g") AndAlso IsDBNull(r("muid_g")) = False Then R2(F.Caption) = r("muid_g")
+                            If R2(F.Caption).ToString = "" Then R2(F.Caption) = Guid.NewGuid.ToString
                         Case Else
                             If IsDBNull(r(F.Caption)) = False Then
                                 ' Quote characters are stripped from values, and DBNull fields are
@@ -649,7 +654,7 @@ Friend Class clsQGISXML
 
             R3("geometry") = aclass.PointstoXML2(aPolygon, "polygon")
         Catch ex As Exception
-
+            Throw
         End Try
         Return m_DS
     End Function
@@ -715,6 +720,7 @@ Friend Class clsQGISXML
         Dim aType As String = ""
         Dim aMINMAX(aStr.Length - 2) As PNT2D
         Dim aGPts(aStr.Length - 2) As PNT2D
+        Dim gaps As Integer = 0
         For i As Integer = 1 To aStr.Length - 1
 
             Dim aDatarow As DataRow = m_DS.Tables(0).Rows.Add
@@ -754,7 +760,7 @@ Friend Class clsQGISXML
                                     ' because assigning it whole would throw.
                                     If aDataCol.MaxLength > 0 Then
                                         If aGroupname.Length > aDataCol.MaxLength Then
-                                            aDatarow(aDataCol.Caption) = aGroupname.Substring(0, aDataCol.MaxLength - 1)
+                                            aDatarow(aDataCol.Caption) = aGroupname.Substring(0, aDataCol.MaxLength)
                                         Else
                                             aDatarow(aDataCol.Caption) = aGroupname
                                         End If
@@ -793,8 +799,8 @@ Friend Class clsQGISXML
                     Dim aXYminmax As New PNT2D
                     aXYminmax.X = ax
                     aXYminmax.Y = ay
-                    aGPts(i - 1) = aXYminmax
-                    aMINMAX(i - 1) = aXYminmax
+                    aGPts(i - 1 - gaps) = aXYminmax
+                    aMINMAX(i - 1 - gaps) = aXYminmax
 
                     aDatarow("geometrytype") = "point"
                     aDatarow("gslength") = 0
@@ -816,13 +822,13 @@ Friend Class clsQGISXML
                     aDatarow("y1") = aPnt.Y
                     aPnt = aclass.GetMaxXY(aPoly)
 
-                    aGPts(i - 1) = aPnt
+                    aGPts(i - 1 - gaps) = aPnt
                     aDatarow("maxx") = aPnt.X
                     aDatarow("maxy") = aPnt.Y
                     aPnt = aclass.GetMinXY(aPoly)
                     aDatarow("minx") = aPnt.X
                     aDatarow("miny") = aPnt.Y
-                    aMINMAX(i - 1) = aPnt
+                    aMINMAX(i - 1 - gaps) = aPnt
                     aDatarow("geometrytype") = "polygon"
                     aDatarow("gslength") = MeasureDistanceLL2(aPoly)
                     aDatarow("gsarea") = GetArea2LL2(aPoly)
@@ -850,13 +856,13 @@ Friend Class clsQGISXML
                     aDatarow("x1") = aPnt.X
                     aDatarow("y1") = aPnt.Y
                     aPnt = aclass.GetMaxXY(aLine)
-                    aGPts(i - 1) = aPnt
+                    aGPts(i - 1 - gaps) = aPnt
                     aDatarow("maxx") = aPnt.X
                     aDatarow("maxy") = aPnt.Y
                     aPnt = aclass.GetMinXY(aLine)
                     aDatarow("minx") = aPnt.X
                     aDatarow("miny") = aPnt.Y
-                    aMINMAX(i - 1) = aPnt
+                    aMINMAX(i - 1 - gaps) = aPnt
 
                     aDatarow("geometrytype") = "polyline"
                     aDatarow("gslength") = MeasureDistanceLL2(aLine)
@@ -867,10 +873,13 @@ Friend Class clsQGISXML
                     aDatarow("m_arctype") = ""
 
                     aDatarow("geometry") = aGeom
+                Case Else
+                    gaps += 1
             End Select
 
 
         Next
+        If gaps > 0 AndAlso gaps < aStr.Length - 1 Then ReDim Preserve aGPts(aStr.Length - 2 - gaps), aMINMAX(aStr.Length - 2 - gaps)
 
 
         Dim R3 As DataRow = m_DS.Tables(1).Rows.Add

@@ -77,6 +77,25 @@ Partial Public Class ZToolsTests
     End Sub
 
     <Fact>
+    Public Sub JSONtoXML_ReadsTheFeaturesWhenABoundingBoxFollowsThem()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            Dim json As String = Path.Combine(Site, "z_tools", "json", "layer")
+            Directory.CreateDirectory(json)
+            ' GeoJSON lets a member such as "bbox" come after "features".
+            File.WriteAllText(Path.Combine(json, "sites.geojson"), "{""type"":""FeatureCollection"",""features"":[" &
+                "{""type"":""Feature"",""properties"":{""name"":""S1""},""geometry"":{""type"":""Point"",""coordinates"":[-84.5,38.0]}}]," &
+                """bbox"":[-84.5,38.0,-84.5,38.0]}")
+            Dim tool As Panel = HostTool(frm, "json_to_xml...")
+            Click(tool, "Button2")
+            Find(Of ListView)(tool, "ListView1").Items(0).Checked = True
+            Click(tool, "butGetFeatures")
+            Dim ds As New DataSet
+            ds.ReadXml(Path.Combine(json, "xml", "sites.geojson.shp.gse.xml"), XmlReadMode.ReadSchema)
+            Assert.Equal({"S1"}, ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("name").ToString))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UnzipFiles_UnzipsTheCheckedArchives()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
             Dim downloads As String = Path.Combine(Site, "z_tools", "tile_downloads")
