@@ -31,7 +31,7 @@ Public Class clsdnErr
 
     Public ReadOnly Property Number() As Integer
         Get
-            Number = mvarNumber
+            Number = If(mvarNumber <> 0, mvarNumber, Err.Number)
         End Get
     End Property
 
@@ -58,6 +58,7 @@ Public Class clsdnErr
         On Error Resume Next
         Err.Raise(argNumber, argSource, argDescription)
         mvarLastErr = argNumber
+        mvarNumber = argNumber
         mvarSource = argSource
         mvarDescription = argDescription
     End Sub
