@@ -964,7 +964,7 @@ done:
         For Each dp As Point2d In Deeds(1).DeedPoints
             ' Removes the 10000 local origin and adds argX/argY. Example: point (10050, 10020)
             ' with argX 500000 and argY 200000 becomes 500050 200020.
-            t_wktStr &= (dp.X + argX - 10000) & " " & (dp.Y + argY - 10000) & ","
+            t_wktStr &= (dp.X + argX - 10000).ToString(Globalization.CultureInfo.InvariantCulture) & " " & (dp.Y + argY - 10000).ToString(Globalization.CultureInfo.InvariantCulture) & ","
         Next
 
         t_wktStr = t_wktStr.TrimEnd(",")
