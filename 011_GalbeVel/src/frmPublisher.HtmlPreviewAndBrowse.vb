@@ -91,7 +91,7 @@ Partial Public Class frmPublisher
         l_New = l_New.Replace("<POINTSIZE>", txtPointSize.Text)
         l_New = l_New.Replace("<POINTSIZETYPE>", cboSizeType.Text)
         ' The control holds a percentage, so 75 becomes "0.75".
-        l_New = l_New.Replace("<OPACITY>", (NumericUpDown3.Value / 100).ToString)
+        l_New = l_New.Replace("<OPACITY>", (NumericUpDown3.Value / 100).ToString(System.Globalization.CultureInfo.InvariantCulture))
 
         Try
             l_New = l_New.Replace("<HTMIN>", txtHtMin.Text)
@@ -229,7 +229,7 @@ Partial Public Class frmPublisher
                     End If
                     sAdd = sAdd.Replace("<POINTSIZE>", dr_xml("pointsize").ToString)
                     sAdd = sAdd.Replace("<POINTSIZETYPE>", dr_xml("sizetype").ToString)
-                    sAdd = sAdd.Replace("<OPACITY>", dr_xml("opacity") / 100)
+                    sAdd = sAdd.Replace("<OPACITY>", CDbl(dr_xml("opacity") / 100).ToString(System.Globalization.CultureInfo.InvariantCulture))
                     ' Each Catch fills only the tokens its Try did not reach. Tokens already
                     ' replaced are gone from sAdd, so repeating the Replace does nothing.
                     Try
