@@ -193,10 +193,11 @@ Partial Public Class frmPublisher
             'if user hits ok button, then reassign values
             Dim dt As DataTable = DataGridView1.DataSource
             Dim gDataRow As DataRow = Nothing
-            For Each gDataRow In dt.Rows
+            For Each dRow As DataRow In dt.Rows
                 ' The grid row is matched back to the table by title and xyz together. With
-                ' duplicates, the first matching row is used.
-                If gDataRow("title") = gRow.Cells("title").Value And gDataRow("xyz") = gRow.Cells("xyz").Value Then
+                ' duplicates, the first matching row is used; deleted rows are passed over.
+                If dRow.RowState <> DataRowState.Deleted AndAlso (dRow("title") = gRow.Cells("title").Value And dRow("xyz") = gRow.Cells("xyz").Value) Then
+                    gDataRow = dRow
                     Exit For
                 End If
             Next
@@ -234,8 +235,9 @@ Partial Public Class frmPublisher
 
         Dim dt As DataTable = DataGridView1.DataSource
         Dim gDataRow As DataRow = Nothing
-        For Each gDataRow In dt.Rows
-            If gDataRow("title") = gRow.Cells("title").Value And gDataRow("xyz") = gRow.Cells("xyz").Value Then
+        For Each dRow As DataRow In dt.Rows
+            If dRow.RowState <> DataRowState.Deleted AndAlso (dRow("title") = gRow.Cells("title").Value And dRow("xyz") = gRow.Cells("xyz").Value) Then
+                gDataRow = dRow
                 Exit For
             End If
         Next
@@ -388,11 +390,11 @@ Partial Public Class frmPublisher
         Try
             Dim m_Text = File.ReadAllText(argCloudJS)
             Dim m_Array() As String = m_Text.Split(",")
-            Dim m_pts As Integer
+            Dim m_pts As Long
             For Each m_line As String In m_Array
                 If m_line.Contains("points") = True Then
                     Dim m_array2() As String = m_line.Split(":")
-                    m_pts = CInt(m_array2(1))
+                    m_pts = CLng(Val(m_array2(1)))
                     Return m_pts / 1000000.0
                 End If
             Next
