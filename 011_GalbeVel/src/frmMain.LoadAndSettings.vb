@@ -125,7 +125,7 @@ Partial Public Class frmMain
 
             Dim tmpLocalFld As String = ""
             Try
-                tmpLocalFld = System.IO.File.ReadAllText(localFolderPath & "\localfolder.txt")
+                tmpLocalFld = System.IO.File.ReadAllText(localFolderPath & "\localfolder.txt").Split(New String() {vbCr, vbLf}, StringSplitOptions.None)(0)
             Catch ex As Exception
 
             End Try
@@ -147,7 +147,7 @@ Partial Public Class frmMain
 
             Dim tmpLocalFld As String = ""
             Try
-                tmpLocalFld = System.IO.File.ReadAllText(localFolderPath & "\localfolder.txt")
+                tmpLocalFld = System.IO.File.ReadAllText(localFolderPath & "\localfolder.txt").Split(New String() {vbCr, vbLf}, StringSplitOptions.None)(0)
             Catch ex As Exception
 
             End Try
@@ -204,7 +204,7 @@ Partial Public Class frmMain
 
             Dim tmpLocalFld As String = ""
             Try
-                tmpLocalFld = System.IO.File.ReadAllText(localFolderPath & "\localfolder.txt")
+                tmpLocalFld = System.IO.File.ReadAllText(localFolderPath & "\localfolder.txt").Split(New String() {vbCr, vbLf}, StringSplitOptions.None)(0)
             Catch ex As Exception
 
             End Try
