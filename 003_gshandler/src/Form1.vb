@@ -24,7 +24,7 @@ Public Class Form1
                 Dim stxt As String = ""
 
                 Try
-                    stxt = System.IO.File.ReadAllText(tmppath & "\localfolder.txt")
+                    stxt = System.IO.File.ReadAllText(tmppath & "\localfolder.txt").Split(New String() {vbCr, vbLf}, StringSplitOptions.None)(0)
 
                 Catch ex As Exception
                 End Try
