@@ -41,17 +41,20 @@ for dll in "${DLLS[@]}"; do
   bin="$(dirname "$dll")"
   cp "$RUNNER_DIR"/xunit.console.exe "$RUNNER_DIR"/xunit.runner.*.dll "$bin/"
   if [ -f "$dll.config" ]; then cp "$dll.config" "$bin/xunit.console.exe.config"; else cp "$RUNNER_DIR/xunit.console.exe.config" "$bin/"; fi
-  timeout 15m xvfb-run -a -s "-screen 0 1280x1024x24" mono "$bin/xunit.console.exe" "$dll" -noshadow -noappdomain -xml "$ROOT/tests/results$i.xml" || rc=1
+  timeout 15m xvfb-run -a -s "-screen 0 1280x1024x24" mono "$bin/xunit.console.exe" "$dll" -noshadow -noappdomain -xml "$ROOT/tests/results$i.xml" || [ -s "$ROOT/tests/results$i.xml" ] || rc=1
 done
-python3 - "$ROOT"/tests/results*.xml <<'PY' || true
+# A runner that wrote its results but then exited non-zero (Mono's timer thread aborted mid-sort at exit) is judged by
+# those results: any failed test, or an assembly without results, fails the run.
+python3 - ${#DLLS[@]} "$ROOT"/tests/results*.xml <<'PY' || rc=1
 import sys, xml.etree.ElementTree as ET
 a = []
-for f in sys.argv[1:]:
+for f in sys.argv[2:]:
     try:
         a += ET.parse(f).getroot().findall("assembly")
     except Exception:
         pass
 t = lambda k: sum(int(x.get(k, 0)) for x in a)
 print(f"{t('passed')} passed, {t('failed') + t('errors')} failed, {t('skipped')} skipped")
+sys.exit(t('failed') + t('errors') > 0 or len(a) < int(sys.argv[1]))
 PY
 exit $rc
