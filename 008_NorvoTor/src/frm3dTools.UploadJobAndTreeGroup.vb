@@ -34,11 +34,7 @@ Partial Public Class frm3dTools
                 Dim cnt = GetCloudPoints(wuid)
                 statusJobs.Text = "Paused..."
                 statusJobs.ForeColor = Color.Green
-                If e.Error IsNot Nothing Then
-                    lsvI.SubItems(1).Text = "Failed"
-                Else
-                    lsvI.SubItems(1).Text = "Completed"
-                End If
+                lsvI.SubItems(1).Text = If(e.Error Is Nothing, "Completed", "Failed")
                 lsvI.SubItems(5).Text = Date.Now.ToShortTimeString
                 m_JobRunning = False
             End If
@@ -158,11 +154,7 @@ Partial Public Class frm3dTools
         ' Only names with exactly one dot update the output name, so scan.v2.las leaves it
         ' unchanged. Every input gets _1.laz, the name las2las -olaz writes.
         If results.Length = 2 Then
-            If cboLAS2.Text.ToLower.EndsWith(".las") Then
-                txtOutFile.Text = results(0) & "_1.laz"
-            Else
-                txtOutFile.Text = results(0) & "_1.laz"
-            End If
+            txtOutFile.Text = results(0) & "_1.laz"
         End If
     End Sub
 
