@@ -18,6 +18,7 @@ Public Class frmFeaturestoPointClouds
 
                 tds = texporter.ProcessXML(sFileX)
                 sOrigName = sOrigName.Replace(" ", "_")
+                sOrigName = sOrigName.Substring(0, sOrigName.Length - ".qgis.xml".Length) & ".qgis.xml"
 
                 ' The converted copy replaces the QGIS file, with spaces in the name turned into
                 ' underscores. Later drop-downs then see only the converted .shp.gse.xml.
@@ -146,6 +147,7 @@ Public Class frmFeaturestoPointClouds
 
         'open temporary file for txt
         Dim txt As IO.TextWriter = New IO.StreamWriter(txtFolder.Text & "\output_las\" & sBaseName & ".txt")
+        Try
 
         Dim aData() As String = IO.File.ReadAllLines(txtFolder.Text & "\cloud_symbols\" & cboSymbol.Text)
         For Each drX As DataRow In tds.Tables(0).Rows
@@ -156,6 +158,7 @@ Public Class frmFeaturestoPointClouds
 
             Dim dx As Double = drX.Item("x1")
             Dim dy As Double = drX.Item("y1")
+            If IsDBNull(drX.Item(cboElev.Text)) Then GoTo next_record
             Dim dh As Double = Val(drX.Item(cboElev.Text))
             ' Val returns 0 for non-numeric text, so records with a zero or unreadable elevation
             ' produce no points at all.
@@ -224,8 +227,13 @@ Public Class frmFeaturestoPointClouds
 next_record:
         Next
 
-        txt.Close()
-        txt.Dispose()
+        Catch
+            Me.Cursor = Cursors.Default
+            Throw
+        Finally
+            txt.Close()
+            txt.Dispose()
+        End Try
         txt = Nothing
 
         'convert to LAS

@@ -545,9 +545,9 @@ Partial Public Class ZToolsTests
             For Each f In {"xml", "cloud_symbols", "output_las"}
                 Directory.CreateDirectory(Path.Combine(folder, f))
             Next
-            ' Two symbol points (offsets and colour) and a layer of two wells, one with no elevation (no points).
+            ' Two symbol points (offsets and colour) and a layer of three wells, two with no elevation ("" and none; no points).
             File.WriteAllText(Path.Combine(folder, "cloud_symbols", "pole.csv"), "x,y,z,r,g,b" & vbLf & "0,0,0,255,0,0" & vbLf & "0,0,1.5,255,0,0" & vbLf)
-            WritePointLayer(Path.Combine(folder, "xml", "wells.shp.gse.xml"), -84.5, 38.0, -84.4, 38.1)
+            WritePointLayer(Path.Combine(folder, "xml", "wells.shp.gse.xml"), -84.5, 38.0, -84.4, 38.1, -84.3, 38.2)
             Dim ds As New DataSet
             ds.ReadXml(Path.Combine(folder, "xml", "wells.shp.gse.xml"), XmlReadMode.ReadSchema)
             ds.Tables(0).Columns.Add("elev")
