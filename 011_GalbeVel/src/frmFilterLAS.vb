@@ -89,14 +89,14 @@ Public Class frmFilterLAS
             If System.IO.File.Exists(outfile) = False Then
                 xmlStr = xmlStr.Replace("<LAS>", txtFolder.Text & "\" & fileName)
                 xmlStr = xmlStr.Replace("<OUT>", outfile)
-                ' These numbers are turned into text implicitly, in the current culture's number
-                ' format.
+                ' The whole numbers are turned into text implicitly. The decimals are written as
+                ' fixed text with a dot separator.
                 xmlStr = xmlStr.Replace("<HT>", 6)
                 xmlStr = xmlStr.Replace("<HT2>", 40)
                 xmlStr = xmlStr.Replace("<KNN>", 8)
-                xmlStr = xmlStr.Replace("<THRESH1>", 0.01)
+                xmlStr = xmlStr.Replace("<THRESH1>", "0.01")
                 xmlStr = xmlStr.Replace("<RADIUS>", 10)
-                xmlStr = xmlStr.Replace("<RD1>", 0.004)
+                xmlStr = xmlStr.Replace("<RD1>", "0.004")
                 xmlStr = xmlStr.Replace("\", "/")
 
                 System.IO.File.WriteAllText(pdalout & "\pipeline.json", xmlStr)
@@ -287,7 +287,7 @@ Public Class frmFilterLAS
             Call GetFileName(file, fileName, fileExt)
 
             ' The # stays in the name so the PDAL writer can number each piece it writes.
-            outfile = pdalout + "\" + fileName.ToLower.Replace(".laz", "_#.laz")
+            outfile = pdalout + "\" + System.IO.Path.GetFileNameWithoutExtension(fileName).ToLower + "_#" + System.IO.Path.GetExtension(fileName).ToLower
             Call DeleteFile2(outfile)
 
             If System.IO.File.Exists(outfile) = False Then
@@ -342,7 +342,7 @@ Public Class frmFilterLAS
             xmlStr = My.Resources.pdal_filter_chip
             Call GetFileName(file, fileName, fileExt)
 
-            outfile = pdalout + "\" + fileName.ToLower.Replace(".laz", "_chip_#.laz")
+            outfile = pdalout + "\" + System.IO.Path.GetFileNameWithoutExtension(fileName).ToLower + "_chip_#" + System.IO.Path.GetExtension(fileName).ToLower
             Call DeleteFile2(outfile)
 
             If System.IO.File.Exists(outfile) = False Then
@@ -398,7 +398,7 @@ Public Class frmFilterLAS
             xmlStr = My.Resources.pdal_filter_split
             Call GetFileName(file, fileName, fileExt)
 
-            outfile = pdalout + "\" + fileName.ToLower.Replace(".laz", "_split_#.laz")
+            outfile = pdalout + "\" + System.IO.Path.GetFileNameWithoutExtension(fileName).ToLower + "_split_#" + System.IO.Path.GetExtension(fileName).ToLower
             Call DeleteFile2(outfile)
 
             If System.IO.File.Exists(outfile) = False Then
@@ -445,7 +445,7 @@ Public Class frmFilterLAS
 
             ' Each class gets its own file, for example class 2 gives name_class_2.laz. An
             ' existing file for that class is not regenerated.
-            outfile = pdalout + "\" + fileName.ToLower.Replace(".laz", "_class_" & argClass & ".laz")
+            outfile = pdalout + "\" + System.IO.Path.GetFileNameWithoutExtension(fileName).ToLower & "_class_" & argClass & System.IO.Path.GetExtension(fileName).ToLower
             If System.IO.File.Exists(outfile) = False Then
                 xmlStr = xmlStr.Replace("<LAS>", txtFolder.Text & "\" & fileName)
                 xmlStr = xmlStr.Replace("<OUT>", outfile)

@@ -278,6 +278,24 @@ Partial Public Class ZToolsTests
     End Sub
 
     <Fact>
+    Public Sub FilterLAS_ClassAllWritesAFilePerClass()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            frm.txtOSGEO.Text = OSGeoStubs
+            PlacePotreeTools()
+            Dim folder As String = Path.Combine(Site, "z_tools", "output_las")
+            WriteLas(Path.Combine(folder, "strip1.las"), 12)
+            Dim tool As Panel = HostTool(frm, "filter_las...")
+            Find(Of TextBox)(tool, "txtFolder").Text = folder
+            Click(tool, "Button2")
+            Find(Of ListView)(tool, "ListView1").Items(0).Checked = True
+            Find(Of RadioButton)(tool, "RadioButton7").Checked = True
+            Click(tool, "butGetFeatures")
+            ' Classes 1 to 12 (pdal's stand-in keeps every point, so none is left empty).
+            Assert.Equal(12, Directory.GetFiles(Path.Combine(folder, "out"), "strip1_class_*.las").Length)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PointCloudInfo_ConvertsAndMergesTheCheckedFiles()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
             frm.txtOSGEO.Text = OSGeoStubs
