@@ -66,6 +66,7 @@ Public Class frmHotspotTool
         End With
 
         m_gForm = Nothing
+        img.Dispose()
 
     End Sub
 
@@ -133,6 +134,7 @@ Public Class frmHotspotTool
         _str = _str.Replace("<INSERT>", Me.txtInsertionPoint.Text)
         _str = _str.Replace("<SIZE>", img.Width.ToString & "," & img.Height.ToString)
         IO.File.WriteAllText(strIn & ".ini", _str)
+        img.Dispose()
     End Sub
 
     Private Sub TabPage1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabPage1.Click
