@@ -88,7 +88,7 @@ Public Class frmImageHotspot
         DataGridView1.DataSource = dt
 
         m_dx = m_webpt1.X
-        m_dx = m_webpt2.Y
+        m_dy = m_webpt2.Y
         txtSF.Text = m_SF.ToString
 
     End Sub
@@ -160,14 +160,14 @@ Public Class frmImageHotspot
                     pt.X = pt.X * _scale / m_SF
                     pt.Y = pt.Y * _scale / m_SF
                     Dim points As New RectangleF(pt.X - 5, pt.Y - 5, 10, 10)
-                    e.Graphics.DrawEllipse(New Pen(Brushes.Blue), points)
+                    e.Graphics.DrawEllipse(Pens.Blue, points)
                     e.Graphics.FillEllipse(Brushes.Blue, points)
 
                     If row.Selected Then
-                        e.Graphics.DrawEllipse(New Pen(Brushes.Blue), points)
+                        e.Graphics.DrawEllipse(Pens.Blue, points)
                         e.Graphics.FillEllipse(Brushes.Yellow, points)
                     Else
-                        e.Graphics.DrawEllipse(New Pen(Brushes.Blue), points)
+                        e.Graphics.DrawEllipse(Pens.Blue, points)
                         e.Graphics.FillEllipse(Brushes.Blue, points)
                     End If
                 End If
@@ -178,8 +178,8 @@ Public Class frmImageHotspot
         ' Nothing for a PointF is the point 0,0, so a marker exactly at the origin counts as no
         ' marker here and in tlUpdateXY_Click.
         If m_Marker <> Nothing Then
-            Dim points As New RectangleF((m_Marker.X - 5) * _scale, (m_Marker.Y - 5) * _scale, 10, 10)
-            e.Graphics.DrawEllipse(New Pen(Brushes.Blue), points)
+            Dim points As New RectangleF(m_Marker.X * _scale - 5, m_Marker.Y * _scale - 5, 10, 10)
+            e.Graphics.DrawEllipse(Pens.Blue, points)
             e.Graphics.FillEllipse(Brushes.Red, points)
         End If
 
@@ -254,7 +254,7 @@ Public Class frmImageHotspot
             ' The new factor is the known distance divided by Distance1. Because Distance1 already
             ' includes the current m_SF and the result replaces m_SF, calibrate with SF reset to
             ' 1. For example, 200 picture units for a 50 m distance gives 0.25.
-            sf = CDbl(Val(txtDistance2.Text)) / CDbl(Val(txtDistance1.Text))
+            If CDbl(Val(txtDistance1.Text)) <> 0 Then sf = CDbl(Val(txtDistance2.Text)) / CDbl(Val(txtDistance1.Text))
         Catch ex As Exception
 
         End Try
