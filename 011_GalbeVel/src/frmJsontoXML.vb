@@ -51,6 +51,7 @@ Public Class frmJsontoXML
         ' Lets the label repaint; the disabled button blocks a second run while events are pumped.
         Application.DoEvents()
         Dim q As New clsQGISXML
+        Try
         For Each item As ListViewItem In ListView1.CheckedItems
             Cursor = Cursors.WaitCursor
             Dim jsonFileName As String = txtFolder.Text & "\" & item.Text
@@ -73,6 +74,9 @@ Public Class frmJsontoXML
             n = n + 1
             Application.DoEvents()
         Next
+        Catch ex As Exception
+            g_Form.ShowMessage(ex.Message, False)
+        End Try
         butGetFeatures.Enabled = True
         Cursor = Cursors.Default
         labRunning.Text = "Waiting..."

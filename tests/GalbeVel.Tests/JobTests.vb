@@ -96,6 +96,26 @@ Partial Public Class ZToolsTests
     End Sub
 
     <Fact>
+    Public Sub JSONtoXML_ReportsABrokenFileAndIsReadyToRunAgain()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            Dim json As String = Path.Combine(Site, "z_tools", "json", "layer")
+            Directory.CreateDirectory(json)
+            File.WriteAllText(Path.Combine(json, "cut.geojson"), "{""type"":""FeatureCollection"",""features"":[")
+            Dim tool As Panel = HostTool(frm, "json_to_xml...")
+            Click(tool, "Button2")
+            Find(Of ListView)(tool, "ListView1").Items(0).Checked = True
+            Dim said As String = Nothing
+            AnswerDialog(Of IxtaVik.frmMessage)(Sub(m)
+                                                    said = m.label1.Text
+                                                    m.Close()
+                                                End Sub)
+            Click(tool, "butGetFeatures")
+            Assert.NotNull(said)
+            Assert.True(Find(Of Button)(tool, "butGetFeatures").Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UnzipFiles_UnzipsTheCheckedArchives()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
             Dim downloads As String = Path.Combine(Site, "z_tools", "tile_downloads")
