@@ -37,7 +37,7 @@ Public Class frmKYPointElev
         tbl.Columns.Add("file")
 
         Dim folder As String = txtFolder.Text & "\z_tools\dem"
-        Dim arrFile() As String = Directory.GetFiles(folder, "*.asc")
+        Dim arrFile() As String = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.asc"), New String() {})
         Dim fn As String
         Dim fname As String
         Dim t As String
@@ -146,6 +146,7 @@ Public Class frmKYPointElev
                 Dim q As New clsQGISXML
                 Dim ds As DataSet = q.ProcessXML(settingFile)
                 fname = fname.Replace(" ", "_")
+                fname = fname.Substring(0, fname.Length - ".qgis.xml".Length) & ".qgis.xml"
                 ds.WriteXml(t & "\" & fname.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                 IO.File.Delete(settingFile)
                 q = Nothing
@@ -350,6 +351,16 @@ Public Class frmKYPointElev
                 ' yields 0 for non-numeric text. cnt still counts every input row, so pt numbers
                 ' can have gaps.
                 If pzPt.Z <> 0 Then
+                    If cboBegSta.Text <> "None" Then
+                        If Not IsDBNull(dr(cboBegSta.Text)) Then
+                            If (RadioButton3.Checked) Then
+                                ELEV = CStr(CDbl(ELEV) + Val(dr(cboBegSta.Text)))
+                            Else
+                                ELEV = CStr(CDbl(ELEV) - Val(dr(cboBegSta.Text)))
+                            End If
+                        End If
+                    End If
+                    dr("_elev") = ELEV
                     lst.Add(cnt.ToString & "," & x.ToString & "," & y.ToString & "," & ELEV & "," & descval & "," & dr("muid_g").ToString & ", point z (" & x.ToString & " " & y.ToString & " " & ELEV & ")")
                 End If
             End If

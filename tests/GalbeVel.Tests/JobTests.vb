@@ -219,6 +219,17 @@ Partial Public Class ZToolsTests
             Assert.Equal(3, lines.Length)
             Assert.StartsWith("1,-84.95,38.15,101,P1,", lines(1))
             Assert.StartsWith("2,-84.75,38.05,106,P2,", lines(2))
+            ' The full export carries each point's elevation too.
+            Dim full() As String = File.ReadAllLines(Path.Combine(Site, "z_tools", "output_elev", "wells", "FULL_wells.shp.gse.xml.csv"))
+            Assert.Equal("101", full(1).Split(","c)(Array.IndexOf(full(0).Split(","c), "_elev")).Trim(""""c))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub KYPointElevations_OpensInAProjectWithNoLocalGrids()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            Assert.False(Directory.Exists(Path.Combine(Site, "z_tools", "dem")))
+            Assert.NotNull(HostTool(frm, "ky_point_elevations..."))
         End Using
     End Sub
 
