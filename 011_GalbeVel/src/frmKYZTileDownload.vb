@@ -94,6 +94,7 @@ Public Class frmKYZTileDownload
                 If ds.Tables(1).Rows(0).Item("geometrytype").ToString.ToLower = "polygon" Then
                     ' Here strExt holds the folder and strName the file name with extension, so
                     ' "site.qgis.xml" becomes "site.shp.gse.xml" beside it.
+                    strName = strName.Substring(0, strName.Length - ".qgis.xml".Length) & ".qgis.xml"
                     ds.WriteXml(strExt + "\" + strName.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                     File.Delete(f)
                     objQX = Nothing
@@ -257,6 +258,7 @@ Public Class frmKYZTileDownload
                         If Not chkCoarseFilter.Checked Then
                             bInt = False
                             For Each row2 As DataRow In ds.Tables(0).Rows
+                                lstPoints2.Clear()
                                 'verify new_project.shp.gse.xml
                                 Dim geom2 As Object = row2.Item("geometry")
                                 Dim coords() As PNT2D = GetPNTF(geom2)
@@ -450,6 +452,7 @@ Public Class frmKYZTileDownload
                         If Not chkCoarseFilter.Checked Then
                             bInt = False
                             For Each row2 As DataRow In ds.Tables(0).Rows
+                                lstPoints2.Clear()
                                 'verify new_project.shp.gse.xml
                                 Dim geom2 As Object = row2.Item("geometry")
                                 Dim coords() As PNT2D = GetPNTF(geom2)
@@ -579,6 +582,7 @@ Public Class frmKYZTileDownload
                             bInt = False
                             ' The fine test stops at the first feature that intersects the tile.
                             For Each row2 As DataRow In ds.Tables(0).Rows
+                                lstPoints2.Clear()
                                 'verify new_project.shp.gse.xml
                                 Dim geom2 As Object = row2.Item("geometry")
                                 Dim coords() As PNT2D = GetPNTF(geom2)
@@ -737,6 +741,7 @@ Public Class frmKYZTileDownload
                         If Not chkCoarseFilter.Checked Then
                             bInt = False
                             For Each row2 As DataRow In ds.Tables(0).Rows
+                                lstPoints2.Clear()
                                 'verify new_project.shp.gse.xml
                                 Dim geom2 As Object = row2.Item("geometry")
                                 Dim coords() As PNT2D = GetPNTF(geom2)
@@ -844,6 +849,7 @@ Public Class frmKYZTileDownload
 
                             bInt = False
                             For Each row2 As DataRow In ds.Tables(0).Rows
+                                lstPoints2.Clear()
 
                                 'verify new_project.shp.gse.xml
                                 Dim geom2 As Object = row2.Item("geometry")
@@ -954,6 +960,7 @@ Public Class frmKYZTileDownload
                         If Not chkCoarseFilter.Checked Then
                             bInt = False
                             For Each row2 As DataRow In ds.Tables(0).Rows
+                                lstPoints2.Clear()
                                 'verify new_project.shp.gse.xml
                                 Dim geom2 As Object = row2.Item("geometry")
                                 Dim coords() As PNT2D = GetPNTF(geom2)
@@ -1060,6 +1067,7 @@ Public Class frmKYZTileDownload
                         If Not chkCoarseFilter.Checked Then
                             bInt = False
                             For Each row2 As DataRow In ds.Tables(0).Rows
+                                lstPoints2.Clear()
                                 'verify new_project.shp.gse.xml
                                 Dim geom2 As Object = row2.Item("geometry")
                                 Dim coords() As PNT2D = GetPNTF(geom2)
@@ -1544,7 +1552,7 @@ Public Class frmKYZTileDownload
                 ' Each filtered file overwrites the original of the same name in txtFolder and is
                 ' then removed from grnd. After a download with Ground checked, those tile files
                 ' hold only ground points.
-                If chkFilterGround.Checked Then
+                If chkFilterGround.Checked AndAlso Directory.Exists(txtFolder.Text & "\grnd") Then
                     Dim lstGround() As String = Directory.GetFiles(txtFolder.Text & "\grnd", "*.laz")
                     For Each file3 As String In lstGround
                         Dim strN As String = "", strE As String = ""
@@ -1750,9 +1758,8 @@ Public Class frmKYZTileDownload
                                 For Each strColor2 As String In colorInput
 
                                     ' The colour image is the first .tif whose path contains the
-                                    ' NAIP tile name. When strTile is empty, Contains is true for
-                                    ' every path, so the first .tif is chosen.
-                                    If strColor2.ToLower.Contains(strTile.ToLower) Then
+                                    ' NAIP tile name. When strTile is empty, no image is chosen.
+                                    If strTile <> "" AndAlso strColor2.ToLower.Contains(strTile.ToLower) Then
                                         selColor = strColor2
                                         'demag_laurel_16SBA18.laz
                                         'demag_laurel_16SBA_2011_18sba0600323030_r
@@ -1807,7 +1814,7 @@ Public Class frmKYZTileDownload
                                 Dim selColor As String = ""
                                 For Each strColor2 As String In colorInput
 
-                                    If strColor2.ToLower.Contains(strTile.ToLower) Then
+                                    If strTile <> "" AndAlso strColor2.ToLower.Contains(strTile.ToLower) Then
                                         selColor = strColor2
                                         'demag_laurel_16SBA18.laz
                                         'demag_laurel_16SBA_2011_18sba0600323030_r
@@ -1899,6 +1906,7 @@ Public Class frmKYZTileDownload
                 cnt = cnt + 1
                 Application.DoEvents()
             Next
+            Me.Cursor = Cursors.Default
             p.Dispose()
             p = Nothing
         Else

@@ -531,6 +531,45 @@ Partial Public Class ZToolsTests
         End Using
     End Sub
 
+    ''' <summary>Use Coarse Filter cleared: each feature of the layer is tested on its own, so the tile between two lots is left out.</summary>
+    <Fact>
+    Public Sub UserTileDownload_FineFilterListsTheTilesHoldingAFeature()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            Dim grid As DataSet = GalbeVel.modFeaturestoPointCloud.BuildGseXMLDataset2(New List(Of String) From {"tilename^string^50", "tileurl^string^200"})
+            For Each t In {New With {.Name = "t1", .X = -84.5}, New With {.Name = "t2", .X = -84.4}, New With {.Name = "t3", .X = -84.3}}
+                Dim r As DataRow = grid.Tables(0).Rows.Add()
+                r("tilename") = t.Name & ".zip" : r("tileurl") = "http://tiles.example/" & t.Name & ".zip"
+                r("minx") = t.X : r("maxx") = t.X + 0.1 : r("miny") = 38.0 : r("maxy") = 38.1
+            Next
+            Directory.CreateDirectory(Path.Combine(m_Root, "grids", "user"))
+            grid.WriteXml(Path.Combine(m_Root, "grids", "user", "tiles.shp.gse.xml"), XmlWriteMode.WriteSchema)
+            ' Two lots, one in t1 and one in t3, the layer's extent across all three tiles.
+            WritePolygonLayer("lots", -84.48, 38.02, -84.22, 38.02, -84.22, 38.08)
+            Dim layer As String = Path.Combine(Site, "xml", "lots.shp.gse.xml")
+            Dim lots As New DataSet
+            lots.ReadXml(layer, XmlReadMode.ReadSchema)
+            Dim lot2 As DataRow = lots.Tables(0).NewRow
+            lot2.ItemArray = lots.Tables(0).Rows(0).ItemArray
+            lot2("muid_g") = Guid.NewGuid.ToString
+            lots.Tables(0).Rows.Add(lot2)
+            For i As Integer = 0 To 1
+                Dim x As Double = -84.48 + 0.2 * i
+                lots.Tables(0).Rows(i)("geometry") = New GalbeVel.clsToByteArray().PointstoXML2({New GalbeVel.modFeaturestoPointCloud.PNT2D With {.X = x, .Y = 38.02},
+                    New GalbeVel.modFeaturestoPointCloud.PNT2D With {.X = x + 0.06, .Y = 38.02}, New GalbeVel.modFeaturestoPointCloud.PNT2D With {.X = x + 0.03, .Y = 38.08},
+                    New GalbeVel.modFeaturestoPointCloud.PNT2D With {.X = x, .Y = 38.02}}, "polygon")
+            Next
+            lots.WriteXml(layer, XmlWriteMode.WriteSchema)
+
+            Dim tool As Panel = HostTool(frm, "user_ztile_download...")
+            Find(Of ComboBox)(tool, "cboType").SelectedItem = "user\tiles.shp.gse.xml"
+            Find(Of CheckBox)(tool, "chkCoarseFilter").Checked = False
+            Raise(ToolForm(Of GalbeVel.frmKYZTileDownload)(frm), "cboXML_DropDown")
+            Find(Of ComboBox)(tool, "cboXML").SelectedItem = "lots.shp.gse.xml"
+            Click(tool, "Button2")
+            Assert.Equal({"t1.zip", "t3.zip"}, Find(Of ListView)(tool, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ExtractByPolygon_ClipsTheCheckedTilesWithThePolygonLayer()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
