@@ -155,7 +155,7 @@ Partial Public Class frmMain
             If Not tmpLocalFld = "" Then
                 txtLocalPath.Text = tmpLocalFld
             Else
-                txtLocalPath.Text = IO.Path.GetFullPath("c:\gsgo3d")
+                txtLocalPath.Text = rootPath
 
             End If
         End If
@@ -211,8 +211,6 @@ Partial Public Class frmMain
 
             If Not tmpLocalFld = "" Then
                 txtOSGEO.Text = tmpLocalFld
-            Else
-                txtLocalPath.Text = IO.Path.GetFullPath("c:\gsgo3d")
             End If
         End If
 
@@ -518,6 +516,7 @@ Partial Public Class frmMain
                 Dim myData As DataSet = x.ProcessXML(fld)
 
                 If myData.Tables(1).Rows(0).Item("geometrytype").ToString.ToLower = "polygon" Or myData.Tables(1).Rows(0).Item("geometrytype").ToString.ToLower = "polyline" Then
+                    tmpFilename = tmpFilename.Substring(0, tmpFilename.Length - ".qgis.xml".Length) & ".qgis.xml"
                     myData.WriteXml(tmpExt & "\" & tmpFilename.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                     IO.File.Delete(fld)
                     x = Nothing
@@ -639,7 +638,7 @@ Partial Public Class frmMain
             Try
                 System.IO.File.Copy(tmpFldDownload & "\" & itm.text, tmpFldUser & "\" & itm.text, True)
             Catch ex As Exception
-
+                ShowMessage("Problem encountered deploying grid. " & vbCrLf & itm.text & vbCrLf & ex.Message, False)
             End Try
 
         Next
