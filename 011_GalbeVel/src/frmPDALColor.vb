@@ -133,6 +133,7 @@ Public Class frmPDALColor
                 GC.Collect()
                 DeleteFile2(txtOut.Text & "\pipeline.json")
             Next
+            oProcess.Dispose()
 
 
         End If
@@ -356,6 +357,7 @@ Public Class frmPDALColor
             Next
         End If
         g_Form.Cursor = Cursors.Default
+        Me.Cursor = Cursors.Default
 
     End Sub
 
@@ -440,6 +442,7 @@ Public Class frmPDALColor
                 Dim oQ As New clsQGISXML
                 Dim ds As DataSet = oQ.ProcessXML(sFile)
                 sName = sName.Replace(" ", "_")
+                sName = sName.Substring(0, sName.Length - ".qgis.xml".Length) & ".qgis.xml"
                 ds.WriteXml(sPath & "\" & sName.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                 IO.File.Delete(sFile)
                 oQ = Nothing
@@ -542,6 +545,7 @@ Public Class frmPDALColor
 
             oProcess.StartInfo.FileName = sInName
             For Each sFile As String In IO.Directory.GetFiles(txtFolder.Text)
+                If Not (sFile.ToLower.EndsWith(".las") Or sFile.ToLower.EndsWith(".laz")) Then Continue For
                 aText = My.Resources.pdal_extract_txt.ToString
                 GetFileName(sFile, sName, sPath)
                 If CheckBox1.Checked = True Then
@@ -584,6 +588,7 @@ Public Class frmPDALColor
 
                 GC.Collect()
             Next
+            oProcess.Dispose()
 
 
         End If

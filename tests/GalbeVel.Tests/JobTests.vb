@@ -821,6 +821,19 @@ Partial Public Class ZToolsTests
     End Sub
 
     <Fact>
+    Public Sub Colorize_ConvertsAQGISPointExportOfAnyCase()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            Dim folder As String = Path.Combine(Site, "z_tools", "tile_downloads")
+            WriteQgisLayer(Path.Combine(folder, "Wells.Qgis.xml"), "<geometrytype>point</geometrytype><x1>-84.5</x1><y1>38.0</y1>")
+            Dim tool As Panel = HostTool(frm, "colorize_lidar...")
+            Find(Of TextBox)(tool, "txtFolder").Text = folder
+            Raise(ToolForm(Of GalbeVel.frmPDALColor)(frm), "cboXML_DropDown")
+            Assert.Equal({"Wells.shp.gse.xml"}, Find(Of ComboBox)(tool, "cboXML").Items.Cast(Of String))
+            Assert.Equal({"Wells.shp.gse.xml"}, Directory.GetFiles(folder).Select(Function(f) Path.GetFileName(f)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ManageLayers_ImportsALayerPickedFromTheImportFolder()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
             GalbeVel.modFeaturestoPointCloud.g_Project = "Site1"
