@@ -19,22 +19,23 @@ Public Class frmPlane
 
                 Dim oXML As New clsQGISXML
                 Dim tmpDS As DataSet = oXML.ProcessXML(print)
+                Dim tmpOutNM As String = System.Text.RegularExpressions.Regex.Replace(tmpNM, "\.qgis\.xml$", ".shp.gse.xml", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
 
                 If chkStrikeLine.Checked = True Then
                     ' Table 1, row 0 carries the geometry type for the whole file, so one file is
                     ' never listed as both kinds.
                     If tmpDS.Tables(1).Rows(0)("geometrytype").ToString.ToLower = "polyline" Then
-                        tmpDS.WriteXml(tmpFold & "\" & tmpNM.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
+                        tmpDS.WriteXml(tmpFold & "\" & tmpOutNM, XmlWriteMode.WriteSchema)
                         IO.File.Delete(print)
                         oXML = Nothing
-                        cboXML.Items.Add(tmpNM.Replace(".qgis.xml", ".shp.gse.xml"))
+                        cboXML.Items.Add(tmpOutNM)
                     End If
                 Else
                     If tmpDS.Tables(1).Rows(0)("geometrytype").ToString.ToLower = "polygon" Then
-                        tmpDS.WriteXml(tmpFold & "\" & tmpNM.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
+                        tmpDS.WriteXml(tmpFold & "\" & tmpOutNM, XmlWriteMode.WriteSchema)
                         IO.File.Delete(print)
                         oXML = Nothing
-                        cboXML.Items.Add(tmpNM.Replace(".qgis.xml", ".shp.gse.xml"))
+                        cboXML.Items.Add(tmpOutNM)
                     End If
                 End If
 
@@ -84,9 +85,9 @@ Public Class frmPlane
         End If
 
         ' Entries are read as "label|proj4" and the text after the first "|" is used. An entry
-        ' with no "|", such as the placeholder line, raises an index error here.
+        ' with no "|", such as the placeholder line, leaves the points unprojected.
         Dim tmpProj4Str As String() = cboProj4.Text.Split("|")
-        Dim tmpProj4 As String = tmpProj4Str(1)
+        Dim tmpProj4 As String = If(tmpProj4Str.Length > 1, tmpProj4Str(1), "")
 
         If cboXML.Text = "" Then Exit Sub
 
@@ -119,7 +120,7 @@ Public Class frmPlane
                 Dim tmpGeom As String = ""
                 tmpGeom = ln("geometry")
                 Dim pnts() As PNT2D = GetPNTF(tmpGeom)
-                pnts = NAD83PointstoProj4(pnts, tmpProj4)
+                If tmpProj4 <> "" Then pnts = NAD83PointstoProj4(pnts, tmpProj4)
 
                 ' Each feature gets the run name plus a five-digit counter, e.g.
                 ' "roads_2_5_1000001". It lands in the run folder as "<name>_line.laz".
@@ -409,7 +410,7 @@ Public Class frmPlane
             End If
 
         Catch ex As Exception
-
+            g_Form.ShowMessage(ex.Message, False)
         End Try
 
         GC.Collect()
@@ -768,7 +769,7 @@ Public Class frmPlane
         Application.DoEvents()
 
         Dim tmpProj4Str As String() = cboProj4.Text.Split("|")
-        Dim tmpProj4 As String = tmpProj4Str(1)
+        Dim tmpProj4 As String = If(tmpProj4Str.Length > 1, tmpProj4Str(1), "")
 
         If cboXML.Text = "" Then Exit Sub
 
@@ -803,7 +804,7 @@ Public Class frmPlane
             geomStr = tmpDS.Tables(1).Rows(0)("geometry")
 
             Dim tmpGeom() As PNT2D = GetPNTF(geomStr)
-            tmpGeom = NAD83PointstoProj4(tmpGeom, tmpProj4)
+            If tmpProj4 <> "" Then tmpGeom = NAD83PointstoProj4(tmpGeom, tmpProj4)
 
             ' The extent is taken from vertices 0, 1 and 2: X from vertex 0 to vertex 2, Y from
             ' vertex 0 to vertex 1. They must be ordered with X and Y increasing, or the
@@ -830,17 +831,19 @@ Public Class frmPlane
             If cboElev.Text <> "" Then zElev = Val(ln(cboElev.Text).ToString)
 
             ' The plane reaches one grid cell past the box on every side. A 0 to 10 box with grid
-            ' 5 gives X and Y at -5, 0, 5, 10 and 15, which is 25 points. The step is CInt of the
-            ' grid, so "2.5" steps by 2, and a grid of 0.5 or less gives a step of 0.
-            For x = x1 - Val(txtGrid.Text) To x2 + Val(txtGrid.Text) Step CInt(txtGrid.Text)
+            ' 5 gives X and Y at -5, 0, 5, 10 and 15, which is 25 points. The step is the grid
+            ' value, and an empty or zero grid writes no plane points.
+            If Val(txtGrid.Text) <> 0 Then
+            For x = x1 - Val(txtGrid.Text) To x2 + Val(txtGrid.Text) Step Val(txtGrid.Text)
 
-                For y = y1 - Val(txtGrid.Text) To y2 + Val(txtGrid.Text) Step CInt(txtGrid.Text)
+                For y = y1 - Val(txtGrid.Text) To y2 + Val(txtGrid.Text) Step Val(txtGrid.Text)
                     Dim t2mpstr() As String = {x.ToString, ",", y.ToString, ",", zElev, ",", Drawing.Color.Brown.R.ToString, ",", Drawing.Color.Brown.G.ToString, ",", Drawing.Color.Brown.B.ToString}
                     Dim t2mpLine As String = String.Concat(t2mpstr)
                     sw.WriteLine(t2mpLine)
                 Next
 
             Next
+            End If
 
             'End Plane TXT
 
@@ -874,7 +877,7 @@ Public Class frmPlane
                         Dim tmpPNTF() As PNT2D
 
                         tmpPNTF = GetPNTF(cntGeom)
-                        tmpPNTF = NAD83PointstoProj4(tmpPNTF, tmpProj4)
+                        If tmpProj4 <> "" Then tmpPNTF = NAD83PointstoProj4(tmpPNTF, tmpProj4)
                         cntGeom = GetGeomList("polygon", tmpPNTF)
 
                         ' The boundary is stationed every 0.1 units so the wall is dense along the
@@ -973,7 +976,8 @@ Public Class frmPlane
                 End If
 
             Catch ex As Exception
-
+                g_Form.ShowMessage(ex.Message, False)
+                Continue For
             End Try
 
             GC.Collect()
@@ -1143,7 +1147,8 @@ Public Class frmPlane
                 Dim tmpGeom As String = tmpDR("geometry")
                 Dim tmpPNTF() As PNT2D = GetPNTF(tmpGeom)
                 tmpGeom = GetGeomList("polyline", tmpPNTF)
-                tmpPNTF = NAD83PointstoProj4(tmpPNTF, cboProj4.Text)
+                Dim tmpProj4Str As String() = cboProj4.Text.Split("|")
+                If tmpProj4Str.Length > 1 Then tmpPNTF = NAD83PointstoProj4(tmpPNTF, tmpProj4Str(1))
 
                 txtp1.Text = tmpPNTF(0).X.ToString & "," & tmpPNTF(0).Y.ToString
                 txtp1.Tag = tmpPNTF(0)

@@ -772,6 +772,28 @@ Partial Public Class ZToolsTests
         End Using
     End Sub
 
+    ''' <summary>A QGIS export (.qgis.xml) of one feature "Lot 1": its field list, then the record.</summary>
+    Private Shared Sub WriteQgisLayer(ByVal argFile As String, ByVal argGeometry As String)
+        Directory.CreateDirectory(Path.GetDirectoryName(argFile))
+        File.WriteAllText(argFile, "<element name:name><type:String><length:50>" & vbLf & "<GsLayer><name>Lot 1</name>" & argGeometry & "</GsLayer>")
+    End Sub
+
+    ''' <summary>A QGIS export whose extension is not all lower case becomes a layer of the list in place of the export.</summary>
+    <Fact>
+    Public Sub CreatePlane_ConvertsAQGISExportOfAnyCase()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            GalbeVel.modFeaturestoPointCloud.g_Project = "Site1"
+            WriteQgisLayer(Path.Combine(Site, "xml", "Lots.Qgis.xml"), "<geometrytype>polygon</geometrytype><xy>POLYGON((-84.5 38.0, -84.4 38.0, -84.45 38.1, -84.5 38.0))</xy>")
+            Dim tool As Panel = HostTool(frm, "create_plane...")
+            Raise(ToolForm(Of GalbeVel.frmPlane)(frm), "cboXML_DropDown")
+            Assert.Contains("Lots.shp.gse.xml", Find(Of ComboBox)(tool, "cboXML").Items.Cast(Of String))
+            Dim ds As New DataSet
+            ds.ReadXml(Path.Combine(Site, "xml", "Lots.shp.gse.xml"), XmlReadMode.ReadSchema)
+            Assert.Equal("Lot 1", ds.Tables(0).Rows(0)("name"))
+            Assert.False(File.Exists(Path.Combine(Site, "xml", "Lots.Qgis.xml")))
+        End Using
+    End Sub
+
     ''' <summary>Colorize: each tile by the raster of its name beside it, then by the NAIP raster the listing fetches for it.</summary>
     <Fact>
     Public Sub Colorize_ColorsEachTileFromTheRasterOfItsName()
