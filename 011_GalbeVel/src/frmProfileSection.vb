@@ -38,9 +38,12 @@ Public Class frmProfileSection
         Dim files As String()
 
         Dim strFolder As String = txtFolder.Text + "\z_tools\dem"
-        ' GetFiles throws when the folder does not exist. An empty folder gives an empty index,
-        ' and then no sample finds a tile.
-        files = IO.Directory.GetFiles(strFolder, "*.asc")
+        ' A missing or empty folder gives an empty index, and then no sample finds a tile.
+        If IO.Directory.Exists(strFolder) Then
+            files = IO.Directory.GetFiles(strFolder, "*.asc")
+        Else
+            files = New String() {}
+        End If
 
         Dim strPath As String
         Dim strName, strFile As String
@@ -140,6 +143,7 @@ Public Class frmProfileSection
                 Dim gse As New clsQGISXML
                 Dim xmlDoc As DataSet = gse.ProcessXML(strPath)
                 strName = strName.Replace(" ", "_")
+                strName = strName.Substring(0, strName.Length - ".qgis.xml".Length) & ".qgis.xml"
                 xmlDoc.WriteXml(strFile & "\" & strName.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
 
                 ' The source is deleted before the geometry check, so a non-polyline QGIS export
@@ -993,6 +997,7 @@ Public Class frmProfileSection
 
     Private Sub cboDemFolder_DropDown(sender As Object, e As EventArgs) Handles cboDemFolder.DropDown
 
+        If Not IO.Directory.Exists(txtFolder.Text + "\z_tools\dem") Then Exit Sub
         Dim lstFiles As String() = IO.Directory.GetDirectories(txtFolder.Text + "\z_tools\dem")
 
         Me.cboDemFolder.Items.Clear()

@@ -707,6 +707,16 @@ Partial Public Class ZToolsTests
         End Using
     End Sub
 
+    ''' <summary>A project without a z_tools\dem folder: the profile tool still opens, Local DEMs checked, the cursor back to normal.</summary>
+    <Fact>
+    Public Sub ProfileSections_OpensForAProjectWithoutLocalGrids()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            Dim tool As Panel = HostTool(frm, "ky_profile_and_sections...")
+            Assert.True(Find(Of CheckBox)(tool, "chkUseLocalDems").Checked)
+            Assert.Equal(Cursors.Default, frm.Cursor)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ManageLayers_TMSTilesBecomeXYZTiles()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
