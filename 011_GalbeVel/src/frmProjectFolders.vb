@@ -161,6 +161,7 @@ Public Class frmProjectFolders
                 Try
                     File.Copy(orignal, results, True)
                 Catch ex As Exception
+                    MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
             End If
         End If
