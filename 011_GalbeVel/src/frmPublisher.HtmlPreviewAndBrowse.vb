@@ -342,8 +342,6 @@ Partial Public Class frmPublisher
         If File.Exists(l_html_old) = True Then
             SaveHTMLSettings(m_XML)
             MakeHTMLLocal(m_Folder)
-            Dim l_html As String = l_outFolderWeb & "\" & m_Folder & "-local.html"
-            OpenGSViewer(l_html)
         End If
     End Sub
 
@@ -370,10 +368,10 @@ Partial Public Class frmPublisher
 
             m_XML = txtFolder.Text & "\" & l_XmlName
             FillHTMLSettings(m_Folder, txtFolder.Text & "\" & l_XmlName)
+            butGetFeatures.Enabled = True
+            butSave.Enabled = True
+            butDelete.Enabled = True
         End If
-        butGetFeatures.Enabled = True
-        butSave.Enabled = True
-        butDelete.Enabled = True
 
         Dim l_Path As String
         Dim l_File As String
@@ -521,12 +519,23 @@ Partial Public Class frmPublisher
             End If
 
             labPoints.Text = "Files: 0 Points: 0"
-            ' For several files txtFileFolder is a folder, so the count is 0, and -1 means reading
-            ' the header failed. 12,345,678 points show as "12.35 M".
-            Dim l_numLasPts As Double = CountLASPoints(txtFileFolder.Text)
+            ' For several files each named file in the txtFileFolder folder is counted and the
+            ' counts are summed, and -1 means reading the header failed. 12,345,678 points show
+            ' as "12.35 M".
+            Dim l_numFiles As Integer = 1
+            Dim l_numLasPts As Double = 0
+            If CStr(txtBoxName.Tag) = "multi" Then
+                Dim l_names() As String = txtBoxName.Text.Split(",")
+                l_numFiles = l_names.Length
+                For Each l_name As String In l_names
+                    l_numLasPts += CountLASPoints(txtFileFolder.Text & "\" & l_name)
+                Next
+            Else
+                l_numLasPts = CountLASPoints(txtFileFolder.Text)
+            End If
             Dim l_numLasPts2 As String = Format(l_numLasPts / 1000000, "0.00 M")
 
-            labPoints.Text = "Files: 1 Points: " & l_numLasPts2
+            labPoints.Text = "Files: " & l_numFiles & " Points: " & l_numLasPts2
 
         End If
         l_Form.Dispose()
