@@ -105,7 +105,7 @@ Partial Public Class frmPublisher
         Dim rootPath As String = ""
         GetFileName(m_XML, rootPath, appPath)
         appPath = appPath + m_Folder
-        Dim sMeasureFile As String = appPath + "\" + m_Folder + ".json"
+        Dim sMeasureFile As String = appPath + "\" + m_Folder + "-local.json"
         If IO.File.Exists(sMeasureFile) = True Then
             DeleteFile2(sMeasureFile)
         End If
@@ -136,7 +136,8 @@ Partial Public Class frmPublisher
                     End Try
                 End If
             Next
-            ' Uses AppPath from the last GetFileName call in the loop.
+            ' Uses AppPath taken from the metadata file path.
+            GetFileName(m_XML, sFolder1, AppPath)
             chkMeasureFound.Checked = IO.File.Exists(AppPath + m_Folder + "\" + m_Folder + "-local.json")
         End If
     End Sub

@@ -102,6 +102,32 @@ Partial Public Class ZToolsTests
         End Using
     End Sub
 
+    ''' <summary>The publisher's measurement: files dropped on its panel (the measurement, then a note from elsewhere) are found, and Clear removes it.</summary>
+    <Fact>
+    Public Sub PublisherMeasure_DropIsFoundAndClearRemovesIt()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            HostTool(frm, "standard_publisher...")
+            Dim pub As GalbeVel.frmPublisher = ToolForm(Of GalbeVel.frmPublisher)(frm)
+            Dim viewer As String = Path.Combine(Site, "3dviewer")
+            GetType(GalbeVel.frmPublisher).GetMethod("Create3dXML", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pub, New Object() {"site", viewer & "\site", "100", "200", "Test cloud"})
+            Directory.CreateDirectory(Path.Combine(viewer, "site"))
+            Raise(pub, "cboInFile_DropDown")
+            pub.cboInFile.SelectedItem = "site.publish.xml"
+            Dim measure As String = Path.Combine(m_Root, "site-measure.json")
+            Dim note As String = Path.Combine(m_Root, "notes", "readme.txt")
+            Directory.CreateDirectory(Path.GetDirectoryName(note))
+            File.WriteAllText(measure, "{}")
+            File.WriteAllText(note, "note")
+            Dim drop As New DataObject(DataFormats.FileDrop, New String() {measure, note})
+            GetType(GalbeVel.frmPublisher).GetMethod("Panel13_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pub, New Object() {pub.Panel13, New DragEventArgs(drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+            Assert.True(File.Exists(Path.Combine(viewer, "site", "site-local.json")))
+            Assert.True(pub.chkMeasureFound.Checked)
+            Raise(pub, "butClearMeasure_Click")
+            Assert.False(File.Exists(Path.Combine(viewer, "site", "site-local.json")))
+            Assert.False(pub.chkMeasureFound.Checked)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The image hotspot editor as the hotspot tool opens it (the tool itself loads its plan with Image.FromFile on a path
     ''' with backslashes, which Mono's libgdiplus cannot open): a photo placed on the plan where it was clicked.
