@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Globalization
 
 Public Class frmQuickTranslate
 
@@ -241,7 +242,7 @@ Public Class frmQuickTranslate
                 sLaz1 = cboInFile.Text.ToLower.Replace(".las", "_1.laz")
             End If
             Dim p As New Process
-            Dim args As String = "-i """ + txtFolder.Text + "\" + cboInFile.Text + """ -scale_x " + CStr(dScale) + " -scale_y " + CStr(dScale) + " -scale_z " + CStr(dScale) + " -o """ + sOutFolder + "\" + sLaz1 + """"
+            Dim args As String = "-i """ + txtFolder.Text + "\" + cboInFile.Text + """ -scale_x " + dScale.ToString(CultureInfo.InvariantCulture) + " -scale_y " + dScale.ToString(CultureInfo.InvariantCulture) + " -scale_z " + dScale.ToString(CultureInfo.InvariantCulture) + " -o """ + sOutFolder + "\" + sLaz1 + """"
             p.StartInfo.Arguments = args
             p.StartInfo.FileName = Application.StartupPath + "\potree\las2las.exe"
             p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
@@ -254,7 +255,7 @@ Public Class frmQuickTranslate
             sLaz2 = sLaz1.Replace("_1.laz", "_1r.laz")
             ' Rotation pivots on cloud1, which already holds scaled coordinates, so it matches the
             ' cloud after the scaling step. Scaling must run first.
-            args = "-i """ + sOutFolder + "\" + sLaz1 + """ -rotate_xy " + dRot.ToString + " " + cloud1.X.ToString + " " + cloud1.Y.ToString + " -o """ + sOutFolder + "\" + sLaz2 + """"
+            args = "-i """ + sOutFolder + "\" + sLaz1 + """ -rotate_xy " + dRot.ToString(CultureInfo.InvariantCulture) + " " + cloud1.X.ToString(CultureInfo.InvariantCulture) + " " + cloud1.Y.ToString(CultureInfo.InvariantCulture) + " -o """ + sOutFolder + "\" + sLaz2 + """"
             p.StartInfo.Arguments = args
             p.StartInfo.FileName = Application.StartupPath + "\potree\las2las.exe"
             p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
@@ -281,7 +282,7 @@ Public Class frmQuickTranslate
                 ' Fields follow the xyztaRGBi order from the export above: x y z t a R G B i, so
                 ' indexes 0 to 8. Only x, y and z are shifted, moving cloud1 onto target1. A line
                 ' with fewer than nine fields throws.
-                Dim sOutLine As String = (Val(sArr2(0)) + off.X).ToString + " " + (Val(sArr2(1)) + off.Y).ToString + " " + (Val(sArr2(2)) + offZ).ToString + " " + sArr2(3) + " " + sArr2(4) + " " + sArr2(5) + " " + sArr2(6) + " " + sArr2(7) + " " + sArr2(8)
+                Dim sOutLine As String = (Val(sArr2(0)) + off.X).ToString(CultureInfo.InvariantCulture) + " " + (Val(sArr2(1)) + off.Y).ToString(CultureInfo.InvariantCulture) + " " + (Val(sArr2(2)) + offZ).ToString(CultureInfo.InvariantCulture) + " " + sArr2(3) + " " + sArr2(4) + " " + sArr2(5) + " " + sArr2(6) + " " + sArr2(7) + " " + sArr2(8)
                 SR.WriteLine(sOutLine)
             Next
 
@@ -321,19 +322,19 @@ Public Class frmQuickTranslate
                 If s.ToLower.Trim.StartsWith("min x y z:") Then
                     Dim sA2() As String = s.Split(":")
                     Dim sA3() As String = sA2(1).Trim.Split(" ")
-                    extMin.X = CDbl(sA3(0))
-                    extMin.Y = CDbl(sA3(1))
+                    extMin.X = Val(sA3(0))
+                    extMin.Y = Val(sA3(1))
                 End If
                 If s.ToLower.Trim.StartsWith("max x y z:") Then
                     Dim sA2() As String = s.Split(":")
                     Dim sA3() As String = sA2(1).Trim.Split(" ")
-                    extMax.X = CDbl(sA3(0))
-                    extMax.Y = CDbl(sA3(1))
+                    extMax.X = Val(sA3(0))
+                    extMax.Y = Val(sA3(1))
                 End If
             Next
 
             ' Bounds string in the form ([minx,maxx],[miny,maxy]).
-            Dim sWKT_EXT As String = "([" + CStr(extMin.X) + "," + CStr(extMax.X) + "],[" + CStr(extMin.Y) + "," + CStr(extMax.Y) + "])"
+            Dim sWKT_EXT As String = "([" + extMin.X.ToString(CultureInfo.InvariantCulture) + "," + extMax.X.ToString(CultureInfo.InvariantCulture) + "],[" + extMin.Y.ToString(CultureInfo.InvariantCulture) + "," + extMax.Y.ToString(CultureInfo.InvariantCulture) + "])"
 
             Dim dx, dy As Double
             dx = extMax.X - extMin.X
@@ -349,7 +350,7 @@ Public Class frmQuickTranslate
             Else
                 dRes = dy
             End If
-            Dim sRes As String = Format(dRes, "0.00")
+            Dim sRes As String = dRes.ToString("0.00", CultureInfo.InvariantCulture)
             Dim sJson As String = My.Resources.pdal_dem
             sJson = sJson.Replace("<BOUNDS>", sWKT_EXT)
             sJson = sJson.Replace("<LAS>", sOutFolder + "\" + sLaz3)
