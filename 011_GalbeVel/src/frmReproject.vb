@@ -59,7 +59,7 @@ Public Class frmReproject
                     ' then from NAD83 to the output projection.
                     Dim pntProj As PNT2D = PROJ4toNAD83(dX, dY, argProjIn)
                     pntProj = NAD83toPROJ4(pntProj.X, pntProj.Y, argProjOut)
-                    Dim sVal As String = pntProj.X.ToString & " " & pntProj.Y.ToString & " " & Val(vals(2)).ToString & " " & vals(3) & " " & vals(4) & " " & vals(5) & " " & vals(6) & " " & vals(7) & " " & vals(8)
+                    Dim sVal As String = pntProj.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & pntProj.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & Val(vals(2)).ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & vals(3) & " " & vals(4) & " " & vals(5) & " " & vals(6) & " " & vals(7) & " " & vals(8)
                     writer.WriteLine(sVal)
                 Next
                 p_LasTo2D.Close()
@@ -431,6 +431,7 @@ Public Class frmReproject
         p_translate.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         p_translate.Start()
         p_translate.WaitForExit()
+        p_translate.Dispose()
         g_Form.Cursor = Cursors.Default
     End Sub
     ''' <summary>
@@ -447,6 +448,7 @@ Public Class frmReproject
         p_scale.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         p_scale.Start()
         p_scale.WaitForExit()
+        p_scale.Dispose()
         g_Form.Cursor = Cursors.Default
     End Sub
 
