@@ -44,7 +44,7 @@ Friend Class frmTileCache
                     Try
                         theImage.Save(newImage.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
                     Catch ex As Exception
-
+                        newImage = l_photoFile
                     End Try
                     ' Image.FromFile keeps the file locked until it is disposed.
                     theImage.Dispose()
@@ -95,9 +95,9 @@ Friend Class frmTileCache
 
             Dim theTileProcess As New Process
             theTileProcess.StartInfo.WorkingDirectory = g_rootFolder & "\programs\gscli"
-            ' The minimum zoom is fixed at 10. The maximum comes from NumericUpDown1, which allows
+            ' The minimum zoom is 10, or the maximum when that is lower. The maximum comes from NumericUpDown1, which allows
             ' 0 to 22 and defaults to 18.
-            theTileProcess.StartInfo.Arguments = "copy """ & inFileName & """ ./tiles --minzoom=10 --maxzoom=" & NumericUpDown1.Value.ToString
+            theTileProcess.StartInfo.Arguments = "copy """ & inFileName & """ ./tiles --minzoom=" & Math.Min(10D, NumericUpDown1.Value).ToString & " --maxzoom=" & NumericUpDown1.Value.ToString
             theTileProcess.StartInfo.FileName = "node.exe"
             theTileProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             theTileProcess.Start()
@@ -146,6 +146,7 @@ Friend Class frmTileCache
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Me.ListView1.Items.Clear()
+        If Not System.IO.Directory.Exists(Me.txtFolder.Text) Then Exit Sub
         Dim aFiles() = System.IO.Directory.GetFiles(Me.txtFolder.Text)
         For Each xfile As String In aFiles
             Dim theInfo As New System.IO.FileInfo(xfile)
