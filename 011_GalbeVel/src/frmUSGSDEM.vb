@@ -55,6 +55,7 @@ Public Class frmUSGSDEM
                 If ds.Tables(1).Rows(0).Item("geometrytype").ToString.ToLower = "polygon" Then
                     ' Writing the schema lets later ReadXml calls with ReadSchema get the same
                     ' tables back.
+                    sF = sF.Substring(0, sF.Length - ".qgis.xml".Length) & ".qgis.xml"
                     ds.WriteXml(sP & "\" & sF.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                     System.IO.File.Delete(s)
                     objQGIS = Nothing
@@ -335,8 +336,8 @@ Public Class frmUSGSDEM
         Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
 
         ' If the elevation download fails, the image download and TIFtoLAZ are skipped. If the
-        ' image download fails, TIFtoLAZ is skipped. Either way the colorize step below still
-        ' runs.
+        ' image download fails, TIFtoLAZ is skipped. Either way the user is told and the colorize
+        ' step below is skipped.
         Try
             webClient.DownloadFile(sfromServer, sFTif)
             sfromServer = sRestIn2
@@ -344,6 +345,14 @@ Public Class frmUSGSDEM
             TIFtoLAZ(sFTif)
 
         Catch ex As Exception
+            webClient.Dispose()
+            Dim frmMsg As New frmMessage
+            frmMsg.label1.Text = "Unable to download elevation or imagery: " & ex.Message
+            frmMsg.ShowDialog()
+            frmMsg.Dispose()
+            labRunning.Text = "Waiting..."
+            labRunning.ForeColor = Color.Black
+            Exit Sub
         End Try
 
         Try
@@ -468,7 +477,6 @@ Public Class frmUSGSDEM
 
         sOutPath = sOutPath & "geotif"
         CreateFolder(sOutPath)
-        ClearFolder(sOutPath)
 
         Dim arrLIDARPts() As String
         Dim arrHdr() As String
@@ -569,6 +577,7 @@ Public Class frmUSGSDEM
         objProcess.Start()
         objProcess.WaitForExit()
 
+        objProcess.Dispose()
         GC.Collect()
 
         DeleteFile2(sLASPath & "\pipeline.json")
@@ -935,6 +944,7 @@ Public Class frmUSGSDEM
 
         If chkQuick.Checked = True Then
             If cboProj4.Text = "" Then
+                g_Form.Cursor = Cursors.Default
                 Exit Sub
             End If
             GetQuickTerrain()
@@ -1214,7 +1224,7 @@ Public Class frmUSGSDEM
                     sPipe = sPipe.Replace("<IMG>", txtFolder.Text & "\" & sFNameWithExt)
                     sPipe = sPipe.Replace("<OUT>", strOut)
 
-                    sPipe = sPipe.Replace("<PROJIN>", g_3857)
+                    sPipe = sPipe.Replace("<PROJIN>", cboProj4.Text.Split("|")(1))
 
                     ' The output projection is fixed to UTM zone 13 WGS84 and does not follow
                     ' cboProj4.
@@ -1358,7 +1368,7 @@ Public Class frmUSGSDEM
     End Sub
 
     ''' <summary>
-    ''' Does the same as TIFtoLAZ for every .tif in the download folder, keeping the original LAZ
+    ''' Does the same as TIFtoLAZ for every projected tile GeoTIFF in the download folder, keeping the original LAZ
     ''' name in feet mode.
     ''' </summary>
     Private Sub IMGtoLAZ()
@@ -1391,9 +1401,12 @@ Public Class frmUSGSDEM
 
             objProcess.StartInfo.FileName = sPDALExe
 
-            ' Every .tif in the download folder is converted. A .txt already present in imglaz
-            ' makes that tile count as done.
-            For Each s In IO.Directory.GetFiles(txtFolder.Text, "*.tif")
+            CreateFolder(sFFolder & "\geotif")
+            ClearFolder(sFFolder & "\geotif")
+
+            ' Every projected tile GeoTIFF in the download folder is converted. A .txt already
+            ' present in imglaz makes that tile count as done.
+            For Each s In IO.Directory.GetFiles(txtFolder.Text, "*_clip_projected.tif")
 
                 sPipe = My.Resources.pdal_img_txt
                 Dim sFNameWithExt As String = ""
@@ -1411,7 +1424,7 @@ Public Class frmUSGSDEM
                     sPipe = sPipe.Replace("<IMG>", txtFolder.Text & "\" & sFNameWithExt)
                     sPipe = sPipe.Replace("<OUT>", strOut)
 
-                    sPipe = sPipe.Replace("<PROJIN>", g_3857)
+                    sPipe = sPipe.Replace("<PROJIN>", CStr(cboProj4.Text).Split("|")(1))
 
                     sPipe = sPipe.Replace("<PROJOUT>", "+proj=utm +zone=13 +datum=WGS84 +units=m +no_defs")
 

@@ -950,6 +950,33 @@ Partial Public Class ZToolsTests
     End Sub
 
     <Fact>
+    Public Sub USGSDEM_MakesADEMOfEveryProjectedTileAndOfNoOtherRaster()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            frm.txtOSGEO.Text = OSGeoStubs
+            PlacePotreeTools()
+            GalbeVel.modFeaturestoPointCloud.g_Project = "Site1"
+            ' In the download folder: two projected tiles (one left by an earlier run) and a quick terrain run's image.
+            Dim folder As String = Path.Combine(m_Root, "usgs")
+            Dim grid As New Text.StringBuilder("ncols 10" & vbLf & "nrows 10" & vbLf & "xllcorner 0" & vbLf & "yllcorner 0" & vbLf & "cellsize 10" & vbLf)
+            For r As Integer = 0 To 9
+                grid.Append(String.Join(" ", Enumerable.Range(200, 10)) & vbLf)
+            Next
+            Directory.CreateDirectory(folder)
+            File.WriteAllText(Path.Combine(m_Root, "dem.asc"), grid.ToString)
+            For Each tif In {"imgn39w085_13_clip_projected.tif", "imgn39w086_13_clip_projected.tif", "Area_image.tif"}
+                Process.Start("gdal_translate", "-q -of GTiff """ & Path.Combine(m_Root, "dem.asc") & """ """ & Path.Combine(folder, tif) & """").WaitForExit()
+            Next
+            Dim tool As Panel = HostTool(frm, "usgs_dem_download...")
+            Find(Of TextBox)(tool, "txtFolder").Text = folder
+            Dim prj As ComboBox = Find(Of ComboBox)(tool, "cboProj4")
+            prj.SelectedIndex = prj.Items.Add("Web Mercator(3857) | +proj=merc +a=6378137 +b=6378137 +lon_0=0 +k=1 +x_0=0 +y_0=0 +units=m +no_defs")
+            Click(tool, "butGetFeatures")
+            Assert.Equal({"imgn39w085_13_clip_projected_elv_m.tif", "imgn39w086_13_clip_projected_elv_m.tif"},
+                         Directory.GetFiles(Path.Combine(folder, "imglaz", "geotif")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ImageToXYZTiles_CutsAGeoreferencedImageIntoTiles()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
             frm.txtOSGEO.Text = OSGeoStubs
