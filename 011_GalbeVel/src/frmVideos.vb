@@ -17,7 +17,7 @@ Public Class frmVideos
             Dim i As Integer = 0
             For Each row As String In csv
                 ' Row 0 is the header.
-                If i > 0 Then
+                If i > 0 AndAlso row.Split(","c)(0) <> "" Then
                     ' Plain comma split, so fields may not contain commas, and each data row needs
                     ' at least five fields with the page address in field 4.
                     Dim items As String() = row.Split(","c)
@@ -63,7 +63,7 @@ Public Class frmVideos
                             ' Name stores the page address navigated to on selection.
                             it.Name = items(4)
                             it.ImageIndex = 1
-                        ElseIf items(3).Contains(f) Then
+                        ElseIf Array.IndexOf(items(3).Split(";"c), f) >= 0 Then
                             Dim it As ListViewItem = ListView1.Items.Add(items(0))
                             it.SubItems.Add(items(1))
                             it.SubItems.Add(items(2))

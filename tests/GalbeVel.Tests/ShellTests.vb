@@ -160,6 +160,21 @@ Partial Public Class ZToolsTests
     End Sub
 
     <Fact>
+    Public Sub Videos_ListsTheVideosOfTheChosenTag()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            Directory.CreateDirectory(Path.Combine(m_Root, "grids", "downloads"))
+            ' A blank line after the header; the tag "clip" and a longer tag that holds it.
+            File.WriteAllText(Path.Combine(m_Root, "grids", "downloads", "Z-Tools_Videos.csv"), "name,length,date,tags,url" & vbLf & vbLf &
+                "Clip a layer,3:10,2019,layers;clip,http://127.0.0.1:1/v1" & vbLf & "Clip lidar,4:00,2020,clipping,http://127.0.0.1:1/v2" & vbLf)
+            frm.ZToolsVideosToolStripMenuItem.PerformClick()
+            Dim videos As GalbeVel.frmVideos = Application.OpenForms.OfType(Of GalbeVel.frmVideos).First
+            videos.ToolStripComboBox1.SelectedItem = "clip"
+            Assert.Equal({"Clip a layer"}, videos.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            videos.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeedRunner_OpensOnTheProjectsDeedFolderAndIsReleasedWhenClosed()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
             HostTool(frm, "select_project...")
