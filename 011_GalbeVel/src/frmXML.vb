@@ -125,6 +125,7 @@ Public Class frmXML
                 Dim dsD As DataSet = convertXML.ProcessXML(filen)
 
                 path = path.Replace(" ", "_")
+                path = path.Substring(0, path.Length - ".qgis.xml".Length) & ".qgis.xml"
                 ' The schema is written so the ReadSchema load on later runs gets the same tables
                 ' back.
                 dsD.WriteXml(filename & "\" & path.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
@@ -208,6 +209,7 @@ Public Class frmXML
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         g_Form.Cursor = Cursors.WaitCursor
+        Dim failed As Boolean = False
         For Each itm As ListViewItem In ListView1.CheckedItems
             Try
                 Dim filename As String = ""
@@ -232,6 +234,7 @@ Public Class frmXML
                 ProcessCSVtoGeoJSON(folder & "\" & filename & ".csv", folder & "\" & filename & ".geojson", "")
                 ProcessGeoJSONtoKML(folder & "\" & filename & ".geojson", folder & "\" & filename & ".kml")
             Catch ex As Exception
+                failed = True
 
             End Try
 
@@ -240,6 +243,7 @@ Public Class frmXML
         g_Form.Cursor = Cursors.Default
         Dim frm As New frmMessage
         frm.label1.Text = "Export complete."
+        If failed Then frm.label1.Text = "Export finished, but one or more layers could not be exported."
         frm.ShowDialog()
         frm.Dispose()
         frm = Nothing

@@ -895,6 +895,17 @@ Partial Public Class ZToolsTests
     End Sub
 
     <Fact>
+    Public Sub ManageLayers_ConvertsAQGISExportWhoseExtensionIsInCapitals()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            GalbeVel.modFeaturestoPointCloud.g_Project = "Site1"
+            File.WriteAllText(Path.Combine(Site, "xml", "Wells.QGIS.xml"), "<GsLayer><geometrytype>point</geometrytype><x1>-84.5</x1><y1>38</y1></GsLayer>")
+            Dim tool As Panel = HostTool(frm, "manage_layers_(xml)...")
+            Assert.Contains("Wells.shp.gse.xml", Find(Of ListView)(tool, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Assert.True(File.Exists(Path.Combine(Site, "xml", "Wells.shp.gse.xml")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub USGSDEM_QuickTerrainMakesAColoredCloudOfThePolygonExtent()
         ' The elevation and imagery services: exportImage answers with a 30 x 30 GeoTIFF (elevations 200 to 229).
         Dim web As String = Path.Combine(m_Root, "web")
