@@ -15,14 +15,17 @@ Public Class frmXMLViewer
             For Each table As DataTable In ds.Tables
                 If table.TableName = "" Then
                     cboTables.Items.Add("Table:" & intTable.ToString)
+                    intTable += 1
                 Else
                     cboTables.Items.Add(table.TableName)
                 End If
             Next
             ' Throws when the file has no tables.
             cboTables.SelectedIndex = 0
-        Catch ex As Exception
+        Catch ex As ArgumentOutOfRangeException
 
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
