@@ -44,6 +44,7 @@ Partial Public Class frmZMap
             nds.ReadXml(myUserFile, XmlReadMode.ReadSchema)
 
             For Each myRow As DataRow In nds.Tables(0).Rows
+                If myRow.Item("x").ToString.Trim = "" OrElse myRow.Item("y").ToString.Trim = "" Then Continue For
                 ' PointLatLng takes latitude first, so the stored y goes before x.
                 Dim myPos As New PointLatLng(myRow.Item("y"), myRow.Item("x"))
                 Dim abc As New GMapMarkerGoogleRed(myPos)
@@ -183,6 +184,7 @@ Partial Public Class frmZMap
                             dr.Item("x") = sX
                             dr.Item("y") = sY
                             dr.Item("desc") = sDesc
+                            dr.Item("location") = sLoc
                             dr.Item("muid_g") = sMuid
                             dr.Item("folder") = argFolder
                         Catch ex As Exception
