@@ -125,11 +125,11 @@ Public Class frmLASVersion
 
                 ' Without a PROJ4 string, the polygon stays in the file's own coordinates.
                 If cboProj4.Text <> "" Then
-
-                    p1 = PROJ4toNAD83(p1.X, p1.Y, cboProj4.Text)
-                    p2 = PROJ4toNAD83(p2.X, p2.Y, cboProj4.Text)
-                    p3 = PROJ4toNAD83(p3.X, p3.Y, cboProj4.Text)
-                    p4 = PROJ4toNAD83(p4.X, p4.Y, cboProj4.Text)
+                    Dim sProj4 As String = cboProj4.Text.Split("|")(1)
+                    p1 = PROJ4toNAD83(p1.X, p1.Y, sProj4)
+                    p2 = PROJ4toNAD83(p2.X, p2.Y, sProj4)
+                    p3 = PROJ4toNAD83(p3.X, p3.Y, sProj4)
+                    p4 = PROJ4toNAD83(p4.X, p4.Y, sProj4)
 
                 End If
                 Dim wkt = "polygon ((" & p1.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p1.Y.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & p2.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p2.Y.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & p3.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p3.Y.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & p4.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p4.Y.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & p1.X.ToString(Globalization.CultureInfo.InvariantCulture) & " " & p1.Y.ToString(Globalization.CultureInfo.InvariantCulture) & "))"
@@ -142,7 +142,7 @@ Public Class frmLASVersion
             End If
         Next
 
-        ' The index is written only when a projection is chosen, and any failure is ignored. Ticks
+        ' The index is written only when a projection is chosen, and any failure is reported. Ticks
         ' give each run its own file name.
         If cboProj4.Text <> "" Then
             Try
@@ -156,7 +156,7 @@ Public Class frmLASVersion
                 Dim ds = q.ProcessJSON(outputFile2, "")
                 ds.WriteXml(gse, XmlWriteMode.WriteSchema)
             Catch ex As Exception
-
+                g_Form.ShowMessage("Error writing index. " & ex.Message, False)
             End Try
         End If
 
@@ -219,7 +219,7 @@ Public Class frmLASVersion
         Try
             System.IO.Directory.CreateDirectory(txtOut.Text)
         Catch ex As Exception
-
+            g_Form.ShowMessage("Error creating output folder. " & txtOut.Text & " " & ex.Message, False)
         End Try
         If System.IO.File.Exists(LAS2LAS) = True Then
             Dim process1 As New System.Diagnostics.Process
@@ -266,7 +266,7 @@ Public Class frmLASVersion
                         Try
                             System.IO.File.Copy(lassource, lasdest, True)
                         Catch ex As Exception
-
+                            g_Form.ShowMessage("Error copying file. " & lassource & " " & ex.Message, False)
                         End Try
                     End If
 
@@ -285,7 +285,7 @@ Public Class frmLASVersion
                         Try
                             System.IO.File.Copy(lassource, lasdest, True)
                         Catch ex As Exception
-
+                            g_Form.ShowMessage("Error copying file. " & lassource & " " & ex.Message, False)
                         End Try
                     End If
                 End If

@@ -377,6 +377,26 @@ Partial Public Class ZToolsTests
         End Using
     End Sub
 
+    ''' <summary>LAS Version listing with a projection entry chosen: each file's extent, from that entry's proj4, goes into the project's index layer.</summary>
+    <Fact>
+    Public Sub LASVersion_ListingWithAProjectionWritesTheIndexLayer()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            frm.txtOSGEO.Text = OSGeoStubs
+            PlacePotreeTools()
+            GalbeVel.modFeaturestoPointCloud.g_Project = "Site1"
+            Dim folder As String = Path.Combine(Site, "z_tools", "output_las")
+            WriteLas(Path.Combine(folder, "SiteNorth.las"), 6)
+            Dim tool As Panel = HostTool(frm, "las_version...")
+            Find(Of TextBox)(tool, "txtFolder").Text = folder
+            Dim cbo As ComboBox = Find(Of ComboBox)(tool, "cboProj4")
+            cbo.SelectedIndex = cbo.Items.Add("UTM 16N | +proj=utm +zone=16 +datum=NAD83 +units=m +no_defs")
+            Click(tool, "Button2")
+            Dim ds As New DataSet
+            ds.ReadXml(Directory.GetFiles(Path.Combine(Site, "gis", "index"), "*.shp.gse.xml").Single, XmlReadMode.ReadSchema)
+            Assert.Equal("SiteNorth.las", ds.Tables(0).Rows(0)("tilename"))
+        End Using
+    End Sub
+
     ''' <summary>Reproject of two LAS with a Z scale, with a Z shift alone, then with both: pdal reprojects each step's file (las2las adds _1 to its input's name).</summary>
     <Fact>
     Public Sub Reproject_ScalesOrShiftsTheCloudBeforeReprojecting()
