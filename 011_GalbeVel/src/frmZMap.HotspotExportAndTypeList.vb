@@ -114,7 +114,7 @@ Partial Public Class frmZMap
 
             Call ProcessCSVtoGeoJSON(filepath & ".csv", filepath & ".geojson", "-select image,location,desc,url,typelist,folder,muid_g")
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     ''' <summary>
@@ -194,7 +194,7 @@ Partial Public Class frmZMap
 
             Call ProcessCSVtoGeoJSON(filepath & ".csv", filepath & ".geojson", "-select image,location,desc,url,typelist,folder,muid_g")
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     Private Sub linkAddHotspot_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
@@ -230,11 +230,16 @@ Partial Public Class frmZMap
     Private Sub linkExportHotspot_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
         Dim fXML As String = g_rootProjects & "\" & g_Project & "\hotspot\" & cboHotSpot.Text
         If System.IO.File.Exists(fXML) Then
-            If chkUniqueFeatures.Checked = True Then
-                ExportHotspotLocations2(fXML)
-            Else
-                ExportHotspotLocations(fXML)
-            End If
+            Try
+                If chkUniqueFeatures.Checked = True Then
+                    ExportHotspotLocations2(fXML)
+                Else
+                    ExportHotspotLocations(fXML)
+                End If
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+                Exit Sub
+            End Try
             Dim frmM As New frmMessage
             frmM.label1.Text = "Export Complete..."
             frmM.ShowDialog()
@@ -264,7 +269,7 @@ Partial Public Class frmZMap
                 Dim dr As System.Data.DataRow = dt.Rows.Add()
                 dr(0) = s
             Next
-            m_HotSpotData.WriteXml(g_rootProjects & "\" & g_Project & "\hotspot\" & cboHotSpot.Text & ".hotspot.xml", XmlWriteMode.WriteSchema)
+            m_HotSpotData.WriteXml(g_rootProjects & "\" & g_Project & "\hotspot\" & cboHotSpot.Text, XmlWriteMode.WriteSchema)
         Catch ex As Exception
 
         End Try
@@ -427,6 +432,7 @@ Partial Public Class frmZMap
                     ' "roads.qgis.xml" becomes "roads.shp.gse.xml". The source file is deleted
                     ' once the converted copy is written, and later drop-downs read the copy
                     ' through the plain XML branch.
+                    sFNm = sFNm.Substring(0, sFNm.Length - ".qgis.xml".Length) & ".qgis.xml"
                     ids.WriteXml(sFPth & "\" & sFNm.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                     System.IO.File.Delete(sFile)
                     o = Nothing
@@ -497,5 +503,9 @@ Public Class GMapMarker_Dups
             .FillEllipse(Brushes.Cyan, rect)
 
         End With
+        myPen.Dispose()
+        myBrush.Dispose()
+        myBrushText.Dispose()
+        myfont.Dispose()
     End Sub
 End Class

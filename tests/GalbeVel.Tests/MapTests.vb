@@ -104,6 +104,31 @@ Partial Public Class ZToolsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Map_HotspotTypeListIsSavedInTheLayerFile()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            Directory.CreateDirectory(Path.Combine(Site, "hotspot", "Photos"))
+            Dim tool As Panel = HostTool(frm, "z-tools_map...")
+            Dim map As GalbeVel.frmZMap = ToolForm(Of GalbeVel.frmZMap)(frm)
+            AnswerDialog(Of GalbeVel.frmAddHotspotLayer)(Sub(dlg)
+                                                            dlg.TextBox1.Text = "survey"
+                                                            dlg.ComboBox1.Text = "Photos"
+                                                            dlg.butOK.PerformClick()
+                                                        End Sub)
+            Raise(map, "linkNewHotspot_LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+            Raise(map, "cboHotSpot_DropDown")
+            Find(Of ComboBox)(tool, "cboHotSpot").SelectedItem = "survey.hotspot.xml"
+            AnswerDialog(Of GalbeVel.frmEditTypeList)(Sub(dlg)
+                                                         dlg.TextBox1.Text = "door" & vbCrLf & "gate"
+                                                         dlg.butOK.PerformClick()
+                                                     End Sub)
+            Raise(map, "linkEditTypeList_LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+            Dim ds As New DataSet
+            ds.ReadXml(Path.Combine(Site, "hotspot", "survey.hotspot.xml"), XmlReadMode.ReadSchema)
+            Assert.Equal({"door", "gate"}, ds.Tables("typelist").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+        End Using
+    End Sub
+
     ''' <summary>The map's Check for LiDAR: the elevation availability report from the USGS index and elevation services.</summary>
     <Fact>
     Public Sub Map_CheckForLidar_ReportsTheDEMAndLidarAtTheMapCentre()
