@@ -1463,6 +1463,7 @@ Public Class frmExtractbyPolygon
                 Dim x As New clsQGISXML
                 ds = x.ProcessXML(file)
                 n = n.Replace(" ", "_")
+                n = n.Substring(0, n.Length - ".qgis.xml".Length) & ".qgis.xml"
 
                 ' The converted file is written next to the source, which is then deleted, so each
                 ' .qgis.xml is converted only once. The list s was taken earlier, so the new file
