@@ -42,6 +42,7 @@ Public Class frmDownloadTiles
                     ' A polygon QGIS export is rewritten beside itself as .shp.gse.xml and the
                     ' source deleted. Later drop-downs then read it through the Else branch.
                     ' Non-polygon QGIS files are left in place and never listed.
+                    fname = fname.Substring(0, fname.Length - ".qgis.xml".Length) & ".qgis.xml"
                     ds.WriteXml(fpath & "\" & fname.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                     File.Delete(MyXmlFile)
                     qgisObj = Nothing
