@@ -50,12 +50,15 @@ Public Class frmXMLtoCSV
     ''' <summary>Each checked GSE XML layer becomes &lt;output&gt;\&lt;name&gt;.csv, its geometry as WKT.</summary>
     Private Sub butGetFeatures_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butGetFeatures.Click
         RunStart()
+        Try
         For Each item As ListViewItem In ListView1.CheckedItems
             Dim ds As New DataSet
             ds.ReadXml(txtFolder.Text & "\" & item.Text, XmlReadMode.ReadSchema)
             ExportXMLtoCSV(txtOut.Text, item.Text.Replace(".shp.gse.xml", "").Replace(".xml", ""), ds.Tables(0), True, False)
             ds.Dispose()
         Next
+        Finally
         RunEnd()
+        End Try
     End Sub
 End Class
