@@ -365,7 +365,7 @@ Module modFeaturestoPointCloud
                                     Select Case dt.Columns(i).DataType.Name.ToLower
                                         Case "int32", "double"
                                             If Not IsDBNull(dr.Item(i)) Then
-                                                fldList = dr.Item(i).ToString & ","
+                                                fldList = Convert.ToString(dr.Item(i), Globalization.CultureInfo.InvariantCulture) & ","
                                                 sb = sb.Append(fldList)
                                             Else
                                                 fldList = "0" & ","
