@@ -84,6 +84,7 @@ Public Class frmGravityNodetoLine
 
                 'save to disk as qgis xml dataset
                 strShortName = strShortName.Replace(" ", "_")
+                strShortName = strShortName.Substring(0, strShortName.Length - ".qgis.xml".Length) & ".qgis.xml"
                 dsSchema.WriteXml(strPath & "\" & strShortName.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
 
                 'delete original
