@@ -92,6 +92,7 @@ Public Class frmProcessDXF
             Dim proc As New Process
             proc = Process.Start(startInfo)
             proc.WaitForExit()
+            proc.Dispose()
             startInfo = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -108,8 +109,8 @@ Public Class frmProcessDXF
 
         Dim mySHP As String = argSHP
         ' Inner dots become underscores before ".shp" is restored. For
-        ' example "Site.V2.SHP" becomes "Site_V2.shp", and this changed path is what gets
-        ' converted.
+        ' example "Site.V2.SHP" becomes "Site_V2.shp", which names the output folder; the
+        ' shapefile is converted from its own path.
         mySHP = mySHP.Replace(".", "_")
         mySHP = Replace(mySHP, "_shp", ".shp", Compare:=CompareMethod.Text)
 
@@ -122,7 +123,7 @@ Public Class frmProcessDXF
         Dim xmlFolder As String = txtOut.Text & "\" & outFolder
         CreateFolder(txtOut.Text & "\" & outFolder)
         ClearFolder(txtOut.Text & "\" & outFolder)
-        ProcessSHPtoCSV(mySHP, csv, "")
+        ProcessSHPtoCSV(argSHP, csv, "")
 
         Dim my_shp() = IO.File.ReadAllLines(txtOut.Text & "\" & outFolder & "\" & "myshp.csv")
         Dim xxs As Integer = 0
@@ -182,7 +183,7 @@ Public Class frmProcessDXF
                             myutm.Add(ut)
                         Next
                     Else
-                        Dim wkt() As String = row("wkt").ToString.Split(New Char() {"("})
+                        Dim wkt() As String = row("wkt").ToString.Split(New Char() {"("}, StringSplitOptions.RemoveEmptyEntries)
                         wkt(1) = wkt(1).TrimEnd(")")
                         wkt = wkt(1).Split(",")
                         Dim ut As DeedUTM
@@ -270,9 +271,9 @@ Public Class frmProcessDXF
         ' Both branches make the same call. Densify only takes effect later, when vertices are
         ' collected.
         If Val(txtDensify.Text) <= 0 Then
-            ProcessDXFtoCSV(myDXF, csv, "")
+            ProcessDXFtoCSV(argDXF, csv, "")
         Else
-            ProcessDXFtoCSV(myDXF, csv, "")
+            ProcessDXFtoCSV(argDXF, csv, "")
         End If
 
         ' read the csv to a temperary one to fix field names in csv header
@@ -281,9 +282,10 @@ Public Class frmProcessDXF
         Dim nwkt As New List(Of String)
         Dim nlay As New List(Of String)
         For Each l As String In my_dxf
-            ' Every ",0" in the line, header included, becomes ",L0". A layer named 0 therefore
-            ' appears as L0 in the per-layer file names below.
-            l = l.Replace(",0", ",L0")
+            ' Every ",0" after the quoted WKT, header included, becomes ",L0". A layer named 0
+            ' therefore appears as L0 in the per-layer file names below.
+            Dim q As Integer = l.IndexOf(Chr(34) & ",")
+            l = l.Substring(0, q + 1) & l.Substring(q + 1).Replace(",0", ",L0")
             my_dxf(xxs) = l
             ' The line is split on double quotes. ff(1) is the quoted WKT, and ff(2) is the text
             ' after its closing quote, which becomes the layer. For example ""LINESTRING (1 2,3
@@ -534,11 +536,12 @@ Public Class frmProcessDXF
         Dim sw As New IO.StreamWriter(xmlFolder & "\" & "xyz.txt")
         sw.WriteLine("X,Y,Z")
         For Each ut As DeedUTM In myutm
-            sw.WriteLine(ut.pnt2d.X.ToString & "," & ut.pnt2d.Y & "," & ut.pnt2d.Z)
+            sw.WriteLine(ut.pnt2d.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & ut.pnt2d.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & ut.pnt2d.Z.ToString(System.Globalization.CultureInfo.InvariantCulture))
         Next
         sw.Close()
         sw.Dispose()
         sw = Nothing
+        Dim xyzFailed As Boolean = False
         Try
             Dim ff() As String = IO.File.ReadAllLines(xmlFolder & "\" & "xyz.txt")
             If ff.Length < 2 Then
@@ -560,14 +563,15 @@ Public Class frmProcessDXF
                 lpro = Nothing
             End If
         Catch ex As Exception
-
+            xyzFailed = True
+            g_Form.ShowMessage("Point conversion failed: " & ex.Message, False)
         End Try
         GC.Collect()
         ' MESH
-        If chkMesh.Checked Then
-            ' This converts seconds to milliseconds, so 30 gives 30000. CInt throws on non-numeric
-            ' text, and this line sits outside the Try below.
-            Dim wt As Integer = CInt(txtWaitTime.Text) * 1000
+        If chkMesh.Checked AndAlso Not xyzFailed Then
+            ' This converts seconds to milliseconds, so 30 gives 30000. Blank or non-numeric
+            ' text counts as 0.
+            Dim wt As Integer = CInt(Val(txtWaitTime.Text)) * 1000
             Try
                 DelauneyProcess(xmlFolder & "\" & outFolder & "_ xyz.laz", txtMeshLength.Text)
                 Dim sw2 As New Stopwatch
@@ -610,7 +614,7 @@ Public Class frmProcessDXF
                 If ut.layer.ToLower = layer.ToLower Then
                     ' Plus Z is applied only to the per-layer point files. Val returns 0 for
                     ' non-numeric text, so 12.5 with Plus Z of 2 gives 14.5.
-                    sw.WriteLine(ut.pnt2d.X.ToString & "," & ut.pnt2d.Y & "," & (ut.pnt2d.Z + Val(txtPlusZ.Text)))
+                    sw.WriteLine(ut.pnt2d.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & ut.pnt2d.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & (ut.pnt2d.Z + Val(txtPlusZ.Text)).ToString(System.Globalization.CultureInfo.InvariantCulture))
                 End If
             Next
             sw.Close()
@@ -664,6 +668,7 @@ Public Class frmProcessDXF
         vpro.StartInfo.Arguments = "-i """ & argLAS & """ -o """ & mylaz & """"
         vpro.Start()
         vpro.WaitForExit()
+        vpro.Dispose()
         DeleteFile2(argLAS)
     End Sub
     ''' <summary>
@@ -761,6 +766,7 @@ Public Class frmProcessDXF
     ''' creating them if needed.
     ''' </summary>
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
+        ListView1.Items.Clear()
         If RadioButton1.Checked = True Then
             txtFolder.Text = g_rootProjects & "\" & g_Project & "\dxf"
             CreateFolder(txtFolder.Text)

@@ -196,4 +196,30 @@ Partial Public Class ZToolsTests
             Assert.Empty(Directory.GetFiles(out, "*.csv"))
         End Using
     End Sub
+
+    ''' <summary>Process DXF of a drawing whose name holds a dot and whose second vertex lies at x 0.5: both kept as drawn.</summary>
+    <Fact>
+    Public Sub ProcessDXF_KeepsADottedNameAndAVertexNearZero()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            frm.txtOSGEO.Text = OSGeoStubs
+            PlacePotreeTools()
+            GalbeVel.modFeaturestoPointCloud.g_Project = "Site1"
+            frm.cboProj4.Text = "+proj=utm +zone=16 +datum=NAD83 +units=m +no_defs"
+            Dim dxfIn As String = Path.Combine(m_Root, "dxfin")
+            Directory.CreateDirectory(dxfIn)
+            File.WriteAllText(Path.Combine(m_Root, "plan.geojson"), "{""type"":""FeatureCollection"",""features"":[" &
+                "{""type"":""Feature"",""properties"":{""Layer"":""road""},""geometry"":{""type"":""LineString"",""coordinates"":[[5,5,10],[0.5,10,12]]}}]}")
+            Process.Start("ogr2ogr", "-f DXF """ & Path.Combine(dxfIn, "plan.v2.dxf") & """ """ & Path.Combine(m_Root, "plan.geojson") & """").WaitForExit()
+            Dim tool As Panel = HostTool(frm, "process_dxf_or_shp...")
+            Find(Of TextBox)(tool, "txtFolder").Text = dxfIn
+            Click(tool, "Button2")
+            Find(Of ListView)(tool, "ListView1").Items.Cast(Of ListViewItem).Single.Checked = True
+            Click(tool, "butGetFeatures")
+            ' Both vertices in the cloud: max x 5, min x 0.5.
+            Dim las() As Byte = File.ReadAllBytes(Path.Combine(Site, "dxf", "out", "plan_v2", "plan_v2_ xyz.laz"))
+            Assert.Equal(2UI, BitConverter.ToUInt32(las, 107))
+            Assert.Equal(5.0, BitConverter.ToDouble(las, 179), 3)
+            Assert.Equal(0.5, BitConverter.ToDouble(las, 187), 3)
+        End Using
+    End Sub
 End Class
