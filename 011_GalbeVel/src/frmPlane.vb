@@ -19,23 +19,23 @@ Public Class frmPlane
 
                 Dim oXML As New clsQGISXML
                 Dim tmpDS As DataSet = oXML.ProcessXML(print)
-                Dim tmpOutNM As String = System.Text.RegularExpressions.Regex.Replace(tmpNM, "\.qgis\.xml$", ".shp.gse.xml", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                tmpNM = tmpNM.Substring(0, tmpNM.Length - ".qgis.xml".Length) & ".qgis.xml"
 
                 If chkStrikeLine.Checked = True Then
                     ' Table 1, row 0 carries the geometry type for the whole file, so one file is
                     ' never listed as both kinds.
                     If tmpDS.Tables(1).Rows(0)("geometrytype").ToString.ToLower = "polyline" Then
-                        tmpDS.WriteXml(tmpFold & "\" & tmpOutNM, XmlWriteMode.WriteSchema)
+                        tmpDS.WriteXml(tmpFold & "\" & tmpNM.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                         IO.File.Delete(print)
                         oXML = Nothing
-                        cboXML.Items.Add(tmpOutNM)
+                        cboXML.Items.Add(tmpNM.Replace(".qgis.xml", ".shp.gse.xml"))
                     End If
                 Else
                     If tmpDS.Tables(1).Rows(0)("geometrytype").ToString.ToLower = "polygon" Then
-                        tmpDS.WriteXml(tmpFold & "\" & tmpOutNM, XmlWriteMode.WriteSchema)
+                        tmpDS.WriteXml(tmpFold & "\" & tmpNM.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                         IO.File.Delete(print)
                         oXML = Nothing
-                        cboXML.Items.Add(tmpOutNM)
+                        cboXML.Items.Add(tmpNM.Replace(".qgis.xml", ".shp.gse.xml"))
                     End If
                 End If
 
