@@ -43,7 +43,7 @@ Public Class DeedTests
     End Function
 
     <Fact>
-    Public Sub Job1_SplitCall_ReadsFixedColumnsOfALineAndACurve()
+    Public Sub SplitCall_ReadsFixedColumnsOfALineAndACurve()
         Dim c As New DeedCall With {.DeedRunCall = "N 45 30 15  E 123.45"}
         m_IO.SplitCall(c)
         Assert.Equal({"N", "E"}, {c.sDir1, c.sDir2})
@@ -60,7 +60,7 @@ Public Class DeedTests
     End Sub
 
     <Fact>
-    Public Sub Job2_Traverse_GivesCornersClosureAreaAndExtent()
+    Public Sub Traverse_GivesCornersClosureAreaAndExtent()
         Dim d As Deed = OpenDeed3(Square)
         Assert.Equal(5, d.Corners.Count)
         Assert.Equal("POB", d.Corners(1).Description)
@@ -73,7 +73,7 @@ Public Class DeedTests
     End Sub
 
     <Fact>
-    Public Sub Job3_Format3_ReadsHeaderPobAndCalls()
+    Public Sub Format3_ReadsHeaderPobAndCalls()
         Dim f As String = WriteDeed3("lot.txt", Square)
         Assert.True(m_IO.CheckDeedRunnerFile3(f))
         Dim d As New Deed
@@ -87,7 +87,7 @@ Public Class DeedTests
     End Sub
 
     <Fact>
-    Public Sub Job4_DeedRunner4_WritesAndReadsBackTwoDeeds()
+    Public Sub DeedRunner4_WritesAndReadsBackTwoDeeds()
         Dim deeds As New Deeds
         m_IO.OpenDeedRunnerFile3(WriteDeed3("a.txt", Square), deeds.Add("A"))
         m_IO.OpenDeedRunnerFile3(WriteDeed3("b.txt", CurveRun), deeds.Add("B"))
@@ -105,7 +105,7 @@ Public Class DeedTests
     End Sub
 
     <Fact>
-    Public Sub Job5_ExportsCsvWktAndDxfPolyline()
+    Public Sub ExportsCsvWktAndDxfPolyline()
         Dim deeds As New Deeds
         m_IO.OpenDeedRunnerFile3(WriteDeed3("a.txt", Square), deeds.Add("A"))
         m_IO.UpdateDeed(deeds(1))
@@ -130,7 +130,7 @@ Public Class DeedTests
     End Sub
 
     <Fact>
-    Public Sub Job6_BearingAndDmsHelpers()
+    Public Sub BearingAndDmsHelpers()
         Dim u As New Utility
         Assert.Equal("S 36°52'11"" E", u.GetBearing(3, -4))
         Assert.Equal(2S, u.Quad)
@@ -199,7 +199,7 @@ Public Class DeedTests
 
     ''' <summary>The form opened the way GalbeVel opens it, on a folder holding a format 3 deed file.</summary>
     <Fact>
-    Public Sub Job7_frmDeedRunner_ListsOpensEditsSavesAndReportsClosing()
+    Public Sub frmDeedRunner_ListsOpensEditsSavesAndReportsClosing()
         WriteDeed3("lot1.txt", Square)
         File.WriteAllText(Path.Combine(m_Folder, "notes.txt"), "not a deed")
         Dim closed As Boolean = False

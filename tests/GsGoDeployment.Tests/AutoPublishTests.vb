@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>Job 2: the publish window ("publish").</summary>
+''' <summary>The publish window ("publish").</summary>
 Public Class AutoPublishTests
 
     Public Sub New()

@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>Job 3: the linked media window lists the files of an id, sends them to the cloud, downloads and deletes them.</summary>
+''' <summary>The linked media window lists the files of an id, sends them to the cloud, downloads and deletes them.</summary>
 Public Class BeldaTiaTests
 
     Public Sub New()

@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>Job 1: the main window signs in against the user table and saves and deploys a deployment template.</summary>
+''' <summary>The main window signs in against the user table and saves and deploys a deployment template.</summary>
 Public Class Form1Tests
 
     Private Shared ReadOnly m_Root As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync Go"

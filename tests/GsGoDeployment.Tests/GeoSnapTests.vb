@@ -1,7 +1,7 @@
 Imports Microsoft.WindowsAzure.StorageClient
 Imports Xunit
 
-''' <summary>Job 4: the snaps window ("geosnap") lists a project's posts and lines, edits a line, exports them and deletes a post.</summary>
+''' <summary>The snaps window ("geosnap") lists a project's posts and lines, edits a line, exports them and deletes a post.</summary>
 Public Class GeoSnapTests
 
     Public Sub New()

@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>Job 6: the "signin" and "tilecopy" windows.</summary>
+''' <summary>The "signin" and "tilecopy" windows.</summary>
 Public Class SignInTileCopyTests
 
     <Fact>

@@ -2,7 +2,7 @@ Imports Microsoft.WindowsAzure.StorageClient
 Imports Xunit
 
 ''' <summary>
-''' Job 5: the XG sync window ("xg") and its report form. Both work under the fixed folder
+''' The XG sync window ("xg") and its report form. Both work under the fixed folder
 ''' c:\_XGPersonalLayers\XGLayer\GsGo, which is the nested folders c:/_XGPersonalLayers/XGLayer/GsGo of the working
 ''' folder here. Each test works in a temp working folder where it leaves what the XG field program leaves there.
 ''' </summary>
