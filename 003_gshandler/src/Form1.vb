@@ -43,14 +43,14 @@ Public Class Form1
         'now locate gsViewer.exe     
         Try
 
-            Dim w As String
-            Dim ghc As String
+            Dim osgeoName As String
+            Dim osgeoParent As String
 
-            GetFileName(txtOSGEO.Text, w, ghc)
+            GetFileName(txtOSGEO.Text, osgeoName, osgeoParent)
 
-            ' ghc keeps the trailing backslash from GetFileName, so "C:\A\OSGeo4W64" gives
+            ' osgeoParent keeps the trailing backslash from GetFileName, so "C:\A\OSGeo4W64" gives
             ' "C:\A\programs\gsviewer\gsviewer.exe".
-            g_GsViewerExe = ghc & "programs\gsviewer\gsviewer.exe"
+            g_GsViewerExe = osgeoParent & "programs\gsviewer\gsviewer.exe"
             If System.IO.File.Exists(g_GsViewerExe) Then
             Else
                 g_GsViewerExe = ""
@@ -91,8 +91,7 @@ Public Class Form1
             ElseIf allarg.ToLower.EndsWith(".scenemap") Or allarg.ToLower.EndsWith(".scene3d") Then
                 ' Scene files pass their contents, not their path. If the read fails, astr stays
                 ' empty and the viewer starts with no argument.
-                Dim tmpstr As String = System.IO.File.ReadAllText(allarg)
-                astr = tmpstr
+                astr = System.IO.File.ReadAllText(allarg)
             Else
 
                 astr = allarg
