@@ -95,17 +95,16 @@ Public Class clsToByteArray
         ' returns array of polygon vertices
         ' to be replcaed by MapXtreme code
         Try
-            Dim bTemp() As Byte = argBytes
             Dim fpt As System.Drawing.PointF
-            Dim sMem As New MemoryStream(bTemp)
-            Dim w As New BinaryReader(sMem)
-            Dim length As Integer = w.ReadInt32()
+            Dim sMem As New MemoryStream(argBytes)
+            Dim bReader As New BinaryReader(sMem)
+            Dim length As Integer = bReader.ReadInt32()
             Dim fptarray(length - 1) As System.Drawing.PointF
             Dim i As Integer
             For i = 0 To length - 1
                 fpt = New System.Drawing.PointF
-                fpt.X = CSng(w.ReadDouble())
-                fpt.Y = CSng(w.ReadDouble())
+                fpt.X = CSng(bReader.ReadDouble())
+                fpt.Y = CSng(bReader.ReadDouble())
                 fptarray(i) = fpt
             Next
             Return fptarray
