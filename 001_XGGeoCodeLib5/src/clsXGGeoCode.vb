@@ -276,9 +276,7 @@ Error_Handler:
 
         If m_Initialized = True Then
             If m_CN Is Nothing = False Then
-                Dim rst As ADODB.Recordset
-                rst = m_CN.GetRecordset(argSQL)
-                Return rst
+                Return m_CN.GetRecordset(argSQL)
             End If
         End If
         Return Nothing
@@ -1157,11 +1155,11 @@ Error_Handler:
 
         Dim x As Double
         Dim y As Double
-        Dim d As Double
+        Dim h As Double
         Dim w As Double
 
         w = argXmax - argXmin
-        d = argYmax - argYmin
+        h = argYmax - argYmin
 
         x = (argXmax + argXmin) / 2
         y = (argYmax + argYmin) / 2
@@ -1175,7 +1173,7 @@ Error_Handler:
                 strSQL = strSQL & " where ([X] >= minx - [W] and [X] <= maxx + [W] and [Y] >= miny - [H] and [Y] <= maxy + [H])"
                 strSQL = strSQL.Replace("[X]", x.ToString(System.Globalization.CultureInfo.InvariantCulture))
                 strSQL = strSQL.Replace("[Y]", y.ToString(System.Globalization.CultureInfo.InvariantCulture))
-                strSQL = strSQL.Replace("[H]", d.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[H]", h.ToString(System.Globalization.CultureInfo.InvariantCulture))
                 strSQL = strSQL.Replace("[W]", w.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
             Else
@@ -1185,7 +1183,7 @@ Error_Handler:
                 strSQL = strSQL & " where ([X] >= minx - [W] and [X] <= maxx + [W] and [Y] >= miny - [H] and [Y] <= maxy + [H])"
                 strSQL = strSQL.Replace("[X]", x.ToString(System.Globalization.CultureInfo.InvariantCulture))
                 strSQL = strSQL.Replace("[Y]", y.ToString(System.Globalization.CultureInfo.InvariantCulture))
-                strSQL = strSQL.Replace("[H]", d.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strSQL = strSQL.Replace("[H]", h.ToString(System.Globalization.CultureInfo.InvariantCulture))
                 strSQL = strSQL.Replace("[W]", w.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
             End If
