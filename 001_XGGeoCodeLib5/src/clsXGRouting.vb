@@ -147,9 +147,7 @@ Public Class clsXGRouting
     End Sub
 
     Private Function GetDistance(ByVal argPnt1 As XGGeoCodeLib5.XGPoint2d, ByVal argPnt2 As XGGeoCodeLib5.XGPoint2d) As Double
-        Dim d As Double
-        d = (((argPnt1.X - argPnt2.X) ^ 2) + ((argPnt1.Y - argPnt2.Y) ^ 2)) ^ 0.5
-        Return d
+        Return (((argPnt1.X - argPnt2.X) ^ 2) + ((argPnt1.Y - argPnt2.Y) ^ 2)) ^ 0.5
     End Function
 
     ''' <summary>
@@ -238,7 +236,7 @@ TrapError:
         Dim psf As System.Drawing.PointF()
         Dim uti As clsToByteArray
 
-        Dim FIDstr As String = ""
+        Dim NetworkFile As String = ""
 
 
         oneway = ""
@@ -251,18 +249,18 @@ TrapError:
         ' The network file sits beside the geocode database. Its name is the database file name
         ' minus the last four characters plus "_network.mdb", so "city.mdb" becomes
         ' "city_network.mdb".
-        GetFileName(m_GeoCodeDB, FIDstr, Path)
-        FIDstr = Mid(FIDstr, 1, FIDstr.Length - 4)
-        FIDstr = FIDstr & "_network.mdb"
+        GetFileName(m_GeoCodeDB, NetworkFile, Path)
+        NetworkFile = Mid(NetworkFile, 1, NetworkFile.Length - 4)
+        NetworkFile = NetworkFile & "_network.mdb"
 
         ' An existing network file is kept as it is and nothing is rebuilt.
-        If File.Exists(Path & FIDstr) = False Then
-            ExtractMDBResourceNW(Path & FIDstr)
+        If File.Exists(Path & NetworkFile) = False Then
+            ExtractMDBResourceNW(Path & NetworkFile)
         Else
             Exit Sub
         End If
 
-        If NDB.ConnectADO_Access(Path & FIDstr) Then
+        If NDB.ConnectADO_Access(Path & NetworkFile) Then
             ' Clears any rows the copied template carries before refilling.
             NDB.RunQuery("delete * from tblnetwork")
             NDB.RunQuery("delete * from tblnodes")
@@ -438,7 +436,7 @@ TrapError:
             Dim binStream As New BinaryReader(memStream)
 
             Dim fileCode As Integer
-            Dim junk As Integer
+            Dim partStart As Integer
             Dim minX As Double
             Dim minY As Double
             Dim numParts As Integer
@@ -459,7 +457,7 @@ TrapError:
             numPoints = binStream.ReadInt32()
 
             For vertex = 0 To numParts - 1
-                junk = binStream.ReadInt32()
+                partStart = binStream.ReadInt32()
             Next
 
             ' A point count of 0 gives an empty array.
@@ -510,23 +508,23 @@ TrapError:
         Dim psf As System.Drawing.PointF()
         Dim uti As clsToByteArray
 
-        Dim FIDstr As String = ""
+        Dim NetworkFile As String = ""
 
         oneway = ""
         Path = ""
-        FIDstr = ""
+        NetworkFile = ""
 
-        GetFileName(m_GeoCodeDB, FIDstr, Path)
-        FIDstr = Mid(FIDstr, 1, FIDstr.Length - 4)
-        FIDstr = FIDstr & "_network.mdb"
+        GetFileName(m_GeoCodeDB, NetworkFile, Path)
+        NetworkFile = Mid(NetworkFile, 1, NetworkFile.Length - 4)
+        NetworkFile = NetworkFile & "_network.mdb"
 
-        If File.Exists(Path & FIDstr) = False Then
-            ExtractMDBResourceNW(Path & FIDstr)
+        If File.Exists(Path & NetworkFile) = False Then
+            ExtractMDBResourceNW(Path & NetworkFile)
         Else
             Exit Sub
         End If
 
-        If NDB.ConnectADO_Access(Path & FIDstr) Then
+        If NDB.ConnectADO_Access(Path & NetworkFile) Then
             NDB.RunQuery("delete * from tblnetwork")
             NDB.RunQuery("delete * from tblnodes")
             rsNE = NDB.GetRecordset("tblnetwork")
@@ -1394,21 +1392,21 @@ TrapError:
         Dim pt As XGGeoCodeLib5.XGPoint2d
         Dim geom As Object = Nothing
         Dim bhasvalve As Boolean = False
-        Dim FIDstr As String = ""
+        Dim NetworkFile As String = ""
         Path = ""
-        FIDstr = ""
-        GetFileName(m_GeoCodeDB, FIDstr, Path)
-        FIDstr = Mid(FIDstr, 1, FIDstr.Length - 4)
-        FIDstr = FIDstr & "_network.mdb"
+        NetworkFile = ""
+        GetFileName(m_GeoCodeDB, NetworkFile, Path)
+        NetworkFile = Mid(NetworkFile, 1, NetworkFile.Length - 4)
+        NetworkFile = NetworkFile & "_network.mdb"
 
         ' Shows a message and returns False, so routing is skipped when the network file is
         ' absent.
-        If File.Exists(Path & FIDstr) = False Then
+        If File.Exists(Path & NetworkFile) = False Then
             MsgBox("Networking file not found. ", vbOKOnly, "GeoSync XG")
             Return False
         End If
 
-        If GDB.ConnectADO_Access(Path & FIDstr) Then
+        If GDB.ConnectADO_Access(Path & NetworkFile) Then
             rs = GDB.GetRecordset("tblnodes")
             n = GDB.CountRecords(rs)
             ' ReDim takes an upper bound, so this gives n + 1 slots, 0 to n.
