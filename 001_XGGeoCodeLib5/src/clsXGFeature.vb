@@ -3,7 +3,7 @@
 ''' It holds no logic and does no validation.
 ''' </summary>
 Public Class clsXGFeature
-    ' Values of Type: 002 reads 0 as an address point, 2 as a road and 3 as an intersection; place and perpendicular
+    ' Values of Type: ExporttoGsGo reads 0 as an address point, 2 as a road and 3 as an intersection; place and perpendicular
     ' point take the free values.
     Public Enum FeatureType
         XGFAddress = 0

@@ -1,4 +1,3 @@
-' GetFileName as it stands in 003_gshandler/src/Module1.vb (same in 008 modGsGOAM, 010 Form1), splitting at "/" too as 002's Module1 does; DeedFileIO calls it.
 Module modFileName
 
     ''' <summary>
