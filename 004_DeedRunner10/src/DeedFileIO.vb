@@ -91,17 +91,16 @@ done:
         Dim util As New Utility
         Dim dx As Double, dy As Double
 
-        ' Despite the names, Ypob1 holds the last corner's X and Xpob1 holds its Y.
-        Dim Ypob1 As Double = Deed.Corners(Deed.Corners.Count).Point.X
+        Dim Xpob1 As Double = Deed.Corners(Deed.Corners.Count).Point.X
 
-        Dim Xpob1 As Double = Deed.Corners(Deed.Corners.Count).Point.Y
+        Dim Ypob1 As Double = Deed.Corners(Deed.Corners.Count).Point.Y
 
-        Dim dist As Double = ((Ypob1 - Deed.POB.BegPnt.X) ^ 2 + (Xpob1 - Deed.POB.BegPnt.Y) ^ 2) ^ 0.5
+        Dim dist As Double = ((Xpob1 - Deed.POB.BegPnt.X) ^ 2 + (Ypob1 - Deed.POB.BegPnt.Y) ^ 2) ^ 0.5
         ' The error vector points from the computed end back to the POB. Example: end (10003,
         ' 10004) and POB (10000, 10000) give closure 5, dx −3 and dy −4. A perfect closure skips
         ' the bearing, which then keeps its previous value.
-        dx = Deed.POB.BegPnt.X - Ypob1
-        dy = Deed.POB.BegPnt.Y - Xpob1
+        dx = Deed.POB.BegPnt.X - Xpob1
+        dy = Deed.POB.BegPnt.Y - Ypob1
         Deed.DeedStats.Closure = dist
         Deed.DeedStats.DeedError = New Point2d
         Deed.DeedStats.DeedError.X = dx
@@ -164,11 +163,11 @@ done:
         Dim pntID As Integer, numTimes As Integer
         Dim newX As Double
         Dim newY As Double
-        Dim angle As Double
+        Dim radius As Double
         Dim POB As POB, tX As Double, tY As Double, cnt As Integer, tempPoint As New Point2d, point As Point2d
         Dim curveX As Double, curveY As Double
         Dim util As New Utility, newCorner As Corner
-        Dim tCircle As New Rectangle
+        Dim tExtent As New Rectangle
 
         POB = argDeed.POB
         tX = POB.BegPnt.X
@@ -369,7 +368,7 @@ done:
                 newpnt = New Point2d
                 newpnt.X = c.BegPnt.X
                 newpnt.Y = c.BegPnt.Y
-                aCGeometry.MSLineLength(angle, c.BegPnt.X, c.BegPnt.Y, c.CurveCenterCoord.X, c.CurveCenterCoord.Y)
+                aCGeometry.MSLineLength(radius, c.BegPnt.X, c.BegPnt.Y, c.CurveCenterCoord.X, c.CurveCenterCoord.Y)
 
                 ' Points are stepped evenly along the chord and handed, with the center, to
                 ' MSLinePointCompute; each result becomes an outline vertex.
@@ -377,7 +376,7 @@ done:
                     newpnt.X = newpnt.X + newX
                     newpnt.Y = newpnt.Y + newY
                     Dim pntq As New Point2d
-                    aCGeometry.MSLinePointCompute(pntq.X, pntq.Y, angle, 0, c.CurveCenterCoord.X, c.CurveCenterCoord.Y, newpnt.X, newpnt.Y)
+                    aCGeometry.MSLinePointCompute(pntq.X, pntq.Y, radius, 0, c.CurveCenterCoord.X, c.CurveCenterCoord.Y, newpnt.X, newpnt.Y)
 
                     point = argDeed.DeedPoints.Add("")
                     point.X = pntq.X
@@ -392,8 +391,8 @@ done:
         point.X = argDeed.DeedCalls(argDeed.DeedCalls.Count).endPnt.X
         point.Y = argDeed.DeedCalls(argDeed.DeedCalls.Count).endPnt.Y
         If argDeed.Extent Is Nothing Then argDeed.Extent = New Rectangle
-        tCircle = util.GetDeedExtents(argDeed)
-        argDeed.Extent = tCircle
+        tExtent = util.GetDeedExtents(argDeed)
+        argDeed.Extent = tExtent
 
     End Sub
 
@@ -408,11 +407,11 @@ done:
         Dim pntID As Integer, numTimes As Integer
         Dim newX As Double
         Dim newY As Double
-        Dim angle As Double
+        Dim radius As Double
         Dim POB As POB, tX As Double, tY As Double, cnt As Integer, tempPoint As New Point2d, point As Point2d
         Dim curveX As Double, curveY As Double
         Dim util As New Utility, newCorner As Corner
-        Dim tCircle As New Rectangle
+        Dim tExtent As New Rectangle
         Debug.WriteLine("test")
         POB = argDeed.POB
         tX = POB.BegPnt.X
@@ -566,13 +565,13 @@ done:
                 newpnt = New Point2d
                 newpnt.X = c.BegPnt.X
                 newpnt.Y = c.BegPnt.Y
-                aCGeometry.MSLineLength(angle, c.BegPnt.X, c.BegPnt.Y, c.CurveCenterCoord.X, c.CurveCenterCoord.Y)
+                aCGeometry.MSLineLength(radius, c.BegPnt.X, c.BegPnt.Y, c.CurveCenterCoord.X, c.CurveCenterCoord.Y)
 
                 For i As Integer = 0 To numTimes - 2
                     newpnt.X = newpnt.X + newX
                     newpnt.Y = newpnt.Y + newY
                     Dim pntq As New Point2d
-                    aCGeometry.MSLinePointCompute(pntq.X, pntq.Y, angle, 0, c.CurveCenterCoord.X, c.CurveCenterCoord.Y, newpnt.X, newpnt.Y)
+                    aCGeometry.MSLinePointCompute(pntq.X, pntq.Y, radius, 0, c.CurveCenterCoord.X, c.CurveCenterCoord.Y, newpnt.X, newpnt.Y)
 
                     point = argDeed.DeedPoints.Add("")
                     point.X = pntq.X
@@ -586,8 +585,8 @@ done:
         point.X = argDeed.DeedCalls(argDeed.DeedCalls.Count).endPnt.X
         point.Y = argDeed.DeedCalls(argDeed.DeedCalls.Count).endPnt.Y
         If argDeed.Extent Is Nothing Then argDeed.Extent = New Rectangle
-        tCircle = util.GetDeedExtents(argDeed)
-        argDeed.Extent = tCircle
+        tExtent = util.GetDeedExtents(argDeed)
+        argDeed.Extent = tExtent
         RaiseEvent DeedUpdated(argDeed)
     End Sub
 
@@ -602,11 +601,11 @@ done:
         Dim pntID As Integer, numTimes As Integer
         Dim newX As Double
         Dim newY As Double
-        Dim angle As Double
+        Dim radius As Double
         Dim POB As POB, tX As Double, tY As Double, cnt As Integer, tempPoint As New Point2d, point As Point2d
         Dim curveX As Double, curveY As Double
         Dim util As New Utility, newCorner As Corner
-        Dim tCircle As New Rectangle
+        Dim tExtent As New Rectangle
 
         POB = argDeed.POB
         tX = POB.BegPnt.X
@@ -761,13 +760,13 @@ done:
                 newpnt = New Point2d
                 newpnt.X = c.BegPnt.X
                 newpnt.Y = c.BegPnt.Y
-                aCGeometry.MSLineLength(angle, c.BegPnt.X, c.BegPnt.Y, c.CurveCenterCoord.X, c.CurveCenterCoord.Y)
+                aCGeometry.MSLineLength(radius, c.BegPnt.X, c.BegPnt.Y, c.CurveCenterCoord.X, c.CurveCenterCoord.Y)
 
                 For i As Integer = 0 To numTimes - 2
                     newpnt.X = newpnt.X + newX
                     newpnt.Y = newpnt.Y + newY
                     Dim pntq As New Point2d
-                    aCGeometry.MSLinePointCompute(pntq.X, pntq.Y, angle, 0, c.CurveCenterCoord.X, c.CurveCenterCoord.Y, newpnt.X, newpnt.Y)
+                    aCGeometry.MSLinePointCompute(pntq.X, pntq.Y, radius, 0, c.CurveCenterCoord.X, c.CurveCenterCoord.Y, newpnt.X, newpnt.Y)
 
                     point = argDeed.DeedPoints.Add("")
                     point.X = pntq.X
@@ -781,8 +780,8 @@ done:
         point.X = argDeed.DeedCalls(argDeed.DeedCalls.Count).endPnt.X
         point.Y = argDeed.DeedCalls(argDeed.DeedCalls.Count).endPnt.Y
         If argDeed.Extent Is Nothing Then argDeed.Extent = New Rectangle
-        tCircle = util.GetDeedExtents(argDeed)
-        argDeed.Extent = tCircle
+        tExtent = util.GetDeedExtents(argDeed)
+        argDeed.Extent = tExtent
 
     End Sub
 
@@ -1589,11 +1588,11 @@ done:
     ''' character and gives 0 for blank fields.
     ''' </summary>
     Public Sub SplitCall(ByRef DeedCall As DeedCall)
-        Dim t_dum As Double
+        Dim t_min As Double
 
         Dim t_str As String
-        Dim t_deed As DeedCall = DeedCall
-        With t_deed
+        Dim t_call As DeedCall = DeedCall
+        With t_call
             t_str = .DeedRunCall
             .sDir1 = Left(t_str, 1)
             .Deg = Val(Mid(t_str, 3, 2))
@@ -1602,8 +1601,8 @@ done:
             .sDir2 = Mid(t_str, 13, 1)
             .Dist = Val(Mid(t_str, 15, 10))
             ' Example: 45° 30' 36" gives 30.6 minutes, 45.51° and 0.7943 radians.
-            t_dum = .Min + (.Sec / 60)
-            .Bearing_Deg = .Deg + (t_dum / 60)
+            t_min = .Min + (.Sec / 60)
+            .Bearing_Deg = .Deg + (t_min / 60)
             .Bearing_Rad = .Bearing_Deg * 3.1415926536 / 180
             .Bearing_Str = Left(t_str, 13)
             ' IsCurve, CurveDirection and CurveBulge are reset each time, so re-parsing edited text
@@ -1619,7 +1618,7 @@ done:
             End If
         End With
 
-        DeedCall = t_deed
+        DeedCall = t_call
 
     End Sub
 
