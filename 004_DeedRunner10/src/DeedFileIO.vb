@@ -1148,8 +1148,8 @@ done:
         Dim t_bufName(7) As String
 
         Dim cntr As Short
-        Dim t_path As String = "", tt As String = "", tCall As DeedCall
-        Call GetFileName(DeedFileName, t_path, tt)
+        Dim t_path As String = "", t_file As String = "", tCall As DeedCall
+        Call GetFileName(DeedFileName, t_file, t_path)
         Dim tinfo As New DeedInfo
 
         FileOpen(1, DeedFileName, OpenMode.Input)
@@ -1416,7 +1416,7 @@ done:
         Dim t_file As String
         Dim t_bufName(7) As String
         Dim cntr As Short
-        Call GetFileName(DeedFileName, t_path, t_file)
+        Call GetFileName(DeedFileName, t_file, t_path)
         Dim tDeed As Deed
         Dim tDeedCalls As DeedCalls
         Dim tPOB As POB
@@ -1485,7 +1485,7 @@ done:
         Dim t_file As String
         Dim t_bufName(7) As String
         Dim cntr As Short
-        Call GetFileName(DeedFileName, t_path, t_file)
+        Call GetFileName(DeedFileName, t_file, t_path)
 
         Dim tDeed As Deed
         Dim tDeedCalls As DeedCalls
@@ -1542,7 +1542,7 @@ done:
         Dim t_file As String
         Dim t_bufName(7) As String
 
-        Call GetFileName(DeedFileName, t_path, t_file)
+        Call GetFileName(DeedFileName, t_file, t_path)
         Dim tinfo As New DeedInfo
         tinfo.DeedFileName = DeedFileName
         Deed.POB = New POB
