@@ -955,7 +955,7 @@ done:
     ''' <summary>
     ''' Writes a header and a single row, for Deeds(1) only. The WKT linestring uses DeedPoints, so
     ''' curves appear as densified vertices. Every DeedInfo field except MUID_G must be non-Nothing,
-    ''' since ToString is called on it.
+    ''' since Replace is called on it.
     ''' </summary>
     Friend Sub SaveCSVFile(argCSVFile As String, Deeds As Deeds, argX As Double, argY As Double)
         Dim t_str As String = "wkt,location,grantor,grantee,deeddate,deedbook,deedpage,county,state,muid_g" & vbCrLf
@@ -971,17 +971,17 @@ done:
         t_str &= t_wktStr & ","
         With Deeds(1).DeedInfo
             ' Fields are not quoted, so commas are turned into spaces to keep the columns aligned.
-            t_str &= .Location.ToString.Replace(",", " ") & ","
-            t_str &= .Grantor.ToString.Replace(",", " ") & ","
-            t_str &= .Grantee.ToString.Replace(",", " ") & ","
-            t_str &= .DeedDate.ToString.Replace(",", " ") & ","
-            t_str &= .DeedBook.ToString.Replace(",", " ") & ","
-            t_str &= .DeedPage.ToString.Replace(",", " ") & ","
-            t_str &= .County.ToString.Replace(",", " ") & ","
-            t_str &= .State.ToString.Replace(",", " ") & ","
+            t_str &= .Location.Replace(",", " ") & ","
+            t_str &= .Grantor.Replace(",", " ") & ","
+            t_str &= .Grantee.Replace(",", " ") & ","
+            t_str &= .DeedDate.Replace(",", " ") & ","
+            t_str &= .DeedBook.Replace(",", " ") & ","
+            t_str &= .DeedPage.Replace(",", " ") & ","
+            t_str &= .County.Replace(",", " ") & ","
+            t_str &= .State.Replace(",", " ") & ","
             If .MUID_G Is Nothing Then
             Else
-                t_str &= .MUID_G.ToString.Replace(",", " ")
+                t_str &= .MUID_G.Replace(",", " ")
             End If
         End With
         IO.File.WriteAllText(argCSVFile, t_str)
