@@ -555,7 +555,7 @@ Public Class Form1
 
         msgdlg1 = New frmMessage
 
-        msgdlg1.label1.Text = "Could not install." + Chr(13) + Chr(10) + "Err: " + m_Error
+        msgdlg1.label1.Text = "Could not install." + vbCrLf + "Err: " + m_Error
 
         msgdlg1.ShowDialog()
 
