@@ -1832,7 +1832,7 @@ Error_Handler:
         Dim startRange As Integer
         Dim endRange As Integer
         Dim distinLink As Double
-        Dim END_WORK As Double
+        Dim distPerUnit As Double
         Dim objXY As clsXGGeoCodeXY
         Dim sX As Double
         Dim sY As Double
@@ -1912,12 +1912,12 @@ Error_Handler:
 
 
         End Select
-        END_WORK = 0
+        distPerUnit = 0
         If (endRange - startRange) > 0 Then
-            END_WORK = rstRoad.Fields("length").Value / (endRange - startRange)
+            distPerUnit = rstRoad.Fields("length").Value / (endRange - startRange)
         End If
 
-        distOne = (argNum - startRange) * END_WORK
+        distOne = (argNum - startRange) * distPerUnit
         distinLink = 0.0
         If distOne = 0 Then
             objXY = New clsXGGeoCodeXY()
@@ -1989,7 +1989,7 @@ Error_Handler:
         Dim objRetVal As clsXGGeoCodeXY = Nothing
         Dim endRange As Double
         Dim distinLink As Double
-        Dim END_WORK As Double
+        Dim distPerUnit As Double
         Dim objXY As clsXGGeoCodeXY
         Dim sX As Double
         Dim sY As Double
@@ -2000,12 +2000,12 @@ Error_Handler:
         isReversed = rstRoad.Fields("reversed").Value
         Dim startRange As Double = rstRoad.Fields("begmp").Value
         endRange = rstRoad.Fields("endmp").Value
-        END_WORK = 0
+        distPerUnit = 0
         If (endRange - startRange) > 0 Then
-            END_WORK = rstRoad.Fields("length").Value / (endRange - startRange)
+            distPerUnit = rstRoad.Fields("length").Value / (endRange - startRange)
         End If
 
-        distOne = (argNum - startRange) * END_WORK
+        distOne = (argNum - startRange) * distPerUnit
         distinLink = 0.0
         Do Until rstXY.EOF
             If distOne <= distinLink + rstXY.Fields("len").Value Then
@@ -2405,7 +2405,7 @@ Error_Handler:
         Dim PD2 As PointF
         Dim PDP0 As PointF
         Dim PDP1 As PointF
-        Dim arrUnits As Double
+        Dim unitsPerFoot As Double
         Dim LenO As Double
         Dim LenR1 As Integer
         Dim LenR2 As Integer
@@ -2747,9 +2747,9 @@ Error_Handler:
                 If PickPointLeft(PDP1, PD1, PDP0) = True Then
                     Debug.WriteLine(PickUpNbr & "," & Street & " Left")
                     If reversed = "N" Then
-                        arrUnits = (LenL2 - LenL1) / END_FEET
+                        unitsPerFoot = (LenL2 - LenL1) / END_FEET
                         curDist = sta1 - LenO + (((PDP0.X - PD1.X) ^ 2 + (PDP0.Y - PD1.Y) ^ 2) ^ 0.5)
-                        intAdd = LenL1 + (curDist * arrUnits)
+                        intAdd = LenL1 + (curDist * unitsPerFoot)
 
                         If IsOdd(LenL1) = True Then
                             If IsOdd(intAdd) = False Then
@@ -2763,9 +2763,9 @@ Error_Handler:
 
                         m_CalcAddress = intAdd.ToString & " " & Street
                     Else
-                        arrUnits = (LenL1 - LenL2) / END_FEET
+                        unitsPerFoot = (LenL1 - LenL2) / END_FEET
                         curDist = END_FEET - sta1 + (((PDP0.X - PD1.X) ^ 2 + (PDP0.Y - PD1.Y) ^ 2) ^ 0.5)
-                        intAdd = LenL2 + (curDist * arrUnits)
+                        intAdd = LenL2 + (curDist * unitsPerFoot)
 
                         If IsOdd(LenL2) = True Then
                             If IsOdd(intAdd) = False Then
@@ -2783,9 +2783,9 @@ Error_Handler:
                 Else
                     Debug.WriteLine(PickUpNbr & "," & Street & " Right")
                     If reversed = "N" Then
-                        arrUnits = (LenR2 - LenR1) / END_FEET
+                        unitsPerFoot = (LenR2 - LenR1) / END_FEET
                         curDist = sta1 - LenO + (((PDP0.X - PD1.X) ^ 2 + (PDP0.Y - PD1.Y) ^ 2) ^ 0.5)
-                        intAdd = LenR1 + (curDist * arrUnits)
+                        intAdd = LenR1 + (curDist * unitsPerFoot)
                         If IsOdd(LenR1) = True Then
                             If IsOdd(intAdd) = False Then
                                 intAdd += 1
@@ -2797,10 +2797,10 @@ Error_Handler:
                         End If
                         m_CalcAddress = intAdd.ToString & " " & Street
                     Else
-                        arrUnits = (LenR1 - LenR2) / END_FEET
+                        unitsPerFoot = (LenR1 - LenR2) / END_FEET
                         curDist = END_FEET - sta1 + (((PDP0.X - PD1.X) ^ 2 + (PDP0.Y - PD1.Y) ^ 2) ^ 0.5)
 
-                        intAdd = LenR2 + (curDist * arrUnits)
+                        intAdd = LenR2 + (curDist * unitsPerFoot)
 
                         If IsOdd(LenR2) = True Then
                             If IsOdd(intAdd) = False Then
