@@ -375,17 +375,17 @@ Public Class frmReport
     Private Function GetPrintActiveDS(ByRef MUIDG As String) As DataSet
         Try
             Dim result As DataSet = Nothing
-            Dim dString As DataSet = Nothing
+            Dim printDS As DataSet = Nothing
             Dim rw As DataRow
             Dim rx As DataRow
             Dim loadStatus = 0
             If m_ActiveDS IsNot Nothing Then
-                dString = New DataSet
-                dString.Tables.Add("results")
-                dString.Tables(0).Columns.Add("Field", GetType(String))
-                dString.Tables(0).Columns.Add("Value", GetType(String))
+                printDS = New DataSet
+                printDS.Tables.Add("results")
+                printDS.Tables(0).Columns.Add("Field", GetType(String))
+                printDS.Tables(0).Columns.Add("Value", GetType(String))
                 For Each rw In m_ActiveDS.Tables(0).Rows
-                    rx = dString.Tables(0).Rows.Add()
+                    rx = printDS.Tables(0).Rows.Add()
                     rx(0) = rw(0)
                     If Not (IsDBNull(rw("value"))) Then
                         rx(1) = rw("value")
@@ -398,7 +398,7 @@ Public Class frmReport
                     End If
                 Next
             End If
-            Return dString
+            Return printDS
         Catch ex As Exception
             Return Nothing
         End Try
@@ -1233,9 +1233,9 @@ Public Class frmReport
                     UpdateReportDS(CInt(TabControl2.Tag))
                 End If
 
-                Dim FromTab As Integer = TabControl2.SelectedIndex
-                Dim ToTab As Integer = TabControl2.SelectedTab.Tag
-                TabControl2.Tag = ToTab
+                Dim SelIndex As Integer = TabControl2.SelectedIndex
+                Dim StartRow As Integer = TabControl2.SelectedTab.Tag
+                TabControl2.Tag = StartRow
                 Dim ds As DataSet = m_ActiveDS
                 Dim t As DataTable = ds.Tables(0)
                 TableLayoutPanel1.Parent = TabControl2.SelectedTab
@@ -1255,7 +1255,7 @@ Public Class frmReport
                     If IsDBNull(r(3)) Then r(3) = ""
                     ' The row at the tab's start row is the section's own group or header row.
                     ' Rows after it are added until the next group row ends the section.
-                    If rw = ToTab Then
+                    If rw = StartRow Then
                         If r(2).ToString.ToLower = "list" Then
                             AddtoForm(r(1), "text", r(0).Value, r("value"))
                         Else
@@ -1263,15 +1263,15 @@ Public Class frmReport
                         End If
 
                     Else
-                        If rw > ToTab Then
+                        If rw > StartRow Then
                             Select Case r(2).ToString.ToLower
                                 Case "group"
                                     Exit For
                                 Case "header"
-                                    ' FromTab is the newly selected index. Index 0 is the Header
+                                    ' SelIndex is the newly selected index. Index 0 is the Header
                                     ' page left by ReportCreateTabs, so further header rows are
                                     ' shown only there.
-                                    If FromTab = 0 Then
+                                    If SelIndex = 0 Then
                                         If r(2).ToString.ToLower = "list" Then
                                             AddtoForm(r(0), "text", r(3), r("value"))
                                         Else
