@@ -21,7 +21,7 @@ Public Class frmXGGsGO
     InitializeComponent()
 
     ' Add any initialization after the InitializeComponent() call.
-    Me.Text = Me.Text & " " & Application.ProductVersion.ToString
+    Me.Text = Me.Text & " " & Application.ProductVersion
     ' The device ID defaults to "xg-" plus the lower-cased computer name, the same value
     ' SendUnsentReports writes as DeviceID.
     txtDeviceID.Text = "xg-" & My.Computer.Name.ToLower
@@ -267,11 +267,11 @@ Public Class frmXGGsGO
         Dim l_db As String = "DRIVER={Microsoft Access Driver (*.mdb)};DEFAULTDIR=" & l_ProjectPath & ";DBQ= gouserpoint.mdb;"
         ' Deleted points are hidden, and the newest points come first.
         Dim sqlCmd As String = "select * from userpoint where userflag <> 'deleted' order by created desc"
-        Dim oleDBAdapter As New OdbcDataAdapter(sqlCmd, New OdbcConnection(l_db))
-        Dim oleDbDataSet As New DataSet
+        Dim odbcAdapter As New OdbcDataAdapter(sqlCmd, New OdbcConnection(l_db))
+        Dim odbcDataSet As New DataSet
 
-        oleDBAdapter.Fill(oleDbDataSet, "geosnap")
-        For Each lRow In oleDbDataSet.Tables(0).Rows
+        odbcAdapter.Fill(odbcDataSet, "geosnap")
+        For Each lRow In odbcDataSet.Tables(0).Rows
           Dim lItem As ListViewItem
           ' Sub-item order must match the ListView columns. butReports_Click and
           ' m_Report_ReportSaved read SubItems 1 to 5 by index.
@@ -284,8 +284,8 @@ Public Class frmXGGsGO
           lItem.SubItems.Add(lRow("muid_g"))
 
         Next
-        oleDBAdapter = Nothing
-        oleDbDataSet = Nothing
+        odbcAdapter = Nothing
+        odbcDataSet = Nothing
 
       Catch ex As Exception
 
@@ -300,23 +300,23 @@ Public Class frmXGGsGO
       Try
         Dim l_db As String = "DRIVER={Microsoft Access Driver (*.mdb)};DEFAULTDIR=" & l_ProjectPath & ";DBQ= gouserpoint.mdb;"
         Dim sqlCmd As String = "select * from userpoint where muid_g = ?"
-        Dim oleDBAdapter As New OdbcDataAdapter(sqlCmd, New OdbcConnection(l_db))
+        Dim odbcAdapter As New OdbcDataAdapter(sqlCmd, New OdbcConnection(l_db))
         ' Nothing is passed as "" so the parameter is never null.
-        oleDBAdapter.SelectCommand.Parameters.AddWithValue("muid_g", If(argMUIDG, ""))
-        Dim oleDbDataSet As New DataSet
+        odbcAdapter.SelectCommand.Parameters.AddWithValue("muid_g", If(argMUIDG, ""))
+        Dim odbcDataSet As New DataSet
 
-        oleDBAdapter.Fill(oleDbDataSet, "geosnap")
+        odbcAdapter.Fill(odbcDataSet, "geosnap")
         ' The command builder derives the UPDATE from the select. The userpoint table needs a
         ' primary key or unique column for Update to work. Only the first matching row is changed.
-        Dim cb As New System.Data.Odbc.OdbcCommandBuilder(oleDBAdapter)
+        Dim cb As New System.Data.Odbc.OdbcCommandBuilder(odbcAdapter)
         Dim oRow As DataRow
-        If oleDbDataSet.Tables(0).Rows.Count > 0 Then
-          oRow = oleDbDataSet.Tables(0).Rows(0)
+        If odbcDataSet.Tables(0).Rows.Count > 0 Then
+          oRow = odbcDataSet.Tables(0).Rows(0)
           oRow.Item("userflag") = "ReportSaved"
-          oleDBAdapter.Update(oleDbDataSet, "geosnap")
+          odbcAdapter.Update(odbcDataSet, "geosnap")
         End If
-        oleDBAdapter = Nothing
-        oleDbDataSet = Nothing
+        odbcAdapter = Nothing
+        odbcDataSet = Nothing
 
       Catch ex As Exception
 
@@ -414,7 +414,7 @@ Public Class frmXGGsGO
       'go through each file and if the name is wrong then rename
       '(muidg)
       Dim l_FileName As String
-      Dim l_NewFileName As String
+      Dim l_MUIDG As String
       If Directory.Exists(l_PreDocsFolder) Then
         For Each file2 As String In Directory.GetFiles(l_PreDocsFolder)
           Dim DocPath2 As String
@@ -427,11 +427,11 @@ Public Class frmXGGsGO
           Dim lWords() As String = DocName2.Split(")")
           If lWords.Length = 2 Then
             DocName2 = lWords(1)
-            l_NewFileName = lWords(0).TrimStart("(")
+            l_MUIDG = lWords(0).TrimStart("(")
             ' The file is copied to its unprefixed name so the upload carries the plain name. Both
             ' copies are deleted afterwards.
             File.Copy(file2, DocPath2 & DocName2, True)
-            Me.MediaAddtoCloud(DocPath2 & DocName2, l_NewFileName)
+            Me.MediaAddtoCloud(DocPath2 & DocName2, l_MUIDG)
             File.Delete(DocPath2 & DocName2)
             File.Delete(file2)
           End If
@@ -680,7 +680,7 @@ Public Class frmXGGsGO
           lItem = argLSV.Items.Add(lobj.Name)
           lItem.SubItems.Add(lobj.Blob.Properties.LastModifiedUtc.ToString)
           lItem.Checked = False
-          lItem.SubItems.Add("gse.xml".ToLower)
+          lItem.SubItems.Add("gse.xml")
           lItem.SubItems.Add(lobj.Blob.Properties.Length)
           lItem.ImageIndex = 0
         End If
