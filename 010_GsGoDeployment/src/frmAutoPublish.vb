@@ -233,8 +233,8 @@ Public Class frmAutoPublish
         Dim l1 As Long
         Dim c1 As Integer
         Dim ds As DataSet
-        Dim tittle As String
-        Dim tittle2 As String
+        Dim name1 As String
+        Dim path1 As String
         Try
             Dim blnXML As Boolean = False
             Dim lCheck As Integer
@@ -263,18 +263,18 @@ Public Class frmAutoPublish
 
                     For Each filename1 In IO.Directory.GetFiles(folder1)
                         fi = New IO.FileInfo(filename1)
-                        m_PubBlob.GetFileName(filename1, tittle, tittle2)
+                        m_PubBlob.GetFileName(filename1, name1, path1)
 
                         root = Nothing
                         Dim c2 As TreeNode = Nothing
-                        If tittle.ToLower.EndsWith(".shp.gse.xml") Then
+                        If name1.ToLower.EndsWith(".shp.gse.xml") Then
                             ds = New DataSet
                             ds.ReadXml(filename1, XmlReadMode.ReadSchema)
                             If ds.Tables.Count > 0 Then
                                 Select Case fi.Name.ToLower
                                     Case "my reports.gse.xml", "geo snap.gse.xml", "geosnap.gse.xml"
                                     Case Else
-                                        c2 = c.Nodes.Add(tittle & "(" & Format(fi.Length / 1000000, "0.00 MB") & " )")
+                                        c2 = c.Nodes.Add(name1 & "(" & Format(fi.Length / 1000000, "0.00 MB") & " )")
                                         c2.Name = filename1
                                         myCheck = gp.GoProjectID.ToLower & "|" & filename1
 
@@ -295,8 +295,8 @@ Public Class frmAutoPublish
                             End If
 
                         End If
-                        If tittle.ToLower.EndsWith("addressgeosearch.gse") Then
-                            c2 = c.Nodes.Add(tittle)
+                        If name1.ToLower.EndsWith("addressgeosearch.gse") Then
+                            c2 = c.Nodes.Add(name1)
                             c2.Name = filename1
                             myCheck = gp.GoProjectID.ToLower & "|" & filename1
 
@@ -364,7 +364,7 @@ Public Class frmAutoPublish
         ' Add any initialization after the InitializeComponent() call.
         Me.txtThisComputer.Text = My.Computer.Name & "." & g_DeviceID
 
-        Me.Text = Me.Text & " " & Application.ProductVersion.ToString & "(Not Connected)"
+        Me.Text = Me.Text & " " & Application.ProductVersion & "(Not Connected)"
         Try
 
             Me.TabControl1.TabPages.RemoveAt(1)
@@ -692,7 +692,7 @@ Public Class frmAutoPublish
 
     End Sub
 
-    Private Sub m_PubWorker_RunWrkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_PubWorker.RunWorkerCompleted
+    Private Sub m_PubWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_PubWorker.RunWorkerCompleted
         If Me.m_PublishRunOnce Then
 
             Me.Button4_Click(Me.Button4, New System.EventArgs)
@@ -965,7 +965,7 @@ Public Class frmAutoPublish
                     mylistviewitem.SubItems.Add(ab.Blob.Properties.LastModifiedUtc.ToString)
                     mylistviewitem.Checked = False  ' show all
                     ' type
-                    mylistviewitem.SubItems.Add("xml.ini".ToLower)
+                    mylistviewitem.SubItems.Add("xml.ini")
                     mylistviewitem.SubItems.Add(ab.Blob.Properties.Length)
                     mylistviewitem.ImageIndex = 1
                 End If
@@ -974,7 +974,7 @@ Public Class frmAutoPublish
                     mylistviewitem = Me.ListView2.Items.Add(ab.Name)
                     mylistviewitem.SubItems.Add(ab.Blob.Properties.LastModifiedUtc.ToString)
                     mylistviewitem.Checked = False  ' show all
-                    mylistviewitem.SubItems.Add("gse.xml".ToLower)
+                    mylistviewitem.SubItems.Add("gse.xml")
                     mylistviewitem.SubItems.Add(ab.Blob.Properties.Length)
                     mylistviewitem.ImageIndex = 0
                 End If
@@ -1176,11 +1176,11 @@ Public Class frmAutoPublish
                 End If
 
                 BuildTree()
-                Dim ctrl() As TreeNode = Me.TreeView1.Nodes.Find(myfolder, True)
-                If ctrl.Length > 0 Then
+                Dim found() As TreeNode = Me.TreeView1.Nodes.Find(myfolder, True)
+                If found.Length > 0 Then
 
-                    Me.TreeView1.SelectedNode = ctrl(0)
-                    ctrl(0).Expand()
+                    Me.TreeView1.SelectedNode = found(0)
+                    found(0).Expand()
 
                 End If
 
