@@ -101,18 +101,18 @@ Exception1:
             PictureBox1.Image = Nothing
 
             Dim Files() As String
-            Dim ThisFile As String = m_pubblob.CheckforSlash(g_RootMediaMapFolder) & m_MUIDG
+            Dim ThisFolder As String = m_pubblob.CheckforSlash(g_RootMediaMapFolder) & m_MUIDG
             Try
-                IO.Directory.CreateDirectory(ThisFile)
+                IO.Directory.CreateDirectory(ThisFolder)
             Catch ex As Exception
 
             End Try
-            m_Folder = ThisFile
+            m_Folder = ThisFolder
             Dim FileName As String = ""
-            Dim Ext As String = ""
-            Files = System.IO.Directory.GetFiles(ThisFile)
+            Dim FolderPath As String = ""
+            Files = System.IO.Directory.GetFiles(ThisFolder)
             For Each cThisFile As String In Files
-                m_pubblob.GetFileName(cThisFile, FileName, Ext)
+                m_pubblob.GetFileName(cThisFile, FileName, FolderPath)
 
                 Dim MyShort As String = ""
                 ' The type is the text after the last dot, e.g. "site.photo.JPG" gives "jpg". A
@@ -196,7 +196,7 @@ Exception1:
     End Sub
     Private Sub butAddFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAddFiles.Click
         Dim FileName As String = Nothing
-        Dim Ext As String = Nothing
+        Dim FolderPath As String = Nothing
         Try
             If Not m_MUIDG Is Nothing Then
                 Dim cOF As New OpenFileDialog
@@ -212,7 +212,7 @@ Exception1:
                 If Not cOF.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                     Dim MyFiles() As String = cOF.FileNames
                     For Each cFile In MyFiles
-                        m_pubblob.GetFileName(cFile, FileName, Ext)
+                        m_pubblob.GetFileName(cFile, FileName, FolderPath)
                         ' Index 0 is "Copy Files" and overwrites an existing file of the same
                         ' name. Any other index moves the file, and a failed move is skipped
                         ' without a message.
@@ -232,11 +232,11 @@ Exception1:
                         End If
 
                     Next
-                    ' Ext from GetFileName is stored as the next dialog's starting folder. A
+                    ' FolderPath from GetFileName is stored as the next dialog's starting folder. A
                     ' three-character value such as "C:\" keeps its backslash so it still names a
                     ' drive root.
-                    If Not Ext.Length = 3 Then Ext = Ext.TrimEnd("\")
-                    SaveSetting("GalveRio", "Linked Media", "FileSource", Ext)
+                    If Not FolderPath.Length = 3 Then FolderPath = FolderPath.TrimEnd("\")
+                    SaveSetting("GalveRio", "Linked Media", "FileSource", FolderPath)
 
 
                 End If
@@ -327,10 +327,10 @@ ExitTheTry:
     Private Sub ListView2_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView2.MouseDoubleClick
         Try
             Dim MyInfo As New Diagnostics.ProcessStartInfo
-            Dim ThisFile As ListViewItem = sender.GetItemAt(e.X, e.Y)
-            If Not ThisFile Is Nothing Then
+            Dim ThisItem As ListViewItem = sender.GetItemAt(e.X, e.Y)
+            If Not ThisItem Is Nothing Then
                 MyInfo.UseShellExecute = True
-                MyInfo.FileName = ThisFile.Name
+                MyInfo.FileName = ThisItem.Name
                 Process.Start(MyInfo)
             End If
         Catch ex As Exception
@@ -389,14 +389,14 @@ ExitTheTry:
         Application.DoEvents()
         Try
             Dim File As String = ""
-            Dim Ext As String = ""
+            Dim FolderPath As String = ""
             For Each cItem As ListViewItem In ListView2.Items
-                m_pubblob.GetFileName(cItem.Name, File, Ext)
+                m_pubblob.GetFileName(cItem.Name, File, FolderPath)
                 Dim Target As String = "lm/" & cItem.SubItems(cItem.SubItems.Count - 1).Text
                 File = cItem.Text
                 ' Rebuilds the local path as the folder part from GetFileName followed by the
                 ' displayed name.
-                File = Ext & File
+                File = FolderPath & File
                 If Not m_pubblob.UploadTo(Target.ToLower, File, "root") = True Then
                 End If
             Next
