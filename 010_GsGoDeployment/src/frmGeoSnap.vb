@@ -14,18 +14,18 @@ Public Class frmGeoSnap
     Private Function DeploySnapMDB(ByVal argName As String) As String
         Try
 
-            Dim m_FileNm As String
-            m_FileNm = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-            m_FileNm = m_FileNm & "\GeoSync Go"
-            CreateFolder(m_FileNm)
-            m_FileNm = m_FileNm & "\GeoSnap"
-            CreateFolder(m_FileNm)
-            m_FileNm = m_FileNm & "\" & argName
-            If File.Exists(m_FileNm) = False Then
-                File.Copy(Application.StartupPath & "\GeoSnap\geosnap.mdb.blank", m_FileNm, True)
-                DeploySnapMDB = m_FileNm
+            Dim sFileNm As String
+            sFileNm = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+            sFileNm = sFileNm & "\GeoSync Go"
+            CreateFolder(sFileNm)
+            sFileNm = sFileNm & "\GeoSnap"
+            CreateFolder(sFileNm)
+            sFileNm = sFileNm & "\" & argName
+            If File.Exists(sFileNm) = False Then
+                File.Copy(Application.StartupPath & "\GeoSnap\geosnap.mdb.blank", sFileNm, True)
+                DeploySnapMDB = sFileNm
             Else
-                DeploySnapMDB = m_FileNm
+                DeploySnapMDB = sFileNm
             End If
         Catch ex As Exception
             DeploySnapMDB = ""
@@ -70,13 +70,13 @@ Public Class frmGeoSnap
             sfd.DefaultExt = ".csv"
             sfd.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
             If sfd.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
-                Dim argPth As String = sfd.FileName
-                If argPth.ToLower.EndsWith(".csv") Then
-                    argPth = argPth.Replace(".csv", "")
+                Dim sPth As String = sfd.FileName
+                If sPth.ToLower.EndsWith(".csv") Then
+                    sPth = sPth.Replace(".csv", "")
                 End If
                 Dim sNm As String = ""
                 Dim sPath As String = ""
-                m_Pubblob.GetFileName(argPth, sNm, sPath)
+                m_Pubblob.GetFileName(sPth, sNm, sPath)
                 If sPath.Length > 3 Then
                     sPath.TrimEnd("\")
                 End If
@@ -197,8 +197,8 @@ Public Class frmGeoSnap
                 newrow.Item("snapdate") = r3.MessageDate
                 newrow.Item("snaptype") = "point"
                 newrow.Item("muid_g") = r3.MessageID
-                Dim martMedia As List(Of String) = m_Pubblob.QueryBlobsList(r3.MessageID)
-                If martMedia.Count > 0 Then
+                Dim lstMedia As List(Of String) = m_Pubblob.QueryBlobsList(r3.MessageID)
+                If lstMedia.Count > 0 Then
                     newrow.Item("hasmedia") = True
                 Else
                     newrow.Item("hasmedia") = False
@@ -227,8 +227,8 @@ Public Class frmGeoSnap
                 newrow.Item("snapdate") = r4.MessageDate
                 newrow.Item("snaptype") = "line"
                 newrow.Item("muid_g") = r4.MessageID
-                Dim martMedia As List(Of String) = m_Pubblob.QueryBlobsList(r4.MessageID)
-                If martMedia.Count > 0 Then
+                Dim lstMedia As List(Of String) = m_Pubblob.QueryBlobsList(r4.MessageID)
+                If lstMedia.Count > 0 Then
                     newrow.Item("hasmedia") = True
                 Else
                     newrow.Item("hasmedia") = False
