@@ -114,38 +114,38 @@ Exception1:
             For Each cThisFile As String In Files
                 m_pubblob.GetFileName(cThisFile, FileName, FolderPath)
 
-                Dim MyShort As String = ""
+                Dim MyExt As String = ""
                 ' The type is the text after the last dot, e.g. "site.photo.JPG" gives "jpg". A
                 ' name with no dot yields the whole name and falls to Case Else.
                 Dim xSplit() As String = FileName.Split(".")
-                MyShort = xSplit(xSplit.Length - 1).ToLower
+                MyExt = xSplit(xSplit.Length - 1).ToLower
 
-                Dim lvChema As ListViewItem
-                Select Case MyShort.ToUpper
+                Dim lvItem As ListViewItem
+                Select Case MyExt.ToUpper
                     Case "JPG", "GIF", "BMP", "PNG"
                         ' The item key is the full path. Delete, preview, upload and double-click
                         ' read it back through Item.Name.
-                        lvChema = ListView2.Items.Add(cThisFile, FileName, 10)
+                        lvItem = ListView2.Items.Add(cThisFile, FileName, 10)
                     Case "PDF"
-                        lvChema = ListView2.Items.Add(cThisFile, FileName, 11)
+                        lvItem = ListView2.Items.Add(cThisFile, FileName, 11)
                     Case "DOC"
-                        lvChema = ListView2.Items.Add(cThisFile, FileName, 12)
+                        lvItem = ListView2.Items.Add(cThisFile, FileName, 12)
                     Case "XLS"
-                        lvChema = ListView2.Items.Add(cThisFile, FileName, 13)
+                        lvItem = ListView2.Items.Add(cThisFile, FileName, 13)
                     Case "DWG"
-                        lvChema = ListView2.Items.Add(cThisFile, FileName, 14)
+                        lvItem = ListView2.Items.Add(cThisFile, FileName, 14)
                     Case Else
-                        lvChema = ListView2.Items.Add(cThisFile, FileName, 8)
+                        lvItem = ListView2.Items.Add(cThisFile, FileName, 8)
                 End Select
                 ' Subitem 1 holds the lowercase extension. ListView2_SelectedIndexChanged matches
                 ' the preview type against it.
-                lvChema.SubItems.Add(MyShort.ToLower)
+                lvItem.SubItems.Add(MyExt.ToLower)
                 Dim xfile As New System.IO.FileInfo(cThisFile)
                 ' Divides by 1000, not 1024, e.g. 2048 bytes shows as "2.0 KB".
-                lvChema.SubItems.Add(Format((xfile.Length / 1000), "0.0 KB"))
+                lvItem.SubItems.Add(Format((xfile.Length / 1000), "0.0 KB"))
                 ' This must stay the last subitem, because butSend_Click reads the upload target
                 ' from the last subitem.
-                lvChema.SubItems.Add(m_MUIDG)
+                lvItem.SubItems.Add(m_MUIDG)
             Next
             Dim LName As String = "lm/" & m_MUIDG
             If m_pubblob.IsConnected = True Then
@@ -554,16 +554,16 @@ ExitTheTry:
     ''' Creates "GeoSync Go\GsGo" under argRoot, one level at a time, and ignores any errors.
     ''' </summary>
     Private Sub CreateMediaFolder(ByVal argRoot As String)
-        Dim pPackagePath As String = argRoot
+        Dim pMediaPath As String = argRoot
         Try
-            pPackagePath &= "\GeoSync Go"
-            IO.Directory.CreateDirectory(pPackagePath)
+            pMediaPath &= "\GeoSync Go"
+            IO.Directory.CreateDirectory(pMediaPath)
         Catch ex As Exception
 
         End Try
         Try
-            pPackagePath &= "\GsGo"
-            IO.Directory.CreateDirectory(pPackagePath)
+            pMediaPath &= "\GsGo"
+            IO.Directory.CreateDirectory(pMediaPath)
         Catch ex As Exception
 
         End Try
