@@ -17,7 +17,7 @@ Partial Public Class frmMain
     Private Sub LoadToolTree()
         Dim n0 As TreeNode
         Dim strName As String = ""
-        Dim blnDebugging As Boolean = chkIs64Bit.Checked
+        Dim blnIs64Bit As Boolean = chkIs64Bit.Checked
 
         m_ToolList.Clear()
 
@@ -44,7 +44,7 @@ Partial Public Class frmMain
             n0.ToolTipText = "Street map - draw polygons"
             n0.ImageIndex = 5
 
-            If blnDebugging = True Then
+            If blnIs64Bit = True Then
 
                 'USGS Data extraction tools
 
@@ -70,7 +70,7 @@ Partial Public Class frmMain
 
             End If
 
-            If blnDebugging = True Then
+            If blnIs64Bit = True Then
                 'LIDAR File tools
                 strName = "Colorize LIDAR..."
                 n0 = .Add(strName.Replace(" ", "_").ToLower(), strName)
