@@ -60,7 +60,7 @@ Partial Public Class frmMain
 
                 strName = "Extract by Polygon..."
                 n0 = .Add(strName.Replace(" ", "_").ToLower(), strName)
-                n0.ToolTipText = "Clip data with saved polygon and " + Chr(13) + Chr(10) + "generate txt, laz and tif output"
+                n0.ToolTipText = "Clip data with saved polygon and " + vbCrLf + "generate txt, laz and tif output"
                 n0.ImageIndex = 10
 
                 strName = "USGS DEM Download..."
@@ -81,7 +81,7 @@ Partial Public Class frmMain
                 strName = "Process DXF or SHP..."
                 n0 = .Add(strName.Replace(" ", "_").ToLower(), strName)
                 n0.ImageIndex = 7
-                n0.ToolTipText = "3D DXF to LAZ and geojson " + Chr(13) + Chr(10) + "SHP to geojson"
+                n0.ToolTipText = "3D DXF to LAZ and geojson " + vbCrLf + "SHP to geojson"
 
                 'LIDAR File tools
                 strName = "Standard Publisher..."
@@ -102,7 +102,7 @@ Partial Public Class frmMain
                 strName = "LAS Version..."
                 n0 = .Add(strName.Replace(" ", "_").ToLower(), strName)
                 n0.Text = "Point Cloud Info Tools..."
-                n0.ToolTipText = "Convert between versions, compress and " + Chr(13) + Chr(10) + "view las info"
+                n0.ToolTipText = "Convert between versions, compress and " + vbCrLf + "view las info"
                 n0.ImageIndex = 8
 
                 strName = "Quick Translate..."
