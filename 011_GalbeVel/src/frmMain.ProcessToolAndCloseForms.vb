@@ -152,12 +152,12 @@ Partial Public Class frmMain
         End Try
 
         Try
-            Dim mydll As String
+            Dim myPath As String
             Dim myFi As String
-            GetFileName(g_rootProjects, myFi, mydll)
-            ' No separator is inserted here, so mydll has to end with a path separator for this
+            GetFileName(g_rootProjects, myFi, myPath)
+            ' No separator is inserted here, so myPath has to end with a path separator for this
             ' path to be valid.
-            g_GsViewerExe = mydll & "programs\gsviewer\gsviewer.exe"
+            g_GsViewerExe = myPath & "programs\gsviewer\gsviewer.exe"
             If System.IO.File.Exists(g_GsViewerExe) Then
             Else
                 ' An empty g_GsViewerExe marks the viewer as unavailable when the exe is not
