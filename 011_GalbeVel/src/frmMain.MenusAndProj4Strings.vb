@@ -129,18 +129,18 @@ Partial Public Class frmMain
     Private Sub butSaveDefaultProj4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butSaveDefaultProj4.Click
         g_ProjectionDefault = cboProj4.Text
 
-        Dim strCrLf As String
+        Dim strIni As String
         ' defaults.ini puts each section header on its own line followed by the value. MAXZOOM
         ' comes last with no trailing line break.
-        strCrLf = "[PROJ4]" & vbCrLf & g_ProjectionDefault & vbCrLf & "[REFLAYER]" & vbCrLf & cboReferenceLayer.Text & vbCrLf & "[HOTSPOT]" & vbCrLf & cboHotSpots.Text & vbCrLf
+        strIni = "[PROJ4]" & vbCrLf & g_ProjectionDefault & vbCrLf & "[REFLAYER]" & vbCrLf & cboReferenceLayer.Text & vbCrLf & "[HOTSPOT]" & vbCrLf & cboHotSpots.Text & vbCrLf
 
-        strCrLf = strCrLf & "[MAXZOOM]" & vbCrLf & txtMaxZoom.Text
+        strIni = strIni & "[MAXZOOM]" & vbCrLf & txtMaxZoom.Text
 
         'Save to Ini
         Try
             ' A failed write is ignored, but the global setting and the environment variable below
             ' are still updated.
-            File.WriteAllText(g_rootProjects & "\" & cboProject.Text & "\defaults.ini", strCrLf)
+            File.WriteAllText(g_rootProjects & "\" & cboProject.Text & "\defaults.ini", strIni)
         Catch ex As Exception
         End Try
 
