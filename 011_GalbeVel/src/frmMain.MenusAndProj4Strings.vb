@@ -262,13 +262,13 @@ Partial Public Class frmMain
             Name = Name.Replace("(", "_")
             Name = Name.Replace(")", "")
 
-            Dim Code9807 As String = a(7)
+            Dim OpCode As String = a(7)
             ' Names containing "utm" are skipped entirely. Only methods 9807, 9802 and 9801
             ' produce output; other codes are dropped silently.
             If Not Name.ToLower.Contains("utm") Then
                 For Each li As String In strlist9807
                     Dim a2() = li.Split(",")
-                    If a2(0) = Code9807 Then
+                    If a2(0) = OpCode Then
 
                         Select Case a2(2)
                             Case "9807"
