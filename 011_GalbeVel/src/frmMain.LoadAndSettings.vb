@@ -506,10 +506,10 @@ Partial Public Class frmMain
 
         Dim fld As String
         Dim tmpFilename As String
-        Dim tmpExt As String
+        Dim tmpPath As String
 
         For Each fld In lst
-            GetFileName(fld, tmpFilename, tmpExt)
+            GetFileName(fld, tmpFilename, tmpPath)
 
             If fld.ToLower.EndsWith(".qgis.xml") Then
                 Dim x As New clsQGISXML
@@ -517,7 +517,7 @@ Partial Public Class frmMain
 
                 If myData.Tables(1).Rows(0).Item("geometrytype").ToString.ToLower = "polygon" Or myData.Tables(1).Rows(0).Item("geometrytype").ToString.ToLower = "polyline" Then
                     tmpFilename = tmpFilename.Substring(0, tmpFilename.Length - ".qgis.xml".Length) & ".qgis.xml"
-                    myData.WriteXml(tmpExt & "\" & tmpFilename.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
+                    myData.WriteXml(tmpPath & "\" & tmpFilename.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                     IO.File.Delete(fld)
                     x = Nothing
                     Me.cboReferenceLayer.Items.Add(tmpFilename.Replace(".qgis.xml", ".shp.gse.xml"))
@@ -542,13 +542,13 @@ Partial Public Class frmMain
         Me.cboHotSpots.Items.Clear()
         Dim tmpFld As String
         Dim tmpFilename As String
-        Dim tmpExt As String
+        Dim tmpPath As String
 
         Try
             Dim lst As String() = IO.Directory.GetFiles(g_rootProjects & "\" & g_Project & "\hotspot")
 
             For Each tmpFld In lst
-                GetFileName(tmpFld, tmpFilename, tmpExt)
+                GetFileName(tmpFld, tmpFilename, tmpPath)
 
                 If tmpFilename.EndsWith(".xml") Then
                     Me.cboHotSpots.Items.Add(tmpFilename)
@@ -579,11 +579,11 @@ Partial Public Class frmMain
         Dim myData As DataSet
         Dim fld As String
         Dim tmpFilename As String
-        Dim tmpExt As String
+        Dim tmpPath As String
         Dim tmpItem As ListViewItem
 
         For Each fld In lst
-            GetFileName(fld, tmpFilename, tmpExt)
+            GetFileName(fld, tmpFilename, tmpPath)
 
             tmpItem = Me.lsvUserGrid.Items.Add(tmpFilename)
 
@@ -606,11 +606,11 @@ Partial Public Class frmMain
         Dim myData As DataSet
         Dim fld As String
         Dim tmpFilename As String
-        Dim tmpExt As String
+        Dim tmpPath As String
         Dim tmpItem As ListViewItem
 
         For Each fld In lst
-            GetFileName(fld, tmpFilename, tmpExt)
+            GetFileName(fld, tmpFilename, tmpPath)
 
             tmpItem = Me.lsvDownload.Items.Add(tmpFilename)
 
