@@ -176,10 +176,10 @@ Partial Public Class frmPublisher
     ''' </summary>
     Private Sub butGetFeatures_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butGetFeatures.Click
         If m_XML = "" OrElse m_Folder = "" Then Exit Sub
+        Dim l_Name As String = ""
         Dim l_Path As String = ""
-        Dim l_File As String = ""
-        GetFileName(g_rootProjects, l_Path, l_File)
-        Dim outFolder As String = l_File & "server\pointclouds"
+        GetFileName(g_rootProjects, l_Name, l_Path)
+        Dim outFolder As String = l_Path & "server\pointclouds"
         Dim srcFolder As String = txtFolder.Text & "\" & m_Folder
         labRunning.Text = "Running..."
         labRunning.ForeColor = Color.Red
