@@ -333,11 +333,11 @@ Partial Public Class frmPublisher
     ''' rebuilds the page from the current form values before opening it.
     ''' </summary>
     Private Sub butPreview_Click(sender As System.Object, e As System.EventArgs) Handles butPreview.Click
+        Dim l_Name As String
         Dim l_Path As String
-        Dim l_File As String
 
-        GetFileName(g_rootProjects, l_Path, l_File)
-        Dim l_outFolderWeb = l_File & "server"
+        GetFileName(g_rootProjects, l_Name, l_Path)
+        Dim l_outFolderWeb = l_Path & "server"
         Dim l_html_old As String = l_outFolderWeb & "\" & m_Folder & "-local.html"
         If File.Exists(l_html_old) = True Then
             SaveHTMLSettings(m_XML)
@@ -373,11 +373,11 @@ Partial Public Class frmPublisher
             butDelete.Enabled = True
         End If
 
+        Dim l_Name As String
         Dim l_Path As String
-        Dim l_File As String
 
-        GetFileName(g_rootProjects, l_Path, l_File)
-        Dim l_outFolderWeb = l_File & "server"
+        GetFileName(g_rootProjects, l_Name, l_Path)
+        Dim l_outFolderWeb = l_Path & "server"
         ' Preview needs both the converted cloud.js and the local page.
         If File.Exists(l_outFolderWeb & "\pointclouds\" & m_Folder & "\cloud.js") = True Then
             If File.Exists(l_outFolderWeb & "\" & m_Folder & "-local.html") = True Then
