@@ -344,7 +344,7 @@ Partial Public Class frmPublisher
             If Directory.Exists(txtFileFolder.Text) = True Then
                 ' X holds the lowest minimum height and Y the highest maximum height across the
                 ' folder's LAS/LAZ headers.
-                Dim m_min = ReadLASMinMax(txtFileFolder.Text)
+                Dim m_MinMax = ReadLASMinMax(txtFileFolder.Text)
                 Dim m_Files() As String = Directory.GetFiles(txtFileFolder.Text)
                 Call CreateFolder(txtFolder.Text & "\" & m_src)
                 Call ClearFolder(txtFolder.Text & "\" & m_src)
@@ -364,7 +364,7 @@ Partial Public Class frmPublisher
 
                 ' The min and max heights are passed as text from the PointF, with the fixed title
                 ' "Point Cloud".
-                Call Create3dXML(m_src, txtFolder.Text & "\" & m_FolderPotree, m_min.X.ToString, m_min.Y.ToString, "Point Cloud")
+                Call Create3dXML(m_src, txtFolder.Text & "\" & m_FolderPotree, m_MinMax.X.ToString, m_MinMax.Y.ToString, "Point Cloud")
 
             End If
         End If
@@ -449,16 +449,16 @@ Partial Public Class frmPublisher
                 Dim m_MinArray() As String = m_min.Split(" ")
                 Dim m_MaxArray() As String = m_max.Split(" ")
 
-                Dim pt_arr As PointF = New PointF
+                Dim pt_MinMax As PointF = New PointF
 
                 Try
-                    pt_arr.Y = CSng(m_MaxArray(2).Trim)
-                    pt_arr.X = CSng(m_MinArray(2).Trim)
+                    pt_MinMax.Y = CSng(m_MaxArray(2).Trim)
+                    pt_MinMax.X = CSng(m_MinArray(2).Trim)
                 Catch ex As Exception
 
                 End Try
 
-                m_ptList.Add(pt_arr)
+                m_ptList.Add(pt_MinMax)
             End If
             fi = Nothing
         Next
