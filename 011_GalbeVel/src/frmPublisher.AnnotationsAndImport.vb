@@ -589,14 +589,12 @@ Partial Public Class frmPublisher
 
     End Sub
     Private Sub linkPastePosition_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkPastePosition.LinkClicked
-        Dim m_text As String = Clipboard.GetText
-        txtCamPosition.Text = m_text
+        txtCamPosition.Text = Clipboard.GetText
     End Sub
 
     Private Sub linkPasteTarget_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkPasteTarget.LinkClicked
 
-        Dim m_text As String = Clipboard.GetText
-        txtCamTarget.Text = m_text
+        txtCamTarget.Text = Clipboard.GetText
     End Sub
 
     Private Sub butUpdateParametersLink_Click(sender As System.Object, e As System.EventArgs) Handles butUpdateParametersLink.Click
