@@ -63,7 +63,7 @@ Public Class frmProjectFolders
     End Sub
 
     Private Sub TreeView1_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
-        Dim DirectoryName As String
+        Dim FilePath As String
         Dim item As ListViewItem
         Dim MainFileName As String
         Dim SubFileName As String
@@ -72,16 +72,16 @@ Public Class frmProjectFolders
         e.Node.Expand()
         lsvSources.Items.Clear()
 
-        For Each DirectoryName In System.IO.Directory.GetFiles(e.Node.Name)
-            GetFileName(DirectoryName, MainFileName, SubFileName)
+        For Each FilePath In System.IO.Directory.GetFiles(e.Node.Name)
+            GetFileName(FilePath, MainFileName, SubFileName)
             item = lsvSources.Items.Add(MainFileName)
 
-            Dim fileinfo As New System.IO.FileInfo(DirectoryName)
+            Dim fileinfo As New System.IO.FileInfo(FilePath)
             ' Size uses decimal megabytes, so 2,500,000 bytes shows as "2.50MB".
             item.SubItems.Add(Format(fileinfo.Length / 1000000, "0.00MB"))
             item.SubItems.Add(fileinfo.LastWriteTime.ToString)
             ' The item text is the name from GetFileName, and the key keeps the full path.
-            item.Name = DirectoryName
+            item.Name = FilePath
         Next
         TextBox1.Text = e.Node.Name
 
