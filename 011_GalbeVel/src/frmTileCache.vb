@@ -21,7 +21,7 @@ Friend Class frmTileCache
             My.Computer.FileSystem.DeleteDirectory(g_rootFolder & "\programs\gscli\tiles", FileIO.DeleteDirectoryOption.DeleteAllContents)
         End If
 
-        Dim g_FwToolFullPath = g_PDALPath & "\gdal_translate.exe"
+        Dim l_FwToolFullPath = g_PDALPath & "\gdal_translate.exe"
 
 
         g_Form.Cursor = Cursors.WaitCursor
@@ -63,7 +63,7 @@ Friend Class frmTileCache
             outFileName = Replace(outFileName, ".pdf", ".tif", Compare:=CompareMethod.Text)
             Dim theProcess As New Process
 
-            theProcess.StartInfo.FileName = g_FwToolFullPath
+            theProcess.StartInfo.FileName = l_FwToolFullPath
 
             sCmd = ""
 
@@ -85,9 +85,9 @@ Friend Class frmTileCache
             inFileName = outFileName
 
             Dim theName As String
-            Dim theExtension As String
+            Dim thePath As String
 
-            GetFileName(inFileName, theName, theExtension)
+            GetFileName(inFileName, theName, thePath)
 
             inFileName = inFileName.Replace("\", "/")
 
@@ -126,8 +126,8 @@ Friend Class frmTileCache
             Dim aFiles() = System.IO.Directory.GetFiles(sFolder, "*.tif")
             For Each xfile In aFiles
                 Dim theName As String
-                Dim theExt As String
-                GetFileName(xfile, theName, theExt)
+                Dim thePath As String
+                GetFileName(xfile, theName, thePath)
                 cboXML.Items.Add(theName)
             Next
 
@@ -154,8 +154,8 @@ Friend Class frmTileCache
             Select Case theInfo.Extension.ToLower
                 Case ".jpg", ".png", ".pdf"
                     Dim theName As String
-                    Dim theExt As String
-                    GetFileName(xfile, theName, theExt)
+                    Dim thePath As String
+                    GetFileName(xfile, theName, thePath)
                     Dim toi As ListViewItem = Me.ListView1.Items.Add(theName)
                     ' The item shows the file name, but Name holds the full path that
                     ' butGetFeatures_Click reads.
