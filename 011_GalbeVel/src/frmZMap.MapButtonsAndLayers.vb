@@ -250,13 +250,13 @@ Partial Public Class frmZMap
         Dim pnts(ListView1.CheckedItems.Count - 1) As PNT2D
         Dim pnts0(ListView1.CheckedItems.Count - 1) As PNT2D
         Dim aList As New List(Of PointLatLng)
-        Dim submitMultiPolygon As PointLatLng
+        Dim aPoint As PointLatLng
         Dim cnt As Integer = 0
         For Each litm As ListViewItem In ListView1.CheckedItems
             ' Points are parsed back from the list text, so they carry only the six decimals
             ' shown.
-            submitMultiPolygon = New PointLatLng(litm.SubItems(1).Text, litm.SubItems(2).Text)
-            aList.Add(submitMultiPolygon)
+            aPoint = New PointLatLng(litm.SubItems(1).Text, litm.SubItems(2).Text)
+            aList.Add(aPoint)
             cnt = cnt + 1
         Next
         ' The ring is closed by repeating the first point.
@@ -320,15 +320,15 @@ Partial Public Class frmZMap
         gsexml = OpenFileDialog1.FileName
         Dim ds As New DataSet
         ds.ReadXml(gsexml, XmlReadMode.ReadSchema)
-        Dim mtype As String = ""
+        Dim geom As String = ""
 
         ' Row 0 of the metadata table decides, case-insensitively, how every feature row is drawn.
         ' Any other geometry type draws nothing.
         If ds.Tables(1).Rows(0).Item("geometrytype").ToString.ToLower = "polygon" Then
             For Each rw As DataRow In ds.Tables(0).Rows
-                mtype = rw.Item("geometry")
+                geom = rw.Item("geometry")
                 Dim pnts2() As PNT2D
-                pnts2 = GetPNTF(mtype)
+                pnts2 = GetPNTF(geom)
                 Dim pnts As New List(Of PointLatLng)
                 For i As Integer = 0 To pnts2.Length - 1
                     pnts.Add(New PointLatLng(pnts2(i).Y, pnts2(i).X))
@@ -343,9 +343,9 @@ Partial Public Class frmZMap
         End If
         If ds.Tables(1).Rows(0).Item("geometrytype").ToString.ToLower = "polyline" Then
             For Each rw As DataRow In ds.Tables(0).Rows
-                mtype = rw.Item("geometry")
+                geom = rw.Item("geometry")
                 Dim pnts2() As PNT2D
-                pnts2 = GetPNTF(mtype)
+                pnts2 = GetPNTF(geom)
                 Dim pnts As New List(Of PointLatLng)
                 For i As Integer = 0 To pnts2.Length - 1
                     pnts.Add(New PointLatLng(pnts2(i).Y, pnts2(i).X))
@@ -409,13 +409,13 @@ Partial Public Class frmZMap
         files = OpenFileDialog1.FileNames
         Dim ds As New DataSet
         ds.ReadXml(gsexml, XmlReadMode.ReadSchema)
-        Dim mtype As String = ""
+        Dim geom As String = ""
 
         If ds.Tables(1).Rows(0).Item("geometrytype").ToString.ToLower = "polygon" Then
             For Each rw As DataRow In ds.Tables(0).Rows
-                mtype = rw.Item("geometry")
+                geom = rw.Item("geometry")
                 Dim pnts2() As PNT2D
-                pnts2 = GetPNTF(mtype)
+                pnts2 = GetPNTF(geom)
                 Dim pnts As New List(Of PointLatLng)
                 For i As Integer = 0 To pnts2.Length - 1
                     pnts.Add(New PointLatLng(pnts2(i).Y, pnts2(i).X))
@@ -429,9 +429,9 @@ Partial Public Class frmZMap
         End If
         If ds.Tables(1).Rows(0).Item("geometrytype").ToString.ToLower = "polyline" Then
             For Each rw As DataRow In ds.Tables(0).Rows
-                mtype = rw.Item("geometry")
+                geom = rw.Item("geometry")
                 Dim pnts2() As PNT2D
-                pnts2 = GetPNTF(mtype)
+                pnts2 = GetPNTF(geom)
                 Dim pnts As New List(Of PointLatLng)
                 For i As Integer = 0 To pnts2.Length - 1
                     pnts.Add(New PointLatLng(pnts2(i).Y, pnts2(i).X))
