@@ -167,14 +167,14 @@ Partial Public Class frmZMap
         Dim ymax As String
         Dim xmin As String
         Dim xmax As String
-        ' The bbox ends up as west, south, east, north: xmax holds the top-left longitude and xmin
+        ' The bbox ends up as west, south, east, north: xmin holds the top-left longitude and xmax
         ' the bottom-right one.
         ymin = MainMap.CurrentViewArea.LocationRightBottom.Lat
-        xmin = MainMap.CurrentViewArea.LocationRightBottom.Lng
+        xmax = MainMap.CurrentViewArea.LocationRightBottom.Lng
         ymax = MainMap.CurrentViewArea.LocationTopLeft.Lat
-        xmax = MainMap.CurrentViewArea.LocationTopLeft.Lng
+        xmin = MainMap.CurrentViewArea.LocationTopLeft.Lng
         Dim SearchFor As String
-        SearchFor = "https://viewer.nationalmap.gov/basic/?basemap=b1&category=naip,ned,nedsrc&q=&zoom=" & MainMap.Zoom.ToString & "&bbox=" & xmax & "," & ymin & "," & xmin & "," & ymax & "&preview=&avail=&refpoly="
+        SearchFor = "https://viewer.nationalmap.gov/basic/?basemap=b1&category=naip,ned,nedsrc&q=&zoom=" & MainMap.Zoom.ToString & "&bbox=" & xmin & "," & ymin & "," & xmax & "," & ymax & "&preview=&avail=&refpoly="
         Ps = New Process
         ' A local gsviewer.exe, when present, gets the address as its argument; otherwise the
         ' shell opens it in the default browser.
