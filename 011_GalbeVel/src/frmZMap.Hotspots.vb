@@ -20,17 +20,17 @@ Partial Public Class frmZMap
         'get ini setting
         'see we have a saved a path name
 
-        Dim myUserFile As String = ""
+        Dim myHotspotFile As String = ""
         Try
             ' If reading the setting throws, the path stays unset, so the existence check below
             ' skips the rebuild.
-            Dim myUserName As String = ReadINI(g_rootProjects & "\" & g_Project & "\defaults.ini", "[HOTSPOT]")
-            myUserFile = g_rootProjects & "\" & g_Project & "\hotspot\" & myUserName
+            Dim myHotspotName As String = ReadINI(g_rootProjects & "\" & g_Project & "\defaults.ini", "[HOTSPOT]")
+            myHotspotFile = g_rootProjects & "\" & g_Project & "\hotspot\" & myHotspotName
         Catch ex As Exception
 
         End Try
 
-        If Not IO.File.Exists(myUserFile) Then
+        If Not IO.File.Exists(myHotspotFile) Then
             ' no location to monitor yet
         Else
             ' clear and rebuild
@@ -41,19 +41,19 @@ Partial Public Class frmZMap
 
             ' Open the file containing the data that you want to deserialize.
             Dim nds As New DataSet
-            nds.ReadXml(myUserFile, XmlReadMode.ReadSchema)
+            nds.ReadXml(myHotspotFile, XmlReadMode.ReadSchema)
 
             For Each myRow As DataRow In nds.Tables(0).Rows
                 If myRow.Item("x").ToString.Trim = "" OrElse myRow.Item("y").ToString.Trim = "" Then Continue For
                 ' PointLatLng takes latitude first, so the stored y goes before x.
                 Dim myPos As New PointLatLng(myRow.Item("y"), myRow.Item("x"))
-                Dim abc As New GMapMarkerGoogleRed(myPos)
-                abc.ToolTipText = myRow.Item("location") & ControlChars.NewLine & myRow.Item("image")
+                Dim marker As New GMapMarkerGoogleRed(myPos)
+                marker.ToolTipText = myRow.Item("location") & ControlChars.NewLine & myRow.Item("image")
                 ' The tag holds the photo's full path under the project's hotspot folder, built
                 ' from the row's folder and image.
-                abc.Tag = g_rootProjects & "\" & g_Project & "\hotspot\" & myRow.Item("folder") & "\" & myRow.Item("image")
-                abc.ToolTipMode = MarkerTooltipMode.OnMouseOver
-                m_GsOverlay.Markers.Add(abc)
+                marker.Tag = g_rootProjects & "\" & g_Project & "\hotspot\" & myRow.Item("folder") & "\" & myRow.Item("image")
+                marker.ToolTipMode = MarkerTooltipMode.OnMouseOver
+                m_GsOverlay.Markers.Add(marker)
             Next
 
             MainMap.ZoomAndCenterMarkers(m_GsOverlay.Id)
@@ -76,13 +76,13 @@ Partial Public Class frmZMap
             m_PickPnt.ToolTipText = "Location"
             m_PickPnt.ToolTipMode = MarkerTooltipMode.Always
             m_PickPnt.ToolTip.Fill = Brushes.LightBlue
-            Dim myHELP As String = ""
+            Dim myElev As String = ""
 
-            myHELP = GetKYAPEDElevation(m_PickPnt.Position.Lat.ToString, m_PickPnt.Position.Lng.ToString)
+            myElev = GetKYAPEDElevation(m_PickPnt.Position.Lat.ToString, m_PickPnt.Position.Lng.ToString)
             ' The elevation is added only when it parses to a positive number; otherwise the
             ' tooltip stays "Location".
-            If Val(myHELP) > 0 Then
-                m_PickPnt.ToolTipText = "Location" & ControlChars.NewLine & myHELP
+            If Val(myElev) > 0 Then
+                m_PickPnt.ToolTipText = "Location" & ControlChars.NewLine & myElev
             End If
 
 
@@ -207,13 +207,13 @@ Partial Public Class frmZMap
 
                 For Each myF As String In files
                     If Not myF.ToLower.EndsWith(".txt") Then
-                        Dim sFolder As String
-                        Dim sFile As String
-                        GetFileName(myF, sFolder, sFile)
-                        ' sFolder is the name compared with the stored image names and saved as
+                        Dim sName As String
+                        Dim sPath As String
+                        GetFileName(myF, sName, sPath)
+                        ' sName is the name compared with the stored image names and saved as
                         ' the image.
-                        Dim c As Integer = h.IndexOf(sFolder)
-                        If h.IndexOf(sFolder) < 0 Then
+                        Dim c As Integer = h.IndexOf(sName)
+                        If h.IndexOf(sName) < 0 Then
                             ' Only .jpg files get geolocation and the panorama check; other
                             ' non-.txt files get a row with just an id, image and folder.
                             If myF.ToLower.EndsWith(".jpg") Then
@@ -237,14 +237,14 @@ Partial Public Class frmZMap
                                 ' must be released before the original is deleted.
                                 Dim FullsizeImage As Image = System.Drawing.Image.FromFile(myF.Replace("\", IO.Path.DirectorySeparatorChar))
                                 Dim ratio As Double = FullsizeImage.Width / FullsizeImage.Height
-                                Dim newImage As String = sFolder
+                                Dim newImage As String = sName
 
-                                If sFolder.ToLower.Contains(".360.jpg") = False Then
+                                If sName.ToLower.Contains(".360.jpg") = False Then
                                     ' A width-to-height ratio between 1.9 and 2.5 is treated as a
                                     ' panorama. For example, 4000x2000 gives 2.0, so "Photo.JPG"
                                     ' is stored as "photo.360.jpg".
                                     If ratio > 1.9 And ratio < 2.5 Then
-                                        newImage = sFolder.ToLower.Replace(".jpg", ".360.jpg")
+                                        newImage = sName.ToLower.Replace(".jpg", ".360.jpg")
                                     End If
                                 End If
 
@@ -252,7 +252,7 @@ Partial Public Class frmZMap
                                 ' The image is rewritten only when the new name differs, ignoring
                                 ' case. It is saved under the new name and the original is
                                 ' removed.
-                                If newImage.ToLower <> sFolder.ToLower Then
+                                If newImage.ToLower <> sName.ToLower Then
                                     Try
                                         FullsizeImage.Save((g_rootProjects & "\" & g_Project & "\hotspot\" & argFolder & "\" & newImage).Replace("\", IO.Path.DirectorySeparatorChar))
                                         FullsizeImage.Dispose()
@@ -278,7 +278,7 @@ Partial Public Class frmZMap
                             Else
                                 Dim dr As DataRow = myDT.Rows.Add
                                 dr.Item("muid_g") = Guid.NewGuid.ToString
-                                dr.Item("image") = sFolder
+                                dr.Item("image") = sName
                                 dr.Item("folder") = argFolder
                             End If
                         End If
@@ -395,11 +395,11 @@ Partial Public Class frmZMap
         Try
             Dim files As String() = IO.Directory.GetFiles(dirPath, "*.hotspot.xml")
             For Each File As String In files
-                Dim folder As String
-                Dim file2 As String
-                GetFileName(File, folder, file2)
+                Dim fName As String
+                Dim fPath As String
+                GetFileName(File, fName, fPath)
                 ' Each entry is appended to the hotspot folder path when the selection is opened.
-                cboHotSpot.Items.Add(folder)
+                cboHotSpot.Items.Add(fName)
             Next
         Catch ex As Exception
 
