@@ -54,8 +54,8 @@ Partial Public Class frmZMap
                             Dim mediaimagefolder As String = mediafolder & "\" & img
 
                             CreateFolder(mediaimagefolder)
-                            Dim dmuids() As String = m_SDups(p).Split(",")
-                            For Each i As String In dmuids
+                            Dim dIndexes() As String = m_SDups(p).Split(",")
+                            For Each i As String In dIndexes
 
                                 ' Each entry is a marker index, not a muid. It maps to a row
                                 ' through that marker's Tag, and an index with no matching row
@@ -199,15 +199,15 @@ Partial Public Class frmZMap
     End Sub
     Private Sub linkAddHotspot_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
         Try
-            Dim fName As String
+            Dim fFolder As String
 
-            fName = GetHSSetting("folder")
+            fFolder = GetHSSetting("folder")
             Dim fXML As String = g_rootProjects & "\" & g_Project & "\hotspot\" & cboHotSpot.Text
             ' The new row is saved to disk at once, so the file the export reads already contains
             ' it.
             Dim dr As System.Data.DataRow = m_HotSpotData.Tables("locations").Rows.Add()
             dr.Item("muid_g") = Guid.NewGuid().ToString
-            dr.Item("folder") = fName
+            dr.Item("folder") = fFolder
             ' When the pick point is hidden, x and y stay empty. Such a row then exports at
             ' longitude 0 (see Val above).
             If m_PickPnt.IsVisible Then
