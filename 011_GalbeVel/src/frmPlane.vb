@@ -234,9 +234,9 @@ Public Class frmPlane
             If totrecs < alnPnts.Length Then
                 For i = 1 To mywidth Step 1
                     oGeom.MSLinePointCompute(sPnt.X, sPnt.Y, i, 0.5 * Math.PI, pnt.X, pnt.Y, p2.X, p2.Y)
-                    Dim t2mpstr() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", pnt.Z, ",", Drawing.Color.Brown.R.ToString, ",", Drawing.Color.Brown.G.ToString, ",", Drawing.Color.Brown.B.ToString}
-                    Dim t2mpLine As String = String.Concat(t2mpstr)
-                    sw.WriteLine(t2mpLine)
+                    Dim pntstr() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", pnt.Z, ",", Drawing.Color.Brown.R.ToString, ",", Drawing.Color.Brown.G.ToString, ",", Drawing.Color.Brown.B.ToString}
+                    Dim pntLine As String = String.Concat(pntstr)
+                    sw.WriteLine(pntLine)
                 Next
 
                 ' sPnt still holds the last offset from the loop above, so this wall rises at the
@@ -267,17 +267,17 @@ Public Class frmPlane
                         If tmpra < 0 Or tmpra > 255 Then tmpra = 0
                         If tmprg < 0 Or tmprg > 255 Then tmprg = 0
                         If tmprb < 0 Or tmprb > 255 Then tmprb = 0
-                        Dim t2mpstra() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", xht.ToString, ",", tmpra.ToString, ",", tmprg.ToString, ",", tmprb.ToString}
-                        Dim t2mpLinea As String = String.Concat(t2mpstra)
-                        sw.WriteLine(t2mpLinea)
+                        Dim pntstra() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", xht.ToString, ",", tmpra.ToString, ",", tmprg.ToString, ",", tmprb.ToString}
+                        Dim pntLinea As String = String.Concat(pntstra)
+                        sw.WriteLine(pntLinea)
                     Next
                 End If
 
                 For i = 1 To mywidth Step 1
                     oGeom.MSLinePointCompute(sPnt.X, sPnt.Y, i, -0.5 * Math.PI, pnt.X, pnt.Y, p2.X, p2.Y)
-                    Dim t2mpstr() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", pnt.Z, ",", Drawing.Color.Green.R.ToString, ",", Drawing.Color.Green.G.ToString, ",", Drawing.Color.Green.B.ToString}
-                    Dim t2mpLine As String = String.Concat(t2mpstr)
-                    sw.WriteLine(t2mpLine)
+                    Dim pntstr() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", pnt.Z, ",", Drawing.Color.Green.R.ToString, ",", Drawing.Color.Green.G.ToString, ",", Drawing.Color.Green.B.ToString}
+                    Dim pntLine As String = String.Concat(pntstr)
+                    sw.WriteLine(pntLine)
                 Next
 
                 If myhtInct <> 0 Then
@@ -301,18 +301,18 @@ Public Class frmPlane
                         If tmpgra < 0 Or tmpgra > 255 Then tmpgra = 0
                         If tmpgrg < 0 Or tmpgrg > 255 Then tmpgrg = 0
                         If tmpgrb < 0 Or tmpgrb > 255 Then tmpgrb = 0
-                        Dim t2mpstra() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", xht.ToString, ",", tmpgra.ToString, ",", tmpgrg.ToString, ",", tmpgrb.ToString}
-                        Dim t2mpLinea As String = String.Concat(t2mpstra)
-                        sw.WriteLine(t2mpLinea)
+                        Dim pntstra() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", xht.ToString, ",", tmpgra.ToString, ",", tmpgrg.ToString, ",", tmpgrb.ToString}
+                        Dim pntLinea As String = String.Concat(pntstra)
+                        sw.WriteLine(pntLinea)
                     Next
                 End If
 
             Else
                 For i = 1 To mywidth Step 1
                     oGeom.MSLinePointCompute(sPnt.X, sPnt.Y, i, -0.5 * Math.PI, pnt.X, pnt.Y, p1.X, p1.Y)
-                    Dim t2mpstr() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", pnt.Z, ",", Drawing.Color.Brown.R.ToString, ",", Drawing.Color.Brown.G.ToString, ",", Drawing.Color.Brown.B.ToString}
-                    Dim t2mpLine As String = String.Concat(t2mpstr)
-                    sw.WriteLine(t2mpLine)
+                    Dim pntstr() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", pnt.Z, ",", Drawing.Color.Brown.R.ToString, ",", Drawing.Color.Brown.G.ToString, ",", Drawing.Color.Brown.B.ToString}
+                    Dim pntLine As String = String.Concat(pntstr)
+                    sw.WriteLine(pntLine)
                 Next
 
                 If myhtInct <> 0 Then
@@ -336,17 +336,17 @@ Public Class frmPlane
                         If tmplrl < 0 Or tmplrl > 255 Then tmplrl = 0
                         If tmplrg < 0 Or tmplrg > 255 Then tmplrg = 0
                         If tmplrb < 0 Or tmplrb > 255 Then tmplrb = 0
-                        Dim t2mpstrl() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", xht.ToString, ",", tmplrl.ToString, ",", tmplrg.ToString, ",", tmplrb.ToString}
-                        Dim t2mpLinel As String = String.Concat(t2mpstrl)
-                        sw.WriteLine(t2mpLinel)
+                        Dim pntstrl() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", xht.ToString, ",", tmplrl.ToString, ",", tmplrg.ToString, ",", tmplrb.ToString}
+                        Dim pntLinel As String = String.Concat(pntstrl)
+                        sw.WriteLine(pntLinel)
                     Next
                 End If
 
                 For i = 1 To mywidth Step 1
                     oGeom.MSLinePointCompute(sPnt.X, sPnt.Y, i, 0.5 * Math.PI, pnt.X, pnt.Y, p1.X, p1.Y)
-                    Dim t3mpstr() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", pnt.Z, ",", Drawing.Color.Green.R.ToString, ",", Drawing.Color.Green.G.ToString, ",", Drawing.Color.Green.B.ToString}
-                    Dim t3mpLine As String = String.Concat(t3mpstr)
-                    sw.WriteLine(t3mpLine)
+                    Dim pntstr() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", pnt.Z, ",", Drawing.Color.Green.R.ToString, ",", Drawing.Color.Green.G.ToString, ",", Drawing.Color.Green.B.ToString}
+                    Dim pntLine As String = String.Concat(pntstr)
+                    sw.WriteLine(pntLine)
                 Next
 
                 If myhtInct <> 0 Then
@@ -370,9 +370,9 @@ Public Class frmPlane
                         If tmpgra < 0 Or tmpgra > 255 Then tmpgra = 0
                         If tmpgrb < 0 Or tmpgrb > 255 Then tmpgrb = 0
                         If tmpgrg < 0 Or tmpgrg > 255 Then tmpgrg = 0
-                        Dim t2mpstrcl() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", xht.ToString, ",", tmpgra.ToString, ",", tmpgrg.ToString, ",", tmpgrb.ToString}
-                        Dim t2mpLinecl As String = String.Concat(t2mpstrcl)
-                        sw.WriteLine(t2mpLinecl)
+                        Dim pntstrcl() As String = {sPnt.X.ToString, ",", sPnt.Y.ToString, ",", xht.ToString, ",", tmpgra.ToString, ",", tmpgrg.ToString, ",", tmpgrb.ToString}
+                        Dim pntLinecl As String = String.Concat(pntstrcl)
+                        sw.WriteLine(pntLinecl)
                     Next
                 End If
 
@@ -513,9 +513,9 @@ Public Class frmPlane
                         If tmpra < 0 Or tmpra > 255 Then tmpra = 0
                         If tmprg < 0 Or tmprg > 255 Then tmprg = 0
                         If tmprb < 0 Or tmprb > 255 Then tmprb = 0
-                        Dim t2mpstra() As String = {pnt.X.ToString, ",", pnt.Y.ToString, ",", xht.ToString, ",", tmpra.ToString, ",", tmprg.ToString, ",", tmprb.ToString}
-                        Dim t2mpLinea As String = String.Concat(t2mpstra)
-                        sw.WriteLine(t2mpLinea)
+                        Dim pntstra() As String = {pnt.X.ToString, ",", pnt.Y.ToString, ",", xht.ToString, ",", tmpra.ToString, ",", tmprg.ToString, ",", tmprb.ToString}
+                        Dim pntLinea As String = String.Concat(pntstra)
+                        sw.WriteLine(pntLinea)
                     Next
 
                 End If
@@ -541,9 +541,9 @@ Public Class frmPlane
                         If tmpra < 0 Or tmpra > 255 Then tmpra = 0
                         If tmprg < 0 Or tmprg > 255 Then tmprg = 0
                         If tmprb < 0 Or tmprb > 255 Then tmprb = 0
-                        Dim t2mpstra() As String = {pnt.X.ToString, ",", pnt.Y.ToString, ",", xht.ToString, ",", tmpra.ToString, ",", tmprg.ToString, ",", tmprb.ToString}
-                        Dim t2mpLinea As String = String.Concat(t2mpstra)
-                        sw.WriteLine(t2mpLinea)
+                        Dim pntstra() As String = {pnt.X.ToString, ",", pnt.Y.ToString, ",", xht.ToString, ",", tmpra.ToString, ",", tmprg.ToString, ",", tmprb.ToString}
+                        Dim pntLinea As String = String.Concat(pntstra)
+                        sw.WriteLine(pntLinea)
                     Next
                 End If
             End If
@@ -837,9 +837,9 @@ Public Class frmPlane
             For x = x1 - Val(txtGrid.Text) To x2 + Val(txtGrid.Text) Step Val(txtGrid.Text)
 
                 For y = y1 - Val(txtGrid.Text) To y2 + Val(txtGrid.Text) Step Val(txtGrid.Text)
-                    Dim t2mpstr() As String = {x.ToString, ",", y.ToString, ",", zElev, ",", Drawing.Color.Brown.R.ToString, ",", Drawing.Color.Brown.G.ToString, ",", Drawing.Color.Brown.B.ToString}
-                    Dim t2mpLine As String = String.Concat(t2mpstr)
-                    sw.WriteLine(t2mpLine)
+                    Dim pntstr() As String = {x.ToString, ",", y.ToString, ",", zElev, ",", Drawing.Color.Brown.R.ToString, ",", Drawing.Color.Brown.G.ToString, ",", Drawing.Color.Brown.B.ToString}
+                    Dim pntLine As String = String.Concat(pntstr)
+                    sw.WriteLine(pntLine)
                 Next
 
             Next
@@ -934,9 +934,9 @@ Public Class frmPlane
                     If tmprb < 0 Or tmprb > 255 Then tmprb = 0
 
                     For Each ztp As PNT2D In tIPld
-                        Dim t2mpstra() As String = {ztp.X.ToString, ",", ztp.Y.ToString, ",", xht.ToString, ",", tmpra.ToString, ",", tmprg.ToString, ",", tmprb.ToString}
-                        Dim t2mpLinea As String = String.Concat(t2mpstra)
-                        sw.WriteLine(t2mpLinea)
+                        Dim pntstra() As String = {ztp.X.ToString, ",", ztp.Y.ToString, ",", xht.ToString, ",", tmpra.ToString, ",", tmprg.ToString, ",", tmprb.ToString}
+                        Dim pntLinea As String = String.Concat(pntstra)
+                        sw.WriteLine(pntLinea)
                     Next
 
                 Next
