@@ -20,11 +20,11 @@ Partial Public Class frm3dTools
         Dim SumPts As Long
         pc = g_Blob.QueryBlobsFolders3d("3dviewer/xml")
 
-        Dim g_TempFolder As String = CheckforSlash(g_RootData) & "_temp"
-        CreateFolder(g_TempFolder)
-        g_TempFolder = g_TempFolder & "\pointclouds"
-        CreateFolder(g_TempFolder)
-        ClearPointCloudFolder(g_TempFolder)
+        Dim tempFolder As String = CheckforSlash(g_RootData) & "_temp"
+        CreateFolder(tempFolder)
+        tempFolder = tempFolder & "\pointclouds"
+        CreateFolder(tempFolder)
+        ClearPointCloudFolder(tempFolder)
 
         GetGlobal3dList()
 
@@ -47,15 +47,15 @@ Partial Public Class frm3dTools
             Dim projectblobs As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & pp)
             For Each hg As GoCloudBlob In projectblobs
                 If hg.Blob.Name.EndsWith("cloud.js") Then
-                    CreateFolder(g_TempFolder & "\" & pp)
-                    g_Blob.Download3DTo("3dviewer/pointclouds/" & pp, "cloud.js", g_TempFolder & "\" & pp, "")
+                    CreateFolder(tempFolder & "\" & pp)
+                    g_Blob.Download3DTo("3dviewer/pointclouds/" & pp, "cloud.js", tempFolder & "\" & pp, "")
                     'open file and save info
                     Try
-                        Dim sText As String = File.ReadAllText(g_TempFolder & "\" & pp & "\cloud.js")
+                        Dim sText As String = File.ReadAllText(tempFolder & "\" & pp & "\cloud.js")
                         Dim tokens As String() = sText.Split(New [Char]() {","c})
-                        For Each needed As String In tokens
-                            If needed.Contains("points") Then
-                                Dim parts As String() = needed.Split(":")
+                        For Each token As String In tokens
+                            If token.Contains("points") Then
+                                Dim parts As String() = token.Split(":")
                                 ' Only projects absent from g_GlobalCloudList add to SumPts, but
                                 ' every folder still counts in PntCnt. Each token containing
                                 ' "points" adds its number after the colon. For example, "points":
@@ -73,7 +73,7 @@ Partial Public Class frm3dTools
                     ' A missing project JSON does not affect the point count already taken from
                     ' cloud.js.
                     Try
-                        g_Blob.Download3DPntsTo("pointclouds/" & pp, pp & ".json", g_TempFolder & "\" & pp, "")
+                        g_Blob.Download3DPntsTo("pointclouds/" & pp, pp & ".json", tempFolder & "\" & pp, "")
                     Catch ex As Exception
 
                     End Try
@@ -92,17 +92,17 @@ Partial Public Class frm3dTools
     ''' different projects share one marker.
     ''' </summary>
     Private Sub DownloadHTMLFiles()
-        Dim g_TempFolder As String = CheckforSlash(g_RootData) & "_temp"
-        CreateFolder(g_TempFolder)
-        g_TempFolder = g_TempFolder & "\pointclouds"
-        CreateFolder(g_TempFolder)
+        Dim tempFolder As String = CheckforSlash(g_RootData) & "_temp"
+        CreateFolder(tempFolder)
+        tempFolder = tempFolder & "\pointclouds"
+        CreateFolder(tempFolder)
 
         Dim pc As List(Of GoCloudBlob) = g_Blob.QueryBlobs3d("3dviewer")
         For Each hg As GoCloudBlob In pc
             If hg.Blob.Name.EndsWith(".html") Then
-                Dim needed As String() = hg.Blob.Name.Split("/")
+                Dim nameParts As String() = hg.Blob.Name.Split("/")
                 Dim test As String = "HAS HTML"
-                File.WriteAllText(g_TempFolder & "\" & needed(needed.Length - 1) & ".txt", test)
+                File.WriteAllText(tempFolder & "\" & nameParts(nameParts.Length - 1) & ".txt", test)
             End If
         Next
     End Sub
@@ -111,18 +111,18 @@ Partial Public Class frm3dTools
     ''' </summary>
     Private Sub DownloadXMLFiles()
         'download the xml files
-        Dim g_TempFolder As String = CheckforSlash(g_RootData) & "_temp"
-        CreateFolder(g_TempFolder)
+        Dim tempFolder As String = CheckforSlash(g_RootData) & "_temp"
+        CreateFolder(tempFolder)
 
-        g_TempFolder = g_TempFolder & "\pointclouds"
-        CreateFolder(g_TempFolder)
+        tempFolder = tempFolder & "\pointclouds"
+        CreateFolder(tempFolder)
 
         Dim pc As List(Of String) = g_Blob.QueryBlobsFolders3d("3dviewer/xml")
         For Each pp As String In pc
-            CreateFolder(g_TempFolder & "\" & pp)
-            g_Blob.Download3DTo("3dviewer/xml/" & pp, "3d_annotations.xml", g_TempFolder & "\" & pp, "")
-            g_Blob.Download3DTo("3dviewer/xml/" & pp, "3d_settings.xml", g_TempFolder & "\" & pp, "")
-            g_Blob.Download3DTo("3dviewer/xml/" & pp, "3d_data.xml", g_TempFolder & "\" & pp, "")
+            CreateFolder(tempFolder & "\" & pp)
+            g_Blob.Download3DTo("3dviewer/xml/" & pp, "3d_annotations.xml", tempFolder & "\" & pp, "")
+            g_Blob.Download3DTo("3dviewer/xml/" & pp, "3d_settings.xml", tempFolder & "\" & pp, "")
+            g_Blob.Download3DTo("3dviewer/xml/" & pp, "3d_data.xml", tempFolder & "\" & pp, "")
         Next
     End Sub
     ''' <summary>
@@ -203,9 +203,9 @@ Partial Public Class frm3dTools
                     RefreshLocal()
                     If m_Data Is Nothing Then
                         If m_Data Is Nothing Then
-                            Dim gut As New Data.DataSet
-                            gut.Tables.Add()
-                            Dim table As Data.DataTable = gut.Tables(0)
+                            Dim ds As New Data.DataSet
+                            ds.Tables.Add()
+                            Dim table As Data.DataTable = ds.Tables(0)
                             'set table properties
                             table.Columns.Add("folder")
                             table.Columns.Add("group")
@@ -243,7 +243,7 @@ Partial Public Class frm3dTools
                             table.Columns.Add("meta_hor", GetType(String))
                             table.Columns.Add("meta_vert", GetType(String))
                             table.Columns.Add("meta_notes", GetType(String))
-                            m_Data = gut
+                            m_Data = ds
                         End If
                     End If
                 Else
@@ -437,17 +437,17 @@ Partial Public Class frm3dTools
     End Sub
 
     Private Sub butDownloadRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butDownloadRefresh.Click
-        Dim stuff As List(Of GoCloudBlob)
+        Dim blobs As List(Of GoCloudBlob)
         lsvDownloads.Items.Clear()
         If chkUsePubFolder.Checked Then
-            stuff = g_Blob.QueryBlobsPub("3dshare/" & m_FolderName)
+            blobs = g_Blob.QueryBlobsPub("3dshare/" & m_FolderName)
         Else
-            stuff = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & m_FolderName & "/source")
+            blobs = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & m_FolderName & "/source")
         End If
-        For Each hg As GoCloudBlob In stuff
-            Dim needed As String() = hg.Blob.Name.Split("/")
-            Dim File As ListViewItem = lsvDownloads.Items.Add(needed(needed.Length - 1))
-            File.SubItems.Add(hg.Blob.Properties.Length.ToString)
+        For Each hg As GoCloudBlob In blobs
+            Dim nameParts As String() = hg.Blob.Name.Split("/")
+            Dim lvi As ListViewItem = lsvDownloads.Items.Add(nameParts(nameParts.Length - 1))
+            lvi.SubItems.Add(hg.Blob.Properties.Length.ToString)
             ' Blob listing does not fill Metadata, so attributes are fetched before the
             ' description is read. Length is read from the listing.
             hg.Blob.FetchAttributes()
@@ -455,16 +455,16 @@ Partial Public Class frm3dTools
                 ' A blob without a "gsgodesc" entry still gets a blank column, so every row keeps
                 ' the order name, size, description, path.
                 Try
-                    File.SubItems.Add(hg.Blob.Metadata("gsgodesc").ToString)
+                    lvi.SubItems.Add(hg.Blob.Metadata("gsgodesc").ToString)
                 Catch ex As Exception
-                    File.SubItems.Add("")
+                    lvi.SubItems.Add("")
                 End Try
 
             Else
-                File.SubItems.Add("")
+                lvi.SubItems.Add("")
             End If
-            File.SubItems.Add(hg.Blob.Uri.AbsolutePath.ToString)
-            File.ImageIndex = 2
+            lvi.SubItems.Add(hg.Blob.Uri.AbsolutePath)
+            lvi.ImageIndex = 2
             Debug.WriteLine(hg.Blob.Properties.ContentType)
         Next
     End Sub
