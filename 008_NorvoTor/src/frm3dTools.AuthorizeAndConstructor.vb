@@ -546,7 +546,7 @@ Partial Public Class frm3dTools
                 ' Size is shown in decimal megabytes. For example, 2,500,000 bytes shows as
                 ' "2.50".
                 lsitem3d.SubItems.Add(Format(bloblitem.Blob.Properties.Length / 1000000, "0.00"))
-                lsitem3d.SubItems.Add(CDate(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime).ToString)
+                lsitem3d.SubItems.Add(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime.ToString)
 
             ElseIf mName.ToLower.EndsWith(".mp4") Then
                 lsitem3d = lsvSources.Items.Add(mName)
@@ -554,7 +554,7 @@ Partial Public Class frm3dTools
 
                 lsitem3d.SubItems.Add("mp4")
                 lsitem3d.SubItems.Add(Format(bloblitem.Blob.Properties.Length / 1000000, "0.00"))
-                lsitem3d.SubItems.Add(CDate(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime).ToString)
+                lsitem3d.SubItems.Add(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime.ToString)
 
             ElseIf mName.ToLower.EndsWith(".tif") Then
                 lsitem3d = lsvSources.Items.Add(mName)
@@ -562,7 +562,7 @@ Partial Public Class frm3dTools
 
                 lsitem3d.SubItems.Add("tif")
                 lsitem3d.SubItems.Add(Format(bloblitem.Blob.Properties.Length / 1000000, "0.00"))
-                lsitem3d.SubItems.Add(CDate(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime).ToString)
+                lsitem3d.SubItems.Add(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime.ToString)
 
             ElseIf mName.ToLower.EndsWith(".jpg") Or mName.ToLower.EndsWith(".png") Or mName.ToLower.EndsWith(".bmp") Then
                 lsitem3d = lsvSources.Items.Add(mName)
@@ -571,7 +571,7 @@ Partial Public Class frm3dTools
                 ' png and bmp files are also labelled "jpg".
                 lsitem3d.SubItems.Add("jpg")
                 lsitem3d.SubItems.Add(Format(bloblitem.Blob.Properties.Length / 1000000, "0.00"))
-                lsitem3d.SubItems.Add(CDate(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime).ToString)
+                lsitem3d.SubItems.Add(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime.ToString)
 
             ElseIf mName.ToLower.EndsWith(".las") Or mName.ToLower.EndsWith(".laz") Then
                 lsitem3d = lsvSources.Items.Add(mName)
@@ -579,7 +579,7 @@ Partial Public Class frm3dTools
 
                 lsitem3d.SubItems.Add("point")
                 lsitem3d.SubItems.Add(Format(bloblitem.Blob.Properties.Length / 1000000, "0.00"))
-                lsitem3d.SubItems.Add(CDate(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime).ToString)
+                lsitem3d.SubItems.Add(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime.ToString)
                 lsitem3d.ImageIndex = 3
             Else
                 lsitem3d = lsvSources.Items.Add(mName)
@@ -587,7 +587,7 @@ Partial Public Class frm3dTools
 
                 lsitem3d.SubItems.Add("other")
                 lsitem3d.SubItems.Add(Format(bloblitem.Blob.Properties.Length / 1000000, "0.00"))
-                lsitem3d.SubItems.Add(CDate(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime).ToString)
+                lsitem3d.SubItems.Add(bloblitem.Blob.Properties.LastModifiedUtc.ToLocalTime.ToString)
             End If
             ' Every item ends up with image 3, whatever its type.
             lsitem3d.ImageIndex = 3
