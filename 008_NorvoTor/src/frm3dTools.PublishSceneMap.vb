@@ -58,10 +58,10 @@ Partial Public Class frm3dTools
         Dim m_Long As String = m_SelRow("longitude").ToString
         ' Val reads only a leading number with a period as the decimal point and returns 0 for
         ' text it cannot read, so an empty bound becomes 0.
-        Dim m_1minx As Double = CDbl(Val(m_SelRow("minx").ToString))
-        Dim m_1maxx As Double = CDbl(Val(m_SelRow("maxx").ToString))
-        Dim m_1miny As Double = CDbl(Val(m_SelRow("miny").ToString))
-        Dim m_1maxy As Double = CDbl(Val(m_SelRow("maxy").ToString))
+        Dim m_1minx As Double = Val(m_SelRow("minx").ToString)
+        Dim m_1maxx As Double = Val(m_SelRow("maxx").ToString)
+        Dim m_1miny As Double = Val(m_SelRow("miny").ToString)
+        Dim m_1maxy As Double = Val(m_SelRow("maxy").ToString)
         Dim m_TempFolder As String = g_RootData & "\_temp"
         ' A projection value may be "a|b". When a "|" is present only the second part is used, and
         ' parts after a second "|" are ignored.
