@@ -271,9 +271,9 @@ Partial Public Class frm3dTools
                 ' matches whatever the case on disk. A folder part of "c:\conv\site1\data\r" under
                 ' nDirs "c:\conv\site1" becomes "data/r".
                 GetFileName(lDir.ToLower, nFname, nFolderOut)
-                Dim cloudName22 As String = nFolderOut.Replace(nDirs.ToLower, "")
-                cloudName22 = cloudName22.Trim("\")
-                cloudName22 = cloudName22.Replace("\", "/")
+                Dim blobPrefix As String = nFolderOut.Replace(nDirs.ToLower, "")
+                blobPrefix = blobPrefix.Trim("\")
+                blobPrefix = blobPrefix.Replace("\", "/")
                 ' Order matters here. Files ending in "cloud.js" and "sources.json" always go
                 ' through UploadTo3d. All other point files follow g_Ver: 1 uses UploadTo3d, 2
                 ' uses UploadTo3dPnts, and any other value uploads nothing.
@@ -283,23 +283,23 @@ Partial Public Class frm3dTools
                 ElseIf lDir.EndsWith(".html") Then
                     'don't do anything 
                 ElseIf lDir.EndsWith(".xml") Then
-                    g_Blob.UploadTo3d(cloudName22, lDir, "", "", "")
+                    g_Blob.UploadTo3d(blobPrefix, lDir, "", "", "")
                 ElseIf lDir.EndsWith("cloud.js") Then
-                    g_Blob.UploadTo3d(cloudName22, lDir, "", "", "")
+                    g_Blob.UploadTo3d(blobPrefix, lDir, "", "", "")
                     If g_Ver = 2 Then
-                        g_Blob.UploadTo3dPnts(cloudName22, lDir, "", "", False)
+                        g_Blob.UploadTo3dPnts(blobPrefix, lDir, "", "", False)
                     End If
                 ElseIf lDir.EndsWith("sources.json") Then
-                    g_Blob.UploadTo3d(cloudName22, lDir, "", "", "")
+                    g_Blob.UploadTo3d(blobPrefix, lDir, "", "", "")
                     If g_Ver = 2 Then
-                        g_Blob.UploadTo3dPnts(cloudName22, lDir, "", "", False)
+                        g_Blob.UploadTo3dPnts(blobPrefix, lDir, "", "", False)
                     End If
                 Else
                     'need to determine if we want to keep
                     If g_Ver = 1 Then
-                        g_Blob.UploadTo3d(cloudName22, lDir, "", "", "")
+                        g_Blob.UploadTo3d(blobPrefix, lDir, "", "", "")
                     ElseIf g_Ver = 2 Then
-                        g_Blob.UploadTo3dPnts(cloudName22, lDir, "", "", False)
+                        g_Blob.UploadTo3dPnts(blobPrefix, lDir, "", "", False)
                     End If
 
                 End If
