@@ -34,13 +34,11 @@ Partial Public Class frm3dTools
 
     Private Sub linkPastePosition_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkPastePosition.LinkClicked
         ' With no text on the clipboard this is an empty string, which clears the field.
-        Dim thisText As String = Clipboard.GetText
-        txtCamPosition.Text = thisText
+        txtCamPosition.Text = Clipboard.GetText
     End Sub
 
     Private Sub linkPasteTarget_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkPasteTarget.LinkClicked
-        Dim thisText As String = Clipboard.GetText
-        txtCamTarget.Text = thisText
+        txtCamTarget.Text = Clipboard.GetText
     End Sub
 
     Private Sub butUpdateParametersLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butUpdateParametersLink.Click
