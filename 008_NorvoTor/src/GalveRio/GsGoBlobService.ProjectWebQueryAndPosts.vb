@@ -46,10 +46,10 @@ Partial Friend Class GsGoBlobService
             Dim context As TableServiceContext = tableClient.GetDataServiceContext()
             ' Both keys are stored lowercased, so every lookup must lowercase its arguments the
             ' same way or it will miss.
-            Dim transaction As New GoPostEntity(argProjectID.ToLower, argMessageID.ToLower)
+            Dim post As New GoPostEntity(argProjectID.ToLower, argMessageID.ToLower)
             ' Stored as UTC so dates compare the same regardless of the machine's time zone.
-            transaction.MessageDate = DateTime.Now.ToUniversalTime
-            context.AddObject("goposts", transaction)
+            post.MessageDate = DateTime.Now.ToUniversalTime
+            context.AddObject("goposts", post)
             ' An insert with a project and message key pair that already exists is rejected by the
             ' table service, and this returns False.
             context.SaveChangesWithRetries()
