@@ -529,7 +529,7 @@ Partial Public Class frm3dTools
                         If IO.Directory.Exists(m_LocalPath & "\" & nDest) = False Then
                             AddLocalFolder(nDest)
                         End If
-                        Dim nFile As String = IO.File.ReadAllText(fName)
+                        Dim nText As String = IO.File.ReadAllText(fName)
                         CreateFolder(nTempDir & "\" & nDest)
                         Try
                             IO.File.Copy(fName, nTempDir & "\" & nDest & "\" & "cloud.js")
@@ -538,8 +538,8 @@ Partial Public Class frm3dTools
                         End Try
 
 
-                        Dim nFiles As String() = nFile.Split(",")
-                        For Each nF In nFiles
+                        Dim nTokens As String() = nText.Split(",")
+                        For Each nF In nTokens
                             If nF.Contains("points") Then
                                 Dim nvals = nF.Split(":")
 
@@ -598,9 +598,9 @@ Partial Public Class frm3dTools
             If ff.EndsWith(".html") Then
 
                 ' The copy keeps only the last path segment, the file name.
-                Dim nFiles As String() = ff.Split("\")
+                Dim nParts As String() = ff.Split("\")
                 Try
-                    IO.File.Copy(ff, nTempDir & "\" & nFiles(nFiles.Length - 1))
+                    IO.File.Copy(ff, nTempDir & "\" & nParts(nParts.Length - 1))
                 Catch ex As Exception
 
                 End Try
@@ -625,14 +625,14 @@ Partial Public Class frm3dTools
             If ff.Blob.Name.EndsWith("cloud.js") Then
 
                 pntCount += 1
-                Dim nFile As String = ff.Blob.DownloadText
+                Dim nText As String = ff.Blob.DownloadText
                 CreateFolder(nTempDir & "\" & argFolder)
                 ff.Blob.DownloadToFile(nTempDir & "\" & argFolder & "\" & "cloud.js")
                 ' cloud.js is parsed by splitting on commas and colons. Every segment containing
                 ' "points" adds its second field, so ` "points": 1200` adds 1200. Val reads the
                 ' leading number and ignores surrounding spaces and trailing characters.
-                Dim nFiles2 As String() = nFile.Split(",")
-                For Each nF In nFiles2
+                Dim nTokens As String() = nText.Split(",")
+                For Each nF In nTokens
                     If nF.Contains("points") Then
                         Dim nvals = nF.Split(":")
 
