@@ -9,7 +9,7 @@ Imports Newtonsoft.Json.Linq
 Friend Class clsQGISXML
     Dim m_DS As DataSet = Nothing
     Dim m_Raw As String = ""
-    Private Function coordinatestoxml(ByVal argXY As String) As PNT2D()
+    Private Function coordinatestopoints(ByVal argXY As String) As PNT2D()
         Dim tokens() As String = argXY.Split(New Char() {","c})
         Dim i As Integer, ctr As Integer, popTRG(), pop As PNT2D
 
@@ -123,11 +123,11 @@ Friend Class clsQGISXML
                 End If
             Next
             If idx.Count > 0 Then
-                For Each jjj As Integer In idx
+                For Each pos As Integer In idx
                     ' Remove then Insert of one character keeps the string length, so the indexes
                     ' gathered from cc stay valid for every later replacement.
-                    prp = prp.Remove(jjj, 1)
-                    prp = prp.Insert(jjj, ChrW(1))
+                    prp = prp.Remove(pos, 1)
+                    prp = prp.Insert(pos, ChrW(1))
                 Next
             End If
             ' The result is "key:value,key:value" with the quotes, the outer braces and every
@@ -156,7 +156,7 @@ Friend Class clsQGISXML
             Dim Gseflds As New List(Of String)
             Dim flds As New List(Of String)
             Dim recordcnt As Integer = 0
-            Dim csvSHPBs(tglist.Count - 1), glattlong(tglist.Count - 1), ptrg As PNT2D
+            Dim minPts(tglist.Count - 1), maxPts(tglist.Count - 1), ptrg As PNT2D
             Dim geometrytype As String
             Dim jrow As DataRow
             Dim unitype As String
@@ -246,7 +246,7 @@ Friend Class clsQGISXML
                     ' DBNull.ToString gives "", so a feature without its own muid_g gets a new
                     ' GUID.
                     If jrow("muid_g").ToString = "" Then jrow("muid_g") = Guid.NewGuid.ToString
-                    Dim pops() As PNT2D = coordinatestoxml(jtrg.geometry)
+                    Dim pops() As PNT2D = coordinatestopoints(jtrg.geometry)
                     ' Vertices are reprojected before any measure, so centroid, extent, length and
                     ' area all use the converted coordinates.
                     If argPROJ4 <> "" Then
@@ -268,10 +268,10 @@ Friend Class clsQGISXML
                             jrow("maxy") = newy
                             ptrg.X = newx
                             ptrg.Y = newy
-                            ' glattlong collects each feature's max corner and csvSHPBs its min
+                            ' maxPts collects each feature's max corner and minPts its min
                             ' corner. The layer extent is taken from these two arrays.
-                            glattlong(recordcnt - 1) = ptrg
-                            csvSHPBs(recordcnt - 1) = ptrg
+                            maxPts(recordcnt - 1) = ptrg
+                            minPts(recordcnt - 1) = ptrg
                             jrow("geometrytype") = "point"
                             unitype = "point"
                             jrow("gslength") = 0
@@ -290,13 +290,13 @@ Friend Class clsQGISXML
                             jrow("x1") = ptrg.X
                             jrow("y1") = ptrg.Y
                             ptrg = ppbc.GetMaxXY(pops)
-                            glattlong(recordcnt - 1) = ptrg
+                            maxPts(recordcnt - 1) = ptrg
                             jrow("maxx") = ptrg.X
                             jrow("maxy") = ptrg.Y
                             ptrg = ppbc.GetMinXY(pops)
                             jrow("minx") = ptrg.X
                             jrow("miny") = ptrg.Y
-                            csvSHPBs(recordcnt - 1) = ptrg
+                            minPts(recordcnt - 1) = ptrg
                             jrow("geometrytype") = "polygon"
                             unitype = "polygon"
                             jrow("gslength") = MeasureDistanceLL2(pops)
@@ -315,13 +315,13 @@ Friend Class clsQGISXML
                             jrow("x1") = ptrg.X
                             jrow("y1") = ptrg.Y
                             ptrg = ppbc.GetMaxXY(pops)
-                            glattlong(recordcnt - 1) = ptrg
+                            maxPts(recordcnt - 1) = ptrg
                             jrow("maxx") = ptrg.X
                             jrow("maxy") = ptrg.Y
                             ptrg = ppbc.GetMinXY(pops)
                             jrow("minx") = ptrg.X
                             jrow("miny") = ptrg.Y
-                            csvSHPBs(recordcnt - 1) = ptrg
+                            minPts(recordcnt - 1) = ptrg
                             jrow("geometrytype") = "polyline"
                             unitype = "polyline"
                             jrow("gslength") = MeasureDistanceLL2(pops)
@@ -337,7 +337,7 @@ Friend Class clsQGISXML
                     End Select
                 End If
             Next
-            If recordcnt > 0 AndAlso recordcnt < tglist.Count Then ReDim Preserve csvSHPBs(recordcnt - 1), glattlong(recordcnt - 1)
+            If recordcnt > 0 AndAlso recordcnt < tglist.Count Then ReDim Preserve minPts(recordcnt - 1), maxPts(recordcnt - 1)
 
             Dim layerRow As DataRow = m_DS.Tables(1).Rows.Add
             layerRow("projection") = "Geographic"
@@ -358,10 +358,10 @@ Friend Class clsQGISXML
             layerRow("allowodbcedit") = 0
             layerRow("allowxmledit") = 0
             Dim pbcC As New clsToByteArray
-            Dim pMax = pbcC.GetMaxXY(glattlong)
+            Dim pMax = pbcC.GetMaxXY(maxPts)
             layerRow("maxx") = pMax.X
             layerRow("maxy") = pMax.Y
-            pMax = pbcC.GetMinXY(csvSHPBs)
+            pMax = pbcC.GetMinXY(minPts)
             layerRow("miny") = pMax.Y
             layerRow("minx") = pMax.X
             ' Corners run min/min, min/max, max/max, max/min, passed as four points without
@@ -389,7 +389,7 @@ Friend Class clsQGISXML
         Try
             Dim flds As New List(Of String)
             Dim csvDS As DataSet = GetODBCDataSet(argFile, "Select * from [" & tname & "]", tname)
-            Dim csvXYBs(csvDS.Tables(0).Rows.Count - 1), csvSHPBs(csvDS.Tables(0).Rows.Count - 1), ptrg As PNT2D
+            Dim maxPts(csvDS.Tables(0).Rows.Count - 1), minPts(csvDS.Tables(0).Rows.Count - 1), ptrg As PNT2D
             Dim csvx, csvy As Double
             Dim ff As String
             For Each dc As DataColumn In csvDS.Tables(0).Columns
@@ -446,8 +446,8 @@ Friend Class clsQGISXML
                 ptrg.X = csvx
                 ptrg.Y = csvy
                 ' A point has no extent, so the same point feeds both the max and min arrays.
-                csvXYBs(rcount - 1) = ptrg
-                csvSHPBs(rcount - 1) = ptrg
+                maxPts(rcount - 1) = ptrg
+                minPts(rcount - 1) = ptrg
 
                 drow.Item("geometrytype") = "point"
                 drow.Item("gslength") = 0
@@ -477,10 +477,10 @@ Friend Class clsQGISXML
             layerRow("allowxmledit") = 0
 
             Dim pbcC As New clsToByteArray
-            Dim pMax = pbcC.GetMaxXY(csvXYBs)
+            Dim pMax = pbcC.GetMaxXY(maxPts)
             layerRow("maxx") = pMax.X
             layerRow("maxy") = pMax.Y
-            pMax = pbcC.GetMinXY(csvSHPBs)
+            pMax = pbcC.GetMinXY(minPts)
             layerRow("miny") = pMax.Y
             layerRow("minx") = pMax.X
             Dim fourPoints(3) As PNT2D
@@ -555,8 +555,8 @@ Friend Class clsQGISXML
         Dim pname As String = ""
         Dim geoType As String = ""
 
-        ' One slot per feature with geometry: ppx holds max corners and ppy holds min corners.
-        Dim ppx(rows.Length - 2), ppy(rows.Length - 2), pt As PNT2D
+        ' One slot per feature with geometry: maxPts holds max corners and minPts holds min corners.
+        Dim maxPts(rows.Length - 2), minPts(rows.Length - 2), pt As PNT2D
         Dim gaps As Integer = 0
         Dim lr As DataRow
         Dim xx, yy As Double
@@ -636,8 +636,8 @@ Friend Class clsQGISXML
                     lr("maxy") = yy
                     pt.X = xx
                     pt.Y = yy
-                    ppy(ctr - 1 - gaps) = pt
-                    ppx(ctr - 1 - gaps) = pt
+                    minPts(ctr - 1 - gaps) = pt
+                    maxPts(ctr - 1 - gaps) = pt
                     lr("geometrytype") = "point"
                     lr("gslength") = 0
                     lr("gsarea") = 0
@@ -658,13 +658,13 @@ Friend Class clsQGISXML
                     lr("x1") = ptrg.X
                     lr("y1") = ptrg.Y
                     ptrg = ppbc.GetMaxXY(pops)
-                    ppx(ctr - 1 - gaps) = ptrg
+                    maxPts(ctr - 1 - gaps) = ptrg
                     lr("maxx") = ptrg.X
                     lr("maxy") = ptrg.Y
                     ptrg = ppbc.GetMinXY(pops)
                     lr("minx") = ptrg.X
                     lr("miny") = ptrg.Y
-                    ppy(ctr - 1 - gaps) = ptrg
+                    minPts(ctr - 1 - gaps) = ptrg
                     lr("geometrytype") = "polygon"
                     lr("gslength") = MeasureDistanceLL2(pops)
                     lr("gsarea") = GetArea2LL2(pops)
@@ -692,13 +692,13 @@ Friend Class clsQGISXML
                     lr("x1") = ptrg.X
                     lr("y1") = ptrg.Y
                     ptrg = ppbc.GetMaxXY(pops)
-                    ppx(ctr - 1 - gaps) = ptrg
+                    maxPts(ctr - 1 - gaps) = ptrg
                     lr("maxx") = ptrg.X
                     lr("maxy") = ptrg.Y
                     ptrg = ppbc.GetMinXY(pops)
                     lr("minx") = ptrg.X
                     lr("miny") = ptrg.Y
-                    ppy(ctr - 1 - gaps) = ptrg
+                    minPts(ctr - 1 - gaps) = ptrg
                     lr("geometrytype") = "polyline"
                     lr("gslength") = MeasureDistanceLL2(pops)
                     lr("gsarea") = GetArea2LL2(pops)
@@ -711,7 +711,7 @@ Friend Class clsQGISXML
                     gaps = gaps + 1
             End Select
         Next
-        If gaps > 0 AndAlso gaps < rows.Length - 1 Then ReDim Preserve ppx(rows.Length - 2 - gaps), ppy(rows.Length - 2 - gaps)
+        If gaps > 0 AndAlso gaps < rows.Length - 1 Then ReDim Preserve maxPts(rows.Length - 2 - gaps), minPts(rows.Length - 2 - gaps)
 
         ' There is no Try in this routine, so any parse failure reaches the caller.
         Dim layerRow As DataRow = m_DS.Tables(1).Rows.Add
@@ -733,10 +733,10 @@ Friend Class clsQGISXML
         layerRow("allowxmledit") = 0
 
         Dim pbcC As New clsToByteArray
-        Dim pMax = pbcC.GetMaxXY(ppx)
+        Dim pMax = pbcC.GetMaxXY(maxPts)
         layerRow("maxx") = pMax.X
         layerRow("maxy") = pMax.Y
-        pMax = pbcC.GetMinXY(ppy)
+        pMax = pbcC.GetMinXY(minPts)
         layerRow("miny") = pMax.Y
         layerRow("minx") = pMax.X
         Dim fourPoints(3) As PNT2D
