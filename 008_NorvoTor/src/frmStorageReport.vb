@@ -237,13 +237,13 @@ Public Class frmStorageReport
         Dim tFolders() As String = IO.Directory.GetDirectories(m_src)
         Dim mTable As DataTable = m_Data.Tables(0)
         For Each fldr As String In tFolders
-            Dim gPath As String
-            Dim gName As String
-            GetFileName(fldr, gPath, gName)
-            Dim qResults() As DataRow = mTable.Select("folder = '" & Replace(gPath, "'", "''") & "'")
+            Dim fldrName As String
+            Dim fldrPath As String
+            GetFileName(fldr, fldrName, fldrPath)
+            Dim qResults() As DataRow = mTable.Select("folder = '" & Replace(fldrName, "'", "''") & "'")
             If qResults.Count = 0 Then
                 Dim nRow = m_SData.Tables(0).Rows.Add
-                Dim cFolder As String = gPath
+                Dim cFolder As String = fldrName
                 Dim fName As String = ""
                 Dim [cDate] As Date = "1/1/2000"
                 nRow("active") = "NO"
