@@ -38,7 +38,7 @@ Public Class frmAdd3dFolder
         ' g_Ver is 1.
         If Not isEdit Then
             ' ADD A NEW FOLDER
-            Me.txtName.Text = "New_" & GenerateRandomNumber.ToString
+            Me.txtName.Text = "New_" & GenerateRandomNumber
 
         Else
             ' Coordinates and the map button are only offered when editing.
