@@ -237,7 +237,7 @@ Partial Public Class frm3dTools
     Private Sub m_worker3dpublishserverjob_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_worker3dpublishserverjob.DoWork
         Dim strList As List(Of String)
         Dim strDirList As List(Of String)
-        Dim strItemList As List(Of GoCloudBlob)
+        Dim blobList As List(Of GoCloudBlob)
         Const ANDROID As String = ""
         Dim strFolder As String = e.Argument.ToString
         Dim strName As String
@@ -259,20 +259,20 @@ Partial Public Class frm3dTools
             If g_Ver = 1 Then
                 Try
                     'delete out any files Not needed on blob side.
-                    strItemList = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & strFolder)
-                    For Each strItem As GoCloudBlob In strItemList
-                        strItem.Blob.Delete()
+                    blobList = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & strFolder)
+                    For Each blb As GoCloudBlob In blobList
+                        blb.Blob.Delete()
                     Next
-                    strItemList = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & strFolder & "/data/r")
-                    For Each strItem As GoCloudBlob In strItemList
-                        strItem.Blob.Delete()
+                    blobList = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & strFolder & "/data/r")
+                    For Each blb As GoCloudBlob In blobList
+                        blb.Blob.Delete()
                     Next
                     'get subs...
                     strDirList = g_Blob.QueryBlobsFolders3d("3dviewer/pointclouds/" & strFolder & "/data/r")
                     For Each folder In strDirList
-                        strItemList = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & strFolder & "/data/r/" & folder)
-                        For Each strItem As GoCloudBlob In strItemList
-                            strItem.Blob.Delete()
+                        blobList = g_Blob.QueryBlobs3d("3dviewer/pointclouds/" & strFolder & "/data/r/" & folder)
+                        For Each blb As GoCloudBlob In blobList
+                            blb.Blob.Delete()
                         Next
                     Next
                 Catch ex As Exception
@@ -324,13 +324,13 @@ Partial Public Class frm3dTools
                 'skip certain folders
                 If blnIncFile = True Then
                     AddtoJobLog("Publish", strFile)
-                    Dim strFN As String
                     Dim strPath As String
+                    Dim strFN As String
                     ' The blob key is built from the lowercased path, but the type checks below
                     ' test strFile in its original case. A ".CSS" file therefore gets uploaded.
-                    GetFileName(strFile.ToLower, strPath, strFN)
+                    GetFileName(strFile.ToLower, strFN, strPath)
                     Dim strCmpPath As String
-                    strCmpPath = strFN.Replace(strServerPath.ToLower, "")
+                    strCmpPath = strPath.Replace(strServerPath.ToLower, "")
                     strCmpPath = strCmpPath.Trim("\"c, "/"c)
                     strCmpPath = strCmpPath.Replace("\", "/")
                     If strFile.EndsWith(".css") Then
