@@ -116,7 +116,7 @@ Partial Public Class frm3dTools
                     Dim strPath As String
                     Dim strFilename As String
 
-                    Call GetFileName(strFile, strPath, strFilename)
+                    Call GetFileName(strFile, strFilename, strPath)
 
                     Dim img As Image = Image.FromFile(strFile)
                     Dim fWidthHeight As Double = img.Width / img.Height
