@@ -493,24 +493,24 @@ Partial Public Class frm3dTools
     Private Sub m_workerPackageUpdates_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_workerPackageUpdates.DoWork
 
 
-        Dim strFolder As String
         Dim strName As String
+        Dim strFolder As String
 
-        Call GetFileName(g_OSGEOPath, strFolder, strName)
+        Call GetFileName(g_OSGEOPath, strName, strFolder)
 
-        ' strName is joined directly with "programs", so it serves as a path prefix.
-        Dim strPath As String = strName & "programs"
+        ' strFolder is joined directly with "programs", so it serves as a path prefix.
+        Dim strPath As String = strFolder & "programs"
 
-        Call CreateFolder(strName)
+        Call CreateFolder(strFolder)
 
         Dim srchDir As New clsSearchDirs
 
         Dim strPathData As String = g_RootData & "\_temp"
         If System.IO.Directory.Exists(strPathData & "\packages\gsviewer") Then
             Try
-                My.Computer.FileSystem.DeleteDirectory(strName & "programs\gsviewer", FileIO.DeleteDirectoryOption.DeleteAllContents)
+                My.Computer.FileSystem.DeleteDirectory(strFolder & "programs\gsviewer", FileIO.DeleteDirectoryOption.DeleteAllContents)
 
-                My.Computer.FileSystem.CopyDirectory(strPathData & "\packages\gsviewer", strName & "programs\gsviewer", True)
+                My.Computer.FileSystem.CopyDirectory(strPathData & "\packages\gsviewer", strFolder & "programs\gsviewer", True)
                 My.Computer.FileSystem.DeleteDirectory(strPathData & "\packages\gsviewer", FileIO.DeleteDirectoryOption.DeleteAllContents)
             Catch ex As Exception
 
@@ -532,9 +532,9 @@ Partial Public Class frm3dTools
 
         If System.IO.Directory.Exists(strPathData & "\packages\gscli") Then
             Try
-                My.Computer.FileSystem.DeleteDirectory(strName & "programs\gscli", FileIO.DeleteDirectoryOption.DeleteAllContents)
+                My.Computer.FileSystem.DeleteDirectory(strFolder & "programs\gscli", FileIO.DeleteDirectoryOption.DeleteAllContents)
 
-                My.Computer.FileSystem.CopyDirectory(strPathData & "\packages\gscli", strName & "programs\gscli", True)
+                My.Computer.FileSystem.CopyDirectory(strPathData & "\packages\gscli", strFolder & "programs\gscli", True)
                 My.Computer.FileSystem.DeleteDirectory(strPathData & "\packages\gscli", FileIO.DeleteDirectoryOption.DeleteAllContents)
             Catch ex As Exception
 
@@ -544,9 +544,9 @@ Partial Public Class frm3dTools
 
         If System.IO.Directory.Exists(strPathData & "\packages\cloudcompare") Then
             Try
-                My.Computer.FileSystem.DeleteDirectory(strName & "programs\cloudcompare", FileIO.DeleteDirectoryOption.DeleteAllContents)
+                My.Computer.FileSystem.DeleteDirectory(strFolder & "programs\cloudcompare", FileIO.DeleteDirectoryOption.DeleteAllContents)
 
-                My.Computer.FileSystem.CopyDirectory(strPathData & "\packages\cloudcompare", strName & "programs\cloudcompare", True)
+                My.Computer.FileSystem.CopyDirectory(strPathData & "\packages\cloudcompare", strFolder & "programs\cloudcompare", True)
                 My.Computer.FileSystem.DeleteDirectory(strPathData & "\packages\cloudcompare", FileIO.DeleteDirectoryOption.DeleteAllContents)
             Catch ex As Exception
 
