@@ -216,14 +216,14 @@ Partial Public Class frm3dTools
     End Sub
 
     Private Sub butClearGsViewerCache_Click(sender As Object, e As EventArgs) Handles butClearGsViewerCache.Click
-        Dim strName As String
         Dim strPath As String
+        Dim strName As String
         Dim strServerPath As String = g_GsViewerEXE
 
-        ' No separator is added between the returned name and "webcache", so that value must
+        ' No separator is added between the returned path and "webcache", so that value must
         ' already end in one.
-        GetFileName(g_GsViewerEXE, strPath, strName)
-        strServerPath = strName & "webcache"
+        GetFileName(g_GsViewerEXE, strName, strPath)
+        strServerPath = strPath & "webcache"
         Try
             ' A missing or locked cache folder is ignored.
             My.Computer.FileSystem.DeleteDirectory(strServerPath, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
