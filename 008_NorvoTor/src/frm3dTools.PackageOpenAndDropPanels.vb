@@ -237,7 +237,7 @@ Partial Public Class frm3dTools
                 Dim fileName As String
 
                 For Each s As String In lst
-                    GetFileName(s, folder, fileName)
+                    GetFileName(s, fileName, folder)
                     files = files & s & ","
                 Next
                 files = files.TrimEnd(",")
@@ -304,7 +304,7 @@ Partial Public Class frm3dTools
         m_DragDropLASFile = "c:\projects\garvitor_conf_room.laz"
         Dim folder As String = ""
         Dim fileName As String = ""
-        modFeaturestoPointCloud.GetFileName(m_DragDropLASFile, folder, fileName)
+        modFeaturestoPointCloud.GetFileName(m_DragDropLASFile, fileName, folder)
         butAddFolder_Click(butAddFolder, New System.EventArgs())
     End Sub
 
