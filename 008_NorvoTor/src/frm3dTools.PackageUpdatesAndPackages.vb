@@ -188,15 +188,15 @@ Partial Public Class frm3dTools
 
     Private Sub Panel13_DragDrop(sender As System.Object, e As System.Windows.Forms.DragEventArgs) Handles Panel13.DragDrop
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
-            Dim fpath As String
             Dim filename As String
+            Dim fpath As String
             Dim files As String() = e.Data.GetData(DataFormats.FileDrop)
             For Each f As String In files
                 'f is path to file
-                GetFileName(f, fpath, filename)
+                GetFileName(f, filename, fpath)
                 'strip file name
 
-                If fpath.Contains(m_FolderName) = True Then
+                If filename.Contains(m_FolderName) = True Then
                     Try
                         File.Copy(f, m_3dFolder & "\" & m_FolderName & ".json", True)
                     Catch ex As Exception
