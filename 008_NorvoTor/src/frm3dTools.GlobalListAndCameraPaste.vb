@@ -372,7 +372,7 @@ Partial Public Class frm3dTools
         Dim bViewer As Boolean
         Dim sSuffix As String
         Dim sLocal As String
-        Dim sName As String
+        Dim sFolder As String
         Dim sPath As String
         Dim sURL As String
 
@@ -401,13 +401,13 @@ Partial Public Class frm3dTools
             End If
 
             If bRet = True Then
-                sName = ""
+                sFolder = ""
                 sCloudFile = ""
-                GetFileName(aFile.ToLower, sCloudFile, sName)
+                GetFileName(aFile.ToLower, sCloudFile, sFolder)
                 ' The name is lowercased, the local root removed, and backslashes turned into
                 ' slashes. It is then prefixed with 3d/<folder>/tour/, e.g. "a\b.jpg" becomes
                 ' "3d/<folder>/tour/a/b.jpg".
-                sSuffix = sName.Replace(sLocal.ToLower, "")
+                sSuffix = sFolder.Replace(sLocal.ToLower, "")
                 sSuffix = sSuffix.Trim("\")
                 sSuffix = sSuffix.Replace("\", "/")
                 sSuffix = "3d/" & m_FolderName & "/tour/" & sSuffix
