@@ -27,8 +27,8 @@ Partial Public Class frm3dTools
         Dim sGeoJSONFiles = Directory.GetFiles(modGsGOAM.GetLocalSourcPath() & "\" & m_FolderName, "*.geojson")
         If sGeoJSONFiles.Length > 0 Then
             Dim sGeoJSONFile = ""
-            Dim sExt = ""
-            modFeaturestoPointCloud.GetFileName(sGeoJSONFiles(0), sGeoJSONFile, sExt)
+            Dim sGeoJSONFolder = ""
+            modFeaturestoPointCloud.GetFileName(sGeoJSONFiles(0), sGeoJSONFile, sGeoJSONFolder)
             ' The GeoJSON template replaces whichever base template was chosen above, including
             ' the 1.6 one.
             sHtmlFile = Application.StartupPath & "\potree\html\cdp_base2_geojson.html.txt"
