@@ -75,8 +75,8 @@ Partial Public Class frm3dTools
                     ' Reaches files in each level and in that level's direct subfolders only.
                     ' Anything nested deeper is not queried.
                     Dim colFold As List(Of String) = g_Blob.QueryBlobsFolders3dPnts("pointclouds/" + folder + "/data/r/" + levels)
-                    For Each blob In colFold
-                        coll = g_Blob.QueryBlobsPnts("pointclouds/" + folder + "/data/r/" + levels + "/" + blob)
+                    For Each subFolder In colFold
+                        coll = g_Blob.QueryBlobsPnts("pointclouds/" + folder + "/data/r/" + levels + "/" + subFolder)
                         For Each data As GoCloudBlob In coll
                             data.Blob.Delete()
                         Next
