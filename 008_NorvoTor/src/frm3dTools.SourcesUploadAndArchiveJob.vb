@@ -121,8 +121,8 @@ Partial Public Class frm3dTools
             ' built as a comma-joined string and split again below.
             For Each lvi As ListViewItem In lsvSources.Items
                 Dim fileName As String
-                Dim ext As String
-                GetFileName(lvi.Name, fileName, ext)
+                Dim filePath As String
+                GetFileName(lvi.Name, fileName, filePath)
                 If Not fileName.ToLower.EndsWith(".valreren") Then
                     sTooBig = sTooBig & lvi.Name & ","
                     cQty = cQty + 1
@@ -134,8 +134,8 @@ Partial Public Class frm3dTools
                 Dim arFilesTooBig() As String = sTooBig.Split(",")
                 For Each fileToSend As String In arFilesTooBig
                     Dim fileName As String
-                    Dim ext As String
-                    GetFileName(fileToSend, fileName, ext)
+                    Dim filePath As String
+                    GetFileName(fileToSend, fileName, filePath)
                     Dim fi As New IO.FileInfo(fileToSend)
                     With frmManageFile
                         Dim lvi As ListViewItem = .ListView1.Items.Add(fileName)
