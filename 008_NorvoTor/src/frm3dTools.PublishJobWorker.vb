@@ -103,12 +103,12 @@ Partial Public Class frm3dTools
         ' The argument is "folder|value", built from sub-items 2 and 6 of the job row. A value of
         ' "true" in any case marks the upload as 3D points. Only the exact lowercase
         ' "localwebserver" sends the job to the local server instead of the cloud.
-        Dim msg() As String = e.Argument.ToString.Split("|")
+        Dim arArg() As String = e.Argument.ToString.Split("|")
         Dim inFolder As String
         Dim bl3dpts As Boolean = False
-        If msg(1).ToLower = "true" Then bl3dpts = True
-        inFolder = msg(0)
-        If msg(1) = "localwebserver" Then
+        If arArg(1).ToLower = "true" Then bl3dpts = True
+        inFolder = arArg(0)
+        If arArg(1) = "localwebserver" Then
             PotreetoLocalWebServer()
             Exit Sub
         End If
@@ -280,13 +280,13 @@ Partial Public Class frm3dTools
                 Dim l_points As Long = GetCloudPoints(objW)
                 If l_points > 0 Then
 
-                    For Each xx As DataRow In m_Data.Tables(0).Rows
-                        If xx.Item("folder") = objW Then
+                    For Each row As DataRow In m_Data.Tables(0).Rows
+                        If row.Item("folder") = objW Then
                             Dim ipts As Double = 0
-                            If Not (IsDBNull(xx.Item("count"))) Then
+                            If Not (IsDBNull(row.Item("count"))) Then
                                 ' Val reads the leading number of a stored count such as "12.34
                                 ' M", so 12,340,000 points are removed from the total here.
-                                ipts = Val(xx.Item("count"))
+                                ipts = Val(row.Item("count"))
                                 ipts *= 1000000
                                 m_TotalPTs -= ipts
                             End If
@@ -311,12 +311,12 @@ Partial Public Class frm3dTools
                             End If
                             ' The count is stored back in millions, e.g. 12,345,678 points become
                             ' "12.35 M".
-                            xx.Item("count") = Format((Val(l_points) / 1000000), "0.00 M")
+                            row.Item("count") = Format((Val(l_points) / 1000000), "0.00 M")
                             ' The "<LOCAL>" marker is removed first. It is added back, with this
                             ' machine's name, only when a local server is in use.
-                            xx.Item("createdby") = xx.Item("createdby").ToString.Replace("<LOCAL>", "")
+                            row.Item("createdby") = row.Item("createdby").ToString.Replace("<LOCAL>", "")
                             If g_Local3D > 0 Then
-                                xx.Item("createdby") = My.Computer.Name & "<LOCAL>"
+                                row.Item("createdby") = My.Computer.Name & "<LOCAL>"
                             End If
 
 
@@ -330,7 +330,7 @@ Partial Public Class frm3dTools
                                 myLocalData.ReadXml(Layer & "\3d_data.xml", XmlReadMode.ReadSchema)
 
                                 myLocalData.Tables(0).Rows(0).Item("count") = Format((Val(l_points) / 1000000), "0.00 M")
-                                myLocalData.Tables(0).Rows(0).Item("createdby") = xx.Item("createdby").ToString
+                                myLocalData.Tables(0).Rows(0).Item("createdby") = row.Item("createdby").ToString
                                 myLocalData.WriteXml(Layer & "\3d_data.xml", XmlWriteMode.WriteSchema)
                             Catch ex As Exception
                                 AddGsGOErr("frm3dTools", "m_worker3dpulishjob_RunWorkerCompleted", ex.Message)
