@@ -61,7 +61,7 @@ Friend Class frmZMap2
         vRefUTM = New GPS.UTM(vGsPoint, vRefPoint)
         .MapProvider = OpenStreetMapProvider.Instance
         Singleton(Of GMaps).Instance.Mode = GMap.NET.AccessMode.ServerAndCache
-        ' The zoom range is widened from the designer's 2 to 2 before the stored zoom is applied.
+        ' The zoom range is widened from the designer's 2-2 to 1-19 before the stored zoom is applied.
         .MaxZoom = 19
         If .MaxZoom = 0 Then .MaxZoom = 18
         .MinZoom = 1
