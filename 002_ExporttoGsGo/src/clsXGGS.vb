@@ -1011,57 +1011,57 @@ Public Class clsXGGs
             End If
             Select Case roadside
                 Case "B"
-                    High = rsRds.Item("low")
-                    Low = rsRds.Item("high")
-                    ' When High reads 0, the left range is tried, then the right. If both are
+                    Low = rsRds.Item("low")
+                    High = rsRds.Item("high")
+                    ' When Low reads 0, the left range is tried, then the right. If both are
                     ' still 0, both ends become 0 and the number lands on the road's first
                     ' point.
-                    If High = 0 Then
+                    If Low = 0 Then
                         If revstd = "N" Then
-                            High = rsRds.Item("lfrom")
-                            Low = rsRds.Item("lto")
-                        Else
-                            High = rsRds.Item("lto")
                             Low = rsRds.Item("lfrom")
+                            High = rsRds.Item("lto")
+                        Else
+                            Low = rsRds.Item("lto")
+                            High = rsRds.Item("lfrom")
                         End If
-                        If High = 0 Then
+                        If Low = 0 Then
                             If revstd = "N" Then
-                                High = rsRds.Item("rfrom")
-                                Low = rsRds.Item("rto")
-                            Else
-                                High = rsRds.Item("rto")
                                 Low = rsRds.Item("rfrom")
+                                High = rsRds.Item("rto")
+                            Else
+                                Low = rsRds.Item("rto")
+                                High = rsRds.Item("rfrom")
                             End If
-                            If High = 0 Then
-                                Low = 0
+                            If Low = 0 Then
+                                High = 0
                             End If
                         End If
                     End If
                 Case "L"
                     If revstd = "N" Then
-                        High = rsRds.Item("lfrom")
-                        Low = rsRds.Item("lto")
-                    Else
-                        High = rsRds.Item("lto")
                         Low = rsRds.Item("lfrom")
+                        High = rsRds.Item("lto")
+                    Else
+                        Low = rsRds.Item("lto")
+                        High = rsRds.Item("lfrom")
                     End If
 
                 Case "R"
                     If revstd = "N" Then
-                        High = rsRds.Item("rfrom")
-                        Low = rsRds.Item("rto")
-                    Else
-                        High = rsRds.Item("rto")
                         Low = rsRds.Item("rfrom")
+                        High = rsRds.Item("rto")
+                    Else
+                        Low = rsRds.Item("rto")
+                        High = rsRds.Item("rfrom")
                     End If
             End Select
-            ' In this routine High holds the start of the range and Low its end. ConvAmt is
+            ' In this routine Low holds the start of the range and High its end. ConvAmt is
             ' length per address number: with length 1000, start 100 and end 200 it is 10, so
             ' number 150 lands 500 along. When the range does not increase, ConvAmt stays 0.
-            If Low - High > 0 Then
-                ConvAmt = rsRds.Item("length") / (Low - High)
+            If High - Low > 0 Then
+                ConvAmt = rsRds.Item("length") / (High - Low)
             End If
-            TmpAddNum = (argNum - High) * ConvAmt
+            TmpAddNum = (argNum - Low) * ConvAmt
             rsdiff = 0
             ' A zero distance, from the range start itself or from a zero ConvAmt, returns the
             ' road's own x1/y1 without reading pnts.
