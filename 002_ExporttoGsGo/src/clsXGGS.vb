@@ -168,17 +168,16 @@ Public Class clsXGGs
     ''' InitializeSearch's catch turns into False.
     ''' </summary>
     Friend Function GetQSInfo(ByVal argDBPath As String) As clsQS
-        Dim tempPath As String = ""
+        Dim tempName As String = ""
         Dim FilePath As String = ""
         Dim filetext As String = ModWebGS.ReadTextFile(argDBPath)
-        Dim tmpString As String = filetext
         Dim DelimStr As [Char]() = {"|"c}
         Dim strArr() As String
-        strArr = tmpString.Split(DelimStr)
+        strArr = filetext.Split(DelimStr)
         Dim tempQS As New clsQS
         With tempQS
             .FileName = argDBPath
-            GetFileName(.FileName, tempPath, FilePath)
+            GetFileName(.FileName, tempName, FilePath)
             .Prompt = strArr(2).Trim
             .DB = strArr(0).Trim
             ' ODBC DSN strings and HTTP addresses are used as given. Anything else is a file
