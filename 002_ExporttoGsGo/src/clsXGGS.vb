@@ -1400,7 +1400,6 @@ Public Class clsXGGs
         Dim res As clsXGGeoCodeResults
         Dim arrX() As String
         Dim SearchString As String
-        Dim tmp1 As String
         Dim Fullname As String
         Dim InfoValid As Boolean
         Dim arcValid As Boolean
@@ -1409,8 +1408,7 @@ Public Class clsXGGs
         Dim varr As clsToByteArray
 
         Try
-            tmp1 = argSearchString
-            SearchString = "Select * from qryaddsessions where placename like '%" & tmp1 & "%'"
+            SearchString = "Select * from qryaddsessions where placename like '%" & argSearchString & "%'"
             If Not m_CountySQL = "" Then
                 SearchString = SearchString & " and " & m_CountySQL
             End If
