@@ -508,9 +508,9 @@ Module Module1
                 Math.Cos(lat1) * Math.Cos(lat2) * (Math.Pow(Math.Sin((long1 - long2) / 2), 2))))
 
         If ResultAsMiles Then
-            Return (distance * CDbl(C_RADIUS_EARTH_MI))
+            Return (distance * C_RADIUS_EARTH_MI)
         Else
-            Return (distance * CDbl(C_RADIUS_EARTH_KM))
+            Return (distance * C_RADIUS_EARTH_KM)
         End If
 
     End Function
