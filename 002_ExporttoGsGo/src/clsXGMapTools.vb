@@ -228,7 +228,7 @@ Public Class clsXGMapTools
 
             nodes = argTree.Nodes.Find("LinkedFiles", True)
             For Each node In nodes
-                Dim AParentNode As TreeNode = CType(node, TreeNode)
+                Dim AParentNode As TreeNode = node
                 lngChildCount = AParentNode.Nodes.Count
                 For Each Aitem In AParentNode.Nodes
                     lngCount = lngCount + 1
@@ -247,7 +247,7 @@ Public Class clsXGMapTools
 
             nodes = argTree.Nodes.Find("Library", True)
             For Each node In nodes
-                Dim AParentNode As TreeNode = CType(node, TreeNode)
+                Dim AParentNode As TreeNode = node
                 lngChildCount = AParentNode.Nodes.Count
                 For Each Aitem In AParentNode.Nodes
                     lngCount = lngCount + 1
