@@ -223,8 +223,7 @@ ErrHandler:
             If blnUnknownSpatialReference Then
                 AddtoLog("Unknown Spatial Reference.  Prompting for user selection", 3)
                 res = MessageBox.Show("Some layers have no spatial reference.  Please select one now.", "Spatial Reference", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
-                ' 1 is DialogResult.OK.
-                If res = 1 Then
+                If res = Windows.Forms.DialogResult.OK Then
                     pSpatialRefDlg = New SpatialReferenceDialog
                     ' The chosen reference is passed only to layers whose own reference is
                     ' unknown. Other layers keep theirs, because Nothing is passed for them.
@@ -278,8 +277,7 @@ ErrHandler:
                 End If
             Next
             res = MessageBox.Show("Add the GeoDatabase Layers to the project now?", "Add Layers?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-            ' 6 is DialogResult.Yes.
-            If res = 6 Then
+            If res = Windows.Forms.DialogResult.Yes Then
                 Dim pOutFWorkspace As IFeatureWorkspace = WorkSpace
                 Dim pNewFLayer As IFeatureLayer
                 For ctr = 0 To lsvLayers.CheckedItems.Count - 1
