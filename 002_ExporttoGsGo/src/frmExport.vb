@@ -84,11 +84,11 @@ Public Class frmExport
                         fc = featl.FeatureClass
                         If argLineLayers = False Then
                             If fc.ShapeType = esriGeometryType.esriGeometryPoint Or fc.ShapeType = esriGeometryType.esriGeometryPolyline Or fc.ShapeType = esriGeometryType.esriGeometryPolygon Then
-                                argCBO.Items.Add(mvarlayer.Name.ToString + ftype)
+                                argCBO.Items.Add(mvarlayer.Name + ftype)
                             End If
                         Else
                             If fc.ShapeType = esriGeometryType.esriGeometryPolyline Then
-                                argCBO.Items.Add(mvarlayer.Name.ToString + ftype)
+                                argCBO.Items.Add(mvarlayer.Name + ftype)
                             End If
 
                         End If
@@ -159,13 +159,13 @@ L0:
                         If argLineLayers = False Then
                             If fc.ShapeType = esriGeometryType.esriGeometryPoint Or fc.ShapeType = esriGeometryType.esriGeometryPolyline Or fc.ShapeType = esriGeometryType.esriGeometryPolygon Then
                                 If fc.FindField("muid_g") >= 0 Then
-                                    argCBO.Items.Add(mvarlayer.Name.ToString + ftype)
+                                    argCBO.Items.Add(mvarlayer.Name + ftype)
                                 End If
                             End If
                         Else
                             If fc.ShapeType = esriGeometryType.esriGeometryPolyline Then
                                 If fc.FindField("muid_g") >= 0 Then
-                                    argCBO.Items.Add(mvarlayer.Name.ToString + ftype)
+                                    argCBO.Items.Add(mvarlayer.Name + ftype)
                                 End If
                             End If
 
@@ -284,7 +284,7 @@ L0:
 
                                 If argLineLayers = False Then
                                     If fc.ShapeType = esriGeometryType.esriGeometryPoint Then
-                                        With argLSV.Items.Add(mvarlayer.Name.ToString + ftype)
+                                        With argLSV.Items.Add(mvarlayer.Name + ftype)
                                             .SubItems.Add("Point")
                                             .SubItems.Add(CStr(GetFeatureCountbyName(mvarlayer.Name)))
                                             .SubItems.Add(dp)
@@ -306,7 +306,7 @@ L0:
 
                                     ElseIf fc.ShapeType = esriGeometryType.esriGeometryMultipoint Then
 
-                                        With argLSV.Items.Add(mvarlayer.Name.ToString + ftype)
+                                        With argLSV.Items.Add(mvarlayer.Name + ftype)
                                             .SubItems.Add("MultiPoint")
                                             .SubItems.Add(CStr(GetFeatureCountbyName(mvarlayer.Name)))
                                             .SubItems.Add(dp)
@@ -324,7 +324,7 @@ L0:
                                             End If
                                         End With
                                     ElseIf fc.ShapeType = esriGeometryType.esriGeometryPolyline Then
-                                        With argLSV.Items.Add(mvarlayer.Name.ToString + ftype)
+                                        With argLSV.Items.Add(mvarlayer.Name + ftype)
                                             .SubItems.Add("Polyline")
                                             .SubItems.Add(CStr(GetFeatureCountbyName(mvarlayer.Name)))
                                             .SubItems.Add(dp)
@@ -342,7 +342,7 @@ L0:
                                             End If
                                         End With
                                     ElseIf fc.ShapeType = esriGeometryType.esriGeometryPolygon Then
-                                        With argLSV.Items.Add(mvarlayer.Name.ToString + ftype)
+                                        With argLSV.Items.Add(mvarlayer.Name + ftype)
                                             .SubItems.Add("Polygon")
                                             .SubItems.Add(CStr(GetFeatureCountbyName(mvarlayer.Name)))
                                             .SubItems.Add(dp)
@@ -583,7 +583,7 @@ L0:
                                     fname = fld.AliasName
                                     Try
                                         For j1 As Integer = 0 To layerfields.FieldCount - 1
-                                            If layerfields.Field(j1).Name.ToString.ToLower = fld.Name.ToLower Then
+                                            If layerfields.Field(j1).Name.ToLower = fld.Name.ToLower Then
                                                 fname = layerfields.FieldInfo(j1).Alias
                                                 Exit For
                                             End If
