@@ -249,11 +249,11 @@ ErrorHandler:
                         iFClass = FLayer.FeatureClass
                         If argLineLayers = False Then
                             If iFClass.ShapeType = ESRI.ArcGIS.Geometry.esriGeometryType.esriGeometryPoint Then
-                                mvarForm.cboLayers.Items.Add(iLayer.Name.ToString)
+                                mvarForm.cboLayers.Items.Add(iLayer.Name)
                             End If
                         Else
                             If iFClass.ShapeType = ESRI.ArcGIS.Geometry.esriGeometryType.esriGeometryPolyline Then
-                                mvarForm.cboLayers.Items.Add(iLayer.Name.ToString)
+                                mvarForm.cboLayers.Items.Add(iLayer.Name)
                             End If
 
                         End If
@@ -594,7 +594,7 @@ ErrorHandler:
                 For X2 = 0 To iFields.FieldCount - 1
                     iField = iFields.Field(X2)
                     Dim LI As ListViewItem = New ListViewItem
-                    LI.Text = iField.Name.ToString()
+                    LI.Text = iField.Name
                     Dim LISC As ListViewItem.ListViewSubItem = New ListViewItem.ListViewSubItem
                     Dim strFieldType As String
                     strFieldType = TranslateFieldType(iField.Type)
