@@ -793,7 +793,7 @@ L0:
     Private Sub ExportLayer(ByVal argItem As ListViewItem)
         Dim cnt As Integer = 0
         Dim feats As IFeatureCursor = Nothing
-        Dim lyrname As String
+        Dim fldName As String
         Try
             CreateFieldList(argItem)
             Dim fc As IFeatureClass = GetFeatureClassbyName(GetLayerfromText(argItem.Text))
@@ -1162,7 +1162,7 @@ L0:
 
                         For Each fdef As String In m_FList
                             Dim ss() As String = fdef.Split(CType("^", Char))
-                            lyrname = ss(0)
+                            fldName = ss(0)
                             Dim fldIndex As Integer = CInt(Val(ss(3)))
                             valu = Nothing
                             If Not IsDBNull(feat.Value(fldIndex)) Then
@@ -1186,7 +1186,7 @@ L0:
                                 Dim sfs As ISubtypes = TryCast(feat.Class, ISubtypes)
 
                                 If Not sfs Is Nothing Then
-                                    If sfs.HasSubtype And sfs.SubtypeFieldName.ToLower = lyrname.ToLower Then
+                                    If sfs.HasSubtype And sfs.SubtypeFieldName.ToLower = fldName.ToLower Then
                                         Try
 
                                             valu = sfs.SubtypeName(CInt(valu))
@@ -1197,25 +1197,25 @@ L0:
 
                             End If
                             If Not valu Is Nothing Then
-                                Dim dstype As String = tbl.Columns(lyrname).DataType.Name.ToLower()
+                                Dim dstype As String = tbl.Columns(fldName).DataType.Name.ToLower()
                                 If dstype = "datetime" Or dstype = "date" Then
                                     If IsDate(valu) Then
-                                        arow(lyrname) = valu
+                                        arow(fldName) = valu
 
                                     End If
                                 ElseIf dstype = "string" Then
-                                    If Len(valu) > tbl.Columns(lyrname).MaxLength Then
+                                    If Len(valu) > tbl.Columns(fldName).MaxLength Then
                                         Try
-                                            If tbl.Columns(lyrname).MaxLength <= 0 Then
-                                                arow(lyrname) = valu
+                                            If tbl.Columns(fldName).MaxLength <= 0 Then
+                                                arow(fldName) = valu
                                             Else
-                                                arow(lyrname) = Mid(valu, 1, tbl.Columns(lyrname).MaxLength)
+                                                arow(fldName) = Mid(valu, 1, tbl.Columns(fldName).MaxLength)
                                             End If
                                         Catch ex As Exception
 
                                         End Try
                                     Else
-                                        arow(lyrname) = valu
+                                        arow(fldName) = valu
                                     End If
                                 Else
                                     If valu.ToLower = "true" Then
@@ -1224,7 +1224,7 @@ L0:
                                         valu = "0"
                                     End If
                                     Try
-                                        arow(lyrname) = valu
+                                        arow(fldName) = valu
 
                                     Catch ex As Exception
 
