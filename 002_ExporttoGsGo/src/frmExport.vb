@@ -1259,8 +1259,8 @@ L0:
                 row1("table") = ""
                 row1("xsourcefield") = ""
                 row1("ysourcefield") = ""
-                row1("allowodbcedit") = CInt(0)
-                row1("allowxmledit") = CInt(0)
+                row1("allowodbcedit") = 0
+                row1("allowxmledit") = 0
 
                 ReDim pntarr(3)
                 pntarr(0).X = totalminx
