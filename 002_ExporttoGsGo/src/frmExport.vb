@@ -403,15 +403,15 @@ L0:
                 End If
                 mvarlayer = layers.Next
             Loop
-            Dim dq As IFeatureClass = featl.FeatureClass
+            Dim fc As IFeatureClass = featl.FeatureClass
             Dim feats As IFeatureCursor
             Dim qf As IQueryFilter = New QueryFilter
             If def.DefinitionExpression = "" Then
-                feats = dq.Search(Nothing, False)
+                feats = fc.Search(Nothing, False)
                 qf = Nothing
             Else
                 qf.WhereClause = def.DefinitionExpression
-                feats = dq.Search(qf, False)
+                feats = fc.Search(qf, False)
 
             End If
             Dim feat As IFeature = feats.NextFeature
@@ -421,7 +421,7 @@ L0:
             Else
                 m_SpatialRef = Nothing
             End If
-            Return dq.FeatureCount(qf)
+            Return fc.FeatureCount(qf)
 
         Catch ex As Exception
             Return -1
