@@ -474,8 +474,8 @@ L0:
 
         Dim mxdPath As String = FindMXDFile()
         Dim MapDoc As String
-        Dim deployName As String
-        GetFileName(mxdPath, MapDoc, deployName)
+        Dim MapFolder As String
+        GetFileName(mxdPath, MapDoc, MapFolder)
         If MapDoc = "" Then MapDoc = "Untitled"
         MapDoc = MapDoc.Replace(" ", "_")
         TextBox1.Text = MapDoc.ToLower + ".deploy.xml"
