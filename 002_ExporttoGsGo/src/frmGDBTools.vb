@@ -1074,17 +1074,17 @@ ErrHandler:
         End If
         gvarErr.Clear()
 
-        Dim mdbFileName As String = ""
+        Dim gdbFileName As String = ""
         Dim filePath As String = ""
 
-        GetFileName(databaseName, mdbFileName, filePath)
+        GetFileName(databaseName, gdbFileName, filePath)
         Dim pPropertySet As IPropertySet
         Dim pWorkspaceFactory As IWorkspaceFactory = New ESRI.ArcGIS.DataSourcesGDB.FileGDBWorkspaceFactory
         pPropertySet = New PropertySet
         Dim pName As IName
         ' The file geodatabase factory gets the folder without a trailing backslash.
         filePath = filePath.TrimEnd("\"c)
-        pName = pWorkspaceFactory.Create(filePath, mdbFileName, pPropertySet, 0)
+        pName = pWorkspaceFactory.Create(filePath, gdbFileName, pPropertySet, 0)
 
         pWorkspace = pName.Open
 
