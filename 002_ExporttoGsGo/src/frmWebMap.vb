@@ -73,7 +73,7 @@ Public Class frmWebMap
 
     Private Sub Button29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button29.Click
         'import list button
-        Dim cFileName As String
+        Dim cData As String
         Dim lItem As ListViewItem
         Dim oDlg As System.Windows.Forms.OpenFileDialog
         Dim sFile As String
@@ -88,7 +88,7 @@ Public Class frmWebMap
                 Dim records2() As String
                 sFile = oDlg.FileName
                 oReadFile = New System.IO.StreamReader(sFile)
-                cFileName = oReadFile.ReadToEnd
+                cData = oReadFile.ReadToEnd
                 oReadFile.Close()
                 ' The list is cleared only after the whole file has been read, so a failed open or
                 ' read leaves the current list in place.
@@ -97,7 +97,7 @@ Public Class frmWebMap
                 ' "Bing Maps|Bing|Bing|GCS_WGS_1984^". The trailing "^" leaves an empty last
                 ' record, which the empty-name check skips. A record with fewer than four fields
                 ' throws before Clear, so the current list is kept and a message is shown.
-                records = cFileName.Split("^")
+                records = cData.Split("^")
                 Dim newItems As New System.Collections.Generic.List(Of ListViewItem)
 
                 For Each rc As String In records
@@ -132,7 +132,7 @@ Public Class frmWebMap
         'save list button
         Try
             Dim oDlg As System.Windows.Forms.SaveFileDialog
-            Dim cdbFileName As String
+            Dim cData As String
             Dim litem As ListViewItem
             oDlg = New System.Windows.Forms.SaveFileDialog
             oDlg.DefaultExt = "lst"
@@ -140,19 +140,19 @@ Public Class frmWebMap
             Dim result As DialogResult = oDlg.ShowDialog()
             If result = Windows.Forms.DialogResult.OK Then
                 'save them as string values in the file
-                cdbFileName = ""
+                cData = ""
                 For Each litem In ListView2.Items
                     ' Every record ends in "^", which matches what the import and auto-load
                     ' parsers expect. A name or URL that contains "|" or "^" will split into extra
                     ' fields when the file is read back.
-                    cdbFileName = cdbFileName & litem.Text & "|" & litem.SubItems(1).Text & "|" & litem.SubItems(2).Text & "|" & litem.SubItems(3).Text & "^"
+                    cData = cData & litem.Text & "|" & litem.SubItems(1).Text & "|" & litem.SubItems(2).Text & "|" & litem.SubItems(3).Text & "^"
 
                 Next
                 Dim sFile As String
                 sFile = oDlg.FileName
                 Dim oReadFile As System.IO.StreamWriter
                 oReadFile = New System.IO.StreamWriter(sFile)
-                oReadFile.Write(cdbFileName)
+                oReadFile.Write(cData)
                 oReadFile.Close()
             End If
         Catch ex As Exception
@@ -162,7 +162,7 @@ Public Class frmWebMap
     Private Sub AutoLoadSettings()
         'load last settings
         Try
-            Dim cFileName As String
+            Dim cData As String
             Dim lItem As ListViewItem
             Dim sFile As String
             ' Application.CommonAppDataPath is built from the company name, product name and
@@ -172,13 +172,13 @@ Public Class frmWebMap
 
             Dim oReadFile As System.IO.StreamReader
             oReadFile = New System.IO.StreamReader(sFile)
-            cFileName = oReadFile.ReadToEnd
+            cData = oReadFile.ReadToEnd
             oReadFile.Close()
             ListView2.Items.Clear()
             Dim records2() As String
             Dim records() As String
 
-            records = cFileName.Split("^")
+            records = cData.Split("^")
 
             For Each rc As String In records
                 records2 = rc.Split("|")
@@ -198,22 +198,22 @@ Public Class frmWebMap
     Private Sub AutoSaveSettings()
         Try
             Dim oDlg As System.Windows.Forms.SaveFileDialog
-            Dim cdbFileName As String
+            Dim cData As String
             Dim litem As ListViewItem
             oDlg = New System.Windows.Forms.SaveFileDialog
 
             'save them as string values in the file
             'save in common data area so it will stay
-            cdbFileName = ""
+            cData = ""
             For Each litem In ListView2.Items
-                cdbFileName = cdbFileName & litem.Text & "|" & litem.SubItems(1).Text & "|" & litem.SubItems(2).Text & "|" & litem.SubItems(3).Text & "^"
+                cData = cData & litem.Text & "|" & litem.SubItems(1).Text & "|" & litem.SubItems(2).Text & "|" & litem.SubItems(3).Text & "^"
             Next
             Dim sFile As String
             ' This overwrites the same file that AutoLoadSettings reads.
             sFile = System.Windows.Forms.Application.CommonAppDataPath & "\weblistarcgis.lst"
             Dim oReadFile As System.IO.StreamWriter
             oReadFile = New System.IO.StreamWriter(sFile)
-            oReadFile.Write(cdbFileName)
+            oReadFile.Write(cData)
             oReadFile.Close()
 
         Catch ex As Exception
@@ -240,15 +240,15 @@ Public Class frmWebMap
 
 
             Dim oDlg As System.Windows.Forms.SaveFileDialog
-            Dim cdbFileName As String
+            Dim cFileName As String
             Dim litem As ListViewItem
             oDlg = New System.Windows.Forms.SaveFileDialog
 
             ' Each call overwrites webbing.html in the shared application data folder.
-            cdbFileName = System.Windows.Forms.Application.CommonAppDataPath & "\webbing.html"
+            cFileName = System.Windows.Forms.Application.CommonAppDataPath & "\webbing.html"
 
             Dim oReadFile As System.IO.StreamWriter
-            oReadFile = New System.IO.StreamWriter(cdbFileName)
+            oReadFile = New System.IO.StreamWriter(cFileName)
             oReadFile.Write(argText)
             oReadFile.Close()
         Catch ex As Exception
