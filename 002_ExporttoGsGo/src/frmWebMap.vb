@@ -150,10 +150,10 @@ Public Class frmWebMap
                 Next
                 Dim sFile As String
                 sFile = oDlg.FileName
-                Dim oReadFile As System.IO.StreamWriter
-                oReadFile = New System.IO.StreamWriter(sFile)
-                oReadFile.Write(cData)
-                oReadFile.Close()
+                Dim oWriteFile As System.IO.StreamWriter
+                oWriteFile = New System.IO.StreamWriter(sFile)
+                oWriteFile.Write(cData)
+                oWriteFile.Close()
             End If
         Catch ex As Exception
             MsgBox("Could not save the list: " & ex.Message, MsgBoxStyle.Information, "GeoSync XG Tools")
@@ -211,10 +211,10 @@ Public Class frmWebMap
             Dim sFile As String
             ' This overwrites the same file that AutoLoadSettings reads.
             sFile = System.Windows.Forms.Application.CommonAppDataPath & "\weblistarcgis.lst"
-            Dim oReadFile As System.IO.StreamWriter
-            oReadFile = New System.IO.StreamWriter(sFile)
-            oReadFile.Write(cData)
-            oReadFile.Close()
+            Dim oWriteFile As System.IO.StreamWriter
+            oWriteFile = New System.IO.StreamWriter(sFile)
+            oWriteFile.Write(cData)
+            oWriteFile.Close()
 
         Catch ex As Exception
         End Try
@@ -247,10 +247,10 @@ Public Class frmWebMap
             ' Each call overwrites webbing.html in the shared application data folder.
             cFileName = System.Windows.Forms.Application.CommonAppDataPath & "\webbing.html"
 
-            Dim oReadFile As System.IO.StreamWriter
-            oReadFile = New System.IO.StreamWriter(cFileName)
-            oReadFile.Write(argText)
-            oReadFile.Close()
+            Dim oWriteFile As System.IO.StreamWriter
+            oWriteFile = New System.IO.StreamWriter(cFileName)
+            oWriteFile.Write(argText)
+            oWriteFile.Close()
         Catch ex As Exception
 
         End Try
