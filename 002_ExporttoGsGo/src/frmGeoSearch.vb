@@ -309,8 +309,8 @@ Public Class frmGeoSearch
                     m_Color1.Red = 0
                     m_Color1.Blue = 0
                     '========================== draw a primative marker 
-                    Dim m_MY_EXTENT_ENVELOPING_SHAPE_STD_PNT As stdole.IFontDisp = New stdole.StdFont
-                    With m_MY_EXTENT_ENVELOPING_SHAPE_STD_PNT
+                    Dim m_Font As stdole.IFontDisp = New stdole.StdFont
+                    With m_Font
                         .Name = "Wingdings"
                         .Bold = False
                         .Italic = False
@@ -319,7 +319,7 @@ Public Class frmGeoSearch
                     ' The same Wingdings glyph is drawn four times, each over the last: black at
                     ' 28, black at 16, white at 26, red at 22. This gives a black edge, a white
                     ' ring and a red centre.
-                    m_CS.Font = m_MY_EXTENT_ENVELOPING_SHAPE_STD_PNT
+                    m_CS.Font = m_Font
                     m_CS.Size = 28
                     m_CS.Color = m_Color1
                     m_CS.CharacterIndex = 161
@@ -327,7 +327,7 @@ Public Class frmGeoSearch
                     Display.DrawPoint(m_GeoPnt)
 
                     '==============================================================================================
-                    m_CS.Font = m_MY_EXTENT_ENVELOPING_SHAPE_STD_PNT
+                    m_CS.Font = m_Font
                     m_CS.Size = 16
                     m_CS.Color = m_Color1
                     m_CS.CharacterIndex = 161
@@ -336,14 +336,14 @@ Public Class frmGeoSearch
 
                     'draw a primative marker 
                     '========================== draw a primative marker 
-                    m_CS.Font = m_MY_EXTENT_ENVELOPING_SHAPE_STD_PNT
+                    m_CS.Font = m_Font
                     m_CS.Size = 26
                     m_CS.Color = m_ColorW
                     m_CS.CharacterIndex = 161
                     Display.SetSymbol(m_CS)
                     Display.DrawPoint(m_GeoPnt)
                     '==============================================================================================
-                    m_CS.Font = m_MY_EXTENT_ENVELOPING_SHAPE_STD_PNT
+                    m_CS.Font = m_Font
                     m_CS.Size = 22
                     m_CS.Color = m_Color
                     m_CS.CharacterIndex = 161
