@@ -67,7 +67,7 @@ Public Class frmGeoSearch
 
     Private Sub cboGeoSearchFile_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboGeoSearchFile.DropDown
         Dim filename As String = Nothing
-        Dim FileNameExt As String = Nothing
+        Dim FilePath As String = Nothing
 
 
         cboGeoSearchFile.Items.Clear()
@@ -76,7 +76,7 @@ Public Class frmGeoSearch
             ' text is joined to the folder to open the file.
             Dim Files As String() = Directory.GetFiles(txtGeoSearchFolder.Text, "*.gse")
             For Each fil As String In Files
-                GetFileName(fil, filename, FileNameExt)
+                GetFileName(fil, filename, FilePath)
                 cboGeoSearchFile.Items.Add(filename)
             Next
         End If
@@ -98,7 +98,7 @@ Public Class frmGeoSearch
 
     Private Sub cboQuickSearchFile_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboQuickSearchFile.DropDown
         Dim filename As String = Nothing
-        Dim FileNameExt As String = Nothing
+        Dim FilePath As String = Nothing
 
 
         cboQuickSearchFile.Items.Clear()
@@ -106,7 +106,7 @@ Public Class frmGeoSearch
             ' Only files ending in .search.xml are listed.
             Dim Files As String() = Directory.GetFiles(txtQuickSearchFolder.Text, "*.search.xml")
             For Each fil As String In Files
-                GetFileName(fil, filename, FileNameExt)
+                GetFileName(fil, filename, FilePath)
                 cboQuickSearchFile.Items.Add(filename)
             Next
         End If
