@@ -90,9 +90,9 @@ Public Class frmGetXY
 
         Dim val As Double
         If cboRaster.Text <> "" Then
-            Dim fClr As New clsXGLyTools
+            Dim lyTools As New clsXGLyTools
             Dim layer As ESRI.ArcGIS.Carto.ILayer
-            layer = fClr.GetIRasterbyName(My.ArcMap.Document.FocusMap, cboRaster.Text)
+            layer = lyTools.GetIRasterbyName(My.ArcMap.Document.FocusMap, cboRaster.Text)
             Dim rLayer As ESRI.ArcGIS.Carto.IRasterLayer
             rLayer = layer
             Dim raster As ESRI.ArcGIS.Geodatabase.IRaster
