@@ -259,11 +259,11 @@ Public Class frmBuildSearch
     files = Directory.GetFiles(Me.g_RootWebIDPath)
     Dim f As String
     Dim layer As String
-    Dim layerShort As String
+    Dim layerPath As String
     For Each f In files
       ' Only files ending in ".gse.xml" are offered as layers.
       If f.EndsWith(".gse.xml") Then
-        GetFileName(f, layer, layerShort)
+        GetFileName(f, layer, layerPath)
         Me.cboLayer.Items.Add(layer)
       End If
     Next
