@@ -538,13 +538,13 @@ Partial Friend Class frmXGPub41
         Dim InitDir As String = "c:\_XGPersonalLayers\geosearchbuilder\"
         Dim ProjectionName As String
         If txtGeoSearch.Text <> "" Then
-            Call GetFileName(txtGeoSearch.Text, ChosenDir, chosenFile)
-            If Directory.Exists(chosenFile) Then
-                InitDir = chosenFile
+            Call GetFileName(txtGeoSearch.Text, chosenFile, ChosenDir)
+            If Directory.Exists(ChosenDir) Then
+                InitDir = ChosenDir
             End If
         End If
         If OpenFile(".GSE", InitDir, "GeoSearch File (*.gse)|*.gse", FileName) Then
-            Call GetFileName(FileName, ChosenDir, chosenFile)
+            Call GetFileName(FileName, chosenFile, ChosenDir)
             txtGeoSearch.Text = FileName
             m_GeoSearchPath = FileName
             ProjectionName = GetGSEProjection(FileName)
