@@ -41,9 +41,9 @@ Public Class frmPickFolder
             sImport = sImport & "\GeoSync Go\SQLImport"
             sFolders = IO.Directory.GetDirectories(sFolderroot)
             Dim fname As String
-            Dim ext As String
+            Dim fpath As String
             For Each sFolder In sFolders
-                GetFileName(sFolder, fname, ext)
+                GetFileName(sFolder, fname, fpath)
                 tn = Me.TreeView1.Nodes.Add(sFolder, fname)
                 tn.ImageIndex = 2
             Next
@@ -54,7 +54,7 @@ Public Class frmPickFolder
                 sImport = tn.Text
                 For Each sFolder In sFolders
                     If IO.Directory.Exists(sFolder & "\GeoSearchLayers") Then
-                        GetFileName(sFolder, fname, ext)
+                        GetFileName(sFolder, fname, fpath)
                         Dim tn2 As System.Windows.Forms.TreeNode
                         tn2 = tn.Nodes.Add(sFolder, fname)
                         tn2.ImageIndex = 0
@@ -98,9 +98,9 @@ Public Class frmPickFolder
             sFolderroot = sFolderroot & "\GeoSync Go\SQLImport"
             sFolders = IO.Directory.GetDirectories(sFolderroot)
             Dim fname As String
-            Dim ext As String
+            Dim fpath As String
             For Each sFolder In sFolders
-                GetFileName(sFolder, fname, ext)
+                GetFileName(sFolder, fname, fpath)
                 tn = Me.TreeView1.Nodes.Add(sFolder, fname)
                 tn.ImageIndex = 2
             Next
@@ -108,7 +108,7 @@ Public Class frmPickFolder
                 sFolders = IO.Directory.GetDirectories(tn.Name)
                 sImport = tn.Text
                 For Each sFolder In sFolders
-                    GetFileName(sFolder, fname, ext)
+                    GetFileName(sFolder, fname, fpath)
                     Dim tn2 As System.Windows.Forms.TreeNode
                     tn2 = tn.Nodes.Add(sFolder, fname)
                     tn2.ImageIndex = 0
@@ -150,9 +150,9 @@ Public Class frmPickFolder
                 Dim lv As System.Windows.Forms.ListViewItem
                 Dim sFolder As String
                 Dim fname As String
-                Dim ext As String
+                Dim fpath As String
                 For Each sFolder In sFolders
-                    GetFileName(sFolder, fname, ext)
+                    GetFileName(sFolder, fname, fpath)
                     If fname.ToLower.EndsWith(".gse.xml") Then
                         lv = Me.ListView1.Items.Add(sFolder, fname, 3)
                         Dim fi As New IO.FileInfo(sFolder)
