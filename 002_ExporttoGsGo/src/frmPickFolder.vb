@@ -145,17 +145,17 @@ Public Class frmPickFolder
 
         If argPath <> "" Then
             Try
-                Dim sFolders() As String
-                sFolders = IO.Directory.GetFiles(argPath)
+                Dim sFiles() As String
+                sFiles = IO.Directory.GetFiles(argPath)
                 Dim lv As System.Windows.Forms.ListViewItem
-                Dim sFolder As String
+                Dim sFile As String
                 Dim fname As String
                 Dim fpath As String
-                For Each sFolder In sFolders
-                    GetFileName(sFolder, fname, fpath)
+                For Each sFile In sFiles
+                    GetFileName(sFile, fname, fpath)
                     If fname.ToLower.EndsWith(".gse.xml") Then
-                        lv = Me.ListView1.Items.Add(sFolder, fname, 3)
-                        Dim fi As New IO.FileInfo(sFolder)
+                        lv = Me.ListView1.Items.Add(sFile, fname, 3)
+                        Dim fi As New IO.FileInfo(sFile)
                         lv.SubItems.Add(fi.LastWriteTime.ToString)
                     End If
 
