@@ -148,8 +148,8 @@ Public Class butGetMedia
                             flayer = ilayeri
                             ' The site key comes from the field whose alias is "muid_g". The name
                             ' comes from the layer's display field.
-                            Dim SiteName As String = pFeat.Value(pFeat.Fields.FindFieldByAliasName("muid_g")).ToString()
-                            Dim n As String = pFeat.Value(pFeat.Fields.FindField(flayer.DisplayField)).ToString()
+                            Dim strMUIDG As String = pFeat.Value(pFeat.Fields.FindFieldByAliasName("muid_g")).ToString()
+                            Dim strDesc As String = pFeat.Value(pFeat.Fields.FindField(flayer.DisplayField)).ToString()
 
                             Dim ptGO As IPoint = New Point
                             ' ptGO starts at 0,0. For shape types other than point, polyline or
@@ -196,7 +196,7 @@ Public Class butGetMedia
 
                             End Select
                             m_frmMedia.SetPoint(ptGO)
-                            m_frmMedia.GetMediaFiles(SiteName, n)
+                            m_frmMedia.GetMediaFiles(strMUIDG, strDesc)
 
                         End If
 
