@@ -344,7 +344,7 @@ Partial Friend Class frmXGPub41
             Dim strOpen As String
             Dim strArray() As String
             Dim strArray2() As String
-            Dim i As String
+            Dim strRow As String
 
             ofd_open.DefaultExt = "lst"
             ofd_open.Filter = "Web Map List (*.lst)|*.lst"
@@ -358,8 +358,8 @@ Partial Friend Class frmXGPub41
                 ' The trailing "^" after the last row leaves an empty final piece, which the
                 ' empty-name test skips.
                 strArray = strOpen.Split("^"c)
-                For Each i In strArray
-                    strArray2 = i.Split("|"c)
+                For Each strRow In strArray
+                    strArray2 = strRow.Split("|"c)
                     If Not strArray2(0) = "" Then
                         lvi_Item = Me.ListView2.Items.Add(strArray2(0))
                         ' A row with fewer than four fields raises an error that stops loading, so
