@@ -496,7 +496,7 @@ Partial Friend Class frmXGPub41
 
                 End If
 
-                Me.Text = "GeoSync XG Publisher (" + Application.ProductVersion.ToString + ")"
+                Me.Text = "GeoSync XG Publisher (" + Application.ProductVersion + ")"
 
                 ' Setup needs the focus map to have a spatial reference; without one the form
                 ' closes.
@@ -548,7 +548,7 @@ Partial Friend Class frmXGPub41
 
         Try
 
-            Me.Text = "GeoSync XG Publisher (" + Application.ProductVersion.ToString + ")"
+            Me.Text = "GeoSync XG Publisher (" + Application.ProductVersion + ")"
         Catch ex As Exception
 
         End Try
