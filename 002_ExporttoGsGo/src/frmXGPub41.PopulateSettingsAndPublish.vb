@@ -695,7 +695,7 @@ error_handler:
     Private Function ExtractMDBGoldResource() As Integer
         Dim FileSize As UInt32
         Dim data() As Byte
-        Dim ToolbarDBPath As String
+        Dim GSSFile As String
         Dim fstream As System.IO.FileStream
 
         Dim ff As String = "_XG_TEMPLATE.pmf.gss"
@@ -708,14 +708,14 @@ error_handler:
         ' ".gold.gss", and only when chkGold is checked.
         If chkGold.Checked Then
             Dim resourceStream As System.IO.Stream = assembly.GetManifestResourceStream("ExporttoGsGo." & ff)
-            ToolbarDBPath = m_PMFFileGold & ".gold.gss"
-            If (System.IO.File.Exists(ToolbarDBPath)) Then
+            GSSFile = m_PMFFileGold & ".gold.gss"
+            If (System.IO.File.Exists(GSSFile)) Then
                 'backup
-                If System.IO.File.Exists(ToolbarDBPath & ".bak") Then
-                    System.IO.File.Delete(ToolbarDBPath & ".bak")
+                If System.IO.File.Exists(GSSFile & ".bak") Then
+                    System.IO.File.Delete(GSSFile & ".bak")
                 End If
-                System.IO.File.Copy(ToolbarDBPath, ToolbarDBPath & ".bak")
-                System.IO.File.Delete(ToolbarDBPath)
+                System.IO.File.Copy(GSSFile, GSSFile & ".bak")
+                System.IO.File.Delete(GSSFile)
             End If
             FileSize = resourceStream.Length
             data = New Byte(CInt(resourceStream.Length) - 1) {}
@@ -729,7 +729,7 @@ error_handler:
                 maxPos = maxPos + n
                 bytesRead = bytesRead - n
             End While
-            fstream = New FileStream(ToolbarDBPath, FileMode.Create)
+            fstream = New FileStream(GSSFile, FileMode.Create)
             fstream.Write(data, 0, data.Length)
 
             fstream.Close()
