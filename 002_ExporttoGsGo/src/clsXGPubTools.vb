@@ -57,8 +57,7 @@ Class clsXGPubTools
         ' from an earlier call never carries over.
         If argIsGold Then
           objPMF.PMFSettings.SetProperty("Password", argGoldGuid)
-          Dim strPMF As String = argPMF
-          objPMF.PMFPublish(strPMF)
+          objPMF.PMFPublish(argPMF)
         ElseIf argAuthenticate Then
           objPMF.PMFSettings.SetProperty("Password", "YOUR_PMF_PASSWORD")
           objPMF.PMFPublish(argPMF)
