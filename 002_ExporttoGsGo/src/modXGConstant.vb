@@ -392,7 +392,7 @@ Module modXGConstant
         Try
             Dim mXGLayer As IxtaVik.Shared5.clsXGLayer = Nothing
             Dim mLayer As ESRI.ArcGIS.Carto.ILayer
-            Dim mCFco As ESRI.ArcGIS.Carto.IEnumLayer
+            Dim mEnumLayer As ESRI.ArcGIS.Carto.IEnumLayer
             Dim mLayerNames As New ArrayList
 
             Dim mFc As IFeatureClass = Nothing
@@ -409,9 +409,9 @@ Module modXGConstant
             mMap = argMap
             ' A null UID selects every layer type and True walks into group layers; only feature
             ' layers are kept below.
-            mCFco = mMap.Layers(Nothing, True)
+            mEnumLayer = mMap.Layers(Nothing, True)
             With g_XGSettings
-                mLayer = mCFco.Next()
+                mLayer = mEnumLayer.Next()
                 Do Until mLayer Is Nothing
                     If TypeOf mLayer Is ESRI.ArcGIS.Carto.IFeatureLayer Then
                         Debug.WriteLine(mLayer.Name & " :feature")
@@ -482,7 +482,7 @@ Module modXGConstant
                             .AddXGLayer(mXGLayer)
                         End If
                     End If
-                    mLayer = mCFco.Next()
+                    mLayer = mEnumLayer.Next()
                 Loop
             End With
 
