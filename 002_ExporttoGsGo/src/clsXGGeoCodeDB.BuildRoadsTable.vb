@@ -536,7 +536,7 @@ Partial Friend Class clsXGGeoCodeDB
 
                                 Case 8 To 11
 
-                                    rsRoads.Fields(i).Value = UCase(Convert.ToString(Right(Me.mvarLSVMatch2.Items(i).SubItems(1).Text, Len(mvarLSVMatch2.Items(i).SubItems(1).Text) - 10)))
+                                    rsRoads.Fields(i).Value = UCase(Right(Me.mvarLSVMatch2.Items(i).SubItems(1).Text, Len(mvarLSVMatch2.Items(i).SubItems(1).Text) - 10))
                             End Select
 
 
