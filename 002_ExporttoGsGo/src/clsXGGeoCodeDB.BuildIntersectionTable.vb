@@ -126,7 +126,7 @@ Partial Friend Class clsXGGeoCodeDB
         Dim sFullNameSpec As String = ""
 
 
-        Dim gvarLy As New clsXGLyTools
+        Dim lyTools As New clsXGLyTools
         d1FeatureCursor = Nothing
 
       dFlds = New System.Collections.Specialized.StringDictionary
@@ -174,7 +174,7 @@ Partial Friend Class clsXGGeoCodeDB
       myRs = dcH.GetRecordset("inter")
 
         ' Get the search layer if any
-        Lay2 = gvarLy.GetILayerbyName(mvarMap, mvarCBOLayers.Text.ToUpper)
+        Lay2 = lyTools.GetILayerbyName(mvarMap, mvarCBOLayers.Text.ToUpper)
         fc = Lay2
         d1FieldClass = fc.FeatureClass
 
