@@ -94,9 +94,9 @@ Partial Friend Class clsXGGeoCodeDB
         Dim dFeatureCursor As IFeatureCursor
         Dim dFlds As System.Collections.Specialized.StringDictionary
         Dim dTol As Double
-        Dim d1FieldClass As IFeatureClass
+        Dim d1FeatureClass As IFeatureClass
         Dim d1Feature As IFeature
-        Dim fc As IFeatureLayer
+        Dim FL As IFeatureLayer
         Dim dField As IField
         Dim d1Fields As IFields
         Dim d1Polyline As IPolyline
@@ -175,10 +175,10 @@ Partial Friend Class clsXGGeoCodeDB
 
         ' Get the search layer if any
         Lay2 = lyTools.GetILayerbyName(mvarMap, mvarCBOLayers.Text.ToUpper)
-        fc = Lay2
-        d1FieldClass = fc.FeatureClass
+        FL = Lay2
+        d1FeatureClass = FL.FeatureClass
 
-        Dim numFeatures As Int32 = d1FieldClass.FeatureCount(Nothing)
+        Dim numFeatures As Int32 = d1FeatureClass.FeatureCount(Nothing)
 
         ReDim pIdxArray(11)
         pos = (-1)
@@ -192,7 +192,7 @@ Partial Friend Class clsXGGeoCodeDB
        Next
       ' now we find a feature id field for the layer
 
-       d1Fields = d1FieldClass.Fields
+       d1Fields = d1FeatureClass.Fields
        pos = (-1)
 
        ' FID is preferred, and OBJECTID is tried only when no FID column exists. The id comparison
@@ -253,12 +253,12 @@ Partial Friend Class clsXGGeoCodeDB
             End If
             End If
         Next
-      If d1FieldClass Is Nothing Then
+      If d1FeatureClass Is Nothing Then
          Exit Function
       End If
 
       ' This is a non-recycling cursor over every street, and each street runs one search per end.
-      dFeatureCursor = d1FieldClass.Search(Nothing, False)
+      dFeatureCursor = d1FeatureClass.Search(Nothing, False)
       d1rectFeature = dFeatureCursor.NextFeature
       mvarForm.Obj = Me
       RaiseEvent ProgressPercent(0, True)
@@ -320,10 +320,10 @@ Partial Friend Class clsXGGeoCodeDB
                 ' street length.
                 If RectangleFlag = "Rectangle" Then
 
-                    d1FeatureCursor = GetSpatialCursor(d1FieldClass, d1rect)
+                    d1FeatureCursor = GetSpatialCursor(d1FeatureClass, d1rect)
 
                 Else
-                    d1FeatureCursor = GetSpatialCursor2(d1FieldClass, pPoint)
+                    d1FeatureCursor = GetSpatialCursor2(d1FeatureClass, pPoint)
                 End If
 
 
@@ -521,7 +521,7 @@ Partial Friend Class clsXGGeoCodeDB
 
                 ' A full collection is forced after each search only for personal data sources, so
                 ' it runs twice per street there.
-                If fc.DataSourceType.ToUpper.StartsWith("PERSONAL") Then
+                If FL.DataSourceType.ToUpper.StartsWith("PERSONAL") Then
                    GC.Collect()
                 End If
 
@@ -540,10 +540,10 @@ Partial Friend Class clsXGGeoCodeDB
             ' This is the same search as at the start point, centered on the end point.
             If RectangleFlag = "Rectangle" Then
 
-                d1FeatureCursor = GetSpatialCursor(d1FieldClass, d1rect)
+                d1FeatureCursor = GetSpatialCursor(d1FeatureClass, d1rect)
 
             Else
-                d1FeatureCursor = GetSpatialCursor2(d1FieldClass, pPoint)
+                d1FeatureCursor = GetSpatialCursor2(d1FeatureClass, pPoint)
             End If
 
             '
@@ -719,7 +719,7 @@ Partial Friend Class clsXGGeoCodeDB
             End If
             d1FeatureCursor = Nothing
 
-            If fc.DataSourceType.ToUpper.StartsWith("PERSONAL") Then
+            If FL.DataSourceType.ToUpper.StartsWith("PERSONAL") Then
                 GC.Collect()
             End If
 
@@ -739,8 +739,8 @@ Partial Friend Class clsXGGeoCodeDB
       ' Dereference the search feature class object
       d1Fields = Nothing
       dField = Nothing
-      d1FieldClass = Nothing
-      fc = Nothing
+      d1FeatureClass = Nothing
+      FL = Nothing
       d1Polyline = Nothing
       d1PointColl = Nothing
       d1Point = Nothing
