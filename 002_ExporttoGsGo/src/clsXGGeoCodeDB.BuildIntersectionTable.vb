@@ -116,7 +116,7 @@ Partial Friend Class clsXGGeoCodeDB
 
         Dim Lay2 As ESRI.ArcGIS.Carto.ILayer
 
-        Dim ghi As System.Windows.Forms.ListViewItem
+        Dim lvi As System.Windows.Forms.ListViewItem
 
         '
         Dim thePolyLine As IPolyline
@@ -228,26 +228,26 @@ Partial Friend Class clsXGGeoCodeDB
 
        ' Only the first FULLNAME row is used. A row with image 1 may name a single field, found
        ' with FindField. Rows with other images can only flag a composite.
-       For Each ghi In mvarLSVMatch2.Items
-          If ghi.ImageIndex = 1 Then
-             If UCase(ghi.Text) = "FULLNAME" Then
+       For Each lvi In mvarLSVMatch2.Items
+          If lvi.ImageIndex = 1 Then
+             If UCase(lvi.Text) = "FULLNAME" Then
                 ' This is a composite number of fields
                 ' the fields are separated by +  marks.
-                If ghi.SubItems(1).Text.StartsWith("FN$:") = True Then
+                If lvi.SubItems(1).Text.StartsWith("FN$:") = True Then
                    pIdxArray(1) = (-3)
-                   sFullNameSpec = ghi.SubItems(1).Text
+                   sFullNameSpec = lvi.SubItems(1).Text
 
                 Else
-                   Debug.WriteLine(ghi.SubItems(1).Text)
-                   pIdxArray(1) = d1Fields.FindField(ghi.SubItems(1).Text)
+                   Debug.WriteLine(lvi.SubItems(1).Text)
+                   pIdxArray(1) = d1Fields.FindField(lvi.SubItems(1).Text)
                 End If
                 Exit For
             End If
          Else
-            If UCase(ghi.Text) = "FULLNAME" Then
-               If ghi.SubItems(1).Text.StartsWith("FN$:") = True Then
+            If UCase(lvi.Text) = "FULLNAME" Then
+               If lvi.SubItems(1).Text.StartsWith("FN$:") = True Then
                   pIdxArray(1) = (-3)
-                  sFullNameSpec = ghi.SubItems(1).Text
+                  sFullNameSpec = lvi.SubItems(1).Text
                End If
                Exit For
             End If
@@ -457,9 +457,9 @@ Partial Friend Class clsXGGeoCodeDB
                                 myRs.Fields("STREET2").Value = sStreet2.ToUpper
                                 myRs.Fields("Location").Value = UCase(sValue)
 
-                                For Each ghi In mvarLSVMatch2.Items
-                                    If ghi.ImageIndex > -1 Then
-                                        If ghi.ImageIndex = 5 Then
+                                For Each lvi In mvarLSVMatch2.Items
+                                    If lvi.ImageIndex > -1 Then
+                                        If lvi.ImageIndex = 5 Then
 
                                             ' A constant value is written only when the text is
                                             ' longer than 9 characters. The part after the first
@@ -467,37 +467,37 @@ Partial Friend Class clsXGGeoCodeDB
                                             ' For example, "VALUE: ABC" stores "ABC". Rows
                                             ' starting with "FN$:" are composite names and are not
                                             ' written here.
-                                            If ghi.SubItems(1).Text.StartsWith("FN$:") = True Then
+                                            If lvi.SubItems(1).Text.StartsWith("FN$:") = True Then
                                                 ' no need to write this field
                                             Else
-                                                If Len(ghi.SubItems(1).Text) > 9 Then
-                                                    myStreetData = ghi.SubItems(1).Text.Split(":"c)
-                                                    myRs.Fields(ghi.Text).Value = Trim(myStreetData(1))
+                                                If Len(lvi.SubItems(1).Text) > 9 Then
+                                                    myStreetData = lvi.SubItems(1).Text.Split(":"c)
+                                                    myRs.Fields(lvi.Text).Value = Trim(myStreetData(1))
                                                 End If
                                             End If
 
                                         Else
                                             ' A null value in the current street leaves this
                                             ' column unwritten.
-                                            If ghi.SubItems(1).Text.StartsWith("FN$:") = False AndAlso IsDBNull(d1rectFeature.Value(d1Fields.FindField(ghi.SubItems(1).Text))) = False Then
-                                                dField = d1Fields.Field(d1Fields.FindField(ghi.SubItems(1).Text))
-                                                iFieldPos = d1Fields.FindField(ghi.SubItems(1).Text)
+                                            If lvi.SubItems(1).Text.StartsWith("FN$:") = False AndAlso IsDBNull(d1rectFeature.Value(d1Fields.FindField(lvi.SubItems(1).Text))) = False Then
+                                                dField = d1Fields.Field(d1Fields.FindField(lvi.SubItems(1).Text))
+                                                iFieldPos = d1Fields.FindField(lvi.SubItems(1).Text)
 
                                                 ' Only CITY, COUNTY, ZIPCODE and STATE are copied,
                                                 ' always from the current street and never from the
                                                 ' one it meets. Numeric fields are stored as
                                                 ' formatted text, and other field types are not
                                                 ' written.
-                                                Select Case UCase(ghi.Text)
+                                                Select Case UCase(lvi.Text)
                                                     Case "CITY", "COUNTY", "ZIPCODE", "STATE"
                                                         Select Case dField.Type
                                                             Case esriFieldType.esriFieldTypeString
                                                                 ' FT_String
-                                                                myRs.Fields(ghi.Text).Value = UCase(d1rectFeature.Value(iFieldPos))
+                                                                myRs.Fields(lvi.Text).Value = UCase(d1rectFeature.Value(iFieldPos))
 
                                                             Case esriFieldType.esriFieldTypeSmallInteger, esriFieldType.esriFieldTypeInteger, esriFieldType.esriFieldTypeDouble
                                                                 ' FT_LONG, FT_INTEGER OR FT_DOUBLE
-                                                                myRs.Fields(ghi.Text).Value = UCase(Format(d1rectFeature.Value(iFieldPos)))
+                                                                myRs.Fields(lvi.Text).Value = UCase(Format(d1rectFeature.Value(iFieldPos)))
                                                         End Select
                                                 End Select
                                             End If
@@ -667,34 +667,34 @@ Partial Friend Class clsXGGeoCodeDB
                             myRs.Fields("Street2").Value = sStreet2   '  from both streets
                             myRs.Fields("Location").Value = UCase(sValue)
 
-                            For Each ghi In mvarLSVMatch2.Items
-                                If ghi.ImageIndex > -1 Then
-                                    If ghi.ImageIndex = 5 Then
+                            For Each lvi In mvarLSVMatch2.Items
+                                If lvi.ImageIndex > -1 Then
+                                    If lvi.ImageIndex = 5 Then
 
-                                        If ghi.SubItems(1).Text.StartsWith("FN$:") = True Then
+                                        If lvi.SubItems(1).Text.StartsWith("FN$:") = True Then
                                             ' no need to write this field
                                         Else
-                                            If Len(ghi.SubItems(1).Text) > 9 Then
-                                                myStreetData = ghi.SubItems(1).Text.Split(":"c)
-                                                myRs.Fields(ghi.Text).Value = Trim(myStreetData(1))
+                                            If Len(lvi.SubItems(1).Text) > 9 Then
+                                                myStreetData = lvi.SubItems(1).Text.Split(":"c)
+                                                myRs.Fields(lvi.Text).Value = Trim(myStreetData(1))
                                             End If
                                         End If
 
                                     Else
-                                        If ghi.SubItems(1).Text.StartsWith("FN$:") = False AndAlso IsDBNull(d1rectFeature.Value(d1Fields.FindField(ghi.SubItems(1).Text))) = False Then
-                                            dField = d1Fields.Field(d1Fields.FindField(ghi.SubItems(1).Text))
-                                            iFieldPos = d1Fields.FindField(ghi.SubItems(1).Text)
+                                        If lvi.SubItems(1).Text.StartsWith("FN$:") = False AndAlso IsDBNull(d1rectFeature.Value(d1Fields.FindField(lvi.SubItems(1).Text))) = False Then
+                                            dField = d1Fields.Field(d1Fields.FindField(lvi.SubItems(1).Text))
+                                            iFieldPos = d1Fields.FindField(lvi.SubItems(1).Text)
 
-                                            Select Case UCase(ghi.Text)
+                                            Select Case UCase(lvi.Text)
                                                 Case "CITY", "COUNTY", "ZIPCODE", "STATE"
                                                     Select Case dField.Type
                                                         Case esriFieldType.esriFieldTypeString
                                                             ' FT_String
-                                                            myRs.Fields(ghi.Text).Value = UCase(d1rectFeature.Value(iFieldPos))
+                                                            myRs.Fields(lvi.Text).Value = UCase(d1rectFeature.Value(iFieldPos))
 
                                                         Case esriFieldType.esriFieldTypeSmallInteger, esriFieldType.esriFieldTypeInteger, esriFieldType.esriFieldTypeDouble
                                                             ' FT_LONG, FT_INTEGER OR FT_DOUBLE
-                                                            myRs.Fields(ghi.Text).Value = UCase(Format(d1rectFeature.Value(iFieldPos)))
+                                                            myRs.Fields(lvi.Text).Value = UCase(Format(d1rectFeature.Value(iFieldPos)))
                                                     End Select
                                             End Select
                                         End If
