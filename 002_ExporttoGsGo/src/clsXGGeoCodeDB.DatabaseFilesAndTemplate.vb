@@ -531,9 +531,9 @@ Error_in_ReadTextFile:
 526:            pFClass = pFLayer.FeatureClass
 
 530:            pDataset = pFClass
-532:            workfile = pDataset.Workspace.PathName
+532:            workdir = pDataset.Workspace.PathName
 
-534:            workdir = pDataset.Name
+534:            workfile = pDataset.Name
 
 536:            mvarForm.ProgressBar1.Value = 0
 
@@ -560,8 +560,8 @@ Error_in_ReadTextFile:
                             ' fid is the hyperlink's FeatureId, tying the row to a feature of the
                             ' dataset recorded next to it.
                             rs.Fields("fid").Value = pHL.FeatureId
-                            rs.Fields("workspacepath").Value = workfile
-                            rs.Fields("dataset").Value = workdir
+                            rs.Fields("workspacepath").Value = workdir
+                            rs.Fields("dataset").Value = workfile
 
 748:                        rs.Update()
                             intCount = intCount + 1
