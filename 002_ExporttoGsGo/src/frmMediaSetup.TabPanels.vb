@@ -242,7 +242,7 @@ Partial Public Class frmMediaSetup
             Dim Wval As String = ""
             Wval = txtBoxMediaWS.Text
 
-            Dim MediaGUID As String = ""
+            Dim MediaPath As String = ""
             Dim rs As ADODB.Recordset
             Dim AGsConn As New clsGsConn5
             Dim strSQL As String = ""
@@ -264,7 +264,7 @@ Partial Public Class frmMediaSetup
                         ' whose category is not in the tree returns Nothing here and is skipped.
                         Anode = TreeView2.Nodes.Item(rs.Fields("category_guid").Value)
                         If Not Anode Is Nothing Then
-                            MediaGUID = Anode.Nodes(0).Text
+                            MediaPath = Anode.Nodes(0).Text
 
                             ' A "LinkedFiles" child exists only under _LINKEDFILE categories.
                             Anode = Anode.Nodes("LinkedFiles")
@@ -274,7 +274,7 @@ Partial Public Class frmMediaSetup
                                 ' The full path is the category path prefix followed by the file
                                 ' name, with no separator added here. For example, prefix "X\" and
                                 ' file "a.jpg" give "X\a.jpg".
-                                tmpPath = MediaGUID & rs.Fields("filename").Value
+                                tmpPath = MediaPath & rs.Fields("filename").Value
 
                                 ' Child 0 of each file node holds the full path and child 1 holds
                                 ' the GIS link id.
