@@ -333,16 +333,16 @@ Partial Public Class frmMediaSetup
             '-------------------------------------
             'Fill Image Dir
             '-------------------------------------
-            Dim arFiles As String() = Directory.GetDirectories(arPath.TrimEnd("\"c))
+            Dim arFolders As String() = Directory.GetDirectories(arPath.TrimEnd("\"c))
             cboMediaFolder.Items.Clear()
-            For Each sFile As String In arFiles
+            For Each sFolder As String In arFolders
 
-                sFile = CheckforRelativePath(sFile)
+                sFolder = CheckforRelativePath(sFolder)
                 ' Each subfolder of the source path is offered with "xgArcMediaLib\" appended as a
                 ' possible media folder.
-                cboMediaFolder.Items.Add(CheckforSlash(sFile) & "xgArcMediaLib\")
+                cboMediaFolder.Items.Add(CheckforSlash(sFolder) & "xgArcMediaLib\")
 
-            Next sFile
+            Next sFolder
 
 
 
