@@ -211,17 +211,17 @@ Partial Public Class frmMediaSetup
             Dim rs As ADODB.Recordset
             ' get the table name from the selected dataset
             Dim strFieldType As String = ""
-            Dim strMediaDB As String
+            Dim strLinkDB As String
             Dim i As Integer
             Dim fFields As ADODB.Field
 
 
             ' Tables and fields come from the linked database in txtBoxLinkDS, not from the media
             ' sources database.
-            strMediaDB = GetTmpDBPath(txtBoxLinkDS.Text)
+            strLinkDB = GetTmpDBPath(txtBoxLinkDS.Text)
             ' The table name below is wrapped in [ ] with every ] removed, so names with spaces
             ' still resolve and a ] in the name cannot close the bracket early.
-            If clsGscn5.ConnectADO_Access(strMediaDB) = True Then
+            If clsGscn5.ConnectADO_Access(strLinkDB) = True Then
                 ' use the dataconnection to get the fields
                 rs = clsGscn5.GetRecordset("select * from [" & Replace(cboLinkTable.Text, "]", "") & "]")
                 If Not rs Is Nothing Then
@@ -255,10 +255,10 @@ Partial Public Class frmMediaSetup
             Dim clsGscn5 As New dotNetDataConnection5.clsGsConn5
             Dim strTables As String = ""
             ' get the table name from the selected dataset
-            Dim strMediaDB As String
+            Dim strLinkDB As String
             Dim i As Integer
-            strMediaDB = GetTmpDBPath(txtBoxLinkDS.Text)
-            If clsGscn5.ConnectADO_Access(strMediaDB) = True Then
+            strLinkDB = GetTmpDBPath(txtBoxLinkDS.Text)
+            If clsGscn5.ConnectADO_Access(strLinkDB) = True Then
                 ' use the dataconnection to get the tables
                 strTables = clsGscn5.GetTableList
                 ' GetTableList returns names separated by '|'. An empty result still splits into
@@ -289,12 +289,12 @@ Partial Public Class frmMediaSetup
             Dim rs As ADODB.Recordset
             ' get the table name from the selected dataset
             Dim strFieldType As String = ""
-            Dim strMediaDB As String
+            Dim strLinkDB As String
             Dim i As Integer
             Dim fFields As ADODB.Field
 
-            strMediaDB = GetTmpDBPath(txtBoxLinkDS.Text)
-            If clsGscn5.ConnectADO_Access(strMediaDB) = True Then
+            strLinkDB = GetTmpDBPath(txtBoxLinkDS.Text)
+            If clsGscn5.ConnectADO_Access(strLinkDB) = True Then
                 ' use the dataconnection to get the fields
                 rs = clsGscn5.GetRecordset("select * from [" & Replace(cboLinkTable.Text, "]", "") & "]")
                 If Not rs Is Nothing Then
