@@ -142,28 +142,28 @@ Partial Public Class frmMediaSetup
                     MsgBox("Could not find selected layer settings.")
 
                 Else
-                    For Each mtchNode In TreeView1.Nodes
+                    For Each srcNode In TreeView1.Nodes
                         ' Workspace paths are compared case-insensitively with the root text,
                         ' which comes from datasourcepath.
-                        If mtchNode.Text.ToUpper = tmpXgLayer.WorkspacePath.ToUpper Then
-                            For Each srcNode In mtchNode.Nodes
+                        If srcNode.Text.ToUpper = tmpXgLayer.WorkspacePath.ToUpper Then
+                            For Each mtchNode In srcNode.Nodes
                                 ' Compare against Tag, not Text: Text may carry a "(layer)"
                                 ' suffix, while Tag holds the bare dataset name.
-                                If srcNode.Tag.ToString.ToUpper = tmpXgLayer.DataSetName.ToUpper Then
+                                If mtchNode.Tag.ToString.ToUpper = tmpXgLayer.DataSetName.ToUpper Then
                                     flgMatch = True
                                 End If
                             Next
                             If flgMatch = False Then
-                                tmpNode = mtchNode.Nodes.Add(tmpXgLayer.DataSetName & "(" & tmpXgLayer.XGLayerName & ")")
+                                tmpNode = srcNode.Nodes.Add(tmpXgLayer.DataSetName & "(" & tmpXgLayer.XGLayerName & ")")
                                 tmpNode.Tag = tmpXgLayer.DataSetName
                                 tmpNode.ForeColor = Color.Red
                                 tmpNode.ImageIndex = 0
                                 ' The node's Name becomes the featureguid of the new tblmediadb
                                 ' row, or an empty string if AddDataSet failed.
-                                tmpGUID = AddDataSet(mtchNode.Name, tmpXgLayer.DataSetName)
+                                tmpGUID = AddDataSet(srcNode.Name, tmpXgLayer.DataSetName)
                                 tmpNode.Name = tmpGUID
 
-                                mtchNode.Expand()
+                                srcNode.Expand()
 
                             End If
                             ' flgMatch also marks that the workspace root exists, so the block
@@ -182,13 +182,13 @@ Partial Public Class frmMediaSetup
 
                         AddDatasource(tmpNode.Name, tmpNode.Text, tmpNode.Tag)
 
-                        srcNode = tmpNode.Nodes.Add(tmpXgLayer.DataSetName & "(" & tmpXgLayer.XGLayerName & ")")
-                        srcNode.Tag = tmpXgLayer.DataSetName
-                        srcNode.ForeColor = Color.Red
-                        srcNode.ImageIndex = 0
+                        mtchNode = tmpNode.Nodes.Add(tmpXgLayer.DataSetName & "(" & tmpXgLayer.XGLayerName & ")")
+                        mtchNode.Tag = tmpXgLayer.DataSetName
+                        mtchNode.ForeColor = Color.Red
+                        mtchNode.ImageIndex = 0
 
-                        tmpGUID = AddDataSet(tmpNode.Name, srcNode.Tag)
-                        srcNode.Name = tmpGUID
+                        tmpGUID = AddDataSet(tmpNode.Name, mtchNode.Tag)
+                        mtchNode.Name = tmpGUID
 
                         tmpNode.Expand()
                     End If
