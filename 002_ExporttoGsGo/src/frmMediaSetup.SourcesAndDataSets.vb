@@ -259,12 +259,12 @@ Partial Public Class frmMediaSetup
             Dim sqlstring As String
             Dim tmpRs As ADODB.Recordset
             Dim ds As clsGsConn5
-            Dim tmpPath As String
+            Dim tmpSearch As String
             Dim tmpDb As String
             Dim tmpInt As String
 
             ds = New clsGsConn5
-            tmpPath = Nothing
+            tmpSearch = Nothing
 
             tmpDb = ""
             tmpInt = ""
@@ -279,7 +279,7 @@ Partial Public Class frmMediaSetup
                     ' Only the first matching setting is read; Nothing comes back when there is
                     ' none.
                     If tmpRs.EOF = False Then
-                        tmpPath = tmpRs.Fields("settingvalue").Value
+                        tmpSearch = tmpRs.Fields("settingvalue").Value
                     End If
                 End If
 
@@ -289,7 +289,7 @@ Partial Public Class frmMediaSetup
             ds = Nothing
             tmpRs = Nothing
 
-            Return tmpPath
+            Return tmpSearch
         Catch ex As Exception
             Return Nothing
 
