@@ -171,7 +171,7 @@ Public Class frmGeoCodeDBBuilder
         Dim myConn As New dotNetDataConnection5.clsGsConn5
         Dim connOpen As Boolean = False
         Try
-            Dim projectservers As ADODB.Recordset
+            Dim roadsRS As ADODB.Recordset
             Dim tempRS As ADODB.Recordset
             Dim newRS As ADODB.Recordset
 
@@ -221,10 +221,10 @@ Public Class frmGeoCodeDBBuilder
                     myConn.RunQuery("delete * from roadanalysis")
                     tempRS = myConn.GetRecordset("select * from roadanalysis")
 
-                    projectservers = myConn.GetRecordset("select * from qrydistinctroads")
-                    While Not projectservers.EOF
+                    roadsRS = myConn.GetRecordset("select * from qrydistinctroads")
+                    While Not roadsRS.EOF
 
-                        fullname = projectservers.Fields("fullname").Value
+                        fullname = roadsRS.Fields("fullname").Value
                         ' Quotes in the name are doubled for the SQL literal. Ordering by low is
                         ' what the overlap and gap checks rely on.
                         RdSql = "select * from roadslayer where fullname = '" & fullname.Replace("'", "''") & "' order by low"
@@ -402,7 +402,7 @@ Public Class frmGeoCodeDBBuilder
                         tempRS.Fields("segments").Value = counter
                         tempRS.Fields("created").Value = Date.Now
                         tempRS.Update()
-                        projectservers.MoveNext()
+                        roadsRS.MoveNext()
                     End While
 
 
@@ -415,7 +415,7 @@ Public Class frmGeoCodeDBBuilder
 
             End If
             myConn = Nothing
-            projectservers = Nothing
+            roadsRS = Nothing
             newRS = Nothing
             tempRS = Nothing
 
