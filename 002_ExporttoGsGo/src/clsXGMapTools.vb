@@ -278,9 +278,6 @@ Public Class clsXGMapTools
     ''' </summary>
     Friend Sub FillToolView(ByVal argTree As TreeView, ByVal argPath As String)
         Try
-            Dim strSourcePath As String
-            strSourcePath = ""
-            strSourcePath = argPath
             Dim test As String = ""
             Dim strCategory As String = ""
             Dim ARecordLinkedFiles As ADODB.Recordset
@@ -293,7 +290,7 @@ Public Class clsXGMapTools
             Dim lngChildCount As Integer = 1
             Dim lngCount As Integer = 0
             AConn.Password = "<database-password>"
-            If AConn.ConnectADO_Access(strSourcePath) = True Then
+            If AConn.ConnectADO_Access(argPath) = True Then
                 ARecordLinkedFiles = AConn.GetRecordset("select * from vwwslinks order by cat_type, filename")
                 If ARecordLinkedFiles Is Nothing = False Then
                     If ARecordLinkedFiles.EOF = False Then
