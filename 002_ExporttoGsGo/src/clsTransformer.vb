@@ -26,11 +26,8 @@ Public Class clsTransformer
     ''' </summary>
     Friend Function GetSpatialReferencefromName(ByVal argName As String) As ISpatialReference
         Dim pSpatRef As ISpatialReference
-        Dim strPrjFile As String
         Dim pSpatRefEnv As SpatialReferenceEnvironment = New SpatialReferenceEnvironment
-        strPrjFile = ""
-        strPrjFile = argName
-        pSpatRef = pSpatRefEnv.CreateESRISpatialReferenceFromPRJFile(strPrjFile)
+        pSpatRef = pSpatRefEnv.CreateESRISpatialReferenceFromPRJFile(argName)
         Return pSpatRef
     End Function
 
