@@ -218,13 +218,13 @@ Public Class clsToByteArray
         Try
             Dim bytes As Byte()
             Dim nBytes As Int32 = argPoints.Length
-            nBytes = CType(nBytes * 16 + 4, Int32)
+            nBytes = nBytes * 16 + 4
             ReDim bytes(nBytes - 1)
 
             Dim ms As New MemoryStream(bytes)
             Dim bw As New BinaryWriter(ms)
 
-            bw.Write(CType(argPoints.Length, Int32))
+            bw.Write(argPoints.Length)
             Dim dblTemp As Double
 
             For Each p As PointF In argPoints
