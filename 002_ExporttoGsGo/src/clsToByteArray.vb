@@ -183,8 +183,7 @@ Public Class clsToByteArray
     Friend Function ByteArraytoPoints(ByVal argBytes As Byte()) As PointF()
 
         Try
-            Dim bytes As Byte() = argBytes
-            Dim ms As New MemoryStream(bytes)
+            Dim ms As New MemoryStream(argBytes)
             Dim br As New BinaryReader(ms)
 
             Dim nPoints As Int32 = br.ReadInt32
