@@ -115,8 +115,8 @@ Public Class frmProcessDXF
         mySHP = Replace(mySHP, "_shp", ".shp", Compare:=CompareMethod.Text)
 
         Dim myName As String
-        Dim myExt As String
-        GetFileName(mySHP, myName, myExt)
+        Dim myPath As String
+        GetFileName(mySHP, myName, myPath)
         Dim outFolder As String = myName.Replace(".shp", "")
 
         Dim csv As String = txtOut.Text & "\" & outFolder & "\" & "myshp.csv"
@@ -260,8 +260,8 @@ Public Class frmProcessDXF
         myDXF = Replace(myDXF, "_dxf", ".dxf", Compare:=CompareMethod.Text)
 
         Dim myName As String
-        Dim myExt As String
-        GetFileName(myDXF, myName, myExt)
+        Dim myPath As String
+        GetFileName(myDXF, myName, myPath)
         Dim outFolder As String = myName.Replace(".dxf", "")
 
         Dim csv As String = txtOut.Text & "\" & outFolder & "\" & "mydxf.csv"
@@ -680,8 +680,8 @@ Public Class frmProcessDXF
         If RadioButton1.Checked = True Then
             For Each dxf As String In dxfs
                 Dim myName As String
-                Dim myExt As String
-                GetFileName(dxf, myName, myExt)
+                Dim myPath As String
+                GetFileName(dxf, myName, myPath)
                 If myName.ToLower.EndsWith(".dxf") Then
                     ListView1.Items.Add(myName)
                 End If
@@ -689,8 +689,8 @@ Public Class frmProcessDXF
         Else
             For Each dxf As String In dxfs
                 Dim myName As String
-                Dim myExt As String
-                GetFileName(dxf, myName, myExt)
+                Dim myPath As String
+                GetFileName(dxf, myName, myPath)
                 If myName.ToLower.EndsWith(".shp") Then
 
                     ListView1.Items.Add(myName)
