@@ -55,8 +55,8 @@ Public Class frmQuickTranslate
             Dim sFs() As String = Directory.GetFiles(txtFolder.Text)
             For Each sF In sFs
                 Dim sName As String
-                Dim sExt As String
-                GetFileName(sF, sName, sExt)
+                Dim sPath As String
+                GetFileName(sF, sName, sPath)
                 If sName.ToLower.EndsWith(".laz") Or sName.ToLower.EndsWith(".las") Then
                     cboInFile.Items.Add(sName)
                 End If
