@@ -23,8 +23,8 @@ Public Class frmReproject
         Dim strCmd As String = g_PDALPath & "\pdal.exe"
         If IO.File.Exists(strCmd) Then
             Dim strFName As String
-            Dim strExt As String
-            GetFileName(argFile, strFName, strExt)
+            Dim strPath As String
+            GetFileName(argFile, strFName, strPath)
 
             Dim strInfile2 As String = ""
             ' Any name not ending in ".las" is treated as ".laz". For example, "tile.laz" becomes
@@ -105,8 +105,8 @@ Public Class frmReproject
         Dim strCmd As String = g_PDALPath & "\pdal.exe"
         If IO.File.Exists(strCmd) Then
             Dim strFName As String
-            Dim strExt As String
-            GetFileName(argFile, strFName, strExt)
+            Dim strPath As String
+            GetFileName(argFile, strFName, strPath)
 
             Dim strJsonContents As String = My.Resources.pdal_reproject_txt
             Dim strLASExt As String
@@ -175,8 +175,8 @@ Public Class frmReproject
         Dim strCmd As String = g_PDALPath & "\pdal.exe"
         If IO.File.Exists(strCmd) Then
             Dim strFName As String
-            Dim strExt As String
-            GetFileName(argFile, strFName, strExt)
+            Dim strPath As String
+            GetFileName(argFile, strFName, strPath)
 
             Dim strJsonContents As String = My.Resources.pdal_reproject_txt2
             Dim strLASExt As String
@@ -584,8 +584,8 @@ Public Class frmReproject
                         End Select
                     Next
                     Dim strFNm As String
-                    Dim strExt As String
-                    modFeaturestoPointCloud.GetFileName(strFile, strFNm, strExt)
+                    Dim strPath As String
+                    modFeaturestoPointCloud.GetFileName(strFile, strFNm, strPath)
 
                     Dim lstItem As ListViewItem = Me.ListView1.Items.Add(strFNm)
                     lstItem.SubItems.Add(strVersion)
@@ -601,8 +601,8 @@ Public Class frmReproject
                 Me.Cursor = Cursors.WaitCursor
                 If strFile.ToLower.EndsWith(".tif") Then
                     Dim strFNm As String
-                    Dim strExt As String
-                    modFeaturestoPointCloud.GetFileName(strFile, strFNm, strExt)
+                    Dim strPath As String
+                    modFeaturestoPointCloud.GetFileName(strFile, strFNm, strPath)
 
                     Dim lstItem As ListViewItem = Me.ListView1.Items.Add(strFNm)
                     ' Empty cells give raster rows the same five columns as point cloud rows.
