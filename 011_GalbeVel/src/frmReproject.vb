@@ -69,7 +69,7 @@ Public Class frmReproject
                 writer.Dispose()
                 writer = Nothing
             End If
-            Dim p_las2txt As Process = New Process()
+            Dim p_txt2las As Process = New Process()
             Dim strInfile As String = ""
 
             If argFile.ToLower.EndsWith(".las") Then
@@ -81,13 +81,13 @@ Public Class frmReproject
             ' The file is read back with the same parse string it was written with, so the columns
             ' round-trip in order.
             Dim strParam2 As String = "-i """ & argOutPth & "\" & "xyzta_1.txt"" -iparse xyztaRGBi -o """ & argOutPth & "\" & strInfile & """"
-            p_las2txt.StartInfo.Arguments = strParam2
-            p_las2txt.StartInfo.FileName = Application.StartupPath & "\potree\las2las.exe"
-            p_las2txt.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            p_las2txt.Start()
-            p_las2txt.WaitForExit()
-            p_las2txt.Dispose()
-            p_las2txt = Nothing
+            p_txt2las.StartInfo.Arguments = strParam2
+            p_txt2las.StartInfo.FileName = Application.StartupPath & "\potree\las2las.exe"
+            p_txt2las.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+            p_txt2las.Start()
+            p_txt2las.WaitForExit()
+            p_txt2las.Dispose()
+            p_txt2las = Nothing
             GC.Collect()
         End If
         p_LasTo2D = Nothing
@@ -118,10 +118,10 @@ Public Class frmReproject
             Dim strAdd As String = "_reprj.txt"
 
             'real input
-            Dim strLASFile As String = strShapePath & "\" & strFName.ToLower.Replace(strLASExt, strAdd)
-            If (Not IO.File.Exists(strLASFile)) Then
+            Dim strTxtFile As String = strShapePath & "\" & strFName.ToLower.Replace(strLASExt, strAdd)
+            If (Not IO.File.Exists(strTxtFile)) Then
                 strJsonContents = strJsonContents.Replace("<LAS>", Me.txtFolder.Text & "\" & strFName)
-                strJsonContents = strJsonContents.Replace("<OUT>", strLASFile)
+                strJsonContents = strJsonContents.Replace("<OUT>", strTxtFile)
                 strJsonContents = strJsonContents.Replace("<PROJIN>", argProjIn)
                 strJsonContents = strJsonContents.Replace("<PROJOUT>", argProjOut)
                 strJsonContents = strJsonContents.Replace("<ZSCALE>", 1)
@@ -148,7 +148,7 @@ Public Class frmReproject
 
                 ' The -iparse letters must match the column order the pipeline template writes
                 ' into the text file.
-                Dim strParam2() As String = {"-i """, strLASFile, """ -iparse xyztaRGBi -o """, argOutPth, "\", strInfile, """"}
+                Dim strParam2() As String = {"-i """, strTxtFile, """ -iparse xyztaRGBi -o """, argOutPth, "\", strInfile, """"}
                 Dim strParam As String = String.Concat(strParam2)
                 p_pipelineReproject.StartInfo.Arguments = strParam
                 p_pipelineReproject.StartInfo.FileName = Application.StartupPath & "\potree\las2las.exe"
@@ -188,14 +188,14 @@ Public Class frmReproject
             Dim strAdd As String = "_reprj.txt"
 
             'real input
-            Dim strLASFile As String = strShapePath & "\" & strFName.ToLower.Replace(strLASExt, strAdd)
+            Dim strTxtFile As String = strShapePath & "\" & strFName.ToLower.Replace(strLASExt, strAdd)
             ' If the intermediate text file is already in the output folder, the whole file is
             ' skipped and this call produces no LAZ.
-            If (Not IO.File.Exists(strLASFile)) Then
+            If (Not IO.File.Exists(strTxtFile)) Then
                 ' The input is read from the input folder by file name, not from argFile's own
                 ' directory.
                 strJsonContents = strJsonContents.Replace("<LAS>", Me.txtFolder.Text & "\" & strFName)
-                strJsonContents = strJsonContents.Replace("<OUT>", strLASFile)
+                strJsonContents = strJsonContents.Replace("<OUT>", strTxtFile)
                 strJsonContents = strJsonContents.Replace("<PROJIN>", argProjIn)
                 strJsonContents = strJsonContents.Replace("<PROJOUT>", argProjOut)
                 ' The Tag holds PDAL dimension names ("X,Y,Z" by default) and the Text holds the
@@ -230,7 +230,7 @@ Public Class frmReproject
 
                 ' Example: PDAL writes "tile_1.laz" out as "tile_1_reprj.txt", and this call
                 ' rebuilds it as "tile_1_reprj.laz" in the output folder.
-                Dim strParam2() As String = {"-i """, strLASFile, """ -iparse ", Me.txtLasFeatures.Text, " -o """, argOutPth, "\", strInfile, """"}
+                Dim strParam2() As String = {"-i """, strTxtFile, """ -iparse ", Me.txtLasFeatures.Text, " -o """, argOutPth, "\", strInfile, """"}
                 Dim strParam As String = String.Concat(strParam2)
                 p_pipelineReproject.StartInfo.Arguments = strParam
                 p_pipelineReproject.StartInfo.FileName = Application.StartupPath & "\potree\las2las.exe"
