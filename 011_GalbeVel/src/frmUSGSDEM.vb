@@ -1144,8 +1144,8 @@ Public Class frmUSGSDEM
                 For Each t As String In sTifs
                     If t.ToLower.EndsWith("_elv_ft.tif") Then
                         Dim sFTif As String = ""
-                        Dim sFExt As String = ""
-                        GetFileName(t, sFTif, sFExt)
+                        Dim sFPath As String = ""
+                        GetFileName(t, sFTif, sFPath)
                         Try
                             DeleteFile2(txtFolder.Text & "\" & sFTif)
                             System.IO.File.Copy(t, txtFolder.Text & "\" & sFTif, True)
@@ -1177,9 +1177,9 @@ Public Class frmUSGSDEM
 
         Application.DoEvents()
 
-        Dim sFExt As String = ""
+        Dim sTIFPath As String = ""
         Dim sFName As String = ""
-        GetFileName(argTIF, sFName, sFExt)
+        GetFileName(argTIF, sFName, sTIFPath)
 
 
         Dim sFFolder As String = txtFolder.Text & "\imglaz"
@@ -1410,9 +1410,9 @@ Public Class frmUSGSDEM
 
                 sPipe = My.Resources.pdal_img_txt
                 Dim sFNameWithExt As String = ""
-                Dim sFName As String = ""
+                Dim sFPath As String = ""
 
-                GetFileName(s, sFNameWithExt, sFName)
+                GetFileName(s, sFNameWithExt, sFPath)
 
                 Dim sExt1 As String = ".tif"
                 Dim sExt2 As String = ".txt"
