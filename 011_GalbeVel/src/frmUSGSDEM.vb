@@ -1044,7 +1044,7 @@ Public Class frmUSGSDEM
         Dim sTileArgs As String = ""
 
         Dim objProcess As New System.Diagnostics.Process()
-        Dim sJSON As String
+        Dim sUTMProj4 As String
 
         For Each itm As Object In USGSDataSet.Tables(0).Rows
             sTileArgs = ""
@@ -1059,10 +1059,10 @@ Public Class frmUSGSDEM
             Else
                 ' For example, "UTM13" becomes "13" and fills the zone in the PROJ4 template.
                 sProj = itm("projection").ToString.ToLower.Replace("utm", "")
-                sJSON = "+proj=utm +zone=<ZONE> +ellps=GRS80 +towgs84=0,0,0,0,0,0,0 +units=m +no_defs"
-                sJSON = sJSON.Replace("<ZONE>", sProj)
+                sUTMProj4 = "+proj=utm +zone=<ZONE> +ellps=GRS80 +towgs84=0,0,0,0,0,0,0 +units=m +no_defs"
+                sUTMProj4 = sUTMProj4.Replace("<ZONE>", sProj)
 
-                sProj4 = sJSON
+                sProj4 = sUTMProj4
 
             End If
 
@@ -1424,7 +1424,7 @@ Public Class frmUSGSDEM
                     sPipe = sPipe.Replace("<IMG>", txtFolder.Text & "\" & sFNameWithExt)
                     sPipe = sPipe.Replace("<OUT>", strOut)
 
-                    sPipe = sPipe.Replace("<PROJIN>", CStr(cboProj4.Text).Split("|")(1))
+                    sPipe = sPipe.Replace("<PROJIN>", cboProj4.Text.Split("|")(1))
 
                     sPipe = sPipe.Replace("<PROJOUT>", "+proj=utm +zone=13 +datum=WGS84 +units=m +no_defs")
 
