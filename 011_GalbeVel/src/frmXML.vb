@@ -40,9 +40,9 @@ Public Class frmXML
                     Dim pathout As String
                     Dim filename As String
 
-                    GetFileName(dlg.FileName, pathout, filename)
+                    GetFileName(dlg.FileName, filename, pathout)
                     ' Overwrites a layer of the same file name, so adding it again replaces it.
-                    IO.File.Copy(dlg.FileName, txtFolder.Text & "\xml\" & pathout, True)
+                    IO.File.Copy(dlg.FileName, txtFolder.Text & "\xml\" & filename, True)
                     ListView1.Items.Clear()
                     LoadLSV()
                 End If
@@ -69,8 +69,8 @@ Public Class frmXML
                                 Dim pathout As String
                                 Dim filename As String
 
-                                GetFileName(dlg.FileName, pathout, filename)
-                                IO.File.Copy(dlg.FileName, txtFolder.Text & "\xml\" & pathout, True)
+                                GetFileName(dlg.FileName, filename, pathout)
+                                IO.File.Copy(dlg.FileName, txtFolder.Text & "\xml\" & filename, True)
                                 ListView1.Items.Clear()
                                 LoadLSV()
                             End If
@@ -91,8 +91,8 @@ Public Class frmXML
                             Dim pathout As String
                             Dim filename As String
 
-                            GetFileName(dlg.FileName, pathout, filename)
-                            IO.File.Copy(dlg.FileName, txtFolder.Text & "\xml\" & pathout, True)
+                            GetFileName(dlg.FileName, filename, pathout)
+                            IO.File.Copy(dlg.FileName, txtFolder.Text & "\xml\" & filename, True)
                             ListView1.Items.Clear()
                             LoadLSV()
                         End If
@@ -116,7 +116,7 @@ Public Class frmXML
         Dim filename As String
 
         For Each filen In flist
-            GetFileName(filen, path, filename)
+            GetFileName(filen, filename, path)
 
             ' QGIS exports are rewritten once as .shp.gse.xml, with spaces changed to underscores,
             ' and the source file is deleted. Later loads then take the other branch.
@@ -124,15 +124,15 @@ Public Class frmXML
                 Dim convertXML As New clsQGISXML
                 Dim dsD As DataSet = convertXML.ProcessXML(filen)
 
-                path = path.Replace(" ", "_")
-                path = path.Substring(0, path.Length - ".qgis.xml".Length) & ".qgis.xml"
+                filename = filename.Replace(" ", "_")
+                filename = filename.Substring(0, filename.Length - ".qgis.xml".Length) & ".qgis.xml"
                 ' The schema is written so the ReadSchema load on later runs gets the same tables
                 ' back.
-                dsD.WriteXml(filename & "\" & path.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
+                dsD.WriteXml(path & "\" & filename.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                 IO.File.Delete(filen)
                 convertXML = Nothing
 
-                itmX = ListView1.Items.Add(path.Replace(".qgis.xml", ".shp.gse.xml"))
+                itmX = ListView1.Items.Add(filename.Replace(".qgis.xml", ".shp.gse.xml"))
                 ' Each layer file must hold at least two tables, with a geometrytype row in the
                 ' second. The Count column is the row count of the first table.
                 itmX.SubItems.Add(dsD.Tables(1).Rows(0).Item("geometrytype").ToString)
@@ -147,7 +147,7 @@ Public Class frmXML
                 For Each itm As ListViewItem In ListView1.Items
                     ' Case-insensitive, so a name already listed is not added twice. Callers clear
                     ' the list first, so a full reload shows every file.
-                    If itm.Text.ToLower = path.ToLower Then
+                    If itm.Text.ToLower = filename.ToLower Then
                         found = True
                         Exit For
                     End If
@@ -157,7 +157,7 @@ Public Class frmXML
                     Dim ds As New DataSet
                     ds.ReadXml(filen, XmlReadMode.ReadSchema)
 
-                    itmX = ListView1.Items.Add(path)
+                    itmX = ListView1.Items.Add(filename)
                     itmX.SubItems.Add(ds.Tables(1).Rows(0).Item("geometrytype").ToString)
                     itmX.SubItems.Add(ds.Tables(0).Rows.Count.ToString)
 
