@@ -417,9 +417,9 @@ Partial Public Class frmPublisher
                     If l_File.ToLower.EndsWith(".laz") = True Or l_File.ToLower.EndsWith(".las") = True Then
                         Dim l_outFile As String
                         Dim l_outFolder, l_outFile2 As String
-                        GetFileName(l_File, l_outFolder, l_outFile)
+                        GetFileName(l_File, l_outFile, l_outFolder)
 
-                        l_outFile2 = txtFolder.Text & "\" & l_outFolder
+                        l_outFile2 = txtFolder.Text & "\" & l_outFile
 
                         Try
                             System.IO.File.Copy(l_File, l_outFile2, True)
@@ -475,14 +475,14 @@ Partial Public Class frmPublisher
                     If l_File.ToLower.EndsWith(".laz") = True Or l_File.ToLower.EndsWith(".las") = True Then
                         Dim l_outFile As String
                         Dim l_outFolder, l_outFile2 As String
-                        GetFileName(l_File, l_outFolder, l_outFile)
-                        l_outFile2 = txtFolder.Text & "\" & l_outFolder
+                        GetFileName(l_File, l_outFile, l_outFolder)
+                        l_outFile2 = txtFolder.Text & "\" & l_outFile
                         txtFileFolder.Text = l_File
                         butImportCreate.Enabled = True
                         butImportPublish.Enabled = True
                         ' Dots become underscores, so "scan.laz" gives the box name "scan_laz".
-                        l_outFolder = l_outFolder.Replace(".", "_")
-                        txtBoxName.Text = l_outFolder
+                        l_outFile = l_outFile.Replace(".", "_")
+                        txtBoxName.Text = l_outFile
                         txtBoxName.Tag = l_File
                     End If
 
@@ -497,14 +497,14 @@ Partial Public Class frmPublisher
                 If l_files.Length = 1 Then
                     Dim l_File As String = l_Form.TextBox1.Text & "\" & l_Form.TextBox2.Text
                     If System.IO.File.Exists(l_File) = True Then
-                        Dim l_outFile2, l_outFolder As String
-                        GetFileName(l_File, l_outFolder, l_outFile2)
+                        Dim l_outFile2, l_outFile As String
+                        GetFileName(l_File, l_outFile, l_outFile2)
                         l_outFile2 = txtFolder.Text & "\" & l_Form.TextBox2.Text
                         txtFileFolder.Text = l_File
                         butImportCreate.Enabled = True
                         butImportPublish.Enabled = True
-                        l_outFolder = l_outFolder.Replace(".", "_")
-                        txtBoxName.Text = l_outFolder
+                        l_outFile = l_outFile.Replace(".", "_")
+                        txtBoxName.Text = l_outFile
                         txtBoxName.Tag = "file"
                     End If
                 Else
