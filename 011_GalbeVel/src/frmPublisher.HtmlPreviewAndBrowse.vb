@@ -154,22 +154,22 @@ Partial Public Class frmPublisher
         If l_Data.Rows.Count > 0 Then
             For Each dr As DataRow In l_Data.Rows
                 Dim cp As String = ""
+                Dim ct As String = ""
                 Dim hl As String = ""
-                Dim s As String = ""
                 ' Both camera values share one Try, so a missing cameraposition column also leaves
                 ' the target empty.
                 Try
                     If Not IsDBNull(dr("cameraposition")) Then cp = dr("cameraposition")
-                    If Not IsDBNull(dr("cameratarget")) Then hl = dr("cameratarget")
+                    If Not IsDBNull(dr("cameratarget")) Then ct = dr("cameratarget")
                 Catch ex As Exception
                 End Try
                 Try
-                    If Not IsDBNull(dr("hyperlink")) Then s = dr("hyperlink")
+                    If Not IsDBNull(dr("hyperlink")) Then hl = dr("hyperlink")
                 Catch ex As Exception
                 End Try
 
 
-                Dim l_Line As String = CreateAnnotation(dr("xyz"), dr("title"), dr("description").ToString, cp, hl, s)
+                Dim l_Line As String = CreateAnnotation(dr("xyz"), dr("title"), dr("description").ToString, cp, ct, hl)
                 l_Annotation = l_Annotation & l_Line & vbCrLf
             Next
             l_New = l_New.Replace("//annotations", l_Annotation)
