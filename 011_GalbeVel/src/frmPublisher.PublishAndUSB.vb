@@ -102,8 +102,8 @@ Partial Public Class frmPublisher
 
     Private Sub butClearMeasure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butClearMeasure.Click
         Dim appPath As String = ""
-        Dim rootPath As String = ""
-        GetFileName(m_XML, rootPath, appPath)
+        Dim xmlName As String = ""
+        GetFileName(m_XML, xmlName, appPath)
         appPath = appPath + m_Folder
         Dim sMeasureFile As String = appPath + "\" + m_Folder + "-local.json"
         If IO.File.Exists(sMeasureFile) = True Then
