@@ -163,9 +163,9 @@ Public Class frmPDALColor
                     Dim aText As String = ReadLASHeader(sFile, False)
                     Dim aField As String = ""
 
-                    Dim xmin As String = ""
-                    Dim ymin As String = ""
-                    Dim ymax As String = ""
+                    Dim sPoints As String = ""
+                    Dim sMin As String = ""
+                    Dim sMax As String = ""
                     Dim sExtent As String = ""
 
                     ' The header text is split into lines on CR after dropping LF. Each line is
@@ -178,19 +178,19 @@ Public Class frmPDALColor
                             Case "version major.minor"
                                 aField = aParts(1).Trim
 
-                            ' The point count lands in xmin, the min corner in ymin and the max
-                            ' corner in ymax. These three fill the Count, Min and Max columns
+                            ' The point count lands in sPoints, the min corner in sMin and the max
+                            ' corner in sMax. These three fill the Count, Min and Max columns
                             ' below.
                             Case "number of point records"
-                                xmin = aParts(1).Trim
+                                sPoints = aParts(1).Trim
                             ' Whichever of the two count lines comes later in the header
                             ' overwrites the other.
                             Case "extended number of point records"
-                                xmin = aParts(1).Trim
+                                sPoints = aParts(1).Trim
                             Case "min x y z"
-                                ymin = aParts(1).Trim
+                                sMin = aParts(1).Trim
                             Case "max x y z"
-                                ymax = aParts(1).Trim
+                                sMax = aParts(1).Trim
                         End Select
                     Next
                     GetFileName(sFile, sName, sPath)
@@ -201,10 +201,10 @@ Public Class frmPDALColor
                         If cboProj4.SelectedIndex > 0 Then
                             ' The corner strings are split on single spaces, and the first two
                             ' parts are taken as x and y.
-                            Dim pnt1() As String = ymin.Split(" "c)
+                            Dim pnt1() As String = sMin.Split(" "c)
                             Dim minx As String = pnt1(0)
                             Dim miny As String = pnt1(1)
-                            Dim pnt2() As String = ymax.Split(" "c)
+                            Dim pnt2() As String = sMax.Split(" "c)
                             Dim maxx As String = pnt2(0)
                             Dim maxy As String = pnt2(1)
                             Dim sProj4 As String = ""
@@ -331,9 +331,9 @@ Public Class frmPDALColor
                     Dim it As ListViewItem = ListView1.Items.Add(sName)
                     it.Name = sName
                     it.SubItems.Add(aField)
-                    it.SubItems.Add(xmin)
-                    it.SubItems.Add(ymin)
-                    it.SubItems.Add(ymax)
+                    it.SubItems.Add(sPoints)
+                    it.SubItems.Add(sMin)
+                    it.SubItems.Add(sMax)
                     If chkSingleRaster.Checked Then
                         If cboRaster.Text = "" Then
                             it.SubItems.Add("Not Found")
