@@ -62,7 +62,7 @@ Public Class frmPDALColor
         Application.DoEvents()
         aText = My.Resources.pdal_colorize.ToString
         Dim sRaster As String = ""
-        Dim sTif As String = ""
+        Dim sLas As String = ""
         Dim outLAS1 As String = ""
         sInName = txtQGIS.Text & "\pdal.exe"
         If IO.File.Exists(sInName) Then
@@ -89,11 +89,11 @@ Public Class frmPDALColor
                         ' Example: tile "Tile01.LAZ" gives raster "Tile01.tif" and output
                         ' "tile01_rgb.laz". The input path keeps the item's original case.
                         sRaster = Replace(oItem.Name.ToString, ".laz", ".tif", Compare:=CompareMethod.Text)
-                        sTif = oItem.Text
+                        sLas = oItem.Text
                         outLAS1 = sRaster.ToLower.Replace(".tif", "_rgb.laz")
                     Else
                         sRaster = Replace(oItem.Name.ToString, ".las", ".tif", Compare:=CompareMethod.Text)
-                        sTif = oItem.Text
+                        sLas = oItem.Text
                         outLAS1 = sRaster.ToLower.Replace(".tif", "_rgb.las")
                     End If
 
@@ -105,7 +105,7 @@ Public Class frmPDALColor
                     End If
                 End If
 
-                aText = aText.Replace("<LAS>", txtFolder.Text & "\" & sTif)
+                aText = aText.Replace("<LAS>", txtFolder.Text & "\" & sLas)
                 If chkSingleRaster.Checked = True Then
                     ' A single raster is read from the colortif subfolder, the same folder the
                     ' raster list is filled from.
@@ -534,7 +534,7 @@ Public Class frmPDALColor
         sOuput2 = sWKT
         aText = My.Resources.pdal_extract_txt.ToString
         Dim sRaster As String = ""
-        Dim sTif As String = ""
+        Dim sLas As String = ""
         Dim outLAS1 As String = ""
         Dim sInName As String = txtQGIS.Text & "\pdal.exe"
         If IO.File.Exists(sInName) Then
@@ -550,11 +550,11 @@ Public Class frmPDALColor
                 GetFileName(sFile, sName, sPath)
                 If CheckBox1.Checked = True Then
                 Else
-                    sTif = sFile
+                    sLas = sFile
                     outLAS1 = sName.Substring(0, sName.Length - 4) & "_clip.txt"
                 End If
 
-                aText = aText.Replace("<LAS>", sTif)
+                aText = aText.Replace("<LAS>", sLas)
                 aText = aText.Replace("<WKT>", sOuput2)
                 aText = aText.Replace("<OUT>", g_rootProjects & "\" & g_Project & "\z_tools\output_las\clip_pnts\" & outLAS1)
 
