@@ -60,7 +60,7 @@ Public Class frmPDALColor
         labRunning.ForeColor = Color.Red
         ' DoEvents lets the label repaint before the blocking loop starts.
         Application.DoEvents()
-        aText = My.Resources.pdal_colorize.ToString
+        aText = My.Resources.pdal_colorize
         Dim sRaster As String = ""
         Dim sLas As String = ""
         Dim outLAS1 As String = ""
@@ -78,21 +78,21 @@ Public Class frmPDALColor
                 End If
                 ' The template is reloaded for each tile because the previous pass replaced its
                 ' placeholders.
-                aText = My.Resources.pdal_colorize.ToString
+                aText = My.Resources.pdal_colorize
                 If CheckBox2.Checked Then
                     aText = My.Resources.pdal_colorize_filter7
                 End If
                 If CheckBox1.Checked = True Then
                 Else
-                    If oItem.Name.ToString.ToLower.EndsWith(".laz") Then
+                    If oItem.Name.ToLower.EndsWith(".laz") Then
 
                         ' Example: tile "Tile01.LAZ" gives raster "Tile01.tif" and output
                         ' "tile01_rgb.laz". The input path keeps the item's original case.
-                        sRaster = Replace(oItem.Name.ToString, ".laz", ".tif", Compare:=CompareMethod.Text)
+                        sRaster = Replace(oItem.Name, ".laz", ".tif", Compare:=CompareMethod.Text)
                         sLas = oItem.Text
                         outLAS1 = sRaster.ToLower.Replace(".tif", "_rgb.laz")
                     Else
-                        sRaster = Replace(oItem.Name.ToString, ".las", ".tif", Compare:=CompareMethod.Text)
+                        sRaster = Replace(oItem.Name, ".las", ".tif", Compare:=CompareMethod.Text)
                         sLas = oItem.Text
                         outLAS1 = sRaster.ToLower.Replace(".tif", "_rgb.las")
                     End If
@@ -532,7 +532,7 @@ Public Class frmPDALColor
 
         End Select
         sOuput2 = sWKT
-        aText = My.Resources.pdal_extract_txt.ToString
+        aText = My.Resources.pdal_extract_txt
         Dim sRaster As String = ""
         Dim sLas As String = ""
         Dim outLAS1 As String = ""
@@ -546,7 +546,7 @@ Public Class frmPDALColor
             oProcess.StartInfo.FileName = sInName
             For Each sFile As String In IO.Directory.GetFiles(txtFolder.Text)
                 If Not (sFile.ToLower.EndsWith(".las") Or sFile.ToLower.EndsWith(".laz")) Then Continue For
-                aText = My.Resources.pdal_extract_txt.ToString
+                aText = My.Resources.pdal_extract_txt
                 GetFileName(sFile, sName, sPath)
                 If CheckBox1.Checked = True Then
                 Else
