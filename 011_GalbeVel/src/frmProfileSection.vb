@@ -46,10 +46,10 @@ Public Class frmProfileSection
         End If
 
         Dim strPath As String
-        Dim strName, strFile As String
+        Dim strName, strDir As String
         Dim dem As clsAsciiDEM
         For Each strPath In files
-            modFeaturestoPointCloud.GetFileName(strPath, strName, strFile)
+            modFeaturestoPointCloud.GetFileName(strPath, strName, strDir)
 
             'file,name
             Dim row As DataRow = dt.Rows.Add()
@@ -131,8 +131,8 @@ Public Class frmProfileSection
         Dim files As String() = IO.Directory.GetFiles(txtFolder.Text & "\xml")
         For Each strPath As String In files
 
-            Dim strFile, strName As String
-            modFeaturestoPointCloud.GetFileName(strPath, strName, strFile)
+            Dim strDir, strName As String
+            modFeaturestoPointCloud.GetFileName(strPath, strName, strDir)
 
             ' A .qgis.xml file is converted once. The copy is written with spaces changed to
             ' underscores and a .shp.gse.xml suffix, and only that new name is listed. Example:
@@ -144,7 +144,7 @@ Public Class frmProfileSection
                 Dim xmlDoc As DataSet = gse.ProcessXML(strPath)
                 strName = strName.Replace(" ", "_")
                 strName = strName.Substring(0, strName.Length - ".qgis.xml".Length) & ".qgis.xml"
-                xmlDoc.WriteXml(strFile & "\" & strName.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
+                xmlDoc.WriteXml(strDir & "\" & strName.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
 
                 ' The source is deleted before the geometry check, so a non-polyline QGIS export
                 ' is still converted but not listed.
@@ -974,11 +974,11 @@ Public Class frmProfileSection
         OpenFileDialog1.Multiselect = False
         OpenFileDialog1.InitialDirectory = strImport
 
-        Dim strName, strFile As String
+        Dim strName, strDir As String
         If IO.Directory.Exists(strImport) Then
             OpenFileDialog1.Filter = "Xml Export Files|*.xml"
             If OpenFileDialog1.ShowDialog <> DialogResult.Cancel Then
-                modFeaturestoPointCloud.GetFileName(OpenFileDialog1.FileName, strName, strFile)
+                modFeaturestoPointCloud.GetFileName(OpenFileDialog1.FileName, strName, strDir)
                 ' Copies the chosen export into the project's xml folder, overwriting any file
                 ' with the same name.
                 File.Copy(OpenFileDialog1.FileName, txtFolder.Text & "\xml\" & strName, True)
@@ -1004,8 +1004,8 @@ Public Class frmProfileSection
         chkUseLocalDems.Checked = False
         chkUseLocalDems.Enabled = False
         For Each file As String In lstFiles
-            Dim strName, strFile As String
-            modFeaturestoPointCloud.GetFileName(file, strName, strFile)
+            Dim strName, strDir As String
+            modFeaturestoPointCloud.GetFileName(file, strName, strDir)
             Me.cboDemFolder.Items.Add(strName)
         Next
 
