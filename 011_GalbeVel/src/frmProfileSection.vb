@@ -265,7 +265,7 @@ Public Class frmProfileSection
             Dim dStart As Double = 0
 
             dStart = dBegSta
-            Dim dError As String
+            Dim strDemFile As String
             Dim tbl As DataTable = m_DemIndex.Tables(0)
             Dim dumRec As DataRow
 
@@ -283,8 +283,8 @@ Public Class frmProfileSection
                 Next
 
                 If IsNothing(dumRec) = False Then
-                    dError = dumRec("file")
-                    dem.InitializeDem(dError, False)
+                    strDemFile = dumRec("file")
+                    dem.InitializeDem(strDemFile, False)
                     dElev = dem.GetDemValue(arrPNTs(i).X, arrPNTs(i).Y)
                     Dim dElev2 As Double = Val(dElev)
                     dElev = dElev2.ToString
@@ -393,7 +393,7 @@ Public Class frmProfileSection
                 Dim dStart As Double = 0
 
                 dStart = dBegSta
-                Dim dError As String
+                Dim strDemFile As String
                 Dim tbl As DataTable = m_DemIndex.Tables(0)
                 Dim dumRec As DataRow
 
@@ -416,9 +416,9 @@ Public Class frmProfileSection
                     Next
 
                     If IsNothing(dumRec) = False Then
-                        dError = dumRec("file")
+                        strDemFile = dumRec("file")
                         ' The matched grid is opened again for every sample point.
-                        dem.InitializeDem(dError, False)
+                        dem.InitializeDem(strDemFile, False)
                         dElev = dem.GetDemValue(arrPNTs(i).X, arrPNTs(i).Y)
                         Dim dElev2 As Double = Val(dElev)
                         dElev = dElev2.ToString
