@@ -310,9 +310,9 @@ Friend Class frmUSGSReport
 
 
                             ' The converted point's Y is used as latitude and X as longitude.
-                            Dim GPSX = New GPS.Coordinate(p1.Y, GPS.CoordinateType.Latitude)
-                            Dim GPSY = New GPS.Coordinate(p1.X, GPS.CoordinateType.Longitude)
-                            Dim gps1 = New GPS.UTM(GPSX, GPSY)
+                            Dim gpsLat = New GPS.Coordinate(p1.Y, GPS.CoordinateType.Latitude)
+                            Dim gpsLon = New GPS.Coordinate(p1.X, GPS.CoordinateType.Longitude)
+                            Dim gps1 = New GPS.UTM(gpsLat, gpsLon)
                             item.SubItems.Add(p1.X.ToString & "," & p1.Y.ToString)
                             Dim UTMZone As Integer = gps1.Zone
                             ' Only when resolution equals 1 is the UTM zone of the tile centre
