@@ -452,11 +452,11 @@ Friend Class frmUSGSReport
         ' The report is opened with the shell's default program for .txt; a failure to open is
         ' ignored since the file is already saved.
         Try
-            Dim Process As New ProcessStartInfo
-            Process.UseShellExecute = True
-            Process.FileName = g_rootProjects & "\" & g_Project & "\" & g_Project & "_" & Me.TextBox1.Text & "_report.txt"
-            Diagnostics.Process.Start(Process)
-            Process = Nothing
+            Dim psi As New ProcessStartInfo
+            psi.UseShellExecute = True
+            psi.FileName = g_rootProjects & "\" & g_Project & "\" & g_Project & "_" & Me.TextBox1.Text & "_report.txt"
+            Diagnostics.Process.Start(psi)
+            psi = Nothing
         Catch ex As Exception
 
         End Try
@@ -468,12 +468,12 @@ Friend Class frmUSGSReport
             Dim ls = ListView3.SelectedItems(0)
 
 
-            Dim Process As New ProcessStartInfo
-            Process.UseShellExecute = True
+            Dim psi As New ProcessStartInfo
+            psi.UseShellExecute = True
             ' The url text is passed to the shell, which opens it with the default handler.
-            Process.FileName = ls.SubItems(1).Text
-            Diagnostics.Process.Start(Process)
-            Process = Nothing
+            psi.FileName = ls.SubItems(1).Text
+            Diagnostics.Process.Start(psi)
+            psi = Nothing
         End If
     End Sub
 
