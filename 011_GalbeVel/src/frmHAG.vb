@@ -4,7 +4,7 @@ Public Class frmHAG
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
-        Dim lcol, name As String
+        Dim fpath, name As String
         Dim fname(), hdr(), singleline() As String
         Dim lasVersion, lasPointCount, lasMin, lasMax As String
         Dim lvi As ListViewItem
@@ -48,7 +48,7 @@ Public Class frmHAG
                             lasMax = singleline(1).Trim
                     End Select
                 Next
-                GetFileName(f, name, lcol)
+                GetFileName(f, name, fpath)
                 lvi = ListView1.Items.Add(name)
 
                 lvi.SubItems.Add(lasVersion)
@@ -63,28 +63,28 @@ Public Class frmHAG
     End Sub
 
     Private Sub RunHAG(argFile As String, argOutPth As String, argClassifyFirst As Boolean)
-        Dim psi As Process = New Process()
+        Dim proc As Process = New Process()
         ' Lets the form repaint between files, since the whole batch runs on the UI thread.
         Application.DoEvents()
 
         Dim pthHAG As String
-        Dim ptoFile As String
+        Dim pdalFile As String
 
         pthHAG = argOutPth
         CreateFolder(pthHAG)
-        ptoFile = g_PDALPath & "\pdal.exe"
+        pdalFile = g_PDALPath & "\pdal.exe"
 
         ' If pdal.exe is not found, the file is skipped without any message.
-        If System.IO.File.Exists(ptoFile) Then
+        If System.IO.File.Exists(pdalFile) Then
 
-            psi.StartInfo.FileName = ptoFile
+            proc.StartInfo.FileName = pdalFile
 
             Dim sFile As String = argFile
             Dim lasParams As String = My.Resources.pdal_hag
             If argClassifyFirst Then lasParams = My.Resources.pdal_hag_classfirst
-            Dim lcol, fname As String
-            GetFileName(sFile, fname, lcol)
-            Dim csvFile As String
+            Dim fpath, fname As String
+            GetFileName(sFile, fname, fpath)
+            Dim lazFile As String
             Dim zExt As String
             If fname.ToLower.EndsWith(".las") Then
                 zExt = ".las"
@@ -94,13 +94,13 @@ Public Class frmHAG
             Dim zSuffix As String = "_hag.laz"
             ' Output is always LAZ and lowercase, e.g. "Tile01.LAS" becomes "tile01_hag.laz" in
             ' the hag folder.
-            csvFile = pthHAG & "\" & fname.ToLower.Replace(zExt, zSuffix)
+            lazFile = pthHAG & "\" & fname.ToLower.Replace(zExt, zSuffix)
 
             ' An existing output is skipped, so a rerun only processes files that have no output
             ' yet.
-            If Not System.IO.File.Exists(csvFile) Then
+            If Not System.IO.File.Exists(lazFile) Then
                 lasParams = lasParams.Replace("<LAS>", txtFolder.Text & "\" & fname)
-                lasParams = lasParams.Replace("<OUT>", csvFile)
+                lasParams = lasParams.Replace("<OUT>", lazFile)
                 ' Backslash is the escape character in JSON strings, so paths are written with
                 ' forward slashes.
                 lasParams = lasParams.Replace("\", "/")
@@ -109,17 +109,17 @@ Public Class frmHAG
                 Dim newFile As String = pthHAG & "\" & "pipeline.json"
                 System.IO.File.WriteAllText(newFile, lasParams)
 
-                psi.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-                psi.StartInfo.Arguments = "pipeline """ & pthHAG & "\pipeline.json"""
-                psi.Start()
-                psi.WaitForExit()
+                proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+                proc.StartInfo.Arguments = "pipeline """ & pthHAG & "\pipeline.json"""
+                proc.Start()
+                proc.WaitForExit()
                 GC.Collect()
                 DeleteFile2(pthHAG & "\pipeline.json")
             End If
 
         End If
-        psi.Dispose()
-        psi = Nothing
+        proc.Dispose()
+        proc = Nothing
 
     End Sub
 
