@@ -207,16 +207,16 @@ Public Class clsToByteArray
             ' array. Too few bytes throw, so Nothing is returned.
             Dim count As Integer = br.ReadInt32
 
-            Dim imports_array As PointF
-            Dim imports_arr(count - 1) As PointF
+            Dim pnt As PointF
+            Dim pnts(count - 1) As PointF
             For i As Integer = 0 To count - 1
-                imports_array = New PointF
-                imports_array.X = CSng(br.ReadDouble)
-                imports_array.Y = CSng(br.ReadDouble)
-                imports_arr(i) = imports_array
+                pnt = New PointF
+                pnt.X = CSng(br.ReadDouble)
+                pnt.Y = CSng(br.ReadDouble)
+                pnts(i) = pnt
             Next
 
-            Return imports_arr
+            Return pnts
         Catch ex As Exception
             Return Nothing
         End Try
