@@ -58,14 +58,14 @@ Public Class frmJsontoXML
             Dim xmlfile As String = txtOut.Text & "\" & item.Text
             ' The PROJ4 entry may be "label|definition"; only the part after the first "|" is
             ' passed on, otherwise the whole text is used.
-            Dim proj4files() As String = cboProj4.Text.Split("|")
-            Dim file As String = ""
-            If proj4files.Length > 1 Then
-                file = proj4files(1)
+            Dim proj4Parts() As String = cboProj4.Text.Split("|")
+            Dim proj4 As String = ""
+            If proj4Parts.Length > 1 Then
+                proj4 = proj4Parts(1)
             Else
-                file = proj4files(0)
+                proj4 = proj4Parts(0)
             End If
-            Dim Data As DataSet = q.ProcessJSON(jsonFileName, file)
+            Dim Data As DataSet = q.ProcessJSON(jsonFileName, proj4)
             ' The output name keeps the source extension, e.g. "roads.geojson" becomes
             ' "roads.geojson.shp.gse.xml". The schema is written so that column types are kept
             ' when the file is read back.
