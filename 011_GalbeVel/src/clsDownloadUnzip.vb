@@ -69,7 +69,7 @@ Public Class clsDownloadUnzip
     End Sub
 
     Friend Sub HTTPDownload(ByVal InFolder As String, ByVal ds As DataSet, ByVal urlField As String, ByVal nmField As String)
-        Dim outcmd As String
+        Dim url As String
         ' The trailing backslash is trimmed so the joins below add exactly one separator.
         Dim OutFolder As String = InFolder.TrimEnd("\"c)
         Dim i As Integer = 0
@@ -88,16 +88,16 @@ Public Class clsDownloadUnzip
                 If Not System.IO.File.Exists(OutFolder & "\" & r(nmField) & ext) Then
                     ' A failing row is skipped silently and the loop goes on to the next one.
                     Try
-                        outcmd = vbNullString
+                        url = vbNullString
                         Dim myWebClient As New WebClient()
-                        outcmd = r(urlField)
+                        url = r(urlField)
                         ' This keeps "a.zip" from becoming "a.zip.zip". The extension is computed
                         ' again for every row.
                         If r(nmField).ToString.ToLower.EndsWith(ext.ToLower) Then
                             ext = ""
                         End If
                         Dim targetPath As String = PathInFolder(OutFolder, r(nmField) & ext)
-                        myWebClient.DownloadFile(outcmd, targetPath)
+                        myWebClient.DownloadFile(url, targetPath)
                         myWebClient = Nothing
                     Catch ex As Exception
                     End Try
