@@ -5,7 +5,7 @@ Public Class frmDownloadTiles
 
     Private Sub butBrowseXML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butBrowseXML.Click
         Dim myOpenFile As OpenFileDialog
-        Dim fname, fname1 As String
+        Dim fname, fpath As String
 
         myOpenFile = New OpenFileDialog
 
@@ -14,7 +14,7 @@ Public Class frmDownloadTiles
         myOpenFile.InitialDirectory() = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync GO\Export\GeoSearchLayer"
         myOpenFile.Filter = "Xml Export Files|*.xml"
         If myOpenFile.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
-            GetFileName(myOpenFile.FileName, fname, fname1)
+            GetFileName(myOpenFile.FileName, fname, fpath)
             ' A file of that name already in the output folder is replaced.
             File.Copy(myOpenFile.FileName, txtFolder.Text & "\" & fname.Replace(" ", "_"), True)
         End If
