@@ -38,7 +38,7 @@ Friend Class frmDiagnostics
 
         Dim strDownloadFolder As String
         Dim strZipFile As String
-        Dim strUnzipFile As String
+        Dim strUnzipFolder As String
 
         ' CommonApplicationData is shared by all users, so every account on the machine reads and
         ' writes the same IxtaVik folder.
@@ -46,14 +46,14 @@ Friend Class frmDiagnostics
         modFeaturestoPointCloud.CreateFolder(strDownloadFolder)
         strZipFile = strDownloadFolder + "\N110E289_DEM.zip"
         modFeaturestoPointCloud.DeleteFile2(strZipFile)
-        strUnzipFile = strDownloadFolder + "\img"
-        modFeaturestoPointCloud.CreateFolder(strUnzipFile)
+        strUnzipFolder = strDownloadFolder + "\img"
+        modFeaturestoPointCloud.CreateFolder(strUnzipFolder)
 
 
         ' The folder is emptied on every run so that files from an earlier run cannot be mistaken
         ' for this run's extraction.
-        If Directory.Exists(strUnzipFile) = True Then
-            modFeaturestoPointCloud.ClearFolder(strUnzipFile)
+        If Directory.Exists(strUnzipFolder) = True Then
+            modFeaturestoPointCloud.ClearFolder(strUnzipFolder)
         End If
 
 
@@ -73,7 +73,7 @@ Friend Class frmDiagnostics
             myWebClient = Nothing
 
             ' The path ends in "\img", not in a backslash, so TrimEnd leaves it unchanged.
-            modFeaturestoPointCloud.ExtractZipFile(strZipFile, "", strUnzipFile.TrimEnd("\"c))
+            modFeaturestoPointCloud.ExtractZipFile(strZipFile, "", strUnzipFolder.TrimEnd("\"c))
 
         End If
 
@@ -103,18 +103,18 @@ Friend Class frmDiagnostics
 
         Dim strDownloadFolder As String
         Dim strZipFile As String
-        Dim strUnzipFile As String
+        Dim strUnzipFolder As String
 
         strDownloadFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\IxtaVik"
         modFeaturestoPointCloud.CreateFolder(strDownloadFolder)
         strZipFile = strDownloadFolder + "\N110E289_DEM.zip"
         modFeaturestoPointCloud.DeleteFile2(strZipFile)
-        strUnzipFile = strDownloadFolder + "\img"
-        modFeaturestoPointCloud.CreateFolder(strUnzipFile)
+        strUnzipFolder = strDownloadFolder + "\img"
+        modFeaturestoPointCloud.CreateFolder(strUnzipFolder)
 
 
-        If Directory.Exists(strUnzipFile) = True Then
-            modFeaturestoPointCloud.ClearFolder(strUnzipFile)
+        If Directory.Exists(strUnzipFolder) = True Then
+            modFeaturestoPointCloud.ClearFolder(strUnzipFolder)
         End If
 
 
@@ -133,7 +133,7 @@ Friend Class frmDiagnostics
 
             myWebClient = Nothing
             Try
-                modFeaturestoPointCloud.ExtractZipFile(strZipFile, "", strUnzipFile.TrimEnd("\"c))
+                modFeaturestoPointCloud.ExtractZipFile(strZipFile, "", strUnzipFolder.TrimEnd("\"c))
 
             Catch ex As Exception
                 AddtoText("Error: " + ex.Message)
@@ -169,18 +169,18 @@ Friend Class frmDiagnostics
 
         Dim strDownloadFolder As String
         Dim strZipFile As String
-        Dim strUnzipFile As String
+        Dim strUnzipFolder As String
 
         strDownloadFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\IxtaVik"
         modFeaturestoPointCloud.CreateFolder(strDownloadFolder)
         strZipFile = strDownloadFolder + "\grids.zip"
         modFeaturestoPointCloud.DeleteFile2(strZipFile)
-        strUnzipFile = strDownloadFolder + "\grids"
-        modFeaturestoPointCloud.CreateFolder(strUnzipFile)
+        strUnzipFolder = strDownloadFolder + "\grids"
+        modFeaturestoPointCloud.CreateFolder(strUnzipFolder)
 
 
-        If Directory.Exists(strUnzipFile) = True Then
-            modFeaturestoPointCloud.ClearFolder(strUnzipFile)
+        If Directory.Exists(strUnzipFolder) = True Then
+            modFeaturestoPointCloud.ClearFolder(strUnzipFolder)
         End If
 
 
@@ -199,7 +199,7 @@ Friend Class frmDiagnostics
 
             myWebClient = Nothing
 
-            modFeaturestoPointCloud.ExtractZipFile(strZipFile, "", strUnzipFile.TrimEnd("\"c))
+            modFeaturestoPointCloud.ExtractZipFile(strZipFile, "", strUnzipFolder.TrimEnd("\"c))
 
         End If
 
@@ -228,18 +228,18 @@ Friend Class frmDiagnostics
 
         Dim strDownloadFolder As String
         Dim strZipFile As String
-        Dim strUnzipFile As String
+        Dim strUnzipFolder As String
 
         strDownloadFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\IxtaVik"
         modFeaturestoPointCloud.CreateFolder(strDownloadFolder)
         strZipFile = strDownloadFolder + "\grids.zip"
         modFeaturestoPointCloud.DeleteFile2(strZipFile)
-        strUnzipFile = strDownloadFolder + "\grids"
-        modFeaturestoPointCloud.CreateFolder(strUnzipFile)
+        strUnzipFolder = strDownloadFolder + "\grids"
+        modFeaturestoPointCloud.CreateFolder(strUnzipFolder)
 
 
-        If Directory.Exists(strUnzipFile) = True Then
-            modFeaturestoPointCloud.ClearFolder(strUnzipFile)
+        If Directory.Exists(strUnzipFolder) = True Then
+            modFeaturestoPointCloud.ClearFolder(strUnzipFolder)
         End If
 
 
@@ -258,7 +258,7 @@ Friend Class frmDiagnostics
 
             myWebClient = Nothing
             Try
-                modFeaturestoPointCloud.ExtractZipFile(strZipFile, "", strUnzipFile.TrimEnd("\"c))
+                modFeaturestoPointCloud.ExtractZipFile(strZipFile, "", strUnzipFolder.TrimEnd("\"c))
 
             Catch ex As Exception
                 AddtoText("Error: " + ex.Message)
