@@ -39,8 +39,7 @@ Public Class frmCloudManager
         For Each user In ag.QueryGeoSyncUsers(m_Account)
             ' The match is case-sensitive; if no user matches, m_Workspaces stays empty.
             If user.RowKey = m_User Then
-                Dim workspaces As String = user.Workspaces
-                m_Workspaces = workspaces
+                m_Workspaces = user.Workspaces
             End If
         Next
         ag.CreateGeoSyncContainer(m_Account)
@@ -59,7 +58,7 @@ Public Class frmCloudManager
             If pname Is Nothing Then pname = ""
             ' m_Projects and m_PIds are filled in step and must stay index-aligned, so pid is
             ' added even when it is missing.
-            m_Projects.Add(workspace + "|" + pname.ToString)
+            m_Projects.Add(workspace + "|" + pname)
             m_PIds.Add(pid)
         Next
 
@@ -285,12 +284,12 @@ Public Class frmCloudManager
                         Dim files() As String = IO.Directory.GetFiles(folder, "*.publish.xml")
                         For Each filename As String In files
 
-                            Dim parentFolder, dataRoot As String
-                            GetFileName(filename, parentFolder, dataRoot)
+                            Dim fname, fpath As String
+                            GetFileName(filename, fname, fpath)
 
                             ' The node Name holds the full XML path, which the metadata view and
                             ' the upload read back.
-                            Dim fileNode As Windows.Forms.TreeNode = nSel.Nodes.Add(parentFolder)
+                            Dim fileNode As Windows.Forms.TreeNode = nSel.Nodes.Add(fname)
                             fileNode.Name = filename
                         Next
                     End If
@@ -298,10 +297,10 @@ Public Class frmCloudManager
             Case 1
                 DataGridView1.DataSource = Nothing
 
-                Dim description As String = e.Node.Name
+                Dim xmlFile As String = e.Node.Name
 
                 Dim ds As New DataSet
-                ds.ReadXml(description, XmlReadMode.ReadSchema)
+                ds.ReadXml(xmlFile, XmlReadMode.ReadSchema)
 
                 Dim dtMetadata As System.Data.DataTable = ds.Tables("metadata")
 
