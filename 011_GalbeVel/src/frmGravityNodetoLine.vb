@@ -1,6 +1,6 @@
 Public Class frmGravityNodetoLine
     Private Sub butBrowseXML_Click(sender As Object, e As EventArgs) Handles butBrowseXML.Click
-        Dim g_strStartFolder As String
+        Dim strStartFolder As String
 
         'lets users select which folder to start in
 
@@ -9,23 +9,23 @@ Public Class frmGravityNodetoLine
 
         'based on selection sets startup directory
 
-        g_strStartFolder = ""
+        strStartFolder = ""
 
         ' Cases 2 and 3 share a folder. Any other selection leaves the start folder empty.
         Select Case newdia.Selection
 
             Case 0
-                g_strStartFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync GO\Export\GeoSearchLayer"
+                strStartFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync GO\Export\GeoSearchLayer"
 
 
             Case 1
-                g_strStartFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync GO\Export\GeoSearchLayer\FromQGIS"
+                strStartFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync GO\Export\GeoSearchLayer\FromQGIS"
 
             Case 2
-                g_strStartFolder = "c:\gsgo3d\z_tools\layer_json"
+                strStartFolder = "c:\gsgo3d\z_tools\layer_json"
 
             Case 3
-                g_strStartFolder = "c:\gsgo3d\z_tools\layer_json"
+                strStartFolder = "c:\gsgo3d\z_tools\layer_json"
         End Select
 
         'dispose of the selection dialog
@@ -37,7 +37,7 @@ Public Class frmGravityNodetoLine
         objBrowser.Multiselect = False
 
         'set root path 
-        objBrowser.InitialDirectory = g_strStartFolder
+        objBrowser.InitialDirectory = strStartFolder
         objBrowser.Filter = "Xml Export Files|*.xml"
 
         'ok clicked
@@ -256,7 +256,7 @@ Public Class frmGravityNodetoLine
                         ' into.
                         pnt(1) = pntArray(lngposition)
                         'get the line geometry
-                        Dim pntTemp As String = GetGeomList("polyline", pnt)
+                        Dim strWKT As String = GetGeomList("polyline", pnt)
 
                         'get matching record
                         Dim row2 As DataRow = dsSourcePoint.Tables(0).Rows(lngposition)
@@ -265,9 +265,9 @@ Public Class frmGravityNodetoLine
                         Dim upname, downname As String
                         upname = ""
                         downname = ""
-                        Dim upID, downid As String
-                        upID = "-1"
-                        downid = "-1"
+                        Dim upRim, downRim As String
+                        upRim = "-1"
+                        downRim = "-1"
                         Dim invert_up, invert_down As String
                         invert_up = "-1"
                         invert_down = "-1"
@@ -277,10 +277,10 @@ Public Class frmGravityNodetoLine
                         'get surface level
                         If DataTableColumnExists(dsSourcePoint.Tables(0), cboSurface.Text) Then
                             If Not IsDBNull(row2.Item(cboSurface.Text)) Then
-                                downid = row2.Item(cboSurface.Text).ToString
+                                downRim = row2.Item(cboSurface.Text).ToString
                             End If
                             If Not IsDBNull(row.Item(cboSurface.Text)) Then
-                                upID = row.Item(cboSurface.Text).ToString
+                                upRim = row.Item(cboSurface.Text).ToString
                             End If
                         End If
 
@@ -300,7 +300,7 @@ Public Class frmGravityNodetoLine
                                 invert_down = dblDepth.ToString
 
                                 'normalise this down to surface
-                                dblDepth = Val(downid) - Val(invert_down) + 0.1
+                                dblDepth = Val(downRim) - Val(invert_down) + 0.1
                                 invert_down = dblDepth.ToString
                             End If
                             If Not IsDBNull(row.Item(cboInvDepth.Text)) Then
@@ -309,13 +309,13 @@ Public Class frmGravityNodetoLine
                                 invert_up = dblDepth.ToString
 
                                 'normalise this down to surface
-                                dblDepth = Val(upID) - Val(invert_up)
+                                dblDepth = Val(upRim) - Val(invert_up)
                                 invert_up = dblDepth.ToString
                             End If
                         End If
 
                         'write the file
-                        Dim strOutput As String = (lngArrayCounter + 1).ToString & "," & strIDArray(lngArrayCounter) & "," & strIDArray(lngposition) & "," & upID & "," & downid & "," & invert_up & "," & invert_down & "," & upsize & ",""" & pntTemp & """" & vbNewLine
+                        Dim strOutput As String = (lngArrayCounter + 1).ToString & "," & strIDArray(lngArrayCounter) & "," & strIDArray(lngposition) & "," & upRim & "," & downRim & "," & invert_up & "," & invert_down & "," & upsize & ",""" & strWKT & """" & vbNewLine
 
                         'add to the file
                         strFile = strFile & strOutput
