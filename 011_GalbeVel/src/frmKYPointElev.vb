@@ -21,8 +21,8 @@ Public Class frmKYPointElev
     ''' </summary>
     Private Sub BuildDemIndex()
         m_DemIndex = Nothing
-        Dim opid As DataSet = New DataSet()
-        Dim tbl As DataTable = opid.Tables.Add
+        Dim ds As DataSet = New DataSet()
+        Dim tbl As DataTable = ds.Tables.Add
         tbl.Columns.Add("name")
         tbl.Columns.Add("ncols", GetType(Int32))
         tbl.Columns.Add("nrows", GetType(Int32))
@@ -71,7 +71,7 @@ Public Class frmKYPointElev
                 End If
             End With
         Next
-        m_DemIndex = opid
+        m_DemIndex = ds
         Me.DataGridView1.DataSource = tbl
     End Sub
     ''' <summary>
@@ -80,8 +80,8 @@ Public Class frmKYPointElev
     ''' </summary>
     Private Sub BuildDemIndex2()
         m_DemIndex = Nothing
-        Dim opid As DataSet = New DataSet()
-        Dim tbl As DataTable = opid.Tables.Add
+        Dim ds As DataSet = New DataSet()
+        Dim tbl As DataTable = ds.Tables.Add
         tbl.Columns.Add("name")
         tbl.Columns.Add("ncols", GetType(Int32))
         tbl.Columns.Add("nrows", GetType(Int32))
@@ -122,7 +122,7 @@ Public Class frmKYPointElev
                 rw("lly2") = .lly + (.nSize * .nRows)
             End With
         Next
-        m_DemIndex = opid
+        m_DemIndex = ds
         Me.DataGridView1.DataSource = tbl
     End Sub
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
@@ -133,22 +133,22 @@ Public Class frmKYPointElev
         dlg = Nothing
     End Sub
     Private Sub cboXML_DropDown(sender As System.Object, e As System.EventArgs) Handles cboXML.DropDown
-        Dim settingFile As String
+        Dim xmlFile As String
         Dim fname As String
         Dim t As String
         cboXML.Items.Clear()
-        For Each settingFile In Directory.GetFiles(txtFolder.Text & "\xml")
-            GetFileName(settingFile, fname, t)
+        For Each xmlFile In Directory.GetFiles(txtFolder.Text & "\xml")
+            GetFileName(xmlFile, fname, t)
             ' A QGIS export is converted once into a .shp.gse.xml next to it, with spaces in the
             ' name turned into underscores. The source file is then deleted, so later drop-downs
             ' only see the converted file.
-            If settingFile.ToLower.EndsWith(".qgis.xml") Then
+            If xmlFile.ToLower.EndsWith(".qgis.xml") Then
                 Dim q As New clsQGISXML
-                Dim ds As DataSet = q.ProcessXML(settingFile)
+                Dim ds As DataSet = q.ProcessXML(xmlFile)
                 fname = fname.Replace(" ", "_")
                 fname = fname.Substring(0, fname.Length - ".qgis.xml".Length) & ".qgis.xml"
                 ds.WriteXml(t & "\" & fname.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
-                IO.File.Delete(settingFile)
+                IO.File.Delete(xmlFile)
                 q = Nothing
                 ' Only point layers are listed. This is judged from the first row of the second
                 ' table.
@@ -159,7 +159,7 @@ Public Class frmKYPointElev
                 ds = Nothing
             Else
                 Dim ds As New DataSet
-                ds.ReadXml(settingFile, XmlReadMode.ReadSchema)
+                ds.ReadXml(xmlFile, XmlReadMode.ReadSchema)
                 If ds.Tables(1).Rows(0)("geometrytype").tolower = "point" Then
                     cboXML.Items.Add(fname)
                 End If
@@ -311,8 +311,8 @@ Public Class frmKYPointElev
         If Not DataTableColumnExists(ds.Tables(0), "_elev") Then ds.Tables(0).Columns.Add("_elev", GetType(System.String))
 
         cnt = 0
-        Dim udatadem As clsAsciiDEM = New clsAsciiDEM
-        Dim dtld As DataTable = m_DemIndex.Tables(0)
+        Dim dem As clsAsciiDEM = New clsAsciiDEM
+        Dim tbl As DataTable = m_DemIndex.Tables(0)
         For Each dr As DataRow In ds.Tables(0).Rows
             cnt = cnt + 1
             Dim x As Double = dr("x1")
@@ -324,7 +324,7 @@ Public Class frmKYPointElev
             Dim row As DataRow
 
             row = Nothing
-            For Each r1 As DataRow In dtld.Rows
+            For Each r1 As DataRow In tbl.Rows
                 If (pt.X > r1("llx") And pt.X < r1("llx2")) Then
                     If (pt.Y > r1("lly") And pt.Y < r1("lly2")) Then
                         row = r1
@@ -337,8 +337,8 @@ Public Class frmKYPointElev
                 Dim infile As String = row("file")
                 ' The grid is reloaded from its file for every point, even when consecutive points
                 ' fall in the same grid.
-                udatadem.InitializeDem(infile, False)
-                ELEV = udatadem.GetDemValue(pt.X, pt.Y)
+                dem.InitializeDem(infile, False)
+                ELEV = dem.GetDemValue(pt.X, pt.Y)
                 Dim dblelev As Double = Val(ELEV)
                 ELEV = dblelev.ToString
 
@@ -549,9 +549,9 @@ Public Class frmKYPointElev
                 lst.Add(dist.ToString & "," & ELEV & "," & stapnts(cnt).X.ToString & "," & stapnts(cnt).Y.ToString)
                 dist = dist + tSpace
             Next
-            Dim sgoodname As String = ""
+            Dim str As String = ""
             For Each s As String In lst
-                sgoodname = sgoodname & s & ControlChars.NewLine
+                str = str & s & ControlChars.NewLine
             Next
 
             Dim saparr() As String = cboXML.Text.Split(".")
@@ -563,7 +563,7 @@ Public Class frmKYPointElev
 
             Dim outfile As String = dr(cboName.Text)
             outfile = outfile.Replace(" ", "_") & ".csv"
-            IO.File.WriteAllText(folder & "\" & outfile, sgoodname)
+            IO.File.WriteAllText(folder & "\" & outfile, str)
             gnode.Name = folder & "\" & outfile
             GC.Collect()
         Next
