@@ -8,7 +8,7 @@ Public Class frmFilterLAS
         Dim lazTool As String
         Dim xmlStr As String
         Dim outfile As String
-        Dim file As String, fileName As String, fileExt As String
+        Dim file As String, fileName As String, filePath As String
 
         Dim pdalout As String
         ' Lets the form repaint between files, since WaitForExit below holds the UI thread.
@@ -23,7 +23,7 @@ Public Class frmFilterLAS
 
             file = argFile
             xmlStr = My.Resources.pdal_filter_grid
-            Call GetFileName(file, fileName, fileExt)
+            Call GetFileName(file, fileName, filePath)
 
             ' The output keeps the input name, lowercased, with its extension unchanged. A .las
             ' input therefore writes a .las name.
@@ -65,7 +65,7 @@ Public Class frmFilterLAS
         Dim lazTool As String
         Dim xmlStr As String
         Dim outfile As String
-        Dim file As String, fileName As String, fileExt As String
+        Dim file As String, fileName As String, filePath As String
 
         Dim pdalout As String
         Application.DoEvents()
@@ -79,7 +79,7 @@ Public Class frmFilterLAS
 
             file = argFile
             xmlStr = My.Resources.pdal_estimaterank_2
-            Call GetFileName(file, fileName, fileExt)
+            Call GetFileName(file, fileName, filePath)
 
             outfile = pdalout + "\" + fileName.ToLower.Replace(".laz", ".laz")
             ' Deleting first means an earlier output of the same name is replaced rather than
@@ -119,7 +119,7 @@ Public Class frmFilterLAS
         Dim lazTool As String
         Dim xmlStr As String
         Dim outfile As String
-        Dim file As String, fileName As String, fileExt As String
+        Dim file As String, fileName As String, filePath As String
 
         Dim pdalout As String
         Application.DoEvents()
@@ -133,7 +133,7 @@ Public Class frmFilterLAS
 
             file = argFile
             xmlStr = My.Resources.pdal_radialdensity
-            Call GetFileName(file, fileName, fileExt)
+            Call GetFileName(file, fileName, filePath)
 
             outfile = pdalout + "\" + fileName.ToLower.Replace(".laz", ".laz")
             Call DeleteFile2(outfile)
@@ -165,7 +165,7 @@ Public Class frmFilterLAS
         Dim lazTool As String
         Dim xmlStr As String
         Dim outfile As String
-        Dim file As String, fileName As String, fileExt As String
+        Dim file As String, fileName As String, filePath As String
 
         Dim pdalout As String
         Application.DoEvents()
@@ -179,7 +179,7 @@ Public Class frmFilterLAS
 
             file = argFile
             xmlStr = My.Resources.pdal_buildings
-            Call GetFileName(file, fileName, fileExt)
+            Call GetFileName(file, fileName, filePath)
 
             outfile = pdalout + "\" + fileName.ToLower.Replace(".laz", ".laz")
             Call DeleteFile2(outfile)
@@ -214,7 +214,7 @@ Public Class frmFilterLAS
         Dim lazTool As String
         Dim xmlStr As String
         Dim outfile As String
-        Dim file As String, fileName As String, fileExt As String
+        Dim file As String, fileName As String, filePath As String
 
         Dim pdalout As String
         Application.DoEvents()
@@ -228,7 +228,7 @@ Public Class frmFilterLAS
 
             file = argFile
             xmlStr = My.Resources.pdal_filter_decimate
-            Call GetFileName(file, fileName, fileExt)
+            Call GetFileName(file, fileName, filePath)
 
             outfile = pdalout + "\" + fileName.ToLower.Replace(".laz", ".laz")
             Call DeleteFile2(outfile)
@@ -270,7 +270,7 @@ Public Class frmFilterLAS
         Dim lazTool As String
         Dim xmlStr As String
         Dim outfile As String
-        Dim file As String, fileName As String, fileExt As String
+        Dim file As String, fileName As String, filePath As String
 
         Dim pdalout As String
         Application.DoEvents()
@@ -284,7 +284,7 @@ Public Class frmFilterLAS
 
             file = argFile
             xmlStr = My.Resources.pdal_divide
-            Call GetFileName(file, fileName, fileExt)
+            Call GetFileName(file, fileName, filePath)
 
             ' The # stays in the name so the PDAL writer can number each piece it writes.
             outfile = pdalout + "\" + System.IO.Path.GetFileNameWithoutExtension(fileName).ToLower + "_#" + System.IO.Path.GetExtension(fileName).ToLower
@@ -326,7 +326,7 @@ Public Class frmFilterLAS
         Dim lazTool As String
         Dim xmlStr As String
         Dim outfile As String
-        Dim file As String, fileName As String, fileExt As String
+        Dim file As String, fileName As String, filePath As String
 
         Dim pdalout As String
         Application.DoEvents()
@@ -340,7 +340,7 @@ Public Class frmFilterLAS
 
             file = argFile
             xmlStr = My.Resources.pdal_filter_chip
-            Call GetFileName(file, fileName, fileExt)
+            Call GetFileName(file, fileName, filePath)
 
             outfile = pdalout + "\" + System.IO.Path.GetFileNameWithoutExtension(fileName).ToLower + "_chip_#" + System.IO.Path.GetExtension(fileName).ToLower
             Call DeleteFile2(outfile)
@@ -382,7 +382,7 @@ Public Class frmFilterLAS
         Dim lazTool As String
         Dim xmlStr As String
         Dim outfile As String
-        Dim file As String, fileName As String, fileExt As String
+        Dim file As String, fileName As String, filePath As String
 
         Dim pdalout As String
         Application.DoEvents()
@@ -396,7 +396,7 @@ Public Class frmFilterLAS
 
             file = argFile
             xmlStr = My.Resources.pdal_filter_split
-            Call GetFileName(file, fileName, fileExt)
+            Call GetFileName(file, fileName, filePath)
 
             outfile = pdalout + "\" + System.IO.Path.GetFileNameWithoutExtension(fileName).ToLower + "_split_#" + System.IO.Path.GetExtension(fileName).ToLower
             Call DeleteFile2(outfile)
@@ -427,7 +427,7 @@ Public Class frmFilterLAS
         Dim lazTool As String
         Dim xmlStr As String
         Dim outfile As String
-        Dim file As String, fileName As String, fileExt As String
+        Dim file As String, fileName As String, filePath As String
 
         Dim pdalout As String
         Application.DoEvents()
@@ -441,7 +441,7 @@ Public Class frmFilterLAS
 
             file = argFile
             xmlStr = My.Resources.pdal_filter_ground
-            Call GetFileName(file, fileName, fileExt)
+            Call GetFileName(file, fileName, filePath)
 
             ' Each class gets its own file, for example class 2 gives name_class_2.laz. An
             ' existing file for that class is not regenerated.
@@ -511,8 +511,8 @@ Public Class frmFilterLAS
                             maxpt = sresult(1).Trim
                     End Select
                 Next
-                Dim filename As String, fileext As String
-                Call GetFileName(strfile, filename, fileext)
+                Dim filename As String, filepath As String
+                Call GetFileName(strfile, filename, filepath)
                 ' Sub-items follow the column order Name, Version, Count, Min, Max.
                 Dim item As ListViewItem = ListView1.Items.Add(filename)
                 item.SubItems.Add(version)
@@ -540,23 +540,23 @@ Public Class frmFilterLAS
 
         butGetFeatures.Enabled = False
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        Dim pdalLAZChop As String
+        Dim las2lasTool As String
         ' las2las is taken from the potree folder under the application, not from g_PDALPath.
-        pdalLAZChop = System.Windows.Forms.Application.StartupPath + "\potree\las2las.exe"
+        las2lasTool = System.Windows.Forms.Application.StartupPath + "\potree\las2las.exe"
         Try
             ' Any error creating the output folder is swallowed here.
             System.IO.Directory.CreateDirectory(txtOut.Text)
         Catch ex As Exception
 
         End Try
-        If System.IO.File.Exists(pdalLAZChop) = True Then
+        If System.IO.File.Exists(las2lasTool) = True Then
             Dim objp As New Process
 
             labRunning.Text = "Running..."
             labRunning.ForeColor = Color.Red
             Application.DoEvents()
 
-            objp.StartInfo.FileName = pdalLAZChop
+            objp.StartInfo.FileName = las2lasTool
 
             Dim item As ListViewItem
             Dim i As Integer
@@ -721,7 +721,7 @@ Public Class frmFilterLAS
     End Sub
     Private Sub LAZtoDTM(ByVal argLAS As String, ByVal argXGrid As Double, ByVal argYGrid As Double)
         Dim strXML As String
-        Dim strFileName As String, strFileExt As String
+        Dim strFileName As String, strFilePath As String
         strXML = My.Resources.pdal_dtm
         Dim p As New Process
 
@@ -734,8 +734,8 @@ Public Class frmFilterLAS
             pdalOut = Replace(argLAS, ".las", ".tif", Compare:=CompareMethod.Text)
         End If
 
-        Call GetFileName(argLAS, strFileName, strFileExt)
-        Call DeleteFile2(strFileExt & "pipeline.json")
+        Call GetFileName(argLAS, strFileName, strFilePath)
+        Call DeleteFile2(strFilePath & "pipeline.json")
         Call DeleteFile2(pdalOut)
 
         strXML = strXML.Replace("<LAS>", argLAS)
@@ -748,7 +748,7 @@ Public Class frmFilterLAS
         System.IO.File.WriteAllText(txtOut.Text & "\pipeline.json", strXML)
         p.StartInfo.FileName = g_PDALPath + "\pdal.exe"
         p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-        p.StartInfo.Arguments = "pipeline " & Chr(34) & strFileExt & "pipeline.json" & Chr(34)
+        p.StartInfo.Arguments = "pipeline " & Chr(34) & strFilePath & "pipeline.json" & Chr(34)
         p.Start()
         p.WaitForExit()
         GC.Collect()
