@@ -18,7 +18,7 @@ Friend Class clsQGISXML
     ''' Turns the flattened coordinate text made by JsontoList into points, dropping any third (z)
     ''' value.
     ''' </summary>
-    Private Function coordinatestoxml(ByVal argXY As String) As PNT2D()
+    Private Function CoordinatestoPoints(ByVal argXY As String) As PNT2D()
         Dim aPNT As New PNT2D
         Dim sXY As String = argXY
         Dim aCnt As Integer
@@ -294,8 +294,8 @@ Friend Class clsQGISXML
     ''' </summary>
     Friend Function ProcessJSON(ByVal argFile As String, Optional ByVal argPROJ4 As String = "") As DataSet
         Dim strFN As String
-        Dim strExt As String
-        modFeaturestoPointCloud.GetFileName(argFile, strFN, strExt)
+        Dim strPath As String
+        modFeaturestoPointCloud.GetFileName(argFile, strFN, strPath)
         Dim aList As Generic.List(Of geo_json) = Me.JsontoList(argFile)
         Dim aColFields As New Generic.List(Of String)
         Dim strType As String
@@ -384,7 +384,7 @@ Friend Class clsQGISXML
                     r(aColNames(i)) = aColVals(i)
                 Next
 
-                aPntList = coordinatestoxml(g.geometry)
+                aPntList = CoordinatestoPoints(g.geometry)
                 ' Reprojection runs before the centroid, bbox, length and area are computed, so
                 ' all of these are in the reprojected coordinates.
                 If argPROJ4 <> "" Then
@@ -540,8 +540,8 @@ Friend Class clsQGISXML
     Friend Function ProcessCSV(ByVal argFile As String) As DataSet
 
         Dim strFN As String
-        Dim strExt As String
-        modFeaturestoPointCloud.GetFileName(argFile, strFN, strExt)
+        Dim strPath As String
+        modFeaturestoPointCloud.GetFileName(argFile, strFN, strPath)
         Dim aDS As DataSet
         Try
             Dim aColNames As New Generic.List(Of String)
@@ -716,7 +716,7 @@ Friend Class clsQGISXML
         Next
         Debug.WriteLine(aColFields.Count)
         m_DS = BuildGseXMLDataset2(aColFields)
-        Dim aGroupname As String = ""
+        Dim aValue As String = ""
         Dim aType As String = ""
         Dim aMINMAX(aStr.Length - 2) As PNT2D
         Dim aGPts(aStr.Length - 2) As PNT2D
@@ -725,50 +725,50 @@ Friend Class clsQGISXML
 
             Dim aDatarow As DataRow = m_DS.Tables(0).Rows.Add
             Dim newraw As String = aStr(i)
-            aGroupname = GetXMLStringValue("geometrytype", newraw)
+            aValue = GetXMLStringValue("geometrytype", newraw)
 
-            aType = aGroupname
+            aType = aValue
 
             For Each aDataCol As DataColumn In m_DS.Tables(0).Columns
                 Select Case aDataCol.Caption.ToLower
                     Case "x1", "y1", "minx", "maxx", "miny", "maxy", "m_arc", "m_arctype", "geometry", "geometrytype", "gslength", "gsarea", "flagreview", "geocnt"
                     Case Else
                         If aDataCol.Caption.ToLower = "muid_g" Then
-                            aGroupname = ""
-                            aGroupname = GetXMLStringValue(aDataCol.Caption.ToLower, newraw)
+                            aValue = ""
+                            aValue = GetXMLStringValue(aDataCol.Caption.ToLower, newraw)
                             ' A muid_g shorter than 3 characters is replaced by a new GUID, so
                             ' every row gets an identifier.
-                            If aGroupname.Length < 3 Then
+                            If aValue.Length < 3 Then
                                 Dim aGuid As Guid = Guid.NewGuid
-                                aGroupname = aGuid.ToString
+                                aValue = aGuid.ToString
 
                             End If
-                            aDatarow(aDataCol.Caption) = aGroupname
+                            aDatarow(aDataCol.Caption) = aValue
                         Else
 
 
-                            aGroupname = GetXMLStringValue(aDataCol.Caption.ToLower, newraw)
+                            aValue = GetXMLStringValue(aDataCol.Caption.ToLower, newraw)
                             ' Empty values and the text NULL leave the field DBNull. Date fields
                             ' take only text that IsDate accepts.
-                            If aGroupname <> "" And aGroupname <> "NULL" Then
+                            If aValue <> "" And aValue <> "NULL" Then
                                 If aDataCol.DataType.Name.ToLower = "datetime" Then
-                                    If IsDate(aGroupname) Then
-                                        aDatarow(aDataCol.Caption) = aGroupname
+                                    If IsDate(aValue) Then
+                                        aDatarow(aDataCol.Caption) = aValue
                                     End If
                                 Else
                                     ' A value longer than the column's MaxLength is shortened,
                                     ' because assigning it whole would throw.
                                     If aDataCol.MaxLength > 0 Then
-                                        If aGroupname.Length > aDataCol.MaxLength Then
-                                            aDatarow(aDataCol.Caption) = aGroupname.Substring(0, aDataCol.MaxLength)
+                                        If aValue.Length > aDataCol.MaxLength Then
+                                            aDatarow(aDataCol.Caption) = aValue.Substring(0, aDataCol.MaxLength)
                                         Else
-                                            aDatarow(aDataCol.Caption) = aGroupname
+                                            aDatarow(aDataCol.Caption) = aValue
                                         End If
                                     Else
                                         ' Conversion failures on columns without a length limit
                                         ' are ignored and leave the field DBNull.
                                         Try
-                                            aDatarow(aDataCol.Caption) = aGroupname
+                                            aDatarow(aDataCol.Caption) = aValue
                                         Catch ex As Exception
 
                                         End Try
@@ -784,12 +784,12 @@ Friend Class clsQGISXML
             ' Records with any other geometrytype get no geometry or bbox values.
             Select Case aType.ToLower
                 Case "point"
-                    aGroupname = GetXMLStringValue("x1", newraw)
+                    aValue = GetXMLStringValue("x1", newraw)
                     ' Val reads with a dot as the decimal separator and gives 0 for text that is
                     ' not numeric.
-                    Dim ax As Double = Val(aGroupname)
-                    aGroupname = GetXMLStringValue("y1", newraw)
-                    Dim ay As Double = Val(aGroupname)
+                    Dim ax As Double = Val(aValue)
+                    aValue = GetXMLStringValue("y1", newraw)
+                    Dim ay As Double = Val(aValue)
                     aDatarow("x1") = ax
                     aDatarow("y1") = ay
                     aDatarow("minx") = ax
@@ -810,10 +810,10 @@ Friend Class clsQGISXML
                     aDatarow("m_arc") = ""
                     aDatarow("m_arctype") = ""
                 Case "polygon"
-                    aGroupname = GetXMLStringValue("xy", newraw)
+                    aValue = GetXMLStringValue("xy", newraw)
                     ' The raw xy text is also kept when the dataset has a raw_wkt column.
-                    If modFeaturestoPointCloud.DataTableColumnExists(m_DS.Tables(0), "raw_wkt") = True Then aDatarow("raw_wkt") = aGroupname
-                    Dim aPoly() As PNT2D = GeoListtoPolygon(aGroupname)
+                    If modFeaturestoPointCloud.DataTableColumnExists(m_DS.Tables(0), "raw_wkt") = True Then aDatarow("raw_wkt") = aValue
+                    Dim aPoly() As PNT2D = GeoListtoPolygon(aValue)
                     Dim aGeom As String = ""
                     Dim aclass As New clsToByteArray
                     aGeom = aclass.PointstoXML2(aPoly, "polygon")
@@ -839,14 +839,14 @@ Friend Class clsQGISXML
 
                     aDatarow("geometry") = aGeom
                 Case "polyline"
-                    aGroupname = GetXMLStringValue("xy", newraw)
+                    aValue = GetXMLStringValue("xy", newraw)
                     Dim aLine() As PNT2D
                     ' Multilinestring text goes through GeoListtoPolygon, other line text through
                     ' GeoListtoPolyline.
-                    If aGroupname.ToLower.StartsWith("multilinestring") Then
-                        aLine = GeoListtoPolygon(aGroupname)
+                    If aValue.ToLower.StartsWith("multilinestring") Then
+                        aLine = GeoListtoPolygon(aValue)
                     Else
-                        aLine = GeoListtoPolyline(aGroupname)
+                        aLine = GeoListtoPolyline(aValue)
                     End If
                     Dim aGeom As String = ""
                     Dim aclass As New clsToByteArray
