@@ -594,10 +594,10 @@ out1:
         Dim ds As New DataSet
         Dim cs As String = ""
         If argCN.ToLower.EndsWith(".csv") Then
-            Dim d As String
-            Dim f As String
-            GetFileName(argCN, d, f)
-            cs = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & f & ";Extended Properties=""Text;HDR=YES;FMT=Delimited"""
+            Dim csvName As String
+            Dim csvFolder As String
+            GetFileName(argCN, csvName, csvFolder)
+            cs = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & csvFolder & ";Extended Properties=""Text;HDR=YES;FMT=Delimited"""
             Dim odbAdapter As OleDbDataAdapter
             Try
                 odbAdapter = New OleDbDataAdapter()
@@ -609,11 +609,11 @@ out1:
             End Try
         Else
             If argCN.ToLower.EndsWith(".mdb") Then
-                Dim pth As String
-                Dim fName As String
-                GetFileName(argCN, pth, fName)
+                Dim mdbName As String
+                Dim mdbFolder As String
+                GetFileName(argCN, mdbName, mdbFolder)
 
-                cs = "DRIVER={Microsoft Access Driver (*.mdb)};DEFAULTDIR=" & fName.TrimEnd("\") & ";DBQ=" & pth & ";"
+                cs = "DRIVER={Microsoft Access Driver (*.mdb)};DEFAULTDIR=" & mdbFolder.TrimEnd("\") & ";DBQ=" & mdbName & ";"
                 Dim odbAdapter As Odbc.OdbcDataAdapter
                 odbAdapter = New OdbcDataAdapter
                 Try
@@ -731,7 +731,7 @@ out1:
         Dim strCmd As String
         Dim file As String
         Dim fn As String
-        Dim fn_nopath As String
+        Dim fn_path As String
         Dim lname As String
         Dim DestinationFolder As String
         If Not IO.File.Exists(exe) Then
@@ -749,7 +749,7 @@ out1:
         file = argCSVFile
         If file.ToLower.EndsWith(".csvt") Then Exit Sub
 
-        GetFileName(file, fn, fn_nopath)
+        GetFileName(file, fn, fn_path)
         Dim sa() As String
         sa = fn.Split(".") 'to strip extension
         lname = sa(0)
@@ -763,16 +763,16 @@ out1:
         strCmd = strCmd.Replace("<IN>", source)
         strCmd = strCmd.Replace("<OUT>", dest)
         Try
-            Dim myPDAflatten As New Process
+            Dim ogrProcess As New Process
 
-            myPDAflatten.StartInfo.FileName = exe
+            ogrProcess.StartInfo.FileName = exe
 
-            myPDAflatten.StartInfo.Arguments = strCmd
-            myPDAflatten.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            myPDAflatten.Start()
-            myPDAflatten.WaitForExit()
-            myPDAflatten.Dispose()
-            myPDAflatten = Nothing
+            ogrProcess.StartInfo.Arguments = strCmd
+            ogrProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+            ogrProcess.Start()
+            ogrProcess.WaitForExit()
+            ogrProcess.Dispose()
+            ogrProcess = Nothing
         Catch ex As Exception
 
         End Try
@@ -790,7 +790,7 @@ out1:
         Dim strCmd As String
         Dim file As String
         Dim fn As String
-        Dim fn_nopath As String
+        Dim fn_path As String
         Dim lname As String
         Dim DestinationFolder As String
         If Not IO.File.Exists(exe) Then
@@ -808,7 +808,7 @@ out1:
         file = argCSVFile
         If file.ToLower.EndsWith(".csvt") Then Exit Sub
 
-        GetFileName(file, fn, fn_nopath)
+        GetFileName(file, fn, fn_path)
         Dim sa() As String
         sa = fn.Split(".") 'to strip extension
         lname = sa(0)
@@ -821,16 +821,16 @@ out1:
         strCmd = strCmd.Replace("<IN>", source)
         strCmd = strCmd.Replace("<OUT>", dest & "\" & lname & ".shp")
         Try
-            Dim myPDAflatten As New Process
+            Dim ogrProcess As New Process
 
-            myPDAflatten.StartInfo.FileName = exe
+            ogrProcess.StartInfo.FileName = exe
 
-            myPDAflatten.StartInfo.Arguments = strCmd
-            myPDAflatten.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            myPDAflatten.Start()
-            myPDAflatten.WaitForExit()
-            myPDAflatten.Dispose()
-            myPDAflatten = Nothing
+            ogrProcess.StartInfo.Arguments = strCmd
+            ogrProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+            ogrProcess.Start()
+            ogrProcess.WaitForExit()
+            ogrProcess.Dispose()
+            ogrProcess = Nothing
         Catch ex As Exception
 
         End Try
