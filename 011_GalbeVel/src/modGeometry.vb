@@ -27,10 +27,10 @@ Module modGeometry
 
     '****************************STATE PLANE CONVERSIONS*********************************
     Friend Function PROJ4toNAD83(argX As Double, argY As Double, argProj4 As String) As PNT2D
-        ' WGS84 here holds the NAD 1983 geographic system and OSGB36 the system argProj4
+        ' nad83 holds the NAD 1983 geographic system and proj4Info the system argProj4
         ' describes; ReprojectPoints converts from its third argument to its fourth.
-        Dim WGS84 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
-        Dim OSGB36 = ProjectionInfo.FromProj4String(argProj4)
+        Dim nad83 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
+        Dim proj4Info = ProjectionInfo.FromProj4String(argProj4)
         Dim xy(1) As Double
         xy(0) = argX
         xy(1) = argY
@@ -38,20 +38,20 @@ Module modGeometry
         z(0) = 1
         ' ReprojectPoints rewrites xy in place for one point from index 0, X then Y, with z
         ' holding one value per point. On the geographic side X is longitude and Y latitude.
-        Reproject.ReprojectPoints(xy, z, OSGB36, WGS84, 0, 1)
+        Reproject.ReprojectPoints(xy, z, proj4Info, nad83, 0, 1)
         PROJ4toNAD83.X = xy(0)
         PROJ4toNAD83.Y = xy(1)
     End Function
     Friend Function NAD83toPROJ4(argX As Double, argY As Double, argProj4 As String) As PNT2D
-        Dim WGS84 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
-        Dim OSGB36 = ProjectionInfo.FromProj4String(argProj4)
+        Dim nad83 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
+        Dim proj4Info = ProjectionInfo.FromProj4String(argProj4)
         Dim xy(1) As Double
         xy(0) = argX
         xy(1) = argY
         Dim z(0) As Double
         z(0) = 1
         ' Same setup as PROJ4toNAD83 with source and target swapped.
-        Reproject.ReprojectPoints(xy, z, WGS84, OSGB36, 0, 1)
+        Reproject.ReprojectPoints(xy, z, nad83, proj4Info, 0, 1)
         NAD83toPROJ4.X = xy(0)
         NAD83toPROJ4.Y = xy(1)
     End Function
@@ -60,14 +60,14 @@ Module modGeometry
     ''' Output is in the Kentucky FIPS 1600 state plane zone, in feet.
     ''' </summary>
     Friend Function NAD83toKYSingleZone(argX As Double, argY As Double) As PNT2D
-        Dim WGS84 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
-        Dim OSGB36 = KnownCoordinateSystems.Projected.StatePlaneNad1983Feet.NAD1983StatePlaneKentuckyFIPS1600Feet
+        Dim nad83 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
+        Dim kyZone = KnownCoordinateSystems.Projected.StatePlaneNad1983Feet.NAD1983StatePlaneKentuckyFIPS1600Feet
         Dim xy(1) As Double
         xy(0) = argX
         xy(1) = argY
         Dim z(0) As Double
         z(0) = 1
-        Reproject.ReprojectPoints(xy, z, WGS84, OSGB36, 0, 1)
+        Reproject.ReprojectPoints(xy, z, nad83, kyZone, 0, 1)
         NAD83toKYSingleZone.X = xy(0)
         NAD83toKYSingleZone.Y = xy(1)
     End Function
@@ -79,9 +79,9 @@ Module modGeometry
     ''' is returned.
     ''' </summary>
     Friend Function NAD83PointstoProj4(argPnts() As PNT2D, argProj4 As String) As PNT2D()
-        Dim WGS84 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
+        Dim nad83 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
         ' The projection is parsed once per call and reused for every point.
-        Dim OSGB36 = ProjectionInfo.FromProj4String(argProj4)
+        Dim proj4Info = ProjectionInfo.FromProj4String(argProj4)
         Dim retpnt2d As PNT2D
         For i As Integer = 0 To argPnts.Length - 1
             Dim xy(1) As Double
@@ -89,7 +89,7 @@ Module modGeometry
             xy(1) = argPnts(i).Y
             Dim z(0) As Double
             z(0) = 1
-            Reproject.ReprojectPoints(xy, z, WGS84, OSGB36, 0, 1)
+            Reproject.ReprojectPoints(xy, z, nad83, proj4Info, 0, 1)
             retpnt2d.X = xy(0)
             retpnt2d.Y = xy(1)
             argPnts(i) = retpnt2d
@@ -97,8 +97,8 @@ Module modGeometry
         Return argPnts
     End Function
     Friend Function NAD83PointstoKYSingleZone(argPnts() As PNT2D) As PNT2D()
-        Dim WGS84 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
-        Dim OSGB36 = KnownCoordinateSystems.Projected.StatePlaneNad1983Feet.NAD1983StatePlaneKentuckyFIPS1600Feet
+        Dim nad83 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
+        Dim kyZone = KnownCoordinateSystems.Projected.StatePlaneNad1983Feet.NAD1983StatePlaneKentuckyFIPS1600Feet
         Dim retpnt2d As PNT2D
         For i As Integer = 0 To argPnts.Length - 1
             Dim xy(1) As Double
@@ -106,7 +106,7 @@ Module modGeometry
             xy(1) = argPnts(i).Y
             Dim z(0) As Double
             z(0) = 1
-            Reproject.ReprojectPoints(xy, z, WGS84, OSGB36, 0, 1)
+            Reproject.ReprojectPoints(xy, z, nad83, kyZone, 0, 1)
             retpnt2d.X = xy(0)
             retpnt2d.Y = xy(1)
             argPnts(i) = retpnt2d
@@ -120,8 +120,8 @@ Module modGeometry
     ''' This fills a fresh array and leaves argPnts untouched. An empty input gives an empty array.
     ''' </summary>
     Friend Function KYSingleZonePointstoNAD83(argPnts() As PNT2D) As PNT2D()
-        Dim WGS84 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
-        Dim OSGB36 = KnownCoordinateSystems.Projected.StatePlaneNad1983Feet.NAD1983StatePlaneKentuckyFIPS1600Feet
+        Dim nad83 As ProjectionInfo = KnownCoordinateSystems.Geographic.NorthAmerica.NorthAmericanDatum1983
+        Dim kyZone = KnownCoordinateSystems.Projected.StatePlaneNad1983Feet.NAD1983StatePlaneKentuckyFIPS1600Feet
         Dim retpnt2d As PNT2D
         Dim retpnt2dArray(argPnts.Length - 1) As PNT2D
 
@@ -131,7 +131,7 @@ Module modGeometry
             xy(1) = argPnts(i).Y
             Dim z(0) As Double
             z(0) = 1
-            Reproject.ReprojectPoints(xy, z, OSGB36, WGS84, 0, 1)
+            Reproject.ReprojectPoints(xy, z, kyZone, nad83, 0, 1)
             retpnt2d.X = xy(0)
             retpnt2d.Y = xy(1)
             retpnt2dArray(i) = retpnt2d
