@@ -41,8 +41,8 @@ Public Class frmKYZTileDownload
                 Dim lstFiles() As String = Directory.GetFiles(g_rootFolder + "\grids\user")
                 For Each f As String In lstFiles
                     If f.ToLower.EndsWith(".shp.gse.xml") Then
-                        Dim strName As String = "", strExt As String = ""
-                        GetFileName(f, strName, strExt)
+                        Dim strName As String = "", strPath As String = ""
+                        GetFileName(f, strName, strPath)
                         cboType.Items.Add("user\" & strName)
                     End If
                 Next
@@ -65,8 +65,8 @@ Public Class frmKYZTileDownload
                 Dim lstFiles() As String = Directory.GetFiles(g_rootFolder + "\grids\user")
                 For Each f As String In lstFiles
                     If f.ToLower.EndsWith(".shp.gse.xml") Then
-                        Dim strName As String = "", strExt As String = ""
-                        GetFileName(f, strName, strExt)
+                        Dim strName As String = "", strPath As String = ""
+                        GetFileName(f, strName, strPath)
                         cboType.Items.Add("user\" & strName)
                     End If
                 Next
@@ -82,20 +82,20 @@ Public Class frmKYZTileDownload
     ''' listing, since there is no Try.
     ''' </summary>
     Private Sub cboXML_DropDown(sender As Object, e As EventArgs) Handles cboXML.DropDown
-        Dim strName As String = "", strExt As String = ""
+        Dim strName As String = "", strPath As String = ""
         cboXML.Items.Clear()
         Dim strInput As String = g_rootProjects & "\" & g_Project & "\xml"
         Dim lstFiles() As String = Directory.GetFiles(strInput, "*.xml")
         For Each f In lstFiles
-            GetFileName(f, strName, strExt)
+            GetFileName(f, strName, strPath)
             If f.ToLower.EndsWith(".qgis.xml") Then
                 Dim objQX As New clsQGISXML
                 Dim ds As DataSet = objQX.ProcessXML(f)
                 If ds.Tables(1).Rows(0).Item("geometrytype").ToString.ToLower = "polygon" Then
-                    ' Here strExt holds the folder and strName the file name with extension, so
+                    ' Here strPath holds the folder and strName the file name with extension, so
                     ' "site.qgis.xml" becomes "site.shp.gse.xml" beside it.
                     strName = strName.Substring(0, strName.Length - ".qgis.xml".Length) & ".qgis.xml"
-                    ds.WriteXml(strExt + "\" + strName.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
+                    ds.WriteXml(strPath + "\" + strName.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
                     File.Delete(f)
                     objQX = Nothing
                     cboXML.Items.Add(strName.Replace(".qgis.xml", ".shp.gse.xml"))
@@ -1182,8 +1182,8 @@ Public Class frmKYZTileDownload
             'http://www.pdal.io/stages/filters.reprojection.html
 
             'http://www.pdal.io/stages/filters.html#filters-stage
-            Dim strName As String, strExt As String
-            GetFileName(strIn, strName, strExt)
+            Dim strName As String, strPath As String
+            GetFileName(strIn, strName, strPath)
             Dim strOrig As String = ".laz"
             Dim strNew As String = ".laz"
             Dim strLAS As String = strOut + "\" + Replace(strName, strOrig, strNew, Compare:=CompareMethod.Text)
@@ -1226,8 +1226,8 @@ Public Class frmKYZTileDownload
                 'http://www.pdal.io/stages/filters.reprojection.html
 
                 'http://www.pdal.io/stages/filters.html#filters-stage
-                Dim strName As String, strExt As String
-                GetFileName(strIn, strName, strExt)
+                Dim strName As String, strPath As String
+                GetFileName(strIn, strName, strPath)
                 Dim strOrig As String = ".laz"
                 Dim strNew As String = ".txt"
                 Dim strLAS As String = strOut + "\" + strName.ToLower.Replace(strOrig, strNew)
@@ -1275,8 +1275,8 @@ Public Class frmKYZTileDownload
                 'http://www.pdal.io/stages/filters.reprojection.html
 
                 'http://www.pdal.io/stages/filters.html#filters-stage
-                Dim strName As String, strExt As String
-                GetFileName(strIn, strName, strExt)
+                Dim strName As String, strPath As String
+                GetFileName(strIn, strName, strPath)
                 Dim strOrig As String = ".img"
                 Dim strNew As String = ".txt"
                 ' The .txt path is the existence check for this tile. While it exists the .img is
@@ -1888,8 +1888,8 @@ Public Class frmKYZTileDownload
             strOpts = " -a_srs """ & g_2548 & """"
             Dim lst() As String = Directory.GetFiles(argFolder, "*.jpg")
             For Each strJP As String In lst
-                Dim strName As String = "", strExt As String = ""
-                GetFileName(strJP, strName, strExt)
+                Dim strName As String = "", strPath As String = ""
+                GetFileName(strJP, strName, strPath)
                 Me.Cursor = Cursors.WaitCursor
                 Dim strInput As String = strJP
                 ' The name is lowercased before the replace, so "Tile.JPG" becomes "tile.tif".
