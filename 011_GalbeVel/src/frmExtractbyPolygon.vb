@@ -107,7 +107,7 @@ Public Class frmExtractbyPolygon
         Dim strClipFolder As String
         Dim strPDALexe As String
 
-        strTxt = My.Resources.pdal_extract_txt.ToString
+        strTxt = My.Resources.pdal_extract_txt
         strFolder = ""
         strClipFolder = ""
         strFolder = ""
@@ -136,8 +136,8 @@ Public Class frmExtractbyPolygon
 
                 strFile = txtFolder.Text & "\" & li.Text
                 strTxt = My.Resources.pdal_extract_txt_bounds
-                Dim strExt As String
-                GetFileName(strFile, n, strExt)
+                Dim strPath As String
+                GetFileName(strFile, n, strPath)
 
                 strFolder = strFile
                 ' Removes a four-character extension. For example, "tile_01.laz" becomes
@@ -212,10 +212,10 @@ Public Class frmExtractbyPolygon
     ''' </summary>
     Private Sub ExtractbyPolyAll()
         'Extract all points into one text file - punt on the shapefile idea for now - DEM last option
-        Dim Projection As String = "X,Y,Z,Red,Green,Blue"
+        Dim OrderRGB As String = "X,Y,Z,Red,Green,Blue"
         ' In the text writer's order list, ":n" sets the decimals written for that dimension: 3
         ' for X and Y, 5 for Z.
-        Dim ProjectionNoRGB As String = "X:3,Y:3,Z:5"
+        Dim OrderNoRGB As String = "X:3,Y:3,Z:5"
         butGetFeatures.Enabled = False
         g_Form.Cursor = Cursors.WaitCursor
         labRunning.Text = "Running..."
@@ -247,7 +247,7 @@ Public Class frmExtractbyPolygon
         Dim strClipFolder As String
         Dim strPDALexe As String
 
-        strTxt = My.Resources.pdal_extract_txt.ToString
+        strTxt = My.Resources.pdal_extract_txt
         strFolder = ""
         strClipFolder = ""
         strFolder = ""
@@ -299,8 +299,8 @@ Public Class frmExtractbyPolygon
                 End If
 
                 Dim n As String
-                Dim strExt As String
-                GetFileName(strFile, n, strExt)
+                Dim strPath As String
+                GetFileName(strFile, n, strPath)
 
                 strFolder = strFile
                 ' Removes a four-character extension. For example, "tile_01.laz" becomes
@@ -320,9 +320,9 @@ Public Class frmExtractbyPolygon
 
                 strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder)
                 If chkHasRGB.Checked Then
-                    strTxt = strTxt.Replace("<ORDER>", Projection)
+                    strTxt = strTxt.Replace("<ORDER>", OrderRGB)
                 Else
-                    strTxt = strTxt.Replace("<ORDER>", ProjectionNoRGB)
+                    strTxt = strTxt.Replace("<ORDER>", OrderNoRGB)
                 End If
                 ' The slash swap must come after every path is substituted. Backslashes are escape
                 ' characters in the JSON pipeline, and a path inserted later would keep them.
@@ -444,8 +444,8 @@ Public Class frmExtractbyPolygon
     ''' </summary>
     Private Sub ExtractbyPoly()
         'Extract all points into one text file - punt on the shapefile idea for now - DEM last option
-        Dim Projection As String = "X,Y,Z,Red,Green,Blue"
-        Dim Projection2 As String = "X,Y,Z"
+        Dim OrderRGB As String = "X,Y,Z,Red,Green,Blue"
+        Dim OrderXYZ As String = "X,Y,Z"
         butGetFeatures.Enabled = False
         g_Form.Cursor = Cursors.WaitCursor
         labRunning.Text = "Running..."
@@ -557,7 +557,7 @@ Public Class frmExtractbyPolygon
         Dim strClipFolder As String
         Dim strPDALexe As String
 
-        strTxt = My.Resources.pdal_extract_txt.ToString
+        strTxt = My.Resources.pdal_extract_txt
         strFolder2 = ""
         strClipFolder = ""
         strFolder = ""
@@ -605,8 +605,8 @@ Public Class frmExtractbyPolygon
                 End If
 
 
-                Dim strExt As String
-                GetFileName(strFile, n, strExt)
+                Dim strPath As String
+                GetFileName(strFile, n, strPath)
 
                 strFolder2 = strFile
                 ' Removes a four-character extension. For example, "tile_01.laz" becomes
@@ -621,10 +621,10 @@ Public Class frmExtractbyPolygon
 
                 strTxt = strTxt.Replace("<CLASS>", numClass.Value.ToString)
                 If chkHasRGB.Checked Then
-                    strTxt = strTxt.Replace("<ORDER>", Projection)
+                    strTxt = strTxt.Replace("<ORDER>", OrderRGB)
                 Else
                     ' This order must match the "-iparse xyz" order passed to las2las below.
-                    strTxt = strTxt.Replace("<ORDER>", Projection2)
+                    strTxt = strTxt.Replace("<ORDER>", OrderXYZ)
                 End If
                 strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder)
                 ' The slash swap must come after every path is substituted. Backslashes are escape
@@ -854,7 +854,7 @@ Public Class frmExtractbyPolygon
         p2 = p2 & "share\gdal"
         p2 = p2.Replace("\", "/")
         ' The output path is lowercased along with the extension swap.
-        Dim strSHP As String = argDEM.ToLower.Replace(".tif", ".dxf")
+        Dim strDXF As String = argDEM.ToLower.Replace(".tif", ".dxf")
 
         Dim newProc3 As New System.Diagnostics.Process
 
@@ -864,7 +864,7 @@ Public Class frmExtractbyPolygon
 
         strTxt = strTxt.Replace("<INTERVAL>", argInterval.ToString)
         strTxt = strTxt.Replace("<TIF>", argDEM)
-        strTxt = strTxt.Replace("<SHP>", strSHP)
+        strTxt = strTxt.Replace("<SHP>", strDXF)
         strTxt = strTxt.Replace("<GDALDATA>", p2)
         newProc3.StartInfo.Arguments = strTxt
 
@@ -910,8 +910,8 @@ Public Class frmExtractbyPolygon
         Dim bounds2 As PNT2D
 
         Dim pMax, pMin As PNT2D
-        Dim strTitle, strExt As String
-        GetFileName(argLAS, strTitle, strExt)
+        Dim strTitle, strPath As String
+        GetFileName(argLAS, strTitle, strPath)
         Dim strHeader As String = ReadLASHeader(argLAS, False)
 
         Dim s() As String
@@ -997,8 +997,8 @@ Public Class frmExtractbyPolygon
         Dim bounds As PNT2D
         Dim bounds2 As PNT2D
         Dim pMax, pMin As PNT2D
-        Dim strTitle, strExt As String
-        GetFileName(argLAS, strTitle, strExt)
+        Dim strTitle, strPath As String
+        GetFileName(argLAS, strTitle, strPath)
         Dim strHeader As String = ReadLASHeader(argLAS, False)
 
         Dim s() As String
@@ -1096,7 +1096,7 @@ Public Class frmExtractbyPolygon
         Dim strClipFolder As String
         Dim strPDALexe As String
 
-        strTxt = My.Resources.pdal_extract_txt.ToString
+        strTxt = My.Resources.pdal_extract_txt
         strFolder = ""
         strClipFolder = ""
         strFolder = ""
@@ -1143,8 +1143,8 @@ Public Class frmExtractbyPolygon
 
 
                 Dim n As String
-                Dim strExt As String
-                GetFileName(strFile, n, strExt)
+                Dim strPath As String
+                GetFileName(strFile, n, strPath)
 
                 strFolder = strFile
                 ' Removes a four-character extension. For example, "tile_01.laz" becomes
@@ -1298,7 +1298,7 @@ Public Class frmExtractbyPolygon
         Dim strClipFolder As String
         Dim strPDALexe As String
 
-        strTxt = My.Resources.pdal_extract_txt.ToString
+        strTxt = My.Resources.pdal_extract_txt
         strFolder2 = ""
         strClipFolder = ""
         strFolder2 = ""
@@ -1344,8 +1344,8 @@ Public Class frmExtractbyPolygon
                 End If
 
 
-                Dim strExt As String
-                GetFileName(strFile, n, strExt)
+                Dim strPath As String
+                GetFileName(strFile, n, strPath)
 
                 strFolder2 = strFile
                 ' Removes a four-character extension. For example, "tile_01.laz" becomes
@@ -1518,7 +1518,7 @@ Public Class frmExtractbyPolygon
             If file.ToLower.EndsWith(".las") Or file.ToLower.EndsWith(".laz") Then
                 Dim t As String
                 Dim strFilename As String
-                Dim strExt As String
+                Dim strPath As String
                 Dim li As ListViewItem
 
                 ' chkDetails asks for verbose header output, which can be slow.
@@ -1551,7 +1551,7 @@ Public Class frmExtractbyPolygon
 
                 Next
 
-                GetFileName(file, strFilename, strExt)
+                GetFileName(file, strFilename, strPath)
                 li = ListView1.Items.Add(strFilename)
                 ' The full header is kept for the double-click view.
                 li.Tag = t
@@ -1635,8 +1635,8 @@ Public Class frmExtractbyPolygon
 
     Private Sub MasterAddWKT(ByVal argFile As String, ByVal argOutFolder As String)
         Dim strTitle As String
-        Dim strExt As String
-        GetFileName(argFile, strTitle, strExt)
+        Dim strPath As String
+        GetFileName(argFile, strTitle, strPath)
 
         Dim outStream As System.IO.TextWriter = New StreamWriter(argOutFolder & "\" & strTitle.ToLower.Replace(".txt", ".csv"))
         outStream.WriteLine("X,Y,Z,WKT")
@@ -1661,7 +1661,6 @@ Public Class frmExtractbyPolygon
     End Sub
 
     Private Function MergeTxtFiles() As Integer
-        Dim intRecs As Integer
 
 
         Dim dirO As String = txtOut.Text
@@ -1707,8 +1706,7 @@ Public Class frmExtractbyPolygon
         DeleteFile2(dirO & "\master.txt")
         g_Form.Cursor = System.Windows.Forms.Cursors.Default
 
-        intRecs = line
-        Return intRecs
+        Return line
     End Function
 
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs)
@@ -1955,15 +1953,15 @@ Public Class frmExtractbyPolygon
         Dim s As String = "-f " & Chr(34) & "ESRI Shapefile" & Chr(34) & " -select X,Y,Z" & " -a_srs " & Chr(34) & proj4 & Chr(34) & " " & Chr(34) & "<OUT>" & Chr(34) & " " & Chr(34) & "<IN>" & Chr(34)
 
         Dim strFileCSVT As String
-        Dim strExt As String
+        Dim strPath As String
         Dim strFolderShap As String
         strFileCSVT = argCSVFile
         ' A .csvt path is ignored. Only the .csv is converted.
         If Not strFileCSVT.ToLower.EndsWith(".csvt") Then
-            GetFileName(strFileCSVT, strFileCSVT, strExt)
+            GetFileName(strFileCSVT, strFileCSVT, strPath)
             Dim inStr() As String = strFileCSVT.Split(".")
             strFolderShap = inStr(0)
-            Dim shpFile As String = argCSVFile
+            Dim csvFile As String = argCSVFile
 
             Dim outFolder As String = strFolderShap
             outFolder = argOutFolder
@@ -1975,7 +1973,7 @@ Public Class frmExtractbyPolygon
             Dim intZ As Integer = 0
 
             Dim strOut As String = s
-            strOut = strOut.Replace("<IN>", shpFile)
+            strOut = strOut.Replace("<IN>", csvFile)
             ' The output is the folder, so ogr2ogr writes the shapefile into argOutFolder.
             strOut = strOut.Replace("<OUT>", outFolder)
             Try
