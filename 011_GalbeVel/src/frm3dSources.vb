@@ -30,7 +30,7 @@ Public Class frm3dSources
         ' The node's Name holds the full project folder path set when the tree is filled; its Text
         ' is only the display label.
         Dim path As String = e.Node.Name & "\points"
-        Dim m_Version As String = ""
+        Dim lasVersion As String = ""
         Dim n_points As String = ""
         Dim min As String = ""
         Dim max As String = ""
@@ -46,7 +46,7 @@ Public Class frm3dSources
             files = Directory.GetFiles(path)
             For Each file In files
                 info = New FileInfo(file)
-                m_Version = ""
+                lasVersion = ""
                 ' Reset for each file so a non-LAS file, or a header without the key, shows 0
                 ' rather than the previous file's count.
                 n_points = "0"
@@ -64,7 +64,7 @@ Public Class frm3dSources
                         cols = line.ToLower.Trim.Split(":")
                         ky = cols(0)
                         Select Case ky
-                            Case "version major.minor" : m_Version = cols(1).Trim
+                            Case "version major.minor" : lasVersion = cols(1).Trim
                             Case "number of point records" : n_points = cols(1).Trim
                             Case "min x y z" : min = cols(1).Trim
                             Case "max x y z" : max = cols(1).Trim
@@ -94,8 +94,8 @@ Public Class frm3dSources
             For Each strDirectory As String In DirArray
 
                 Dim strFolder As String
-                Dim strNumber As String
-                Call GetFileName(strDirectory, strFolder, strNumber)
+                Dim strPath As String
+                Call GetFileName(strDirectory, strFolder, strPath)
                 ' Only folders with this marker file are listed; its text is "label|subtitle".
                 If File.Exists(strDirectory & "\do_not_delete.gsgo") Then
                     Dim strTxt As String = File.ReadAllText(strDirectory & "\do_not_delete.gsgo")
