@@ -240,19 +240,19 @@ next_record:
         Dim sTool As String
         sTool = Application.StartupPath & "\potree\las2las.exe"
 
-        Dim thrun As New Process
-        thrun.StartInfo.FileName = sTool
-        thrun.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+        Dim proc As New Process
+        proc.StartInfo.FileName = sTool
+        proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         ' The xyzRGB parse order must match the tab-separated column order written for each point.
         ' The .txt file is left beside the .laz.
-        thrun.StartInfo.Arguments = "-i " & Chr(34) & txtFolder.Text & "\output_las\" & sBaseName & ".txt" & Chr(34) & " -iparse xyzRGB -o " & _
+        proc.StartInfo.Arguments = "-i " & Chr(34) & txtFolder.Text & "\output_las\" & sBaseName & ".txt" & Chr(34) & " -iparse xyzRGB -o " & _
             Chr(34) & txtFolder.Text & "\output_las\" & sBaseName & ".laz" & Chr(34)
-        thrun.Start()
+        proc.Start()
         ' This blocks the UI thread until conversion ends, and the cursor is restored only
         ' afterwards.
-        thrun.WaitForExit()
-        thrun.Dispose()
-        thrun = Nothing
+        proc.WaitForExit()
+        proc.Dispose()
+        proc = Nothing
 
 
         Me.Cursor = Cursors.Default
