@@ -57,10 +57,10 @@ Public Class frmAddAnno
             Dim arPos() As String = sTxt.Split(":")
             ' Needs at least two colons; any parts after the third are ignored.
             If arPos.Length >= 3 Then 'ok
-                Dim camTrg As String = arPos(1).Trim 'assume
-                camTrg = camTrg.ToLower.Replace("camera target", "")
-                Dim camPos As String = arPos(2).Trim
-                Dim ar() As String = camTrg.Split(",")
+                Dim camPos As String = arPos(1).Trim 'assume
+                camPos = camPos.ToLower.Replace("camera target", "")
+                Dim camTrg As String = arPos(2).Trim
+                Dim ar() As String = camPos.Split(",")
                 If ar.Length = 3 Then
                     Dim x, y, z As Double
                     ' Val reads the leading number and gives 0 for non-numeric text, so " 1.5 ,
@@ -68,17 +68,17 @@ Public Class frmAddAnno
                     x = Val(ar(0))
                     y = Val(ar(1))
                     z = Val(ar(2))
-                    camTrg = x.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & y.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & z.ToString(System.Globalization.CultureInfo.InvariantCulture)
-                    txtCameraPosition.Text = camTrg.Replace(" ", "") ' tried paste this before and has tabs?
+                    camPos = x.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & y.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & z.ToString(System.Globalization.CultureInfo.InvariantCulture)
+                    txtCameraPosition.Text = camPos.Replace(" ", "") ' tried paste this before and has tabs?
                 End If
-                ar = camPos.Split(",")
+                ar = camTrg.Split(",")
                 If ar.Length = 3 Then
                     Dim x, y, z As Double
                     x = Val(ar(0))
                     y = Val(ar(1))
                     z = Val(ar(2))
-                    camPos = x.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & y.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & z.ToString(System.Globalization.CultureInfo.InvariantCulture)
-                    txtCameraTarget.Text = camPos.Replace(" ", "")
+                    camTrg = x.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & y.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & z.ToString(System.Globalization.CultureInfo.InvariantCulture)
+                    txtCameraTarget.Text = camTrg.Replace(" ", "")
                 End If
             End If
         Catch ex As Exception
