@@ -99,7 +99,7 @@ Public Class frmImageHotspot
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         ' The step grows with the current area: a 1000x500 box gives sqrt(500000) * 0.0001, about
         ' 0.071.
-        _scaleDelta = Math.Sqrt(CInt(PictureBox1.Width * PictureBox1.Height)) * 0.0001
+        _scaleDelta = Math.Sqrt(PictureBox1.Width * PictureBox1.Height) * 0.0001
         _scale += _scaleDelta
 
         'Set image size based on original image scaled by _scale
@@ -108,7 +108,7 @@ Public Class frmImageHotspot
     End Sub
 
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
-        _scaleDelta = Math.Sqrt(CInt(PictureBox1.Width * PictureBox1.Height)) * 0.0001
+        _scaleDelta = Math.Sqrt(PictureBox1.Width * PictureBox1.Height) * 0.0001
         _scale -= _scaleDelta
 
         ' Set image size based on original image scaled by _scale
@@ -254,7 +254,7 @@ Public Class frmImageHotspot
             ' The new factor is the known distance divided by Distance1. Because Distance1 already
             ' includes the current m_SF and the result replaces m_SF, calibrate with SF reset to
             ' 1. For example, 200 picture units for a 50 m distance gives 0.25.
-            If CDbl(Val(txtDistance1.Text)) <> 0 Then sf = CDbl(Val(txtDistance2.Text)) / CDbl(Val(txtDistance1.Text))
+            If Val(txtDistance1.Text) <> 0 Then sf = Val(txtDistance2.Text) / Val(txtDistance1.Text)
         Catch ex As Exception
 
         End Try
