@@ -18,7 +18,7 @@ Friend Class clsQGISXML
     ''' Turns the flattened coordinate text made by JsontoList into points, dropping any third (z)
     ''' value.
     ''' </summary>
-    Private Function CoordinatestoPoints(ByVal argXY As String) As PNT2D()
+    Private Function coordinatestopoints(ByVal argXY As String) As PNT2D()
         Dim aPNT As New PNT2D
         Dim sXY As String = argXY
         Dim aCnt As Integer
@@ -384,7 +384,7 @@ Friend Class clsQGISXML
                     r(aColNames(i)) = aColVals(i)
                 Next
 
-                aPntList = CoordinatestoPoints(g.geometry)
+                aPntList = coordinatestopoints(g.geometry)
                 ' Reprojection runs before the centroid, bbox, length and area are computed, so
                 ' all of these are in the reprojected coordinates.
                 If argPROJ4 <> "" Then
