@@ -207,8 +207,8 @@ Module Module1
 
     Friend Function GetMidPointofPolyline(ByVal points() As PointF) As PointF
 
-        Dim pAngle As Double
-        Dim rAngle As Double
+        Dim dHalfDist As Double
+        Dim dRunDist As Double
         Dim MidPoint As System.Drawing.PointF
         Dim dDist As Double
         Dim dRemain As Double
@@ -217,17 +217,17 @@ Module Module1
         Dim dPercent As Double, dX As Double, dY As Double
 
         Try
-            pAngle = MeasureDistance(points)
-            pAngle = pAngle / 2
+            dHalfDist = MeasureDistance(points)
+            dHalfDist = dHalfDist / 2
             MidPoint = New System.Drawing.PointF
 
             For i = 0 To points.Length - 2
                 dDist = GetDistance(points(i), points(i + 1))
-                If rAngle + dDist > pAngle Then
+                If dRunDist + dDist > dHalfDist Then
                     pt1 = points(i)
                     pt2 = points(i + 1)
 
-                    dRemain = pAngle - rAngle
+                    dRemain = dHalfDist - dRunDist
                     dPercent = dRemain / dDist
 
                     dX = pt2.X - pt1.X
@@ -241,7 +241,7 @@ Module Module1
                     MidPoint = New PointF(CSng(dX), CSng(dY))
 
                     Return MidPoint
-                ElseIf rAngle + dDist = pAngle Then
+                ElseIf dRunDist + dDist = dHalfDist Then
                     pt2 = points(i + 1)
                     dX = pt2.X
                     dY = pt2.Y
@@ -249,7 +249,7 @@ Module Module1
                     MidPoint = New PointF(CSng(dX), CSng(dY))
                     Return MidPoint
                 Else
-                    rAngle += dDist
+                    dRunDist += dDist
                 End If
             Next
 
@@ -355,8 +355,8 @@ Module Module1
 
     Public Function GetMidPointofPolyline2(ByVal points() As PNT2D) As PNT2D
 
-        Dim pAngle As Double
-        Dim rAngle As Double
+        Dim dHalfDist As Double
+        Dim dRunDist As Double
         Dim MidPoint As PNT2D
         Dim dDist As Double
         Dim dRemain As Double
@@ -365,17 +365,17 @@ Module Module1
         Dim dPercent As Double, dX As Double, dY As Double
 
         Try
-            pAngle = MeasureDistance2(points)
-            pAngle = pAngle / 2
+            dHalfDist = MeasureDistance2(points)
+            dHalfDist = dHalfDist / 2
 
 
             For i = 0 To points.Length - 2
                 dDist = GetDistance2(points(i), points(i + 1))
-                If rAngle + dDist > pAngle Then
+                If dRunDist + dDist > dHalfDist Then
                     pt1 = points(i)
                     pt2 = points(i + 1)
 
-                    dRemain = pAngle - rAngle
+                    dRemain = dHalfDist - dRunDist
                     dPercent = dRemain / dDist
 
                     dX = pt2.X - pt1.X
@@ -388,7 +388,7 @@ Module Module1
                     MidPoint.X = dX
                     MidPoint.Y = dY
                     Return MidPoint
-                ElseIf rAngle + dDist = pAngle Then
+                ElseIf dRunDist + dDist = dHalfDist Then
                     pt2 = points(i + 1)
                     dX = pt2.X
                     dY = pt2.Y
@@ -396,7 +396,7 @@ Module Module1
                     MidPoint.Y = dY
                     Return MidPoint
                 Else
-                    rAngle += dDist
+                    dRunDist += dDist
                 End If
             Next
 
