@@ -2407,10 +2407,10 @@ Error_Handler:
         Dim PDP1 As PointF
         Dim unitsPerFoot As Double
         Dim LenO As Double
-        Dim LenR1 As Integer
-        Dim LenR2 As Integer
-        Dim LenL1 As Integer
-        Dim LenL2 As Integer
+        Dim RFrom As Integer
+        Dim RTo As Integer
+        Dim LFrom As Integer
+        Dim LTo As Integer
         Dim MP1 As Double
         Dim MP2 As Double
         Dim intAdd As Integer
@@ -2673,24 +2673,24 @@ Error_Handler:
                             End If
                             m_CalcStreet = Street
                             LenO = rstCalc.Fields("len").Value
-                            LenR1 = rstCalc.Fields("rfrom").Value
-                            LenL1 = rstCalc.Fields("lfrom").Value
-                            LenR2 = rstCalc.Fields("rto").Value
-                            LenL2 = rstCalc.Fields("lto").Value
-                            If LenL1 = 0 Then
-                                LenL1 = LenR1
+                            RFrom = rstCalc.Fields("rfrom").Value
+                            LFrom = rstCalc.Fields("lfrom").Value
+                            RTo = rstCalc.Fields("rto").Value
+                            LTo = rstCalc.Fields("lto").Value
+                            If LFrom = 0 Then
+                                LFrom = RFrom
 
                             End If
-                            If LenR1 = 0 Then
-                                LenR1 = LenL1
+                            If RFrom = 0 Then
+                                RFrom = LFrom
 
                             End If
-                            If LenL2 = 0 Then
-                                LenL2 = LenL1
+                            If LTo = 0 Then
+                                LTo = LFrom
 
                             End If
-                            If LenR2 = 0 Then
-                                LenR2 = LenL2
+                            If RTo = 0 Then
+                                RTo = LTo
 
                             End If
 
@@ -2747,11 +2747,11 @@ Error_Handler:
                 If PickPointLeft(PDP1, PD1, PDP0) = True Then
                     Debug.WriteLine(PickUpNbr & "," & Street & " Left")
                     If reversed = "N" Then
-                        unitsPerFoot = (LenL2 - LenL1) / END_FEET
+                        unitsPerFoot = (LTo - LFrom) / END_FEET
                         curDist = sta1 - LenO + (((PDP0.X - PD1.X) ^ 2 + (PDP0.Y - PD1.Y) ^ 2) ^ 0.5)
-                        intAdd = LenL1 + (curDist * unitsPerFoot)
+                        intAdd = LFrom + (curDist * unitsPerFoot)
 
-                        If IsOdd(LenL1) = True Then
+                        If IsOdd(LFrom) = True Then
                             If IsOdd(intAdd) = False Then
                                 intAdd += 1
                             End If
@@ -2763,11 +2763,11 @@ Error_Handler:
 
                         m_CalcAddress = intAdd.ToString & " " & Street
                     Else
-                        unitsPerFoot = (LenL1 - LenL2) / END_FEET
+                        unitsPerFoot = (LFrom - LTo) / END_FEET
                         curDist = END_FEET - sta1 + (((PDP0.X - PD1.X) ^ 2 + (PDP0.Y - PD1.Y) ^ 2) ^ 0.5)
-                        intAdd = LenL2 + (curDist * unitsPerFoot)
+                        intAdd = LTo + (curDist * unitsPerFoot)
 
-                        If IsOdd(LenL2) = True Then
+                        If IsOdd(LTo) = True Then
                             If IsOdd(intAdd) = False Then
                                 intAdd += 1
                             End If
@@ -2783,10 +2783,10 @@ Error_Handler:
                 Else
                     Debug.WriteLine(PickUpNbr & "," & Street & " Right")
                     If reversed = "N" Then
-                        unitsPerFoot = (LenR2 - LenR1) / END_FEET
+                        unitsPerFoot = (RTo - RFrom) / END_FEET
                         curDist = sta1 - LenO + (((PDP0.X - PD1.X) ^ 2 + (PDP0.Y - PD1.Y) ^ 2) ^ 0.5)
-                        intAdd = LenR1 + (curDist * unitsPerFoot)
-                        If IsOdd(LenR1) = True Then
+                        intAdd = RFrom + (curDist * unitsPerFoot)
+                        If IsOdd(RFrom) = True Then
                             If IsOdd(intAdd) = False Then
                                 intAdd += 1
                             End If
@@ -2797,12 +2797,12 @@ Error_Handler:
                         End If
                         m_CalcAddress = intAdd.ToString & " " & Street
                     Else
-                        unitsPerFoot = (LenR1 - LenR2) / END_FEET
+                        unitsPerFoot = (RFrom - RTo) / END_FEET
                         curDist = END_FEET - sta1 + (((PDP0.X - PD1.X) ^ 2 + (PDP0.Y - PD1.Y) ^ 2) ^ 0.5)
 
-                        intAdd = LenR2 + (curDist * unitsPerFoot)
+                        intAdd = RTo + (curDist * unitsPerFoot)
 
-                        If IsOdd(LenR2) = True Then
+                        If IsOdd(RTo) = True Then
                             If IsOdd(intAdd) = False Then
                                 intAdd += 1
                             End If
