@@ -206,55 +206,55 @@ l_000:
             m_dbVersion = "UNKNOWN"
         End If
 
-        Dim rstInter As ADODB.Recordset
-        rstInter = m_CN.GetRecordset("select * from xgsuffix")
-        If rstInter Is Nothing = False Then
-            Do Until rstInter.EOF
+        Dim rstType As ADODB.Recordset
+        rstType = m_CN.GetRecordset("select * from xgsuffix")
+        If rstType Is Nothing = False Then
+            Do Until rstType.EOF
                 Dim stdTyp As clsStandardType
                 stdTyp = AddStreetType()
-                stdTyp.TypeAlias = rstInter.Fields("suffixalias").Value
-                stdTyp.TypeName = rstInter.Fields("suffixname").Value
-                stdTyp.TypeValue = rstInter.Fields("suffix").Value
-                rstInter.MoveNext()
+                stdTyp.TypeAlias = rstType.Fields("suffixalias").Value
+                stdTyp.TypeName = rstType.Fields("suffixname").Value
+                stdTyp.TypeValue = rstType.Fields("suffix").Value
+                rstType.MoveNext()
             Loop
         End If
-        rstInter = m_CN.GetRecordset("select suffix from xgsuffix group by suffix")
-        If rstInter Is Nothing = False Then
-            Do Until rstInter.EOF
+        rstType = m_CN.GetRecordset("select suffix from xgsuffix group by suffix")
+        If rstType Is Nothing = False Then
+            Do Until rstType.EOF
                 Dim stdTyp As clsStandardType
                 stdTyp = AddStreetTypeU()
-                stdTyp.TypeAlias = rstInter.Fields("suffix").Value
-                stdTyp.TypeName = rstInter.Fields("suffix").Value
-                stdTyp.TypeValue = rstInter.Fields("suffix").Value
-                rstInter.MoveNext()
+                stdTyp.TypeAlias = rstType.Fields("suffix").Value
+                stdTyp.TypeName = rstType.Fields("suffix").Value
+                stdTyp.TypeValue = rstType.Fields("suffix").Value
+                rstType.MoveNext()
             Loop
         End If
 
-        rstInter = m_CN.GetRecordset("select * from xgprefix")
-        If rstInter Is Nothing = False Then
-            Do Until rstInter.EOF
+        rstType = m_CN.GetRecordset("select * from xgprefix")
+        If rstType Is Nothing = False Then
+            Do Until rstType.EOF
                 Dim stdTyp As clsStandardType
                 stdTyp = AddPrefixType()
-                stdTyp.TypeAlias = rstInter.Fields("prefixalias").Value
-                stdTyp.TypeName = rstInter.Fields("prefixname").Value
-                stdTyp.TypeValue = rstInter.Fields("prefix").Value
-                rstInter.MoveNext()
+                stdTyp.TypeAlias = rstType.Fields("prefixalias").Value
+                stdTyp.TypeName = rstType.Fields("prefixname").Value
+                stdTyp.TypeValue = rstType.Fields("prefix").Value
+                rstType.MoveNext()
             Loop
         End If
 
-        rstInter = m_CN.GetRecordset("select * from xgsuffixdir")
-        If rstInter Is Nothing = False Then
-            Do Until rstInter.EOF
+        rstType = m_CN.GetRecordset("select * from xgsuffixdir")
+        If rstType Is Nothing = False Then
+            Do Until rstType.EOF
                 Dim stdTyp As clsStandardType
                 stdTyp = AddSuffixType()
-                stdTyp.TypeAlias = rstInter.Fields("suffixdiralias").Value
-                stdTyp.TypeName = rstInter.Fields("suffixdirname").Value
-                stdTyp.TypeValue = rstInter.Fields("suffixdir").Value
-                rstInter.MoveNext()
+                stdTyp.TypeAlias = rstType.Fields("suffixdiralias").Value
+                stdTyp.TypeName = rstType.Fields("suffixdirname").Value
+                stdTyp.TypeValue = rstType.Fields("suffixdir").Value
+                rstType.MoveNext()
             Loop
         End If
 
-        rstInter = Nothing
+        rstType = Nothing
         GC.Collect()
         Return m_Initialized
 L_999:
