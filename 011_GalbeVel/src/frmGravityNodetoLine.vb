@@ -181,8 +181,8 @@ Public Class frmGravityNodetoLine
             Dim strDownID As String = cboDownID.Text
 
             'arrays for info
-            Dim strNameArray() As String = New String(dsSourcePoint.Tables(0).Rows.Count) {}
             Dim strIDArray() As String = New String(dsSourcePoint.Tables(0).Rows.Count) {}
+            Dim strNameArray() As String = New String(dsSourcePoint.Tables(0).Rows.Count) {}
             Dim pntArray() As PNT2D = New PNT2D(dsSourcePoint.Tables(0).Rows.Count) {}
             Dim pnt(1) As PNT2D
             Dim ptID As PNT2D
@@ -198,16 +198,16 @@ Public Class frmGravityNodetoLine
                 'get the muid-g and text value
                 Dim strName1 As String = ""
                 Dim strID1 As String = ""
-                strIDArray(lngArrayCounter) = ""
                 strNameArray(lngArrayCounter) = ""
+                strIDArray(lngArrayCounter) = ""
                 If Not IsDBNull(row.Item(strName)) Then
                     strName1 = row.Item(strName).ToString.Trim
 
                     'see if there is something to consider
                     If strName1 <> "" Then
                         'assign the name and a preliminary ID
-                        strIDArray(lngArrayCounter) = strName1
                         strNameArray(lngArrayCounter) = strName1
+                        strIDArray(lngArrayCounter) = strName1
 
                         'assign the muid if it exists
                         If Not IsDBNull(row.Item(strID)) Then
@@ -217,7 +217,7 @@ Public Class frmGravityNodetoLine
                                 strID1 = strName1
                             End If
                             'assign it 
-                            strNameArray(lngArrayCounter) = strID1
+                            strIDArray(lngArrayCounter) = strID1
                         End If
                     End If
                 End If
@@ -227,7 +227,7 @@ Public Class frmGravityNodetoLine
             Next
 
             ' Reset so the counter again equals the row index. Both loops walk the same rows in
-            ' the same order, so it lines up with pntArray and strIDArray.
+            ' the same order, so it lines up with pntArray and strNameArray.
             lngArrayCounter = 0
             'build the files
             Dim strFile As String = "line_id,fromname,toname,from_rim,to_rim,from_invert,to_invert,from_size,wkt_geometry" & vbNewLine
@@ -246,7 +246,7 @@ Public Class frmGravityNodetoLine
                     ' The lookup is an exact, case-sensitive match against the trimmed name
                     ' values. With duplicate names, the first row wins. -1 means no downstream
                     ' node, and no row is written.
-                    Dim lngposition As Integer = Array.IndexOf(strIDArray, strDownIDValue)
+                    Dim lngposition As Integer = Array.IndexOf(strNameArray, strDownIDValue)
 
                     'if the text is in the array
                     If lngposition <> -1 Then
@@ -315,7 +315,7 @@ Public Class frmGravityNodetoLine
                         End If
 
                         'write the file
-                        Dim strOutput As String = (lngArrayCounter + 1).ToString & "," & strIDArray(lngArrayCounter) & "," & strIDArray(lngposition) & "," & upRim & "," & downRim & "," & invert_up & "," & invert_down & "," & upsize & ",""" & strWKT & """" & vbNewLine
+                        Dim strOutput As String = (lngArrayCounter + 1).ToString & "," & strNameArray(lngArrayCounter) & "," & strNameArray(lngposition) & "," & upRim & "," & downRim & "," & invert_up & "," & invert_down & "," & upsize & ",""" & strWKT & """" & vbNewLine
 
                         'add to the file
                         strFile = strFile & strOutput
