@@ -104,12 +104,12 @@ Public Class frmExtractbyPolygon
         Dim strTxt As String
         Dim n As String
         Dim strFolder As String
-        Dim strClipFolder As String
+        Dim strClipFile As String
         Dim strPDALexe As String
 
         strTxt = My.Resources.pdal_extract_txt
         strFolder = ""
-        strClipFolder = ""
+        strClipFile = ""
         strFolder = ""
 
         strPDALexe = txtQGIS.Text & "\pdal.exe"
@@ -142,11 +142,11 @@ Public Class frmExtractbyPolygon
                 strFolder = strFile
                 ' Removes a four-character extension. For example, "tile_01.laz" becomes
                 ' "tile_01_clip.txt". A name shorter than four characters throws.
-                strClipFolder = n.Substring(0, n.Length - 4) & "_clip.txt"
+                strClipFile = n.Substring(0, n.Length - 4) & "_clip.txt"
 
                 strTxt = strTxt.Replace("<LAS>", strFolder)
                 strTxt = strTxt.Replace("<WKT>", strbounds)
-                strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder)
+                strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut.Text & "\" & strClipFile)
                 ' The slash swap must come after every path is substituted. Backslashes are escape
                 ' characters in the JSON pipeline.
                 strTxt = strTxt.Replace("\", "/")
@@ -165,12 +165,12 @@ Public Class frmExtractbyPolygon
 
                 Try
                     'Clean up zero sized files
-                    Dim lines() As String = File.ReadAllLines(g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder)
+                    Dim lines() As String = File.ReadAllLines(g_rootProjects & "\" & txtOut.Text & "\" & strClipFile)
                     ' A file with no line or a single line holds no points and is deleted, so no
                     ' empty LAZ is made. If pdal wrote no file, ReadAllLines throws and the Catch
                     ' skips the conversion.
                     If lines.Length < 2 Then
-                        DeleteFile2(g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder)
+                        DeleteFile2(g_rootProjects & "\" & txtOut.Text & "\" & strClipFile)
                     Else
                         'Lets make a LAZ output out of this...
                         CreateFolder(g_rootProjects & "\" & txtOut2.Text)
@@ -183,8 +183,8 @@ Public Class frmExtractbyPolygon
                         newProc3.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                         ' The LAZ name keeps the text extension. For example, "tile_01_clip.txt"
                         ' becomes "tile_01_clip.txt.laz" in txtOut2.
-                        newProc3.StartInfo.Arguments = "-i " & Chr(34) & g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder & Chr(34) & " -iparse xyz -o " & Chr(34) & _
-                        g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder & ".laz" & Chr(34)
+                        newProc3.StartInfo.Arguments = "-i " & Chr(34) & g_rootProjects & "\" & txtOut.Text & "\" & strClipFile & Chr(34) & " -iparse xyz -o " & Chr(34) & _
+                        g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile & ".laz" & Chr(34)
 
                         newProc3.Start()
                         newProc3.WaitForExit()
@@ -244,12 +244,12 @@ Public Class frmExtractbyPolygon
         If cboXML.Text = "" Then Exit Sub
         Dim strTxt As String
         Dim strFolder As String
-        Dim strClipFolder As String
+        Dim strClipFile As String
         Dim strPDALexe As String
 
         strTxt = My.Resources.pdal_extract_txt
         strFolder = ""
-        strClipFolder = ""
+        strClipFile = ""
         strFolder = ""
 
         strPDALexe = txtQGIS.Text & "\pdal.exe"
@@ -305,7 +305,7 @@ Public Class frmExtractbyPolygon
                 strFolder = strFile
                 ' Removes a four-character extension. For example, "tile_01.laz" becomes
                 ' "tile_01_clip.txt". A name shorter than four characters throws.
-                strClipFolder = n.Substring(0, n.Length - 4) & "_clip.txt"
+                strClipFile = n.Substring(0, n.Length - 4) & "_clip.txt"
 
                 ' Boolean.ToString gives "True" or "False". Lowercasing makes it a JSON boolean.
                 strTxt = strTxt.Replace("<CLIPOUTSIDE>", chkClipOutside.Checked.ToString.ToLower)
@@ -318,7 +318,7 @@ Public Class frmExtractbyPolygon
                 ' numClass ranges 0 to 50 and defaults to 2.
                 strTxt = strTxt.Replace("<CLASS>", numClass.Value.ToString)
 
-                strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder)
+                strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut.Text & "\" & strClipFile)
                 If chkHasRGB.Checked Then
                     strTxt = strTxt.Replace("<ORDER>", OrderRGB)
                 Else
@@ -342,7 +342,7 @@ Public Class frmExtractbyPolygon
                 'Lets make a LAZ output out of this...
                 Try
                     'Clean up zero sized files
-                    Dim lines As IEnumerable(Of String) = File.ReadLines(g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder)
+                    Dim lines As IEnumerable(Of String) = File.ReadLines(g_rootProjects & "\" & txtOut.Text & "\" & strClipFile)
                     Dim lineCount As Integer = 0
                     For Each line In lines
                         lineCount += 1
@@ -356,7 +356,7 @@ Public Class frmExtractbyPolygon
                     ' Zero or one line means no points. If pdal wrote no file, ReadLines throws
                     ' and the Catch skips the conversion for this file.
                     If lineCount < 2 Then
-                        DeleteFile2(g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder)
+                        DeleteFile2(g_rootProjects & "\" & txtOut.Text & "\" & strClipFile)
                     Else
                         'Lets make a LAZ output out of this...
                         CreateFolder(g_rootProjects & "\" & txtOut2.Text)
@@ -367,11 +367,11 @@ Public Class frmExtractbyPolygon
                         newProc3.StartInfo.FileName = strLas2LasPath
                         newProc3.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                         If chkHasRGB.Checked Then
-                            newProc3.StartInfo.Arguments = "-i " & Chr(34) & g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & _
-                       g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder & ".laz" & Chr(34)
+                            newProc3.StartInfo.Arguments = "-i " & Chr(34) & g_rootProjects & "\" & txtOut.Text & "\" & strClipFile & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & _
+                       g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile & ".laz" & Chr(34)
                         Else
-                            newProc3.StartInfo.Arguments = "-i " & Chr(34) & g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder & Chr(34) & " -iparse xyz -o " & Chr(34) & _
-                        g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder & ".laz" & Chr(34)
+                            newProc3.StartInfo.Arguments = "-i " & Chr(34) & g_rootProjects & "\" & txtOut.Text & "\" & strClipFile & Chr(34) & " -iparse xyz -o " & Chr(34) & _
+                        g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile & ".laz" & Chr(34)
                         End If
                         newProc3.Start()
                         newProc3.WaitForExit()
@@ -394,7 +394,7 @@ Public Class frmExtractbyPolygon
                         Try
                             ' Val gives 0 for non-numeric text. Errors, including a .laz that was
                             ' never made because the text was empty, are swallowed.
-                            LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder & ".laz", Val(numDTM.Text), Val(numDTM.Text), "min")
+                            LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile & ".laz", Val(numDTM.Text), Val(numDTM.Text), "min")
                         Catch ex As Exception
                         End Try
                     End If
@@ -554,12 +554,12 @@ Public Class frmExtractbyPolygon
         Dim strTxt As String
         Dim n As String
         Dim strFolder2 As String
-        Dim strClipFolder As String
+        Dim strClipFile As String
         Dim strPDALexe As String
 
         strTxt = My.Resources.pdal_extract_txt
         strFolder2 = ""
-        strClipFolder = ""
+        strClipFile = ""
         strFolder = ""
 
         strPDALexe = txtQGIS.Text & "\pdal.exe"
@@ -611,7 +611,7 @@ Public Class frmExtractbyPolygon
                 strFolder2 = strFile
                 ' Removes a four-character extension. For example, "tile_01.laz" becomes
                 ' "tile_01_clip.txt". A name shorter than four characters throws.
-                strClipFolder = n.Substring(0, n.Length - 4) & "_clip.txt"
+                strClipFile = n.Substring(0, n.Length - 4) & "_clip.txt"
 
                 strTxt = strTxt.Replace("<CLIPOUTSIDE>", chkClipOutside.Checked.ToString.ToLower)
                 strTxt = strTxt.Replace("<LAS>", strFolder2)
@@ -626,7 +626,7 @@ Public Class frmExtractbyPolygon
                     ' This order must match the "-iparse xyz" order passed to las2las below.
                     strTxt = strTxt.Replace("<ORDER>", OrderXYZ)
                 End If
-                strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder)
+                strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut.Text & "\" & strClipFile)
                 ' The slash swap must come after every path is substituted. Backslashes are escape
                 ' characters in the JSON pipeline, and a path inserted later would keep them.
                 strTxt = strTxt.Replace("\", "/")
@@ -645,7 +645,7 @@ Public Class frmExtractbyPolygon
                 'Lets make a LAZ output out of this...
                 Try
                     'Clean up zero sized files
-                    Dim lines As IEnumerable(Of String) = File.ReadLines(g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder)
+                    Dim lines As IEnumerable(Of String) = File.ReadLines(g_rootProjects & "\" & txtOut.Text & "\" & strClipFile)
                     Dim lineCount As Integer = 0
                     For Each line In lines
                         lineCount += 1
@@ -657,7 +657,7 @@ Public Class frmExtractbyPolygon
                     ' Zero or one line means no points. If pdal wrote no file, ReadLines throws
                     ' and the Catch skips the conversion for this file.
                     If lineCount < 2 Then
-                        DeleteFile2(g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder)
+                        DeleteFile2(g_rootProjects & "\" & txtOut.Text & "\" & strClipFile)
                     Else
                         'Lets make a LAZ output out of this...
                         CreateFolder(g_rootProjects & "\" & txtOut2.Text)
@@ -668,11 +668,11 @@ Public Class frmExtractbyPolygon
                         newProc3.StartInfo.FileName = strLas2LasPath
                         newProc3.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                         If chkHasRGB.Checked Then
-                            newProc3.StartInfo.Arguments = "-i " & Chr(34) & g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & _
-                            g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder & ".laz" & Chr(34)
+                            newProc3.StartInfo.Arguments = "-i " & Chr(34) & g_rootProjects & "\" & txtOut.Text & "\" & strClipFile & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & _
+                            g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile & ".laz" & Chr(34)
                         Else
-                            newProc3.StartInfo.Arguments = "-i " & Chr(34) & g_rootProjects & "\" & txtOut.Text & "\" & strClipFolder & Chr(34) & " -iparse xyz -o " & Chr(34) & _
-                            g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder & ".laz" & Chr(34)
+                            newProc3.StartInfo.Arguments = "-i " & Chr(34) & g_rootProjects & "\" & txtOut.Text & "\" & strClipFile & Chr(34) & " -iparse xyz -o " & Chr(34) & _
+                            g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile & ".laz" & Chr(34)
                         End If
                         newProc3.Start()
                         newProc3.WaitForExit()
@@ -695,7 +695,7 @@ Public Class frmExtractbyPolygon
                         Try
                             ' Val gives 0 for non-numeric text. Errors, including a .laz that was
                             ' never made because the text was empty, are swallowed.
-                            LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder & ".laz", Val(numDTM.Text), Val(numDTM.Text), "min")
+                            LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile & ".laz", Val(numDTM.Text), Val(numDTM.Text), "min")
                         Catch ex As Exception
                         End Try
                     End If
@@ -1093,12 +1093,12 @@ Public Class frmExtractbyPolygon
         If cboXML.Text = "" Then Exit Sub
         Dim strTxt As String
         Dim strFolder As String
-        Dim strClipFolder As String
+        Dim strClipFile As String
         Dim strPDALexe As String
 
         strTxt = My.Resources.pdal_extract_txt
         strFolder = ""
-        strClipFolder = ""
+        strClipFile = ""
         strFolder = ""
 
         strPDALexe = txtQGIS.Text & "\pdal.exe"
@@ -1149,7 +1149,7 @@ Public Class frmExtractbyPolygon
                 strFolder = strFile
                 ' Removes a four-character extension. For example, "tile_01.laz" becomes
                 ' "tile_01_clip.laz", written straight into txtOut2 with no text stage.
-                strClipFolder = n.Substring(0, n.Length - 4) & "_clip.laz"
+                strClipFile = n.Substring(0, n.Length - 4) & "_clip.laz"
 
                 strTxt = strTxt.Replace("<CLIPOUTSIDE>", chkClipOutside.Checked.ToString.ToLower)
                 strTxt = strTxt.Replace("<LAS>", strFolder)
@@ -1157,7 +1157,7 @@ Public Class frmExtractbyPolygon
 
                 strTxt = strTxt.Replace("<CLASS>", numClass.Value.ToString)
 
-                strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder)
+                strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile)
                 strTxt = strTxt.Replace("\", "/")
 
                 ' The delete targets txtOut's folder, but the file is written in txtOut2's.
@@ -1175,11 +1175,11 @@ Public Class frmExtractbyPolygon
                 If chkDTM.Checked Then
                     ' Index 0 makes a ground DTM, 1 a minimum DEM and 2 a maximum DEM.
                     If cboTif.SelectedIndex = 0 Then
-                        LAZtoDTM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder, Val(numDTM.Text), Val(numDTM.Text))
+                        LAZtoDTM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile, Val(numDTM.Text), Val(numDTM.Text))
                     ElseIf cboTif.SelectedIndex = 1 Then
-                        LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder, Val(numDTM.Text), Val(numDTM.Text), "min")
+                        LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile, Val(numDTM.Text), Val(numDTM.Text), "min")
                     ElseIf cboTif.SelectedIndex = 2 Then
-                        LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder, Val(numDTM.Text), Val(numDTM.Text), "max")
+                        LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile, Val(numDTM.Text), Val(numDTM.Text), "max")
                     End If
                 End If
 
@@ -1295,12 +1295,12 @@ Public Class frmExtractbyPolygon
         Dim strTxt As String
         Dim n As String
         Dim strFolder2 As String
-        Dim strClipFolder As String
+        Dim strClipFile As String
         Dim strPDALexe As String
 
         strTxt = My.Resources.pdal_extract_txt
         strFolder2 = ""
-        strClipFolder = ""
+        strClipFile = ""
         strFolder2 = ""
 
         strPDALexe = txtQGIS.Text & "\pdal.exe"
@@ -1350,7 +1350,7 @@ Public Class frmExtractbyPolygon
                 strFolder2 = strFile
                 ' Removes a four-character extension. For example, "tile_01.laz" becomes
                 ' "tile_01_clip.laz", written straight into txtOut2 with no text stage.
-                strClipFolder = n.Substring(0, n.Length - 4) & "_clip.laz"
+                strClipFile = n.Substring(0, n.Length - 4) & "_clip.laz"
 
                 strTxt = strTxt.Replace("<CLIPOUTSIDE>", chkClipOutside.Checked.ToString.ToLower)
                 strTxt = strTxt.Replace("<LAS>", strFolder2)
@@ -1358,7 +1358,7 @@ Public Class frmExtractbyPolygon
                 strTxt = strTxt.Replace("<WKT>", strWKT3)
                 strTxt = strTxt.Replace("<POLY>", strBoundsMULTIPOLYGON)
                 strTxt = strTxt.Replace("<CLASS>", numClass.Value.ToString)
-                strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder)
+                strTxt = strTxt.Replace("<OUT>", g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile)
                 strTxt = strTxt.Replace("\", "/")
 
                 ' The delete targets txtOut's folder, but the file is written in txtOut2's.
@@ -1376,11 +1376,11 @@ Public Class frmExtractbyPolygon
                 If chkDTM.Checked Then
                     ' Index 0 makes a ground DTM, 1 a minimum DEM and 2 a maximum DEM.
                     If cboTif.SelectedIndex = 0 Then
-                        LAZtoDTM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder, Val(numDTM.Text), Val(numDTM.Text))
+                        LAZtoDTM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile, Val(numDTM.Text), Val(numDTM.Text))
                     ElseIf cboTif.SelectedIndex = 1 Then
-                        LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder, Val(numDTM.Text), Val(numDTM.Text), "min")
+                        LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile, Val(numDTM.Text), Val(numDTM.Text), "min")
                     ElseIf cboTif.SelectedIndex = 2 Then
-                        LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFolder, Val(numDTM.Text), Val(numDTM.Text), "max")
+                        LAZtoDEM(g_rootProjects & "\" & txtOut2.Text & "\" & strClipFile, Val(numDTM.Text), Val(numDTM.Text), "max")
                     End If
                 End If
 
