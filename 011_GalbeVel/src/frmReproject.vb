@@ -70,17 +70,17 @@ Public Class frmReproject
                 writer = Nothing
             End If
             Dim p_txt2las As Process = New Process()
-            Dim strInfile As String = ""
+            Dim strOutfile As String = ""
 
             If argFile.ToLower.EndsWith(".las") Then
-                strInfile = strFName.ToLower.Replace(".las", "_reprj.laz")
+                strOutfile = strFName.ToLower.Replace(".las", "_reprj.laz")
             Else
-                strInfile = strFName.ToLower.Replace(".laz", "_reprj.laz")
+                strOutfile = strFName.ToLower.Replace(".laz", "_reprj.laz")
             End If
 
             ' The file is read back with the same parse string it was written with, so the columns
             ' round-trip in order.
-            Dim strParam2 As String = "-i """ & argOutPth & "\" & "xyzta_1.txt"" -iparse xyztaRGBi -o """ & argOutPth & "\" & strInfile & """"
+            Dim strParam2 As String = "-i """ & argOutPth & "\" & "xyzta_1.txt"" -iparse xyztaRGBi -o """ & argOutPth & "\" & strOutfile & """"
             p_txt2las.StartInfo.Arguments = strParam2
             p_txt2las.StartInfo.FileName = Application.StartupPath & "\potree\las2las.exe"
             p_txt2las.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
@@ -139,16 +139,16 @@ Public Class frmReproject
                 DeleteFile2(strShapePath & "\pipeline.json")
 
                 'convert from txt back
-                Dim strInfile As String = ""
+                Dim strOutfile As String = ""
                 If argFile.ToLower.EndsWith(".las") Then
-                    strInfile = strFName.ToLower.Replace(".las", "_reprj.laz")
+                    strOutfile = strFName.ToLower.Replace(".las", "_reprj.laz")
                 Else
-                    strInfile = strFName.ToLower.Replace(".laz", "_reprj.laz")
+                    strOutfile = strFName.ToLower.Replace(".laz", "_reprj.laz")
                 End If
 
                 ' The -iparse letters must match the column order the pipeline template writes
                 ' into the text file.
-                Dim strParam2() As String = {"-i """, strTxtFile, """ -iparse xyztaRGBi -o """, argOutPth, "\", strInfile, """"}
+                Dim strParam2() As String = {"-i """, strTxtFile, """ -iparse xyztaRGBi -o """, argOutPth, "\", strOutfile, """"}
                 Dim strParam As String = String.Concat(strParam2)
                 p_pipelineReproject.StartInfo.Arguments = strParam
                 p_pipelineReproject.StartInfo.FileName = Application.StartupPath & "\potree\las2las.exe"
@@ -221,16 +221,16 @@ Public Class frmReproject
                 GC.Collect()
                 DeleteFile2(strShapePath & "\pipeline.json")
 
-                Dim strInfile As String = ""
+                Dim strOutfile As String = ""
                 If argFile.ToLower.EndsWith(".las") Then
-                    strInfile = strFName.ToLower.Replace(".las", "_reprj.laz")
+                    strOutfile = strFName.ToLower.Replace(".las", "_reprj.laz")
                 Else
-                    strInfile = strFName.ToLower.Replace(".laz", "_reprj.laz")
+                    strOutfile = strFName.ToLower.Replace(".laz", "_reprj.laz")
                 End If
 
                 ' Example: PDAL writes "tile_1.laz" out as "tile_1_reprj.txt", and this call
                 ' rebuilds it as "tile_1_reprj.laz" in the output folder.
-                Dim strParam2() As String = {"-i """, strTxtFile, """ -iparse ", Me.txtLasFeatures.Text, " -o """, argOutPth, "\", strInfile, """"}
+                Dim strParam2() As String = {"-i """, strTxtFile, """ -iparse ", Me.txtLasFeatures.Text, " -o """, argOutPth, "\", strOutfile, """"}
                 Dim strParam As String = String.Concat(strParam2)
                 p_pipelineReproject.StartInfo.Arguments = strParam
                 p_pipelineReproject.StartInfo.FileName = Application.StartupPath & "\potree\las2las.exe"
