@@ -1197,7 +1197,7 @@ Public Class frmUSGSDEM
         Dim strOut As String
         Dim sPipe As String
 
-        Dim sOutLAS As String
+        Dim sTmpTxt As String
         Dim sOutLAS1 As String
 
         If System.IO.File.Exists(sPDALExe) Then
@@ -1251,9 +1251,9 @@ Public Class frmUSGSDEM
                         Dim txtReader
                         Dim lineCount As Integer = 0
 
-                        sOutLAS = sFFolder & "\tmp.txt"
-                        DeleteFile2(sOutLAS)
-                        Dim writer As TextWriter = New StreamWriter(sOutLAS)
+                        sTmpTxt = sFFolder & "\tmp.txt"
+                        DeleteFile2(sTmpTxt)
+                        Dim writer As TextWriter = New StreamWriter(sTmpTxt)
 
                         writer.WriteLine("X,Y,Z,Red,Green,Blue")
 
@@ -1307,12 +1307,12 @@ Public Class frmUSGSDEM
                         DeleteFile2(strOut)
 
                         Try
-                            Dim objFileinfo As New System.IO.FileInfo(sOutLAS)
+                            Dim objFileinfo As New System.IO.FileInfo(sTmpTxt)
                             ' The header line alone is about 20 bytes. A file under 1000 bytes,
                             ' for example a tile whose points were all filtered out, is discarded
                             ' rather than converted.
                             If objFileinfo.Length < 1000 Then
-                                DeleteFile2(sOutLAS)
+                                DeleteFile2(sTmpTxt)
                             Else
                                 Dim sLas2las As String = System.Windows.Forms.Application.StartupPath & "\potree\las2las.exe"
                                 Dim objProcessLas2Las As Process
@@ -1325,9 +1325,9 @@ Public Class frmUSGSDEM
                                     ' For example, "area_dem_elv_m.txt" becomes
                                     ' "area_dem_elv_ft.laz", which is the name the colorize
                                     ' pipeline in GetQuickTerrain reads.
-                                    objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sOutLAS & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & Replace(strOut, "_m.txt", "_ft.laz", Compare:=CompareMethod.Text) & Chr(34)
+                                    objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sTmpTxt & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & Replace(strOut, "_m.txt", "_ft.laz", Compare:=CompareMethod.Text) & Chr(34)
                                 Else
-                                    objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sOutLAS & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & Replace(strOut, ".txt", ".laz", Compare:=CompareMethod.Text) & Chr(34)
+                                    objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sTmpTxt & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & Replace(strOut, ".txt", ".laz", Compare:=CompareMethod.Text) & Chr(34)
 
                                 End If
 
@@ -1341,7 +1341,7 @@ Public Class frmUSGSDEM
                         Catch ex As Exception
                         End Try
 
-                        DeleteFile2(sOutLAS)
+                        DeleteFile2(sTmpTxt)
 
                         ' get diameter of DEM; calc max array and avg array
                         xyOffset = MeasureDistance2(IMGBound)
@@ -1394,7 +1394,7 @@ Public Class frmUSGSDEM
         Dim strOut As String
         Dim sPipe As String
 
-        Dim sOutLAS As String
+        Dim sTmpTxt As String
         Dim sOutLAS1 As String
 
         If System.IO.File.Exists(sPDALExe) Then
@@ -1449,9 +1449,9 @@ Public Class frmUSGSDEM
                         Dim txtReader
                         Dim lineCount As Integer = 0
 
-                        sOutLAS = sFFolder & "\tmp.txt"
-                        DeleteFile2(sOutLAS)
-                        Dim writer As TextWriter = New StreamWriter(sOutLAS)
+                        sTmpTxt = sFFolder & "\tmp.txt"
+                        DeleteFile2(sTmpTxt)
+                        Dim writer As TextWriter = New StreamWriter(sTmpTxt)
 
                         writer.WriteLine("X,Y,Z,Red,Green,Blue")
 
@@ -1503,9 +1503,9 @@ Public Class frmUSGSDEM
                         xyOffset = MeasureDistance2(IMGBound)
 
                         Try
-                            Dim objFileinfo As New System.IO.FileInfo(sOutLAS)
+                            Dim objFileinfo As New System.IO.FileInfo(sTmpTxt)
                             If objFileinfo.Length < 1000 Then
-                                DeleteFile2(sOutLAS)
+                                DeleteFile2(sTmpTxt)
                             Else
                                 Dim sLas2las As String = System.Windows.Forms.Application.StartupPath & "\potree\las2las.exe"
                                 Dim objProcessLas2Las As Process
@@ -1516,7 +1516,7 @@ Public Class frmUSGSDEM
                                 ' Here the LAZ name always keeps its original stem, even when Z
                                 ' was converted to feet. LAZtoDEM then adds "_elv_ft" to the
                                 ' GeoTIFF name.
-                                objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sOutLAS & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & Replace(strOut, ".txt", ".laz", Compare:=CompareMethod.Text) & Chr(34)
+                                objProcessLas2Las.StartInfo.Arguments = "-i " & Chr(34) & sTmpTxt & Chr(34) & " -iparse xyzRGB -o " & Chr(34) & Replace(strOut, ".txt", ".laz", Compare:=CompareMethod.Text) & Chr(34)
 
                                 objProcessLas2Las.Start()
                                 objProcessLas2Las.WaitForExit()
@@ -1530,7 +1530,7 @@ Public Class frmUSGSDEM
 
 
 
-                        DeleteFile2(sOutLAS)
+                        DeleteFile2(sTmpTxt)
 
                         LAZtoDEM(Replace(strOut, ".txt", ".laz", Compare:=CompareMethod.Text), xyOffset, xyOffset, "min")
 
