@@ -433,7 +433,7 @@ Public Class frmGoMedia
 
     Private Sub UpdateGsGOMediaFeaturesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpdateGsGOMediaFeaturesToolStripMenuItem.Click
         Dim ifc1 As IFeatureClass
-        Dim ifc As IFeature
+        Dim feature As IFeature
         Dim featureLayer As IFeatureLayer
         Dim iFeatureLayerDefn As IFeatureLayerDefinition
         Dim strName As String = "", strPath As String = ""
@@ -490,18 +490,18 @@ Public Class frmGoMedia
                 End If
 
                 'Start looping through the features.
-                ifc = featureCursor.NextFeature
+                feature = featureCursor.NextFeature
                 Dim strMUIDG As String = ""
                 Dim HasMedia As Boolean = False
 
-                Do Until ifc Is Nothing
+                Do Until feature Is Nothing
                     ' process media feature to see if has media
 
                     ' Gather Media and create pictures to show in form
-                    If Not ifc Is Nothing Then
-                        If ifc.Fields.FindField("muid_g") >= 0 Then   ' Value coming back as System.DbNull so need this other check also
-                            If IsDBNull(ifc.Value(ifc.Fields.FindField("muid_g"))) = False Then
-                                strMUIDG = CType(ifc.Value(ifc.Fields.FindField("muid_g")), String)
+                    If Not feature Is Nothing Then
+                        If feature.Fields.FindField("muid_g") >= 0 Then   ' Value coming back as System.DbNull so need this other check also
+                            If IsDBNull(feature.Value(feature.Fields.FindField("muid_g"))) = False Then
+                                strMUIDG = CType(feature.Value(feature.Fields.FindField("muid_g")), String)
                             Else
                                 strMUIDG = ""
                             End If
@@ -545,32 +545,32 @@ Public Class frmGoMedia
                                     Select Case featureLayer.FeatureClass.ShapeType
 
                                         Case esriGeometryType.esriGeometryPoint
-                                            xPt = ifc.Shape
-                                            oPt.SpatialReference = ifc.Shape.SpatialReference
+                                            xPt = feature.Shape
+                                            oPt.SpatialReference = feature.Shape.SpatialReference
                                             oPt.X = xPt.X
                                             oPt.Y = xPt.Y
                                             ' convert lat/long
                                             oPt.Project(obj.GetWGS84SpatialReference)
 
                                         Case esriGeometryType.esriGeometryPolyline
-                                            Dim ofeat As ESRI.ArcGIS.Geometry.Polyline
-                                            ofeat = ifc.Shape
-                                            oPt.SpatialReference = ifc.Shape.SpatialReference
+                                            Dim oGeom As ESRI.ArcGIS.Geometry.Polyline
+                                            oGeom = feature.Shape
+                                            oPt.SpatialReference = feature.Shape.SpatialReference
 
-                                            xPt = CType(ofeat, IPointCollection).Point(0)
+                                            xPt = CType(oGeom, IPointCollection).Point(0)
                                             oPt.X = xPt.X
                                             oPt.Y = xPt.Y
                                             ' convert lat/long
                                             oPt.Project(obj.GetWGS84SpatialReference)
 
                                         Case esriGeometryType.esriGeometryPolygon
-                                            Dim ofeat As ESRI.ArcGIS.Geometry.Polygon
-                                            ofeat = ifc.Shape
+                                            Dim oGeom As ESRI.ArcGIS.Geometry.Polygon
+                                            oGeom = feature.Shape
 
-                                            oPt.SpatialReference = ifc.Shape.SpatialReference
+                                            oPt.SpatialReference = feature.Shape.SpatialReference
                                             Dim oArea As ESRI.ArcGIS.Geometry.IArea
 
-                                            oArea = ofeat
+                                            oArea = oGeom
                                             If Not oArea Is Nothing Then
                                                 If oArea.Area = 0 Then
                                                     xPt = oPt
@@ -578,7 +578,7 @@ Public Class frmGoMedia
                                                     xPt = oArea.Centroid
                                                 End If
                                             Else
-                                                xPt = CType(ofeat, IPointCollection).Point(0)
+                                                xPt = CType(oGeom, IPointCollection).Point(0)
                                             End If
                                             oPt.X = xPt.X
                                             oPt.Y = xPt.Y
@@ -598,10 +598,10 @@ Public Class frmGoMedia
                         End If    ' muidg not found
                     End If
 
-                    ifc = featureCursor.NextFeature
+                    feature = featureCursor.NextFeature
                 Loop
 
-                ifc = Nothing
+                feature = Nothing
                 If System.Runtime.InteropServices.Marshal.IsComObject(featureCursor) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(featureCursor)
                 featureCursor = Nothing
                 pLayers = Nothing
