@@ -144,12 +144,12 @@ Partial Public Class frm3dTools
         fe = Directory.GetFiles(inFolder, filt)
         Dim FileName, NewName As String
         Dim NewImage As String
-        Dim FileNameNoPath, fnnp As String
+        Dim FileNameNoPath, FileFolder As String
         For Each FileName In fe
 
             ' This reuses one Process object per file, which works only because each run is waited
             ' on before the next Start.
-            GetFileName(FileName, FileNameNoPath, fnnp)
+            GetFileName(FileName, FileNameNoPath, FileFolder)
             NewName = FileName
             ' Each .laz needs a .tif with the same base name in the same folder. For example,
             ' "Site.laz" looks for "site.tif". The output file gets the suffix _rgb.
@@ -403,8 +403,8 @@ Partial Public Class frm3dTools
             Dim FileName As String
             For Each FileName In temp
                 Dim FileNameNoPath As String
-                Dim fnnp As String
-                GetFileName(FileName, FileNameNoPath, fnnp)
+                Dim FileFolder As String
+                GetFileName(FileName, FileNameNoPath, FileFolder)
                 ' The selected paths are joined with commas into one sub item. The upload job
                 ' splits its file list on commas.
                 tempTo = tempTo & FileName & ","
@@ -473,9 +473,9 @@ Partial Public Class frm3dTools
     ''' extension.
     ''' </summary>
     Private Sub m_workeruploads_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_workeruploads.DoWork
-        Dim FileNameNoPath, fnnp As String
+        Dim FileNameNoPath, FileFolder As String
         For Each FileName As String In m_UploadFiles
-            GetFileName(FileName, FileNameNoPath, fnnp)
+            GetFileName(FileName, FileNameNoPath, FileFolder)
             If FileName.ToLower.EndsWith(".pdf") Then
                 g_Blob.UploadTo3d("3dviewer/pointclouds/" & m_FolderName & "/source", FileName, "", "application/pdf", "")
             ElseIf FileName.ToLower.EndsWith(".png") Then
@@ -548,8 +548,8 @@ Partial Public Class frm3dTools
                 ' Files of 2,000,000,000 bytes or more, and paths that no longer exist, are
                 ' skipped without any message.
                 If fi.Length < 2000000000 Then
-                    Dim FileNameNoPath, fnnp As String
-                    GetFileName(FileName, FileNameNoPath, fnnp)
+                    Dim FileNameNoPath, FileFolder As String
+                    GetFileName(FileName, FileNameNoPath, FileFolder)
                     If FileName.ToLower.EndsWith(".pdf") Then
                         If used2d Then
                             g_Blob.UploadToPub("3dshare/" & fFolder, FileName, "", "application/pdf", "")
