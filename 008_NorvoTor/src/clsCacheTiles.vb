@@ -131,13 +131,13 @@ Partial Public Class clsCacheTiles
 
     Friend Sub PublishTiles(ByVal argCacheFolder As String, ByVal argLevelList As List(Of String), Optional ByVal FolderName As String = "", Optional ByVal IsXYZ As Boolean = True)
         Try
-            Dim prefix, suffix As String
+            Dim sDirName, sParentDir As String
             ' The trailing backslash is removed so the folder's own name is the last part of
             ' the path.
             argCacheFolder = argCacheFolder.TrimEnd("\")
-            modFeaturestoPointCloud.GetFileName(argCacheFolder, prefix, suffix)
+            modFeaturestoPointCloud.GetFileName(argCacheFolder, sDirName, sParentDir)
             Dim sName As String
-            sName = prefix
+            sName = sDirName
 
             ' FolderName only changes the name used for the upload. Files are still read from
             ' argCacheFolder.
@@ -409,8 +409,8 @@ Partial Public Class clsCacheTiles
                             Exit Sub
                         End If
                         If lFile.ToLower.EndsWith(".png") = True Then
-                            Dim prefix, suffix As String
-                            modFeaturestoPointCloud.GetFileName(ldir, prefix, suffix)
+                            Dim sDirName, sParentDir As String
+                            modFeaturestoPointCloud.GetFileName(ldir, sDirName, sParentDir)
                             m_CurFile = lFile
                             ' With m_IsXYZ True, tiles go up as they are. With False, each row
                             ' is renumbered first.
@@ -436,10 +436,10 @@ Partial Public Class clsCacheTiles
                                 File.Copy(lFile, path, True)
                                 ' CurSize is added to on the worker thread while the UI may
                                 ' read it.
-                                Me.m_CurSize += modGsGOAM.g_Blob.LoadTileToPub(m_CacheName, sLevel, prefix, path)
+                                Me.m_CurSize += modGsGOAM.g_Blob.LoadTileToPub(m_CacheName, sLevel, sDirName, path)
                                 modFeaturestoPointCloud.DeleteFile2(path)     'UPDATE 12-20-2014
                             Else
-                                Me.m_CurSize += modGsGOAM.g_Blob.LoadTileToPub(m_CacheName, sLevel, prefix, lFile) 'UPDATE 1-20-2015
+                                Me.m_CurSize += modGsGOAM.g_Blob.LoadTileToPub(m_CacheName, sLevel, sDirName, lFile) 'UPDATE 1-20-2015
                             End If
 
                             ' The percentage is always 0. Listeners read CurFile and CurSize
