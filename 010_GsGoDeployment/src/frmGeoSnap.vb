@@ -265,7 +265,7 @@ Public Class frmGeoSnap
     Friend Sub ExportCSV(ByVal argPath As String, ByVal argNm As String, ByVal argDT As DataTable, Optional ShowMsg As Boolean = True)
         Try
             Dim bExist As Boolean = False
-            Dim sMessage As String = ""
+            Dim sCell As String = ""
             bExist = System.IO.File.Exists(argPath & "\" & argNm & ".csv")
             If bExist = True Then
                 If ShowMessageGo(True, "Output file already exists. Do you want to overwrite?") = False Then
@@ -281,8 +281,8 @@ Public Class frmGeoSnap
                 For Each dc As DataColumn In dt.Columns
                     If dc.Caption.ToLower.StartsWith("m_arc") = False Then
                         If dc.Caption.ToLower.StartsWith("geometry") = False Then
-                            sMessage = dc.Caption & ","
-                            sb = sb.Append(sMessage)
+                            sCell = dc.Caption & ","
+                            sb = sb.Append(sCell)
                         End If
                     End If
 
@@ -294,21 +294,21 @@ Public Class frmGeoSnap
 
 
                     For I As Integer = 0 To dt.Columns.Count - 1
-                        sMessage = ""
+                        sCell = ""
                         'FIELDS
                         If dt.Columns(I).Caption.ToLower.StartsWith("m_arc") = False Then
                             If dt.Columns(I).Caption.ToLower.StartsWith("geometry") = False Then
                                 If dt.Columns(I).DataType Is GetType(Object) = False Then
                                     If Not IsDBNull(dr.Item(I)) Then
-                                        sMessage = """" & dr.Item(I).ToString & ""","
-                                        sb = sb.Append(sMessage)
+                                        sCell = """" & dr.Item(I).ToString & ""","
+                                        sb = sb.Append(sCell)
                                     Else
-                                        sMessage = """"","
-                                        sb = sb.Append(sMessage)
+                                        sCell = """"","
+                                        sb = sb.Append(sCell)
                                     End If
                                 Else
-                                    sMessage = """"","
-                                    sb = sb.Append(sMessage)
+                                    sCell = """"","
+                                    sb = sb.Append(sCell)
                                 End If
 
                             End If
