@@ -326,17 +326,17 @@ Public Class frmXML
 
     Private Sub ConvertTMStoXYZ()
         Dim path As String = txtXYZTiles.Text
-        Dim dirOld As String
-        Dim fileOld As String
+        Dim itemName As String
+        Dim srcParent As String
         Dim dirs() As String
 
         path = path.Replace("/", "\")
-        GetFileName(path, dirOld, fileOld)
+        GetFileName(path, itemName, srcParent)
 
         ' The output folder takes the source's last path part plus "_xyz", under the parent part
         ' returned by GetFileName. The source tiles are never changed.
-        Dim newpath As String = dirOld & "_xyz"
-        Dim newpathO As String = fileOld & newpath
+        Dim newpath As String = itemName & "_xyz"
+        Dim newpathO As String = srcParent & newpath
 
         CreateFolder(newpathO)
 
@@ -352,11 +352,11 @@ Public Class frmXML
 
         dirs = IO.Directory.GetDirectories(path)
         For Each d As String In dirs
-            GetFileName(d, dirOld, fileOld)
+            GetFileName(d, itemName, srcParent)
 
             ' Every subfolder name, and below that every .png base name, must parse as an integer.
             ' CInt throws otherwise, and the conversion stops partway.
-            Xtile = CInt(dirOld)
+            Xtile = CInt(itemName)
 
             ' Only top-level folders up to the Max Level setting (0 to 22, default 20) are copied.
             ' Deeper ones are left out of the new folder.
@@ -368,8 +368,8 @@ Public Class frmXML
                 For Each dp In plist
 
 
-                    GetFileName(dp, dirOld, fileOld)
-                    Ytile = CInt(dirOld)
+                    GetFileName(dp, itemName, srcParent)
+                    Ytile = CInt(itemName)
 
                     CreateFolder(parentFolder & "\" & Xtile.ToString & "\" & Ytile.ToString)
 
@@ -377,16 +377,16 @@ Public Class frmXML
                     For Each f In files
                         If f.EndsWith(".png") Then
 
-                            GetFileName(f, dirOld, fileOld)
-                            FlipY = CInt(dirOld.ToLower.Replace(".png", ""))
+                            GetFileName(f, itemName, srcParent)
+                            FlipY = CInt(itemName.ToLower.Replace(".png", ""))
                             ' TMS counts rows from the bottom and XYZ from the top, so the row is
                             ' mirrored within 2^n, where n is the top-level folder number. For
                             ' example, top folder 3 and file 2.png give 8 - 2 - 1 = 5, so the file
                             ' is copied as 5.png.
                             FlipY = (2 ^ CDbl(Xtile)) - FlipY - 1
 
-                            dirOld = FlipY.ToString() & ".png"
-                            IO.File.Copy(f, parentFolder & "\" & Xtile.ToString & "\" & Ytile.ToString & "\" & dirOld, True)
+                            itemName = FlipY.ToString() & ".png"
+                            IO.File.Copy(f, parentFolder & "\" & Xtile.ToString & "\" & Ytile.ToString & "\" & itemName, True)
 
                         End If
                     Next
