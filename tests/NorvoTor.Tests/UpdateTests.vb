@@ -44,7 +44,7 @@ Public Class UpdateTests
             CloseForm(frm)
         Finally
             If GetSetting("GeoSync GO", "AM Tools", "gsviewerVersion", "") <> "" Then DeleteSetting("GeoSync GO", "AM Tools", "gsviewerVersion")
-            NorvoTor.My.MySettings.Default.UpdatesBaseUrl = "http://storage.example/$root/"
+            NorvoTor.My.MySettings.Default.UpdatesBaseUrl = "https://storage.example/$root/"
         End Try
     End Sub
 

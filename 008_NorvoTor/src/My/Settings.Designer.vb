@@ -55,7 +55,7 @@ Namespace My
         '''<summary>The web folder the package updates (and the setup version file) are downloaded from.</summary>
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://storage.example/$root/")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://storage.example/$root/")>  _
         Public Property UpdatesBaseUrl() As String
             Get
                 Return CType(Me("UpdatesBaseUrl"),String)
