@@ -508,7 +508,7 @@ Partial Public Class frm3dTools
         Dim strPathData As String = g_RootData & "\_temp"
         If System.IO.Directory.Exists(strPathData & "\packages\gsviewer") Then
             Try
-                My.Computer.FileSystem.DeleteDirectory(strFolder & "programs\gsviewer", FileIO.DeleteDirectoryOption.DeleteAllContents)
+                If System.IO.Directory.Exists(strFolder & "programs\gsviewer") Then My.Computer.FileSystem.DeleteDirectory(strFolder & "programs\gsviewer", FileIO.DeleteDirectoryOption.DeleteAllContents)
 
                 My.Computer.FileSystem.CopyDirectory(strPathData & "\packages\gsviewer", strFolder & "programs\gsviewer", True)
                 My.Computer.FileSystem.DeleteDirectory(strPathData & "\packages\gsviewer", FileIO.DeleteDirectoryOption.DeleteAllContents)
@@ -532,7 +532,7 @@ Partial Public Class frm3dTools
 
         If System.IO.Directory.Exists(strPathData & "\packages\gscli") Then
             Try
-                My.Computer.FileSystem.DeleteDirectory(strFolder & "programs\gscli", FileIO.DeleteDirectoryOption.DeleteAllContents)
+                If System.IO.Directory.Exists(strFolder & "programs\gscli") Then My.Computer.FileSystem.DeleteDirectory(strFolder & "programs\gscli", FileIO.DeleteDirectoryOption.DeleteAllContents)
 
                 My.Computer.FileSystem.CopyDirectory(strPathData & "\packages\gscli", strFolder & "programs\gscli", True)
                 My.Computer.FileSystem.DeleteDirectory(strPathData & "\packages\gscli", FileIO.DeleteDirectoryOption.DeleteAllContents)
@@ -544,7 +544,7 @@ Partial Public Class frm3dTools
 
         If System.IO.Directory.Exists(strPathData & "\packages\cloudcompare") Then
             Try
-                My.Computer.FileSystem.DeleteDirectory(strFolder & "programs\cloudcompare", FileIO.DeleteDirectoryOption.DeleteAllContents)
+                If System.IO.Directory.Exists(strFolder & "programs\cloudcompare") Then My.Computer.FileSystem.DeleteDirectory(strFolder & "programs\cloudcompare", FileIO.DeleteDirectoryOption.DeleteAllContents)
 
                 My.Computer.FileSystem.CopyDirectory(strPathData & "\packages\cloudcompare", strFolder & "programs\cloudcompare", True)
                 My.Computer.FileSystem.DeleteDirectory(strPathData & "\packages\cloudcompare", FileIO.DeleteDirectoryOption.DeleteAllContents)

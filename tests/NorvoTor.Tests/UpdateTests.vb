@@ -48,4 +48,33 @@ Public Class UpdateTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub StagedPackageIsInstalledWhenItsProgramFolderDoesNotExistYet()
+        Dim root As String = NewRoot()
+        Dim site As String = Path.Combine(root, "site", "$root")
+        Directory.CreateDirectory(site)
+        For Each older In {"cloudcompare", "gsviewer", "gscli", "server"}
+            File.WriteAllText(Path.Combine(site, older & ".2.txt"), "20000101")
+        Next
+        NorvoTor.My.MySettings.Default.UpdatesBaseUrl = ServeFolder(Path.Combine(root, "site")) & "$root/"
+        Dim staged As String = Nothing
+        Try
+            Dim frm As frm3dTools = OpenSignedIn("gold-3d-zt1", root)
+            g_OSGEOPath = root & "\OSGeo4W64"
+            ' first install: a package was staged at the last start, <OSGeo4W64>\..\programs has no gsviewer yet
+            staged = Path.Combine(g_RootData.Replace("\", "/"), "_temp", "packages", "gsviewer")
+            Directory.CreateDirectory(staged)
+            File.WriteAllText(Path.Combine(staged, "gsviewer.exe"), "viewer 2099")
+            frm.m_workerPackageUpdates.RunWorkerAsync()
+            Assert.True(WaitFor(Function() frm.m_workerPackageUpdates Is Nothing))
+            Assert.Equal("viewer 2099", File.ReadAllText(Path.Combine(root, "programs", "gsviewer", "gsviewer.exe")))
+            Assert.False(Directory.Exists(staged))
+            CloseForm(frm)
+        Finally
+            If staged IsNot Nothing AndAlso Directory.Exists(staged) Then Directory.Delete(staged, True)
+            NorvoTor.My.MySettings.Default.UpdatesBaseUrl = "https://storage.example/$root/"
+            Directory.Delete(root, True)
+        End Try
+    End Sub
+
 End Class
