@@ -8,9 +8,10 @@ Partial Public Class frm3dTools
         Dim mFrm As New frmAdd3dFolder
         Dim mSelRow As System.Data.DataRow = Nothing
         ' The loop variable keeps the row that matched after Exit For. m_SelRow is set only on a
-        ' match.
+        ' match. The node's key is the lower-cased folder, after "group|reference|" in the group
+        ' tree, so only its last part is compared, ignoring case.
         For Each mSelRow In m_Data.Tables(0).Rows
-            If mSelRow("folder") = treeGroup.SelectedNode.Name Then
+            If mSelRow("folder").ToString.ToLower = treeGroup.SelectedNode.Name.Split("|").Last.ToLower Then
                 m_SelRow = mSelRow
                 Exit For
             End If

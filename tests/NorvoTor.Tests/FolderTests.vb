@@ -236,6 +236,30 @@ Public Class FolderTests
     End Sub
 
     <Fact>
+    Public Sub EditFolderInTheGroupTreeEditsTheChosenFolder()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1", "site2")
+        ShowTabOf(frm.treeGroup)
+        frm.cboView.SelectedIndex = 1
+        ' the folder of the catalogue's first row, not its last
+        Dim rows As DataRowCollection = CType(Field(frm, "m_Data"), DataSet).Tables(0).Rows
+        Dim folder As String = rows(0)("folder")
+        frm.treeGroup.SelectedNode = frm.treeGroup.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "Site " & folder)
+        Assert.Equal(folder, frm.m_FolderName)
+        Dim shown As String = ""
+        WhenShown(Of frmAdd3dFolder)(Sub(dlg)
+                                         shown = dlg.txtName.Text
+                                         dlg.txtDescription.Text = "north wing"
+                                         dlg.Button1.PerformClick()
+                                     End Sub)
+        Invoke(frm, "butEdit_Click", frm, EventArgs.Empty)
+        Assert.Equal("Site " & folder, shown)
+        Assert.Equal("north wing", rows(0)("description"))
+        Assert.NotEqual("north wing", rows(1)("description").ToString)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub FolderAddedToANewAccountCanBeEdited()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root)
