@@ -336,18 +336,16 @@ Partial Public Class frm3dTools
 
             lDS = New DataSet
 
+            ' A file without tables, or one that cannot be read, is made afresh (the grid holds no
+            ' table to copy here) and read again.
             Try
                 lDS.ReadXml(m_XMLFolder & "\3d_annotations.xml", XmlReadMode.ReadSchema)
                 If lDS.Tables.Count = 0 Then 'try it twice
-                    lDT = DataGridView1.DataSource
-                    lDS.Tables.Add(lDT.Copy)
-                    lDS.WriteXml(m_XMLFolder & "\3d_annotations.xml", XmlWriteMode.WriteSchema)
+                    Create3d_Anno_XML()
                     lDS.ReadXml(m_XMLFolder & "\3d_annotations.xml", XmlReadMode.ReadSchema)
                 End If
             Catch ex As Exception
-                lDT = DataGridView1.DataSource
-                lDS.Tables.Add(lDT.Copy)
-                lDS.WriteXml(m_XMLFolder & "\3d_annotations.xml", XmlWriteMode.WriteSchema)
+                Create3d_Anno_XML()
                 lDS.ReadXml(m_XMLFolder & "\3d_annotations.xml", XmlReadMode.ReadSchema)
             End Try
 

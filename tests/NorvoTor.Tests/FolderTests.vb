@@ -260,6 +260,22 @@ Public Class FolderTests
     End Sub
 
     <Fact>
+    Public Sub AnnotationsFileWithoutTablesIsMadeAfreshWhenItsFolderIsChosen()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1", "site2")
+        ChooseFolder(frm, "site1")
+        Dim anno As String = Path.Combine(root, "working", "site2", "3dviewer", "xml", "site2", "3d_annotations.xml")
+        Directory.CreateDirectory(Path.GetDirectoryName(anno))
+        File.WriteAllText(anno, "<NewDataSet />")
+        ChooseFolder(frm, "site2")
+        Assert.Contains("xyz", CType(frm.DataGridView1.DataSource, DataTable).Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+        Dim ds As New DataSet
+        ds.ReadXml(anno, XmlReadMode.ReadSchema)
+        Assert.Equal(1, ds.Tables.Count)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub FolderAddedToANewAccountCanBeEdited()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root)
