@@ -1472,10 +1472,14 @@ Module modGsGOAM
                         End Try
 
                     End If
-                    g_GoProject.StartupLatLng = "38.0,-84.0"
-                    g_GoProject.MaxZoomLevel = "18"
-                    g_GoProject.StartupLevel = "10"
-                    g_Blob.UpdateGoProject(g_GoProject)
+                    ' No project is open: the defaults go to the row of argProjectID, if it has one.
+                    Dim prj As GalveRio.GoProjectEntity = g_Blob.QueryGoProject(argProjectID)
+                    If prj IsNot Nothing Then
+                        prj.StartupLatLng = "38.0,-84.0"
+                        prj.MaxZoomLevel = "18"
+                        prj.StartupLevel = "10"
+                        g_Blob.UpdateGoProject(prj)
+                    End If
                 Else
                     dr(1) = g_GoProject.ProjectType
                 End If

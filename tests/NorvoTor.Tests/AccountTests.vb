@@ -126,6 +126,24 @@ Public Class AccountTests
     End Sub
 
     <Fact>
+    Public Sub MapSettingsAreWrittenAndUploadedWhenNoProjectIsOpen()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = OpenSignedIn("gold-3d-zt1", root)
+        Dim rootWeb As String = g_RootWebIDPath
+        g_RootWebIDPath = Path.Combine(root, "gouid")
+        Dim project As String = "p" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Try
+            Assert.Null(g_GoProject)
+            CheckforMapSettings(project)
+            Assert.True(File.Exists(Path.Combine(root, "gouid", "gosettings.xml")))
+            Assert.Contains("gosettings.xml", g_Blob.QueryBlobs(project).Select(Function(b) b.Name))
+        Finally
+            g_RootWebIDPath = rootWeb
+        End Try
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub StartTakesProAndZToolsSeatsOfTheirOwnAndCloseFreesThem()
         Dim root As String = NewRoot()
         ' one pro publisher and one Z Tools user: Pro is preselected
