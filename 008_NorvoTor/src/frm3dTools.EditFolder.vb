@@ -261,7 +261,7 @@ Partial Public Class frm3dTools
                     If mGroupNode Is Nothing Then
                         mGroupNode = treeGroup.Nodes.Add(.cboGroup.Text.ToLower(), .cboGroup.Text)
                         mGroupNode = mGroupNode.Nodes.Add(mGroupNode.Name + "|" + .cboReference.Text.ToLower(), .cboReference.Text)
-                        mGroupNode = mGroupNode.Nodes.Add(.txtFolder.Text, .txtName.Text)
+                        mGroupNode = mGroupNode.Nodes.Add(mGroupNode.Name + "|" + .txtFolder.Text, .txtName.Text)
                         mGroupNode.ImageIndex = oldNode.ImageIndex
                         mGroupNode.Tag = Nothing
                         treeGroup.SelectedNode = mGroupNode
@@ -273,7 +273,7 @@ Partial Public Class frm3dTools
                         Next
                         If mRefNOde Is Nothing Then
                             mRefNOde = mGroupNode.Nodes.Add(.cboGroup.Text.ToLower + "|" + .cboReference.Text.ToLower(), .cboReference.Text)
-                            mRefNOde = mRefNOde.Nodes.Add(.txtFolder.Text, .txtName.Text)
+                            mRefNOde = mRefNOde.Nodes.Add(mRefNOde.Name + "|" + .txtFolder.Text, .txtName.Text)
                             mRefNOde.ImageIndex = oldNode.ImageIndex
                             mRefNOde.Tag = Nothing
                         Else

@@ -260,6 +260,25 @@ Public Class FolderTests
     End Sub
 
     <Fact>
+    Public Sub EditFolderMovesItToANewGroupOfTheGroupTreeAndSavesIt()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1")
+        ShowTabOf(frm.treeGroup)
+        frm.cboView.SelectedIndex = 1
+        Assert.Equal("site1", frm.m_FolderName)
+        WhenShown(Of frmAdd3dFolder)(Sub(dlg)
+                                         dlg.cboGroup.Text = "Farm"
+                                         dlg.Button1.PerformClick()
+                                     End Sub)
+        Invoke(frm, "butEdit_Click", frm, EventArgs.Empty)
+        Assert.Equal("site1", frm.m_FolderName)
+        Dim xml As New DataSet
+        xml.ReadXml(Path.Combine(root, "working", "site1", "3dviewer", "xml", "site1", "3d_data.xml"), XmlReadMode.ReadSchema)
+        Assert.Equal("Farm", xml.Tables(0).Rows(0)("group"))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub AnnotationsFileWithoutTablesIsMadeAfreshWhenItsFolderIsChosen()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1", "site2")
