@@ -319,7 +319,7 @@ Public Class clsXGMapTools
                                 ATreeNode.Nodes.Add(ARecordLinkedFiles.Fields("gislinkid").Value)
                             End If
                         Else
-                            If ARecordLinkedFiles.Fields("cat_type").Value = "_URL" Then
+                            If ARecordLinkedFiles.Fields("cat_type").Value = "_URL" AndAlso AParentNode Is Nothing = False Then
 
 
                                 AParentNode = AParentNode.Nodes.Item("URLs")
@@ -327,7 +327,7 @@ Public Class clsXGMapTools
                                 ATreeNode.Name = ARecordLinkedFiles.Fields("mediaguid").Value
                                 ATreeNode.Nodes.Add(ARecordLinkedFiles.Fields("filename").Value)
                             Else
-                                If ARecordLinkedFiles.Fields("cat_type").Value = "_LIBRARY" Then
+                                If ARecordLinkedFiles.Fields("cat_type").Value = "_LIBRARY" AndAlso AParentNode Is Nothing = False Then
 
                                     AParentNode = AParentNode.Nodes.Item("Library")
                                     ATreeNode = CType(AParentNode.Nodes.Add(ARecordLinkedFiles.Fields("displayname").Value), TreeNode)

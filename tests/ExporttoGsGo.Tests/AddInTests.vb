@@ -1525,4 +1525,33 @@ Public Class AddInTests
         Assert.Equal({"sites(" & guid & ")\xgArcMediaLib\"}, folders.Where(Function(f) Not f.Contains("_MediaTemplate")).Select(Function(f) f.Substring(f.LastIndexOf("/") + 1)).ToArray())
         Assert.Equal({Path.Combine(work, "C:\_xgpersonallayers\XGMediaSources\roads(" & guid & ")\xgArcMediaLib\"), "", "", "Photos"}, roadsTab)
     End Sub
+    ''' <summary>A new media folder (an xgArcMediaLib), its media database from the template with the rows given;
+    ''' gives the folder.</summary>
+    Private Function NewMediaLib(ByVal mediaLib As String, ByVal rows As Object()()) As String
+        Directory.CreateDirectory(mediaLib)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates", "_MediaTemplate", "xgArcMediaLib", "xgimagedb_41.XGD"), Path.Combine(mediaLib, "xgimagedb_41.XGD"))
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(Path.Combine(mediaLib, "xgimagedb_41.XGD")))
+        AddRows(cn, rows)
+        cn.CloseConnection()
+        Return mediaLib
+    End Function
+
+    <Fact>
+    Public Sub MediaListSkipsARowOfACategoryNotInTheTreeAndListsTheRest()
+        ' a library category missing from the tree, and a linked-file category in it
+        Dim mediaLib = NewMediaLib(Path.Combine(m_Dir, "media" & Guid.NewGuid().ToString("N"), "xgArcMediaLib"),
+                              {({"tblCategoryPath", "categoryguid", "c1", "category", "Photos", "cat_type", "_LINKEDFILE", "basepath", m_Dir & "/"}),
+                               ({"tblCategoryPath", "categoryguid", "c2", "category", "Books", "cat_type", "_LIBRARY", "basepath", "books\"}),
+                               ({"tblmedia", "mediaguid", "m1", "categoryguid", "c1", "displayname", "front", "filename", "front.jpg", "gislinkid", "site-1"}),
+                               ({"tblmedia", "mediaguid", "m2", "categoryguid", "c2", "displayname", "manual", "filename", "manual.pdf", "gislinkid", "site-1"})})
+        Dim tree As New TreeView
+        Dim photos = tree.Nodes.Add("c1", "Photos")
+        photos.Nodes.Add(m_Dir & "/")
+        photos.Nodes.Add("LinkedFiles", "LinkedFiles")
+        Dim shown = DialogsOf(Sub() Call New ExporttoGsGo.clsXGMapTools().FillToolView(tree, Path.Combine(mediaLib, "xgimagedb_41.XGD")))
+        Assert.Empty(shown)
+        Assert.Equal({"front"}, photos.Nodes("LinkedFiles").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
+    End Sub
+
 End Class
