@@ -347,6 +347,8 @@ Public Class clsXGMapTools
             ' This line is reached whether or not the connection opened.
             RaiseEvent UpdateProgressbar(0)
         Catch ex As Exception
+            RaiseEvent UpdateProgressbar(0)
+            MsgBox("The media list was not fully loaded: " & ex.Message, MsgBoxStyle.Information, "GeoSync XG Pro")
         End Try
 
     End Sub

@@ -1554,4 +1554,21 @@ Public Class AddInTests
         Assert.Equal({"front"}, photos.Nodes("LinkedFiles").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub MediaListThatStopsOnARowSaysSoAndClearsItsProgress()
+        ' a linked file not yet linked to a feature (no gislinkid)
+        Dim mediaLib = NewMediaLib(Path.Combine(m_Dir, "media" & Guid.NewGuid().ToString("N"), "xgArcMediaLib"),
+                              {({"tblCategoryPath", "categoryguid", "c1", "category", "Photos", "cat_type", "_LINKEDFILE", "basepath", m_Dir & "/"}),
+                               ({"tblmedia", "mediaguid", "m1", "categoryguid", "c1", "displayname", "front", "filename", "front.jpg"})})
+        Dim tree As New TreeView
+        Dim photos = tree.Nodes.Add("c1", "Photos")
+        photos.Nodes.Add(m_Dir & "/")
+        photos.Nodes.Add("LinkedFiles", "LinkedFiles")
+        Dim tools As New ExporttoGsGo.clsXGMapTools, progress As New List(Of Integer)
+        AddHandler tools.UpdateProgressbar, Sub(pct) progress.Add(pct)
+        Dim shown = DialogsOf(Sub() tools.FillToolView(tree, Path.Combine(mediaLib, "xgimagedb_41.XGD")))
+        Assert.Single(shown)
+        Assert.StartsWith("The media list was not fully loaded", shown(0))
+        Assert.Equal(0, progress.Last())
+    End Sub
 End Class
