@@ -579,12 +579,11 @@ Partial Public Class frmMediaSetup
     End Sub
 
     Private Sub ToolStripMenuItemRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemRefresh.Click
-        ' Unlike the category path helpers, this passes the path to FillToolView without
-        ' GetTmpDBPath.
+        ' As in the category path helpers, the path goes to FillToolView through GetTmpDBPath.
         Dim strDB As String = CheckforSlash(cboMediaFolder.Text) & "xgimagedb_41.xgd"
 
         GetCategories()
-        m_MapTl.FillToolView(TreeView2, strDB)
+        m_MapTl.FillToolView(TreeView2, GetTmpDBPath(strDB))
 
     End Sub
 
@@ -604,7 +603,7 @@ Partial Public Class frmMediaSetup
 
 
     Private Sub FlagMissingFilesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlagMissingFilesToolStripMenuItem.Click
-        m_MapTl.FlagMissingMediaFiles(TreeView2, cboMediaFolder.Text)
+        m_MapTl.FlagMissingMediaFiles(TreeView2, GetTmpDBPath(cboMediaFolder.Text))
     End Sub
 
     Private Sub LoadGrid()

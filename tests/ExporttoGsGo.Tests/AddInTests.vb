@@ -1538,6 +1538,41 @@ Public Class AddInTests
     End Function
 
     <Fact>
+    Public Sub MediaSetupRefreshesAndChecksTheMediaOfAFolderBesideTheMap()
+        ' the map document's folder holds the media folder, so the media folder box names it from the map's folder (in
+        ' capitals, as the add-in names such a folder)
+        Dim mapDir = Path.Combine(m_Dir, "map" & Guid.NewGuid().ToString("N"))
+        NewMediaLib(Path.Combine(mapDir, "XGARCMEDIALIB"), {({"tblCategoryPath", "categoryguid", "c1", "category", "Photos", "cat_type", "_LINKEDFILE", "basepath", mapDir & "/"}),
+                             ({"tblCategoryPath", "categoryguid", "c2", "category", "Books", "cat_type", "_LIBRARY", "basepath", "books\"}),
+                             ({"tblmedia", "mediaguid", "m1", "categoryguid", "c1", "displayname", "front", "filename", "front.jpg", "gislinkid", "site-1"}),
+                             ({"tblmedia", "mediaguid", "m2", "categoryguid", "c2", "displayname", "manual", "filename", "manual.pdf", "gislinkid", "site-1"})})
+        Directory.CreateDirectory(Path.Combine(mapDir, "XGARCMEDIALIB", "books"))
+        File.WriteAllText(Path.Combine(mapDir, "XGARCMEDIALIB", "books", "manual.pdf"), "")
+        Dim oldMxd = ExporttoGsGo.modXGConstant.g_MXDFile, oldSettings = ExporttoGsGo.modXGConstant.g_XGSettings
+        Dim media As String() = Nothing, manual As Color
+        Try
+            ExporttoGsGo.modXGConstant.g_MXDFile = Path.Combine(mapDir, "city.mxd")
+            If oldSettings Is Nothing Then ExporttoGsGo.modXGConstant.g_XGSettings = New IxtaVik.Shared5.clsXGSettings
+            Using setup As New ExporttoGsGo.frmMediaSetup
+                setup.Show()
+                setup.cboMediaFolder.Text = "<PMFPATH>\XGARCMEDIALIB\"
+                DialogsOf(Sub()
+                              setup.ToolStripMenuItemRefresh.PerformClick()
+                              setup.FlagMissingFilesToolStripMenuItem.PerformClick()
+                          End Sub)
+                media = {"m1", "m2"}.SelectMany(Function(k) setup.TreeView2.Nodes.Find(k, True)).Select(Function(n) n.Text).ToArray()
+                manual = setup.TreeView2.Nodes.Find("m2", True).Select(Function(n) n.BackColor).FirstOrDefault()
+            End Using
+        Finally
+            ExporttoGsGo.modXGConstant.g_MXDFile = oldMxd
+            ExporttoGsGo.modXGConstant.g_XGSettings = oldSettings
+        End Try
+        Assert.Equal({"front", "manual"}, media)
+        ' the library's file is there, so it is not marked missing
+        Assert.Equal(Color.LightGray, manual)
+    End Sub
+
+    <Fact>
     Public Sub MediaListSkipsARowOfACategoryNotInTheTreeAndListsTheRest()
         ' a library category missing from the tree, and a linked-file category in it
         Dim mediaLib = NewMediaLib(Path.Combine(m_Dir, "media" & Guid.NewGuid().ToString("N"), "xgArcMediaLib"),
