@@ -97,7 +97,7 @@ Namespace My
             End Set
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("http://downloads.example/$root/")> _
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("https://downloads.example/$root/")> _
         Public Property DownloadRoot() As String
             Get
                 Return CType(Me("DownloadRoot"), String)
@@ -107,7 +107,7 @@ Namespace My
             End Set
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("http://storage.example/$root/")> _
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("https://storage.example/$root/")> _
         Public Property PackageRoot() As String
             Get
                 Return CType(Me("PackageRoot"), String)
