@@ -505,8 +505,8 @@ Public Class frmPDALColor
         Dim oReg As clsToByteArray
 
 
-        CreateFolder(txtOut.Text)
-        ClearFolder(txtOut.Text)
+        CreateFolder(g_rootProjects & "\" & g_Project & "\z_tools\output_las\clip")
+        ClearFolder(g_rootProjects & "\" & g_Project & "\z_tools\output_las\clip")
 
         dsData = New DataSet
         dsData.ReadXml("C:\Users\jdoe\Documents\DalneRex Go\gsgo3d\projects\ClipTest\xml\PointClip_Buffered.shp.gse.xml", XmlReadMode.ReadSchema)

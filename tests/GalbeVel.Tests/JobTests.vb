@@ -873,6 +873,23 @@ Partial Public Class ZToolsTests
     End Sub
 
     <Fact>
+    Public Sub Colorize_ClipLeavesTheColoredTilesInPlace()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            Dim folder As String = Path.Combine(Site, "z_tools", "tile_downloads")
+            WriteLas(Path.Combine(folder, "rgb", "tile1_rgb.las"), 7)
+            Dim tool As Panel = HostTool(frm, "colorize_lidar...")
+            Find(Of TextBox)(tool, "txtFolder").Text = folder
+            Find(Of TextBox)(tool, "txtOut").Text = folder & "\rgb"
+            ' The clip's layer is one this machine lacks, so the clip stops there.
+            Try
+                Raise(ToolForm(Of GalbeVel.frmPDALColor)(frm), "Button3_Click")
+            Catch ex As TargetInvocationException
+            End Try
+            Assert.True(File.Exists(Path.Combine(folder, "rgb", "tile1_rgb.las")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Colorize_ConvertsAQGISPointExportOfAnyCase()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
             Dim folder As String = Path.Combine(Site, "z_tools", "tile_downloads")
