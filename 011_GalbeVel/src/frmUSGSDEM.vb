@@ -681,6 +681,7 @@ Public Class frmUSGSDEM
         Dim reader As StreamReader = New StreamReader(response.GetResponseStream())
 
         Dim rawWebpage As String = reader.ReadToEnd()
+        reader.Close() : response.Close()
 
 
         Dim cOID() As String
@@ -703,6 +704,7 @@ Public Class frmUSGSDEM
             reader = New StreamReader(response.GetResponseStream())
 
             rawWebpage = reader.ReadToEnd()
+            reader.Close() : response.Close()
 
 
             ' InStr is 1-based but Substring is 0-based, so the text starts one character after

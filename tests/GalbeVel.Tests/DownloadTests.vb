@@ -245,6 +245,33 @@ Partial Public Class ZToolsTests
         End Try
     End Sub
 
+    ''' <summary>The USGS DEM listing of an extent that crosses three rasters, each record asked for in turn over kept-alive connections.</summary>
+    <Fact>
+    Public Sub USGSDEM_ListsAnExtentOfSeveralRasters()
+        Dim web As String = Path.Combine(m_Root, "web")
+        Directory.CreateDirectory(Path.Combine(web, "3DEPElevation", "ImageServer"))
+        File.WriteAllText(Path.Combine(web, "3DEPElevation", "ImageServer", "query"),
+            "{" & vbLf & " ""objectIds"": [5, 6, 7]," & vbLf & " ""features"": [{ ""attributes"": {" & vbLf & "  ""name"": ""n39w085""," & vbLf &
+            "  ""url"": ""https://127.0.0.1/n39w085.zip""," & vbLf & "  ""resolution_x"": 10," & vbLf &
+            "  ""centerx"": -9405000," & vbLf & "  ""centery"": 4583000" & vbLf & " }}]" & vbLf & "}")
+        Dim keep As String = GalbeVel.My.Settings.USGSElevationRoot
+        GalbeVel.My.Settings.USGSElevationRoot = ServeFolder(web, True)
+        Try
+            Using frm As GalbeVel.frmMain = NewMainBehindGate()
+                GalbeVel.modFeaturestoPointCloud.g_Project = "Site1"
+                WritePolygonLayer("area", -84.48, 38.02, -84.42, 38.02, -84.45, 38.08)
+                Dim tool As Panel = HostTool(frm, "usgs_dem_download...")
+                Raise(ToolForm(Of GalbeVel.frmUSGSDEM)(frm), "cboXML_DropDown")
+                Find(Of ComboBox)(tool, "cboXML").SelectedItem = "area.shp.gse.xml"
+                Click(tool, "Button2")
+                Dim list As ListView = Find(Of ListView)(tool, "ListView1")
+                Assert.Equal("n39w085|https://127.0.0.1/n39w085.zip", String.Join(";", list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.Name)))
+            End Using
+        Finally
+            GalbeVel.My.Settings.USGSElevationRoot = keep
+        End Try
+    End Sub
+
     ''' <summary>Runs the main window's package worker (as Load starts it) to its end; returns its error, if any.</summary>
     Private Shared Function RunPackageWorker(ByVal frm As GalbeVel.frmMain) As Exception
         Dim prop As PropertyInfo = GetType(GalbeVel.frmMain).GetProperty("m_workerPackageUpdates", BindingFlags.Instance Or BindingFlags.NonPublic)
