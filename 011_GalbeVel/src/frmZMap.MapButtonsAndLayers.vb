@@ -289,7 +289,7 @@ Partial Public Class frmZMap
         Dim myClient As WebClient = New WebClient()
         System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         myClient.DownloadFile(tsrc, sdst)
-        Debugger.Break()
+        If Debugger.IsAttached Then Debugger.Break()
     End Sub
 
     Private Sub linkCheckforLidar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
