@@ -438,6 +438,7 @@ Public Class frmAutoPublish
             Dim c As TreeNode
             Dim myreturn As String
 
+            If Me.TreeView1.Nodes.Count > 1 Then
             For Each o In Me.TreeView1.Nodes(1).Nodes
                 o.backcolor = Color.White
                 o.checked = False
@@ -458,6 +459,7 @@ Public Class frmAutoPublish
                 Next
 
             Next
+            End If
             For Each o In Me.TreeView1.Nodes(0).Nodes
                 o.backcolor = Color.White
                 o.checked = False
@@ -518,6 +520,7 @@ Public Class frmAutoPublish
             Me.TreeView1.CheckBoxes = True
 
             ' uncheck
+            If Me.TreeView1.Nodes.Count > 1 Then
             For Each o As Object In Me.TreeView1.Nodes(1).Nodes
                 o.backcolor = Color.White
                 For Each c As TreeNode In o.nodes
@@ -534,6 +537,7 @@ Public Class frmAutoPublish
 
                 Next
             Next
+            End If
             For Each o As Object In Me.TreeView1.Nodes(0).Nodes
                 o.backcolor = Color.White
                 For Each c As TreeNode In o.nodes

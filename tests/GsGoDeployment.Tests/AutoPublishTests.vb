@@ -117,4 +117,32 @@ Public Class AutoPublishTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LoadTable_WithAutoPublishSaved_StartsAndLeavesPublishingEnabled()
+        Dim usr() As String = Storage.AddUser("pw")
+        Storage.AddProject(usr(1), "prj1", "Roads")
+        MakeLayer(usr(1), "prj1")
+        SaveSetting("GalveRioPublish", "Startup", "BeldaTiaUser", usr(0))
+        SaveSetting("GalveRioPublish", "Startup", "BeldaTia2", "pw")
+        ' the saved auto-start settings (process|publish): publishing starts when the table loads
+        Dim sPrefs As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/Manager/common/preferences/"
+        Directory.CreateDirectory(sPrefs)
+        File.WriteAllText(sPrefs & usr(1) & "_AutoPublish.txt", "False|True")
+        Try
+            Using f As New frmAutoPublish
+                f.Show()
+                Assert.Equal(usr(1), f.labelGoUID.Text)
+                f.LoadTable()
+                Assert.True(f.chkASPublish.Checked)
+                ' no layer is checked in the rebuilt tree, so the run stops at once and the buttons are usable again
+                Assert.Equal("Stopped", f.txtAutoPublish.Text)
+                Assert.True(f.butPublish.Enabled)
+                Assert.True(f.Button4.Enabled)
+            End Using
+        Finally
+            File.Delete(sPrefs & usr(1) & "_AutoPublish.txt")
+            Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/Manager/GsGo/" & usr(1), True)
+        End Try
+    End Sub
+
 End Class
