@@ -979,6 +979,21 @@ TrapError:
             ' the next node. A distance of 0 marks an unreached node, except for the start node
             ' itself.
             Do While vst
+                ' Without a buffer distance the search ends once the destination is reached and no
+                ' open node (reached, not yet searched) is nearer the start, so no shorter way to it
+                ' is left.
+                If argDist = 0 And (p = 0 Or p = t) And m_Dist(t) > 0 Then
+                    gotsp = True
+                    For k = 1 To m_Nodes.Length - 1
+                        If Not m_Search(k) And m_Dist(k) > 0 And m_Dist(k) < m_Dist(t) Then gotsp = False
+                    Next
+                    If gotsp Then
+                        ' a destination taken but not yet searched stays open for a later search
+                        ' from the same start
+                        m_Search(p) = False
+                        Exit Do
+                    End If
+                End If
                 If p > 0 Then
                 Else
                     p = GetNextNode(t)
@@ -1090,15 +1105,11 @@ TrapError:
                                         End If
                                     End If
                                 Else
-                                    ' Reaching the destination ends the search only when no buffer
-                                    ' distance is given. With a buffer, the search runs until
-                                    ' GetNextNode finds nothing, so it covers every reachable
-                                    ' node.
-                                    If m_LineArray(p, m) = t Then
-                                        j = 0
-                                        gotsp = True
-                                        Exit For
-                                    End If
+                                    ' Without a buffer distance, a node whose distance drops is open
+                                    ' again, so its links are followed from the shorter distance.
+                                    ' With a buffer, the search runs until GetNextNode finds
+                                    ' nothing, so it covers every reachable node.
+                                    m_Search(m_LineArray(p, m)) = False
                                 End If
                                 If m_Dist(m_LineArray(p, m)) < m1 Then
                                     m1 = m_Dist(m_LineArray(p, m))
@@ -1134,19 +1145,20 @@ TrapError:
                 m_PathDesc(0) = "Start|" & t.ToString & "|" & m_Dist(t).ToString
                 m_PathCnt = 1
                 ' Each step moves to the neighbour with the smallest positive distance below the
-                ' current one, skipping a neighbour whose link toward p is blocked. A direct link
-                ' to the start node is taken at once unless the start's link to p is blocked. If
-                ' no neighbour qualifies, the walk stops and the path ends short of the start.
+                ' current one among those with an open link toward p that makes up p's distance
+                ' (the neighbour's distance plus the link is no more than p's). A direct link from
+                ' the start node is taken at once when its length makes up p's distance. If no
+                ' neighbour qualifies, the walk stops and the path ends short of the start.
                 Do While vst
                     m1 = m_Dist(p)
                     j = 0
                     For m = 1 To 5
                         If m_LineArray(p, m) = g Then
-                            tc = False
+                            tc = True
                             For k = 1 To 5
                                 If m_LineArray(g, k) = p Then
-                                    If m_LineDist(g, k) = -1 Then
-                                        tc = True
+                                    If m_LineDist(g, k) <> -1 And m_LineDist(g, k) <= m_Dist(p) Then
+                                        tc = False
                                     End If
                                 End If
                             Next
@@ -1161,11 +1173,11 @@ TrapError:
                                 Exit For
                             End If
                             If m_Dist(m_LineArray(p, m)) > 0 Then
-                                tc = False
+                                tc = True
                                 For k = 1 To 5
                                     If m_LineArray(m_LineArray(p, m), k) = p Then
-                                        If m_LineDist(m_LineArray(p, m), k) = -1 Then
-                                            tc = True
+                                        If m_LineDist(m_LineArray(p, m), k) <> -1 And m_Dist(m_LineArray(p, m)) + m_LineDist(m_LineArray(p, m), k) <= m_Dist(p) Then
+                                            tc = False
                                         End If
                                     End If
                                 Next
@@ -1366,6 +1378,8 @@ TrapError:
                     If Not (m_LineDist(m_PrevNode(p), m) = -1) Then
                         If m_Dist(m_PrevNode(p)) + m_LineDist(m_PrevNode(p), m) < m_Dist(j) Then
                             m_Dist(j) = m_Dist(m_PrevNode(p)) + m_LineDist(m_PrevNode(p), m)
+                            ' shortened from a node that is open again (routing), it is open again too
+                            If Not m_Search(m_PrevNode(p)) Then m_Search(j) = False
                         End If
                         If m_Search(j) = False And m_Dist(j) > 0 Then
                             Return j

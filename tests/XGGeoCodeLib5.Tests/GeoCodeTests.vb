@@ -261,6 +261,34 @@ Public Class GeoCodeTests
     End Sub
 
     <Fact>
+    Public Sub RoutingTakesTheShorterWayWhenALongRoadReachesTheDestinationFirst()
+        ' 1 (0,-2000) to 2 (1000,-2000): LONG RD runs between them but is 5000 ft long (a winding road) and is listed
+        ' first, so it reaches the destination first; A ST and B ST through 3 (500,-2500) are 1400 ft in all
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(m_Gse))
+        cn.RunQuery("delete * from roadslayer")
+        Dim rs = cn.GetRecordset("roadslayer")
+        For Each r As Object() In {New Object() {1, "LONG RD", 0, -2000, 1000, -2000, 5000}, New Object() {2, "A ST", 0, -2000, 500, -2500, 700},
+                                   New Object() {3, "B ST", 500, -2500, 1000, -2000, 700}}
+            rs.AddNew()
+            For i As Integer = 0 To 6
+                rs.Fields({"fid", "fullname", "x1", "y1", "x2", "y2", "length"}(i)).Value = r(i)
+            Next
+            rs.Fields("oneway").Value = ""
+            rs.Update()
+        Next
+        cn.CloseConnection()
+        Dim rt As New clsXGRouting With {.GeoCodeDB = m_Gse}
+        rt.BuildNetwork()
+        rt.SetFrom(0, -2000)
+        rt.SetTo(1000, -2000)
+        Dim pathDesc() As String = Nothing
+        Dim pts = rt.FindShortestPath(pathDesc)
+        Assert.Equal({New Drawing.PointF(1000, -2000), New Drawing.PointF(500, -2500), New Drawing.PointF(0, -2000)}, pts)
+        Assert.Equal("Start|2|1400", pathDesc(0))
+    End Sub
+
+    <Fact>
     Public Sub RoutingToAPointBeyondEveryRoadFindsNoRoute()
         Dim rt As New clsXGRouting With {.GeoCodeDB = m_Gse}
         rt.BuildNetwork()
