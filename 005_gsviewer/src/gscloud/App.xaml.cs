@@ -194,6 +194,13 @@ namespace gscloud
             /// <returns></returns>
             public IResourceHandler Create(IBrowser browser, IFrame frame, string schemeName, IRequest request)
             {
+                // Files are served to a page or frame being opened and to what local:// pages ask for, not to
+                // a page from elsewhere (which may not read a local:// frame it opens).
+                if (request.ResourceType != ResourceType.MainFrame && request.ResourceType != ResourceType.SubFrame
+                    && (frame == null || frame.Url == null || !frame.Url.StartsWith(SchemeName + "://")))
+                {
+                    return null;
+                }
                 return new gsviewer.LocalSchemeHandler();
             }
         }
