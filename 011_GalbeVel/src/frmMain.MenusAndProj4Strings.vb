@@ -77,9 +77,8 @@ Partial Public Class frmMain
         Dim lvItem As ListViewItem = ListView1.SelectedItems(0)
 
         Dim fm As frmProjectFolders = New frmProjectFolders
-        ' The path is built from g_rootProjects and the item text, not from the folder that was
-        ' summarized.
-        fm.FillDirs(g_rootProjects & "\" & lvItem.Text)
+        ' The path is built from the folder that was summarized and the item text.
+        fm.FillDirs(cboSummarizeFolder.Text & "\" & lvItem.Text)
         fm.ShowDialog()
         ' A form shown with ShowDialog is not disposed on close, so it is disposed here.
         fm.Dispose()

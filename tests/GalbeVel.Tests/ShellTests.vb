@@ -109,6 +109,24 @@ Partial Public Class ZToolsTests
     End Sub
 
     <Fact>
+    Public Sub SummarizeFolders_OpensAProjectOfAnotherSummarizedFolder()
+        Using frm As GalbeVel.frmMain = NewMainBehindGate()
+            Directory.CreateDirectory(Path.Combine(m_Root, "Archive", "Old1", "lidar"))
+            frm.cboSummarizeFolder.Text = Path.Combine(m_Root, "Archive")
+            Raise(frm, "linkSummarizeFolders_LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+            ShowTabOf(frm.ListView1)
+            frm.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Old1").Selected = True
+            Dim folders As String() = Nothing
+            AnswerDialog(Of GalbeVel.frmProjectFolders)(Sub(dlg)
+                                                           folders = dlg.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray
+                                                           dlg.Close()
+                                                       End Sub)
+            Raise(frm, "ListView1_DoubleClick")
+            Assert.Equal({"lidar"}, folders)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReadmeTexts_ShowTheChosenText()
         Using frm As GalbeVel.frmMain = NewMainBehindGate()
             frm.radReadmeCredits.Checked = True
