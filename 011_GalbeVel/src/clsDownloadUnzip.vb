@@ -121,8 +121,9 @@ Public Class clsDownloadUnzip
                 ext = "." & ext
                 RaiseEvent ProgressUpdate(i / ds.Tables(0).Rows.Count * 100)
                 If Not System.IO.File.Exists(OutFolder & "\" & r(nmField) & ext) Then
+                    Dim targetPath As String = ""
                     Try
-                        Dim targetPath As String = PathInFolder(OutFolder, r(nmField) & ext)
+                        targetPath = PathInFolder(OutFolder, r(nmField) & ext)
                         Dim myFtpWebRequest As System.Net.FtpWebRequest
 
                         myFtpWebRequest = CType(System.Net.WebRequest.Create(r(urlField)), _
@@ -161,6 +162,7 @@ Public Class clsDownloadUnzip
                         End Using
 
                     Catch ex As Exception
+                        DeleteFile2(targetPath)
                     End Try
                 End If
                 i += 1

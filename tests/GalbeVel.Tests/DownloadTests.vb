@@ -135,6 +135,66 @@ Partial Public Class ZToolsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A loopback FTP server (anonymous, passive) that sends the first 4096 bytes of any file asked for and then drops the
+    ''' data connection, as a line that breaks off does; returns its base address.
+    ''' </summary>
+    Private Shared Function ServeBrokenFtp() As String
+        Dim ctl As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        ctl.Start()
+        Dim t As New Threading.Thread(Sub()
+                                          Using c As Net.Sockets.TcpClient = ctl.AcceptTcpClient()
+                                              Dim rd As New StreamReader(c.GetStream())
+                                              Dim wr As New StreamWriter(c.GetStream()) With {.AutoFlush = True, .NewLine = vbCrLf}
+                                              Dim data As Net.Sockets.TcpListener = Nothing
+                                              wr.WriteLine("220 ready")
+                                              Dim cmd As String = rd.ReadLine()
+                                              While cmd IsNot Nothing
+                                                  Select Case cmd.Split(" "c)(0).ToUpper
+                                                      Case "USER" : wr.WriteLine("331 password")
+                                                      Case "PASS" : wr.WriteLine("230 in")
+                                                      Case "PWD" : wr.WriteLine("257 ""/""")
+                                                      Case "CWD" : wr.WriteLine("250 ok")
+                                                      Case "TYPE" : wr.WriteLine("200 ok")
+                                                      Case "PASV"
+                                                          data = New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+                                                          data.Start()
+                                                          Dim p As Integer = CType(data.LocalEndpoint, Net.IPEndPoint).Port
+                                                          wr.WriteLine("227 passive (127,0,0,1," & (p \ 256) & "," & (p Mod 256) & ")")
+                                                      Case "RETR"
+                                                          wr.WriteLine("150 opening")
+                                                          Dim d As Net.Sockets.TcpClient = data.AcceptTcpClient()
+                                                          d.GetStream().Write(New Byte(4095) {}, 0, 4096)
+                                                          Threading.Thread.Sleep(200)
+                                                          d.LingerState = New Net.Sockets.LingerOption(True, 0)
+                                                          d.Close()
+                                                          wr.WriteLine("426 transfer aborted")
+                                                      Case "QUIT"
+                                                          wr.WriteLine("221 bye")
+                                                          Exit While
+                                                      Case Else : wr.WriteLine("502 not here")
+                                                  End Select
+                                                  cmd = rd.ReadLine()
+                                              End While
+                                          End Using
+                                          ctl.Stop()
+                                      End Sub) With {.IsBackground = True}
+        t.Start()
+        Return "ftp://127.0.0.1:" & CType(ctl.LocalEndpoint, Net.IPEndPoint).Port & "/"
+    End Function
+
+    ''' <summary>A tile whose transfer breaks off is not left in part, so that the next run fetches it again.</summary>
+    <Fact>
+    Public Sub FTPDownload_LeavesNoPartOfATileWhoseTransferBreaksOff()
+        Dim ds As DataSet = GalbeVel.modFeaturestoPointCloud.BuildGseXMLDataset2(New List(Of String) From {"sheet^string^50", "link^string^200"})
+        Dim r As DataRow = ds.Tables(0).Rows.Add()
+        r("sheet") = "sheet_a1" : r("link") = ServeBrokenFtp() & "ortho/a1.zip"
+        Dim downloads As String = Path.Combine(m_Root, "tile_downloads")
+        Directory.CreateDirectory(downloads)
+        Call New GalbeVel.clsDownloadUnzip().FTPDownload(downloads, ds, "link", "sheet")
+        Assert.Empty(Directory.GetFiles(downloads))
+    End Sub
+
     ''' <summary>The diagnostics self-test (a form nothing in the program opens yet): the grids package and a KY DEM tile, each downloaded and unzipped.</summary>
     <Fact>
     Public Sub Diagnostics_DownloadsAndUnzipsBothTestFiles()
