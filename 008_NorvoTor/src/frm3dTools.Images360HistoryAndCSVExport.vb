@@ -319,9 +319,10 @@ Partial Public Class frm3dTools
 
                     dr("3durl") = strURL
 
-                    ' The field order must match the header built above. The two URLs are quoted,
-                    ' location is left empty and symbol is always Black_Pushpin.
-                    strHead = ds("name").ToString & ",""" & strURL & """,""" & strMapURL & """," & ds("group").ToString & "-" & ds("reference").ToString & "-" & ds("description").ToString & ",," & ds("source").ToString & "," & ds("created").ToString & ",Black_Pushpin," & dr("wkt").ToString
+                    ' The field order must match the header built above. The name, description,
+                    ' source and the two URLs are quoted (a quote in them doubled), location is
+                    ' left empty and symbol is always Black_Pushpin.
+                    strHead = """" & ds("name").ToString.Replace("""", """""") & """,""" & strURL & """,""" & strMapURL & """,""" & (ds("group").ToString & "-" & ds("reference").ToString & "-" & ds("description").ToString).Replace("""", """""") & """,,""" & ds("source").ToString.Replace("""", """""") & """," & ds("created").ToString & ",Black_Pushpin," & dr("wkt").ToString
                     strSrc.Add(strHead)
 
                 End If

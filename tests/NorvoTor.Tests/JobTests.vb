@@ -54,6 +54,29 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub ExportDatabaseKeepsACommaOfTheSceneNameAndDescriptionInTheirFields()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        Dim data As DataSet = Field(frm, "m_Data")
+        data.Tables(0).Rows(0)("name") = "Hall A, west"
+        data.Tables(0).Rows(0)("description") = "Scan, floor 1"
+        Dim export As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex GO", "valreren3d", "mapexport", "custom")
+        If Directory.Exists(export) Then Directory.Delete(export, True)
+        WhenShown(Of frmExportDatabase)(Sub(dlg)
+                                            dlg.DataGridView1.SelectAll()
+                                            CType(dlg.AcceptButton, Button).PerformClick()
+                                        End Sub)
+        Invoke(frm, "linkSaveCSV_LinkClicked", frm, Nothing)
+
+        Dim geo As String = File.ReadAllText(Path.Combine(export, "plus_scenes.geojson"))
+        Assert.Contains("""name"": ""Hall A, west""", geo)
+        Assert.Contains("Scan, floor 1""", geo)
+        Assert.Contains("""symbol"": ""Black_Pushpin""", geo)
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub SaveDocumentPublishesTheViewerPageAndWritesTheScene()
         Dim root As String = NewRoot()
         PlaceTools()
