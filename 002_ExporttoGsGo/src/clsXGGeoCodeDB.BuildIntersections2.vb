@@ -224,9 +224,8 @@ Partial Friend Class clsXGGeoCodeDB
             GC.Collect()
             Return added
         Catch ex As Exception
-            ' Errors are only written to the debug output, and rows already written by Update stay
-            ' in the table.
-            Debug.WriteLine(ex.Message)
+            ' Errors are shown to the user, and rows already written by Update stay in the table.
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "GeoSync XG Publisher")
         End Try
 
     End Function
