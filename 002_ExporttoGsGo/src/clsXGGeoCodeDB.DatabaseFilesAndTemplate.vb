@@ -92,7 +92,7 @@ FitDB:
     Private Function ExtractMDBResource() As Integer
 100:    If Not gvarErr.Design Then
             ' When gvarErr.Design is set, errors are left untrapped; otherwise they jump to the
-            ' handler that logs them through gvarErr.
+            ' handler that logs them through gvarErr, shows them and returns -1.
             On Error GoTo Error_in_ExtractMDBResource
         End If
         gvarErr.Clear()
@@ -152,6 +152,8 @@ Error_in_ExtractMDBResource:
 3251:
                 .SetLastError(.Number)
             End With
+            MsgBox(Err.Description, MsgBoxStyle.Critical, "GeoSync XG Publisher")
+            ExtractMDBResource = -1
 
     End Function
     Private Sub SetDatabase(ByVal argFileName As String)
@@ -228,7 +230,7 @@ Error_in_ExtractMDBResource:
                         strProj = GetSQLiteProjection
                     End If
                 Else
-                    ExtractMDBResource()
+                    If ExtractMDBResource() <> 0 Then Exit Sub
                     strProj = GetGSEProjection
                     If strProj = "" Then
                         MsgBox("Warning: Projection not set. " & vbCrLf & mvarHook.FocusMap.SpatialReference.Name & " will be set as projection.", vbInformation, "GeoSync XG Publisher")

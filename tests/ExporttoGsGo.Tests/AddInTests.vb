@@ -966,6 +966,27 @@ Public Class AddInTests
         cn.CloseConnection()
     End Sub
     <Fact>
+    Public Sub GeoSearchBuilderSaysSoAndKeepsItsDatabaseWhenTheNewDatabaseCannotBeWritten()
+        ' (a file name longer than the file system takes)
+        Dim db = Path.Combine(m_Dir, New String("g"c, 300) & ".gse"), shown As New List(Of String), label = "", after = ""
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                label = frm.labProjection.Text
+                frm.cmdBrowse.PerformClick()
+                after = frm.labProjection.Text
+            End Sub,
+            Function(dlg)
+                If AnswerFile(dlg, db) Then Return True
+                shown.Add(TextOf(dlg))
+                Return False
+            End Function)
+        ' the failure itself, and no projection warnings about a database that was not made
+        Assert.DoesNotContain("Warning", Assert.Single(shown))
+        Assert.Equal(label, after)
+    End Sub
+    <Fact>
     Public Sub GeoSearchBuilderLeavesItsDatabaseAsItWasWhenTheFileDialogIsCancelled()
         Dim shown As New List(Of String), label = "", afterCancel = ""
         Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
