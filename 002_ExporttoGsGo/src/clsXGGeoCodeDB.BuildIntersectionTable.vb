@@ -758,6 +758,7 @@ Error_in_BuildIntersectionTable:
          .LogErr(.Number, "clsXGGeoCodeDB.Error_in_BuildIntersectionTable", 0)
          .SetLastError(.Number)
       End With
+      MsgBox(Err.Description, MsgBoxStyle.Critical, "GeoSync XG Publisher")
       If Not d1FeatureCursor Is Nothing AndAlso Marshal.IsComObject(d1FeatureCursor) Then Marshal.ReleaseComObject(d1FeatureCursor)
       If Not dFeatureCursor Is Nothing AndAlso Marshal.IsComObject(dFeatureCursor) Then Marshal.ReleaseComObject(dFeatureCursor)
       If Not dcH Is Nothing Then dcH.CloseConnection()

@@ -1274,6 +1274,36 @@ Public Class AddInTests
         Assert.StartsWith("Process complete.", shown(1))
     End Sub
     <Fact>
+    Public Sub GeoSearchBuilderSaysSoWhenTheIntersectionsStopOnAToleranceItCannotRead()
+        Dim gse = NewGeoSearchDB("badtol.gse"), shown As New List(Of String)
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                frm.TabControl1.SelectedIndex = 1
+                Raise(frm.TabControl1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                frm.txtDB.Text = gse
+                frm.cboLayers.SelectedIndex = frm.cboLayers.FindStringExact("roads")
+                Raise(frm.cboLayers, "OnSelectionChangeCommitted")
+                frm.cmdMatchAll.PerformClick()
+                frm.cmdWrite2.PerformClick()
+            End Sub,
+            Function(dlg)
+                ' intersections by a search around each line end, the tolerance typed with its unit
+                Dim options = TryCast(dlg, ExporttoGsGo.frmPickOption)
+                If options Is Nothing Then
+                    shown.Add(TextOf(dlg))
+                    Return False
+                End If
+                options.TextBox1.Text = "2m"
+                options.butOK.PerformClick()
+                Return True
+            End Function)
+        Assert.Equal(2, shown.Count)
+        Assert.Contains("2m", shown(0))
+        Assert.StartsWith("Process complete.", shown(1))
+    End Sub
+    <Fact>
     Public Sub XGPublisherSavesItsWebMapListAndLoadsItAgain()
         Dim list = Path.Combine(m_Dir, "maps.lst"), loaded As String() = Nothing
         Using frm As New ExporttoGsGo.frmXGPub41
