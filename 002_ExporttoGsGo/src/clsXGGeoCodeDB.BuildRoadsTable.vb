@@ -878,13 +878,14 @@ Partial Friend Class clsXGGeoCodeDB
 
         Return 1
 
-' After logging, the function falls to End Function and returns 0.
+' After logging and showing the error, the function falls to End Function and returns 0.
 Error_in_BuildRoadsTable:
 
         With gvarErr
             .LogErr(.Number, "clsXGGeoCodeDB.Error_in_BuildRoadsTable", 0)
             .SetLastError(.Number)
         End With
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "GeoSync XG Publisher")
 
         If Not conn Is Nothing Then conn.CloseConnection()
 

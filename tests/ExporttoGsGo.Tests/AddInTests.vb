@@ -1058,6 +1058,44 @@ Public Class AddInTests
         cn.CloseConnection()
     End Sub
     <Fact>
+    Public Sub GeoSearchBuilderSaysSoWhenTheRoadsStopOnAnAddressConstantThatIsNoNumber()
+        Dim gse = NewGeoSearchDB("badconst.gse"), shown As New List(Of String)
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                frm.TabControl1.SelectedIndex = 1
+                Raise(frm.TabControl1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                frm.txtDB.Text = gse
+                frm.cboLayers.SelectedIndex = frm.cboLayers.FindStringExact("roads")
+                Raise(frm.cboLayers, "OnSelectionChangeCommitted")
+                ' the right-side "to" number: a constant with a letter
+                frm.lsvMatch2.Items(5).Selected = True
+                frm.cmdConstant.PerformClick()
+                frm.cmdMatchAll.PerformClick()
+                frm.cmdWrite2.PerformClick()
+            End Sub,
+            Function(dlg)
+                If dlg.GetType() Is GetType(Form) Then
+                    ' the input box of the constant
+                    AllControls(dlg).OfType(Of TextBox)().First().Text = "12A"
+                    dlg.AcceptButton.PerformClick()
+                    Return True
+                End If
+                Dim options = TryCast(dlg, ExporttoGsGo.frmPickOption)
+                If options Is Nothing Then
+                    shown.Add(TextOf(dlg))
+                    Return False
+                End If
+                ' roads only
+                options.CheckBox2.Checked = False
+                options.butOK.PerformClick()
+                Return True
+            End Function)
+        Assert.Equal(2, shown.Count)
+        Assert.StartsWith("Process complete.", shown(1))
+    End Sub
+    <Fact>
     Public Sub ExportFormListsAndExportsOnlyTheFeaturesOfTheDefinitionQueryOrTheSelection()
         Dim outDir = Path.Combine(m_Dir, "lots")
         Directory.CreateDirectory(outDir)
