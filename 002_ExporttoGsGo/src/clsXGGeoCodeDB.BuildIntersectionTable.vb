@@ -462,7 +462,8 @@ Partial Friend Class clsXGGeoCodeDB
                                         If lvi.ImageIndex = 5 Then
 
                                             ' A constant value is written only when the text is
-                                            ' longer than 9 characters. The part after the first
+                                            ' longer than 9 characters and inter has a column of
+                                            ' the row's name. The part after the first
                                             ' colon, up to any second colon, is stored trimmed.
                                             ' For example, "VALUE: ABC" stores "ABC". Rows
                                             ' starting with "FN$:" are composite names and are not
@@ -470,7 +471,7 @@ Partial Friend Class clsXGGeoCodeDB
                                             If lvi.SubItems(1).Text.StartsWith("FN$:") = True Then
                                                 ' no need to write this field
                                             Else
-                                                If Len(lvi.SubItems(1).Text) > 9 Then
+                                                If Len(lvi.SubItems(1).Text) > 9 AndAlso dcH.FieldExists(myRs, lvi.Text) Then
                                                     myStreetData = lvi.SubItems(1).Text.Split(":"c)
                                                     myRs.Fields(lvi.Text).Value = Trim(myStreetData(1))
                                                 End If
@@ -674,7 +675,7 @@ Partial Friend Class clsXGGeoCodeDB
                                         If lvi.SubItems(1).Text.StartsWith("FN$:") = True Then
                                             ' no need to write this field
                                         Else
-                                            If Len(lvi.SubItems(1).Text) > 9 Then
+                                            If Len(lvi.SubItems(1).Text) > 9 AndAlso dcH.FieldExists(myRs, lvi.Text) Then
                                                 myStreetData = lvi.SubItems(1).Text.Split(":"c)
                                                 myRs.Fields(lvi.Text).Value = Trim(myStreetData(1))
                                             End If

@@ -1096,6 +1096,37 @@ Public Class AddInTests
         Assert.StartsWith("Process complete.", shown(1))
     End Sub
     <Fact>
+    Public Sub GeoSearchBuilderWritesTheIntersectionsOfRoadsWithAnAddressConstant()
+        Dim gse = NewGeoSearchDB("rtoconst.gse")
+        Dim builder As New ExporttoGsGo.clsXGGeoCodeDB
+        builder.OnCreate(m_App)
+        Drive(Of ExporttoGsGo.frmGeoCodeDBBuilder)(AddressOf builder.OnClick,
+            Sub(frm)
+                frm.TabControl1.SelectedIndex = 1
+                Raise(frm.TabControl1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                frm.txtDB.Text = gse
+                frm.cboLayers.SelectedIndex = frm.cboLayers.FindStringExact("roads")
+                Raise(frm.cboLayers, "OnSelectionChangeCommitted")
+                ' the right-side "to" number: a constant (the options dialog closes with its defaults)
+                frm.lsvMatch2.Items(5).Selected = True
+                frm.cmdConstant.PerformClick()
+                frm.cmdMatchAll.PerformClick()
+                frm.cmdWrite2.PerformClick()
+            End Sub,
+            Function(dlg)
+                If dlg.GetType() IsNot GetType(Form) Then Return False
+                ' the input box of the constant
+                AllControls(dlg).OfType(Of TextBox)().First().Text = "199"
+                dlg.AcceptButton.PerformClick()
+                Return True
+            End Function)
+        Dim cn As New dotNetDataConnection5.clsGsConn5
+        Assert.True(cn.ConnectADO_Access(gse))
+        Assert.Equal({"MAIN ST|199", "OAK AVE|199"}, Rows(cn, "SELECT FULLNAME, RTO FROM RoadsLayer ORDER BY FULLNAME"))
+        Assert.Equal({"MAIN ST & OAK AVE|600500|4200000", "OAK AVE & MAIN ST|600500|4200000"}, Rows(cn, "SELECT LOCATION, X1, Y1 FROM Inter ORDER BY LOCATION"))
+        cn.CloseConnection()
+    End Sub
+    <Fact>
     Public Sub ExportFormListsAndExportsOnlyTheFeaturesOfTheDefinitionQueryOrTheSelection()
         Dim outDir = Path.Combine(m_Dir, "lots")
         Directory.CreateDirectory(outDir)
