@@ -46,9 +46,10 @@ Partial Public Class frm3dTools
             .cboSource.Text = mSelRow("source").ToString
             .txtUser1.Text = mSelRow("user1").ToString
             .txtProjection.Text = mSelRow("projection").ToString
-            ' The stored text must convert to Boolean, such as "True" or "False".
-            .chkPub3dViewer.Checked = mSelRow("pub3dviewer").ToString
-            .chkPubMedia.Checked = mSelRow("pub3dmedia").ToString
+            ' The stored text must convert to Boolean, such as "True" or "False". A flag with no
+            ' value, as in older catalogues, leaves its box unchecked.
+            .chkPub3dViewer.Checked = mSelRow("pub3dviewer").ToString <> "" AndAlso mSelRow("pub3dviewer").ToString
+            .chkPubMedia.Checked = mSelRow("pub3dmedia").ToString <> "" AndAlso mSelRow("pub3dmedia").ToString
             .chkPubMedia.Visible = False
             ' Wrapped because older catalogues may lack the scenemap column or hold no value in
             ' it.

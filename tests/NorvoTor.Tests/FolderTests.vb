@@ -236,6 +236,39 @@ Public Class FolderTests
     End Sub
 
     <Fact>
+    Public Sub EditFolderOpensForARowOfAnOlderCatalogueWithoutPublishFlags()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1")
+        ' the saved catalogue as older versions wrote it, without the publish columns; started from it
+        Dim db As String = Path.Combine(root, "gouid", "Cloud_3d_db.xml")
+        Dim old As New DataSet
+        old.ReadXml(db, XmlReadMode.ReadSchema)
+        old.Tables(0).Columns.Remove("pub3dviewer")
+        old.Tables(0).Columns.Remove("pub3dmedia")
+        old.WriteXml(db, XmlWriteMode.WriteSchema)
+        frm.m_Started = False
+        WhenShown(Of frmStartOptions)(Sub(dlg)
+                                          dlg.RadioButton2.Checked = True
+                                          CType(dlg.AcceptButton, Button).PerformClick()
+                                      End Sub)
+        Invoke(frm, "butStart_Click", frm, EventArgs.Empty)
+        Assert.True(WaitFor(Function() frm.m_Started))
+        ChooseFolder(frm, "site1")
+        Dim shown As Boolean = True
+        WhenShown(Of frmAdd3dFolder)(Sub(dlg)
+                                         shown = dlg.chkPub3dViewer.Checked
+                                         dlg.txtDescription.Text = "north wing"
+                                         dlg.Button1.PerformClick()
+                                     End Sub)
+        Invoke(frm, "butEdit_Click", frm, EventArgs.Empty)
+        Assert.False(shown)
+        Dim row As DataRow = CType(Field(frm, "m_Data"), DataSet).Tables(0).Rows(0)
+        Assert.Equal("north wing", row("description"))
+        Assert.Equal(False, row("pub3dviewer"))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub EditFolderInTheGroupTreeEditsTheChosenFolder()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = Started("gold-3d-zt1-pc1", root, "site1", "site2")
