@@ -195,8 +195,8 @@ Partial Public Class frm3dTools
             strHTML = strHTML.Replace("//volume feature", volumeText)
         End If
         Dim multiplepointclouds As String = ""
-        ' A failure while reading any listed cloud leaves the loop. Clouds appended before it are
-        ' kept, and that cloud and all later ones are dropped.
+        ' A failure while reading a listed cloud drops that cloud only. The other clouds are
+        ' kept.
         Try
             Dim addPCFile As String = Application.StartupPath & "\potree\html\cdp_addpc.html.txt"
             If g_Ver = 2 And chkUseLocalWebServer.Checked = False Then
@@ -213,6 +213,7 @@ Partial Public Class frm3dTools
                 ' named " b".
                 Dim pointCloudsArray() As String = txtPointCloudList.Text.Split(",")
                 For Each pc As String In pointCloudsArray
+                    Try
                     ' The template is re-read on every pass because pcList is mutated by the
                     ' replacements below. Each extra cloud starts from a clean copy and is
                     ' appended.
@@ -295,6 +296,8 @@ Partial Public Class frm3dTools
                         pcList = pcList.Replace("<INTENSITYRANGE>", "0,64000")
                     End Try
                     multiplepointclouds &= pcList
+                    Catch ex As Exception
+                    End Try
                 Next
             End If
         Catch ex As Exception

@@ -186,9 +186,8 @@ Partial Public Class frm3dTools
 
         'support for multiple point clouds on the page
         Dim sMultiplePointClouds As String = ""
-        ' All extra clouds share this one Try. If any child's files cannot be read, that child and
-        ' every later one are dropped, but the clouds already appended are kept and the page is
-        ' still written.
+        ' Each extra cloud has its own Try. If a child's files cannot be read, that child is
+        ' dropped, the other clouds are kept and the page is still written.
         Try
             Dim sAddPCHtmlFile = Application.StartupPath & "\potree\html\cdp_addpc.html.txt"
             If g_PotreeVersion = "1.6" Then sAddPCHtmlFile = Application.StartupPath & "\potree\html\cdp_addpc_16.html.txt"
@@ -201,6 +200,7 @@ Partial Public Class frm3dTools
                 ' the page and as a path segment.
                 Dim aryFolders As String() = txtPointCloudList.Text.Split(",")
                 For Each sChildFolder In aryFolders
+                    Try
                     'load template
                     sHTMLPC = File.ReadAllText(sAddPCHtmlFile)
                     'load the xml file for this child file
@@ -282,6 +282,8 @@ Partial Public Class frm3dTools
                         sHTMLPC = sHTMLPC.Replace("<INTENSITYRANGE>", "0,64000")
                     End Try
                     sMultiplePointClouds += sHTMLPC
+                    Catch ex As Exception
+                    End Try
                 Next
             End If
         Catch ex As Exception

@@ -397,6 +397,36 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub CheckedPointCloudWhoseFilesAreGoneLeavesTheOthersInTheScene()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1", "site2", "site3")
+        ChooseFolder(frm, "site2")
+        ChooseFolder(frm, "site3")
+        ChooseFolder(frm, "site1")
+        frm.chkAllGroups.Checked = False
+        frm.chkAllGroups.Checked = True
+        For Each f In {"site2", "site3"}
+            frm.lsvPointClouds.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = f).Checked = True
+        Next
+        Assert.Equal("site2,site3", frm.txtPointCloudList.Text)
+        ' the local files of site2 are removed; the cloud and the local page still show site3
+        Directory.Delete(Path.Combine(root, "working", "site2"), True)
+        frm.cboCloudLocalServer.SelectedIndex = 1
+        Try
+            Invoke(frm, "butSaveXML_Click", frm, EventArgs.Empty)
+        Finally
+            frm.cboCloudLocalServer.SelectedIndex = 0
+        End Try
+        Dim dl As String = Path.Combine(root, "dl")
+        Directory.CreateDirectory(dl)
+        Assert.True(g_Blob.Download3DTo("3dviewer", "site1.html", dl, ""))
+        Assert.Contains("""Site site3""", File.ReadAllText(Path.Combine(dl, "site1.html")))
+        Assert.Contains("""Site site3""", File.ReadAllText(Path.Combine(root, "server", "site1-local.html")))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub View3DSavesThePageAndOpensItsSignedLinkInTheViewer()
         PlaceTools()
         Dim root As String = NewRoot()
