@@ -45,7 +45,7 @@ Partial Public Class frm3dTools
             strGeoJSON = "https://pointcloud-storage.example/go3d/pointclouds/" & m_FolderName & "/" & strGeoJSONFile
         End If
         strHTML = IO.File.ReadAllText(htmlFile)
-        htmlFile = m_3dFolder & "\" & m_FolderName & ".html"
+        htmlFile = m_3dFolder & "\" & m_FolderName.ToLower & ".html"
         strHTML = strHTML.Replace("<FOV>", NumericUpDown1.Value.ToString)
         strHTML = strHTML.Replace("<LENGTHUNIT>", cboLengthUnit.Text)
         strHTML = strHTML.Replace("<POINTBUDGET>", cboPointBudget.Text)

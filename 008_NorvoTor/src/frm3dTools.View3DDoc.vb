@@ -40,7 +40,7 @@ Partial Public Class frm3dTools
                 b3dLocalFileCheck = False
                 ' The local page counts as present only if both the html file and the survey's
                 ' cloud.js exist.
-                If System.IO.File.Exists(Me.txtLocalWebPath.Text & "\" & m_FolderName & "-local.html") Then
+                If System.IO.File.Exists(Me.txtLocalWebPath.Text & "\" & m_FolderName.ToLower & "-local.html") Then
                     If System.IO.File.Exists(Me.txtLocalWebPath.Text & "\pointclouds\" & m_FolderName & "\cloud.js") Then
                         strURLWeb = Me.txtLocalWebPath.Text & "\" & m_FolderName.ToLower & "-local.html"
                         b3dLocalFileCheck = True
@@ -52,7 +52,7 @@ Partial Public Class frm3dTools
                     For Each pblob In pblobs
                         ' Only the blob named for this survey gets a read signature. If none
                         ' matches, the address has no signature.
-                        If pblob.Name.ToLower = m_FolderName & ".html" Then
+                        If pblob.Name.ToLower = m_FolderName.ToLower & ".html" Then
                             Dim SAPol As New SharedAccessPolicy
                             SAPol.Permissions = SharedAccessPermissions.Read
                             ' The signature is valid from five minutes before to five minutes
@@ -71,7 +71,7 @@ Partial Public Class frm3dTools
             Else
                 pblobs = g_Blob.QueryBlobs3d("3dviewer")
                 For Each pblob In pblobs
-                    If pblob.Name.ToLower = m_FolderName & ".html" Then
+                    If pblob.Name.ToLower = m_FolderName.ToLower & ".html" Then
                         Dim SAPol As New SharedAccessPolicy
                         SAPol.Permissions = SharedAccessPermissions.Read
                         SAPol.SharedAccessStartTime = DateAdd(DateInterval.Minute, -5, DateTime.UtcNow)

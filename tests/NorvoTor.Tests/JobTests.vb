@@ -617,4 +617,38 @@ Public Class JobTests
         CloseForm(frm)
     End Sub
 
+    <Fact>
+    Public Sub View3DOfAFolderNamedInCapitalsOpensItsSignedLinkOrItsLocalPage()
+        PlaceTools()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "Site1")
+        ChooseFolder(frm, "Site1")
+        g_GsViewerEXE = Path.Combine(root, "programs", "gsviewer", "gsviewer.exe")
+        Dim opened As String = NoteStarts(g_GsViewerEXE)
+        frm.chkUseDefaultBrowser.Checked = False
+        Dim open = Function() As String
+                       If File.Exists(opened) Then File.Delete(opened)
+                       Invoke(frm, "tlView3DDoc_Click", frm, EventArgs.Empty)
+                       Assert.True(WaitFor(Function() File.Exists(opened), 10))
+                       Return File.ReadAllText(opened).Trim
+                   End Function
+        Try
+            ' "cloud", then "local when there" with no local point cloud: a read link to the page (saved lowercased)
+            For Each mode In {0, 1}
+                frm.cboCloudLocalServer.SelectedIndex = mode
+                Dim link As String = open()
+                Assert.StartsWith("http://127.0.0.1:10000/devstoreaccount1/" & g_GoUID & "-3d/3dviewer/site1.html?", link)
+                Assert.Contains("cloud.js", New Net.WebClient().DownloadString(link))
+            Next
+            ' with its local point cloud, the local page
+            Directory.CreateDirectory(Path.Combine(root, "server", "pointclouds", "Site1"))
+            File.WriteAllText(Path.Combine(root, "server", "pointclouds", "Site1", "cloud.js"), "{}")
+            Assert.Equal(root & "\server\site1-local.html", open())
+        Finally
+            g_GsViewerEXE = ""
+            frm.cboCloudLocalServer.SelectedIndex = 0
+        End Try
+        CloseForm(frm)
+    End Sub
+
 End Class
