@@ -379,7 +379,7 @@ Partial Public Class frm3dTools
 
             If g_Local3D > 0 Then
                 'create file
-                n3dFile = g_LocalWebPath & "\" & Me.m_FolderName & "-local.html"
+                n3dFile = g_LocalWebPath & "\" & Me.m_FolderName.ToLower & "-local.html"
                 'prepare
                 IO.File.WriteAllText(nPath & "\" & nfilename & "-local(" & m_FolderName & ").scene3d", n3dFile)
             End If

@@ -95,6 +95,25 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub SaveDocumentOfAFolderNamedInCapitalsWritesALocalSceneOfItsLocalPage()
+        Dim root As String = NewRoot()
+        PlaceTools()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "Site1")
+        ChooseFolder(frm, "Site1")
+        frm.cboCloudLocalServer.SelectedIndex = 1
+        Try
+            Invoke(frm, "butSaveXML_Click", frm, EventArgs.Empty)
+        Finally
+            frm.cboCloudLocalServer.SelectedIndex = 0
+        End Try
+        Dim scenes As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "GeoSync GO", "gsgo3d", "mapexport", "scenes")
+        Dim page As String = File.ReadAllText(Path.Combine(scenes, "Site Site1-local(Site1).scene3d"))
+        Assert.Equal(root & "\server\site1-local.html", page)
+        Assert.True(File.Exists(page))
+        CloseForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub DroppedTileCacheIsPublishedByTheXyzTilesJob()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
