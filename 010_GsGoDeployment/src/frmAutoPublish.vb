@@ -699,7 +699,7 @@ Public Class frmAutoPublish
     Private Sub m_PubWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_PubWorker.RunWorkerCompleted
         If Me.m_PublishRunOnce Then
 
-            Me.Button4_Click(Me.Button4, New System.EventArgs)
+            If m_PubRunning Then Me.Button4_Click(Me.Button4, New System.EventArgs)
             Me.labDateTime.Text = Date.Now.ToLongTimeString
             butRefresh_Click(Me.butRefresh, New System.EventArgs)
 

@@ -145,4 +145,32 @@ Public Class AutoPublishTests
         End Try
     End Sub
 
+    ''' <summary>Publish, stopped by the user while the upload still runs: when the run ends it stays stopped and does not publish again.</summary>
+    <Fact>
+    Public Sub Publish_StoppedWhileRunning_StaysStopped()
+        Dim usr() As String = Storage.AddUser("pw")
+        Storage.AddProject(usr(1), "prj1", "Roads")
+        MakeLayer(usr(1), "prj1")
+        SaveSetting("GalveRioPublish", "Startup", "BeldaTiaUser", usr(0))
+        SaveSetting("GalveRioPublish", "Startup", "BeldaTia2", "pw")
+        Using f As New frmAutoPublish
+            f.Show()
+            f.TreeView1.Nodes(0).Nodes(0).Nodes(0).Checked = True
+            f.labDateTime.Text = ""
+            f.Button4.PerformClick()
+            Dim shown As New List(Of String)
+            AddHandler f.txtAutoPublish.TextChanged, Sub() shown.Add(f.txtAutoPublish.Text)
+            f.Button4.PerformClick()
+            ' the end of the run writes the time
+            Dim sw As Stopwatch = Stopwatch.StartNew
+            Do Until f.labDateTime.Text <> "" OrElse sw.ElapsedMilliseconds > 30000
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+            Assert.NotEqual("", f.labDateTime.Text)
+            Assert.Equal({"Stopped"}, shown)
+            Assert.Equal(FlatStyle.System, f.Button4.FlatStyle)
+        End Using
+    End Sub
+
 End Class
