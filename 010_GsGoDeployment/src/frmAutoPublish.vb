@@ -215,6 +215,7 @@ Public Class frmAutoPublish
         Try
 
             g = m_PubBlob.GoUser.GoUID
+            sAutoStart = IO.File.ReadAllText(m_PubBlob.CheckforSlash(g_RootData) & "common\preferences\" & g & "_Publishing2.txt")
 
         Catch ex As Exception
 
@@ -300,7 +301,7 @@ Public Class frmAutoPublish
                             c2.Name = filename1
                             myCheck = gp.GoProjectID.ToLower & "|" & filename1
 
-                            If sAutoStart.ToLower.Contains(myCheck.ToLower) Then
+                            If sAutoStart.ToLower.Contains(myCheck.ToLower) OrElse sAutoStart.ToLower.Contains(myCheck.ToLower.Replace(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments).ToLower, "...")) Then
                                 c2.Checked = True
                             End If
                         End If

@@ -173,4 +173,28 @@ Public Class AutoPublishTests
         End Using
     End Sub
 
+    ''' <summary>A layer list saved with "save list" is checked again when the window opens next.</summary>
+    <Fact>
+    Public Sub SavedList_IsCheckedAgainWhenTheWindowOpensNext()
+        Dim usr() As String = Storage.AddUser("pw")
+        Storage.AddProject(usr(1), "prj1", "Roads")
+        ' a layer and the project's address search
+        File.WriteAllText(Path.GetDirectoryName(MakeLayer(usr(1), "prj1")) & "/AddressGeoSearch.gse", "")
+        SaveSetting("GalveRioPublish", "Startup", "BeldaTiaUser", usr(0))
+        SaveSetting("GalveRioPublish", "Startup", "BeldaTia2", "pw")
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/Manager/common/preferences/")
+        Using f As New frmAutoPublish
+            f.Show()
+            Assert.Equal(2, f.TreeView1.Nodes(0).Nodes(0).Nodes.Count)
+            For Each n As TreeNode In f.TreeView1.Nodes(0).Nodes(0).Nodes
+                n.Checked = True
+            Next
+            f.butSaveList.PerformClick()
+        End Using
+        Using f As New frmAutoPublish
+            f.Show()
+            Assert.Equal({True, True}, f.TreeView1.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Checked))
+        End Using
+    End Sub
+
 End Class
