@@ -574,8 +574,9 @@ Public Class frmGeoSnap
                 .Country = argPost.Country
                 .ZipCode = argPost.ZipCode
             End With
-            m_Pubblob.UpdateGoPost(g_post)
+            If m_Pubblob.UpdateGoPost(g_post) = False Then ShowMessageGo(False, "Error saving snap.")
         Catch ex As Exception
+            ShowMessageGo(False, "Error saving snap: " & ex.Message)
         End Try
 
     End Sub
@@ -733,7 +734,7 @@ Public Class frmGeoSnap
                     .Message = dr.Cells("message").Value
                     .Geometry = dr.Cells("geometry").Value
                 End With
-                m_Pubblob.UpdateGoLines(r_line)
+                If m_Pubblob.UpdateGoLines(r_line) = False Then ShowMessageGo(False, "Error saving snap.")
             Else
                 Dim g_post As New GoPostEntity
                 With g_post

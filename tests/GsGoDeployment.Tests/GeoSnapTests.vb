@@ -129,4 +129,34 @@ Public Class GeoSnapTests
         Next
     End Sub
 
+    ''' <summary>Editing a point snap when the storage service refuses the save (here: the account key no longer accepted) says the save failed.</summary>
+    <Fact>
+    Public Sub EditPoint_SaveRefused_SaysSo()
+        Dim usr() As String = Storage.AddUser("pw")
+        Dim sPrj As String = "p" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Storage.AddProject(usr(1), sPrj, "Roads")
+        Storage.AddRow("goposts", New GoPostEntity(sPrj, "msg-point") With {.Subject = "Pothole"})
+        Dim sMessage As String = ""
+        Using f As New frmGeoSnap
+            f.Show()
+            f.txtWebID.Text = usr(0)
+            f.txtPwd.Text = "pw"
+            f.butConnect.PerformClick()
+            Dim acct As Microsoft.WindowsAzure.CloudStorageAccount = Storage.Account
+            Dim bad As New Microsoft.WindowsAzure.StorageCredentialsAccountAndKey("devstoreaccount1", Convert.ToBase64String(New Byte(63) {}))
+            f.m_Pubblob.GetType.BaseType.GetField("cloudaccount", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f.m_Pubblob, New Microsoft.WindowsAzure.CloudStorageAccount(bad, acct.BlobEndpoint, Nothing, acct.TableEndpoint))
+            f.DataGridView2.CurrentCell = f.DataGridView2.Rows(0).Cells("muid_g")
+            Storage.WhenShown(Of frmSaveSnap)(Sub(d)
+                                                  d.TextBox8.Text = "Filled"
+                                                  d.Controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                                              End Sub)
+            Storage.WhenShown(Of IxtaVik.frmMessage)(Sub(m)
+                                                         sMessage = m.Label1.Text
+                                                         m.Close()
+                                                     End Sub)
+            f.butEdit.PerformClick()
+        End Using
+        Assert.StartsWith("Error saving snap", sMessage)
+    End Sub
+
 End Class
