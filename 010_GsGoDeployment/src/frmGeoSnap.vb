@@ -471,6 +471,7 @@ Public Class frmGeoSnap
                         g_RootMediaMapFolder = sRootMedia
                         g_RootMediaMapFolder = g_RootMediaMapFolder & "\" & m_Pubblob.GoUID & "\LM"
                     Else
+                        g_RootMediaMapFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GeoSync Go\GsGo"
                         g_RootMediaMapFolder = g_RootMediaMapFolder & "\" & m_Pubblob.GoUID & "\LM"
                     End If
                 Else

@@ -159,4 +159,23 @@ Public Class GeoSnapTests
         Assert.StartsWith("Error saving snap", sMessage)
     End Sub
 
+    ''' <summary>Connecting twice keeps the account's media folder &lt;Documents&gt;\GeoSync Go\GsGo\&lt;GoUID&gt;\LM (no folder nested in it).</summary>
+    <Fact>
+    Public Sub ConnectTwice_KeepsTheAccountMediaFolder()
+        SaveSetting("GalveRio", "Preferences", "RootMediaPath", "")
+        SaveSetting("GalveRio", "Preferences", "RootMediaPathUser", "")
+        Dim usr() As String = Storage.AddUser("pw")
+        Storage.AddProject(usr(1), "p" & Guid.NewGuid.ToString("N").Substring(0, 8), "Roads")
+        Using f As New frmGeoSnap
+            f.Show()
+            f.txtWebID.Text = usr(0)
+            f.txtPwd.Text = "pw"
+            f.butConnect.PerformClick()
+            f.butConnect.PerformClick()
+        End Using
+        Dim sMedia As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/GeoSync Go/GsGo/" & usr(1) & "/LM"
+        Assert.True(Directory.Exists(sMedia))
+        Assert.False(Directory.Exists(sMedia & "/" & usr(1)))
+    End Sub
+
 End Class
