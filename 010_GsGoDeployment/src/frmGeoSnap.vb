@@ -402,7 +402,7 @@ Public Class frmGeoSnap
                         m_Projects.Add(gp2)
                         cboProjects.Items.Add(gp2.GoProjectID & "-" & gp2.Description)
                     Next
-                    cboProjects.SelectedIndex = 0
+                    If cboProjects.Items.Count > 0 Then cboProjects.SelectedIndex = 0
                     Dim freespace As Double = m_Pubblob.SpaceAvailable
                     If freespace < 0 Then
                         DataGridView2.Enabled = False
@@ -501,7 +501,7 @@ Public Class frmGeoSnap
                     m_Projects.Add(gp2)
                     cboProjects.Items.Add(gp2.GoProjectID & "-" & gp2.Description)
                 Next
-                cboProjects.SelectedIndex = 0
+                If cboProjects.Items.Count > 0 Then cboProjects.SelectedIndex = 0
                 FreeSpace = m_Pubblob.SpaceAvailable
                 If FreeSpace < 0 Then
                     DataGridView2.Enabled = False

@@ -178,4 +178,19 @@ Public Class GeoSnapTests
         Assert.False(Directory.Exists(sMedia & "/" & usr(1)))
     End Sub
 
+    ''' <summary>An account with no projects signs in: the window reads connected and shows the free space.</summary>
+    <Fact>
+    Public Sub SignIn_AccountWithoutProjects_Connects()
+        Dim usr() As String = Storage.AddUser("pw")
+        Using f As New frmGeoSnap
+            f.Show()
+            f.txtWebID.Text = usr(0)
+            f.txtPwd.Text = "pw"
+            f.butConnect.PerformClick()
+            Assert.EndsWith("(Connected)", f.Text)
+            Assert.StartsWith("Available (", f.Label5.Text)
+            Assert.Equal(Cursors.Default, f.Cursor)
+        End Using
+    End Sub
+
 End Class
