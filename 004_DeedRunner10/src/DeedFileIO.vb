@@ -397,9 +397,8 @@ done:
     End Sub
 
     ''' <summary>
-    ''' Does the same corner, curve and point computation as CalculateCorners, but Corners is not
-    ''' cleared first, so new corners are added to those already present. DeedUpdated is raised once
-    ''' extents are set.
+    ''' Does the same corner, curve and point computation as CalculateCorners. DeedUpdated is raised
+    ''' once extents are set.
     ''' </summary>
     Friend Sub TestCorner(ByVal argDeed As Deed)
         Dim newpnt As Point2d
@@ -417,6 +416,7 @@ done:
         tX = POB.BegPnt.X
         tY = POB.BegPnt.Y
         cnt = 0
+        argDeed.Corners = Nothing
         For Each c As DeedCall In argDeed.DeedCalls
             cnt += 1
             c.BegPnt = New Point2d
@@ -591,8 +591,7 @@ done:
     End Sub
 
     ''' <summary>
-    ''' Does the same computation as CalculateCorners, without clearing Corners first and without
-    ''' raising DeedUpdated.
+    ''' Does the same computation as CalculateCorners, without raising DeedUpdated.
     ''' </summary>
     Friend Sub CalculateCorners2(ByVal argDeed As Deed)
 
@@ -611,6 +610,7 @@ done:
         tX = POB.BegPnt.X
         tY = POB.BegPnt.Y
         cnt = 0
+        argDeed.Corners = Nothing
         For Each c As DeedCall In argDeed.DeedCalls
             cnt += 1
             c.BegPnt = New Point2d

@@ -151,6 +151,17 @@ Public Class DeedTests
         Assert.Null(d.DeedInfo.Grantor)
     End Sub
 
+    ''' <summary>TestCorner and CalculateCorners2 on a deed whose corners are already worked out start its corners afresh.</summary>
+    <Fact>
+    Public Sub TestCornerAndCalculateCorners2_RedoADeedWithCorners()
+        Dim d As Deed = OpenDeed3(Square)
+        m_IO.TestCorner(d)
+        Assert.Equal(5, d.Corners.Count)
+        Assert.Equal(10000.0, d.DeedStats.Area, 3)
+        m_IO.CalculateCorners2(d)
+        Assert.Equal(5, d.Corners.Count)
+    End Sub
+
     ''' <summary>Central angle, chord, bulge, arc midpoint, densified points and the closure of a run with a curve.</summary>
     <Fact>
     Public Sub CurveGeometry_OfARightCurve()
