@@ -1379,6 +1379,38 @@ done:
     End Sub
 
     ''' <summary>
+    ''' Gives the calls, in order, the values of the DESCRIPTION lines that PrintDescriptions wrote.
+    ''' </summary>
+    Private Sub ReadDescriptions(ByRef DeedFileName As String, ByRef DeedCalls As DeedCalls, ByRef Cnt As Short)
+        Dim i As Integer
+
+        FileClose()
+        FileOpen(1, DeedFileName, OpenMode.Input)
+
+        Do While Not EOF(1)
+            Dim t_str As String = LineInput(1)
+
+            If t_str = "[DEED:" & Format(Cnt) & "]" Then
+                Do While Not EOF(1)
+                    t_str = LineInput(1)
+                    If t_str = "[DESCRIPTION]" Then
+                        Do While Not EOF(1) And i < DeedCalls.Count
+                            t_str = LineInput(1)
+                            If Left(t_str, 1) = "[" Then Exit Do
+                            i += 1
+                            DeedCalls(i).Description = GetReadValue(t_str)
+                        Loop
+                        FileClose(1)
+                        Exit Sub
+                    End If
+                Loop
+            End If
+        Loop
+        FileClose(1)
+
+    End Sub
+
+    ''' <summary>
     ''' The key is the text before the first colon, uppercased, so "Rotation:" written by PrintPOB
     ''' matches "ROTATION" in ReadPOB. A line with no colon or a leading colon returns Nothing and
     ''' matches no key.
@@ -1453,6 +1485,7 @@ done:
 
                     tDeedCalls = New DeedCalls
                     Call ReadDeedCalls(DeedFileName, tDeedCalls, cntr)
+                    Call ReadDescriptions(DeedFileName, tDeedCalls, cntr)
                     tDeed.DeedCalls = tDeedCalls
                     Call UpdateDeed(tDeed)
                 Next
@@ -1515,6 +1548,7 @@ done:
 
                     tDeedCalls = New DeedCalls
                     Call ReadDeedCalls(DeedFileName, tDeedCalls, cntr)
+                    Call ReadDescriptions(DeedFileName, tDeedCalls, cntr)
                     tDeed.DeedCalls = tDeedCalls
                     Call UpdateDeed(tDeed)
                 Next

@@ -91,6 +91,7 @@ Public Class DeedTests
         Dim deeds As New Deeds
         m_IO.OpenDeedRunnerFile3(WriteDeed3("a.txt", Square), deeds.Add("A"))
         m_IO.OpenDeedRunnerFile3(WriteDeed3("b.txt", CurveRun), deeds.Add("B"))
+        deeds(1).DeedCalls(2).Description = "to the iron pin"
         Dim f As String = Path.Combine(m_Folder, "both.dr4")
         m_IO.SaveDeedRunnerFile(f, deeds)
         Assert.True(m_IO.FileisValidDeed4(f))
@@ -101,6 +102,7 @@ Public Class DeedTests
         Assert.Equal("Grantor Two", back("DEED2").DeedInfo.Grantor)
         Assert.Equal(CurveRun(2), back(2).DeedCalls(3).DeedRunCall)
         Assert.Equal(10000.0, back(1).DeedStats.Area, 3)
+        Assert.Equal("to the iron pin", back(1).Corners(3).Description)
         Assert.Equal(3.0, back(2).DeedStats.Closure, 3)
     End Sub
 
