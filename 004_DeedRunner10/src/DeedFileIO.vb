@@ -1139,8 +1139,9 @@ done:
     ''' <summary>
     ''' Header lines map in order to grantee, grantor, date, book, page, county and state. Every
     ''' later line must pass file_check, blank lines included. The first line that fails stops
-    ''' loading, keeps the calls added so far and leaves DeedInfo unset. Only SplitCall runs here;
-    ''' corners and statistics wait for UpdateDeed.
+    ''' loading with error 53, keeps the calls added so far and leaves DeedInfo unset; so does a
+    ''' file that ends inside its header. Only SplitCall runs here; corners and statistics wait for
+    ''' UpdateDeed.
     ''' </summary>
     Public Sub OpenDeedRunnerFile3(ByVal DeedFileName As String, ByRef Deed As Deed)
         On Error Resume Next
@@ -1162,6 +1163,7 @@ done:
             Else
                 If file_check(t_str) = False Then
                     FileClose()
+                    On Error GoTo 0
                     Err.Raise(53)
                     Exit Sub
                 End If
@@ -1203,6 +1205,7 @@ done:
             t_str = LineInput(1)
             If file_check(t_str) = False Then
                 FileClose()
+                On Error GoTo 0
                 Err.Raise(53)
                 Exit Sub
             End If

@@ -44,7 +44,13 @@ Public Class frmDeedRunner
         If m_DeedFileIO.FileisValidDeed4(DeedFilePath) Then
             m_DeedFileIO.OpenDeedRunnerFile4A(DeedFilePath, m_Deed)
         Else
-            m_DeedFileIO.OpenDeedRunnerFile3(DeedFilePath, m_Deed)
+            Try
+                m_DeedFileIO.OpenDeedRunnerFile3(DeedFilePath, m_Deed)
+            Catch ex As Exception
+                m_Deed = Nothing
+                labStatus.Text = "Could not open " & DeedFilePath() & ": a line is not a deed call."
+                Exit Sub
+            End Try
             m_DeedFileIO.UpdateDeed(m_Deed)
         End If
         ShowDeed()

@@ -142,15 +142,18 @@ Public Class DeedTests
         Assert.Equal(-1.0, u.DMStoDeg("4530"))
     End Sub
 
-    ''' <summary>file_check takes N/S in column 1 and E/W in column 13, any case; format 3 stops at the first refused line.</summary>
+    ''' <summary>file_check takes N/S in column 1 and E/W in column 13, any case; format 3 fails at the first refused line, or when cut short in its header.</summary>
     <Fact>
     Public Sub FileCheck_RefusesMisplacedLettersAndStopsTheFormat3Load()
         Assert.True(m_IO.file_check("n 45 30 15  e 10"))
         Assert.False(m_IO.file_check("S45-30-15  W 100"))
         Assert.False(m_IO.file_check(""))
-        Dim d As Deed = OpenDeed3(Square(0), Square(1), "", Square(2))
+        Dim d As New Deed
+        Assert.Throws(Of FileNotFoundException)(Sub() m_IO.OpenDeedRunnerFile3(WriteDeed3("deed.txt", Square(0), Square(1), "", Square(2)), d))
         Assert.Equal(2, d.DeedCalls.Count)
         Assert.Null(d.DeedInfo.Grantor)
+        File.WriteAllLines(Path.Combine(m_Folder, "short.txt"), {"Grantee One", "Grantor Two"})
+        Assert.Throws(Of FileNotFoundException)(Sub() m_IO.OpenDeedRunnerFile3(Path.Combine(m_Folder, "short.txt"), New Deed))
     End Sub
 
     ''' <summary>TestCorner and CalculateCorners2 on a deed whose corners are already worked out start its corners afresh.</summary>
@@ -238,9 +241,14 @@ Public Class DeedTests
         Assert.Equal(4, frm.lstCalls.Items.Count)
 
         frm.txtFileName.Text = "lot1.dr4"
+        WriteDeed3("lot2.txt", Square(0), Square(1), "S45-00-00  W 100.00")
         frm.btnSave.PerformClick()
-        Assert.Equal({"lot1.dr4", "lot1.txt"}, frm.lstFiles.Items.Cast(Of String)().ToArray())
+        Assert.Equal({"lot1.dr4", "lot1.txt", "lot2.txt"}, frm.lstFiles.Items.Cast(Of String)().ToArray())
         Assert.Equal("S 45 00 00  W 100.00", File.ReadAllLines(Path.Combine(m_Folder, "lot1.dr4"))(22))
+
+        ' A format 3 file with a refused call line is reported as a failure.
+        frm.lstFiles.SelectedIndex = 2
+        Assert.StartsWith("Could not open", frm.labStatus.Text)
 
         frm.Close()
         Assert.True(closed)
