@@ -925,10 +925,10 @@ done:
     ''' Writes format 4: a "DeedRunner 4" line (the exact text FileisValidDeed4 checks), then
     ''' "DEEDS:n", then for each deed a [DEED:n] block numbered from 1 holding the DEEDINFO, POB,
     ''' DEEDCALLS and DESCRIPTION sections. Readers end each section at the next line starting with
-    ''' "[". Under On Error Resume Next, a failed write is skipped silently.
+    ''' "[". A failed open or write closes the file and passes the error on to the caller.
     ''' </summary>
     Public Sub SaveDeedRunnerFile(ByRef DeedFileName As String, ByRef Deeds As Deeds)
-        On Error Resume Next
+        On Error GoTo save_err
         Dim Deed As Deed
         Dim tcnt As Short
 
@@ -950,6 +950,10 @@ done:
         Next
 
         FileClose(2)
+        Exit Sub
+save_err:
+        FileClose(2)
+        Throw Err.GetException()
     End Sub
 
     ''' <summary>

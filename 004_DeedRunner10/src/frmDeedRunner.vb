@@ -121,7 +121,12 @@ Public Class frmDeedRunner
     ''' <summary>Writes the deed as DeedRunner 4 under the name in txtFileName.</summary>
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
         If m_Deed Is Nothing OrElse txtFileName.Text = "" Then Exit Sub
-        m_DeedFileIO.SaveDeedRunnerFile(DeedFilePath, m_Deeds)
+        Try
+            m_DeedFileIO.SaveDeedRunnerFile(DeedFilePath, m_Deeds)
+        Catch ex As Exception
+            labStatus.Text = "Could not save " & DeedFilePath() & ": " & ex.Message
+            Exit Sub
+        End Try
         ListDeedFiles()
         labStatus.Text = "Saved " & DeedFilePath()
     End Sub

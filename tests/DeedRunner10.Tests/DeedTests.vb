@@ -246,7 +246,10 @@ Public Class DeedTests
         Assert.Equal({"lot1.dr4", "lot1.txt", "lot2.txt"}, frm.lstFiles.Items.Cast(Of String)().ToArray())
         Assert.Equal("S 45 00 00  W 100.00", File.ReadAllLines(Path.Combine(m_Folder, "lot1.dr4"))(22))
 
-        ' A format 3 file with a refused call line is reported as a failure.
+        ' A save into a missing folder and a format 3 file with a refused call line are reported as failures.
+        frm.txtFileName.Text = "gone\lot1.dr4"
+        frm.btnSave.PerformClick()
+        Assert.StartsWith("Could not save", frm.labStatus.Text)
         frm.lstFiles.SelectedIndex = 2
         Assert.StartsWith("Could not open", frm.labStatus.Text)
 
