@@ -995,11 +995,11 @@ save_err:
     ''' <summary>
     ''' Writes a bare ENTITIES section with one POLYLINE on layer PLDEED; group 66 = 1 says vertices
     ''' follow, and SEQEND ends them. No closed flag is set, so the outline ends at the last call's
-    ''' end point, which meets the POB only when the closure is zero. Errors are skipped under On
-    ''' Error Resume Next.
+    ''' end point, which meets the POB only when the closure is zero. A failed open or write closes
+    ''' the file and passes the error on to the caller.
     ''' </summary>
     Friend Sub SaveDXFFile(ByRef dxfFileName As String, ByRef Deeds As Deeds, argX As Double, argY As Double)
-        On Error Resume Next
+        On Error GoTo dxf_err
         FileOpen(3, dxfFileName, OpenMode.Output)
 
         PrintLine(3, "0")
@@ -1059,6 +1059,10 @@ save_err:
         PrintLine(3, "0")
         PrintLine(3, "EOF")
         FileClose(3)
+        Exit Sub
+dxf_err:
+        FileClose(3)
+        Throw Err.GetException()
 
     End Sub
 

@@ -114,6 +114,7 @@ Public Class DeedTests
         Dim csv As String = Path.Combine(m_Folder, "a.csv"), dxf As String = Path.Combine(m_Folder, "a.dxf")
         m_IO.SaveCSVFile(csv, deeds, 500000, 200000)
         m_IO.SaveDXFFile(dxf, deeds, 500000, 200000)
+        Assert.Throws(Of DirectoryNotFoundException)(Sub() m_IO.SaveDXFFile(Path.Combine(m_Folder, "gone", "a.dxf"), deeds, 0, 0))
 
         Dim rows() As String = File.ReadAllLines(csv)
         Assert.Equal("wkt,location,grantor,grantee,deeddate,deedbook,deedpage,county,state,muid_g", rows(0))
