@@ -142,7 +142,12 @@ Public Class frmDeedRunner
     Private Sub btnDXF_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDXF.Click
         If m_Deed Is Nothing Then Exit Sub
         Dim t_file As String = m_DeedFolder & "\" & IO.Path.GetFileNameWithoutExtension(txtFileName.Text) & ".dxf"
-        m_DeedFileIO.SaveDXFFile(t_file, m_Deeds, Val(txtX.Text), Val(txtY.Text))
+        Try
+            m_DeedFileIO.SaveDXFFile(t_file, m_Deeds, Val(txtX.Text), Val(txtY.Text))
+        Catch ex As Exception
+            labStatus.Text = "Could not export " & t_file & ": " & ex.Message
+            Exit Sub
+        End Try
         labStatus.Text = "Exported " & t_file
     End Sub
 
