@@ -515,7 +515,7 @@ Partial Public Class frm3dTools
     End Function
 
     Private Sub butSaveCSV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butSaveCSV.Click
-        Dim myfile As String
+        Dim myfile As String = ""
         Dim myfilepath As String
         GetFileName(txtLocScanFile.Text, myfile, myfilepath)
         ' The output sits beside the CSV, named from the lower-cased CSV name. "Scans.CSV" becomes

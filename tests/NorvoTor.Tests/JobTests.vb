@@ -259,6 +259,16 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub SaveTabOfScanLocationsBeforeAnyListIsOpenedWritesNothing()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = OpenSignedIn("gold-3d-zt1", root)
+        Invoke(frm, "butSaveCSV_Click", frm, EventArgs.Empty)
+        Assert.Empty(Directory.GetFiles(root, "*", SearchOption.AllDirectories))
+        CloseForm(frm)
+        Directory.Delete(root, True)
+    End Sub
+
+    <Fact>
     Public Sub SceneMapIsPublishedWithItsLayersAndMarksTheFolder()
         PlaceTools()
         Dim root As String = NewRoot()
