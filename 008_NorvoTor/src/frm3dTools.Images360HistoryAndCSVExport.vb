@@ -421,8 +421,8 @@ Partial Public Class frm3dTools
 
                 Next
                 If Not blnExist Then
-                    ' With ASCII encoding, any non-ASCII character in a value is written as "?".
-                    My.Computer.FileSystem.WriteAllText(argPath & "\" & argNm.Replace("\", "_") & ".csv", sb.ToString, False, System.Text.Encoding.ASCII)
+                    ' UTF-8, as ogr2ogr reads it when the file is turned into GeoJSON and a shapefile.
+                    My.Computer.FileSystem.WriteAllText(argPath & "\" & argNm.Replace("\", "_") & ".csv", sb.ToString, False, System.Text.Encoding.UTF8)
 
                     If ShowMsg Then
 

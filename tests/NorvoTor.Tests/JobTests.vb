@@ -54,12 +54,12 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub ExportDatabaseKeepsACommaOfTheSceneNameAndDescriptionInTheirFields()
+    Public Sub ExportDatabaseKeepsACommaOrAccentOfTheSceneNameAndDescriptionInTheirFields()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
         ChooseFolder(frm, "site1")
         Dim data As DataSet = Field(frm, "m_Data")
-        data.Tables(0).Rows(0)("name") = "Hall A, west"
+        data.Tables(0).Rows(0)("name") = "Hall Ä, west"
         data.Tables(0).Rows(0)("description") = "Scan, floor 1"
         Dim export As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex GO", "valreren3d", "mapexport", "custom")
         If Directory.Exists(export) Then Directory.Delete(export, True)
@@ -70,7 +70,8 @@ Public Class JobTests
         Invoke(frm, "linkSaveCSV_LinkClicked", frm, Nothing)
 
         Dim geo As String = File.ReadAllText(Path.Combine(export, "plus_scenes.geojson"))
-        Assert.Contains("""name"": ""Hall A, west""", geo)
+        Assert.Contains("""name"": ""Hall Ä, west""", geo)
+        Assert.Contains("""name"": ""Hall Ä, west""", File.ReadAllText(Path.Combine(export, "valreren_db.geojson")))
         Assert.Contains("Scan, floor 1""", geo)
         Assert.Contains("""symbol"": ""Black_Pushpin""", geo)
         CloseForm(frm)
