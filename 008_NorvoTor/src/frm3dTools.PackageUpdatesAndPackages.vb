@@ -298,7 +298,8 @@ Partial Public Class frm3dTools
             End With
             g_Blob.UpdateGo3DShare(go3d)
         Catch ex As Exception
-
+            ShowMessage("Sharing the package failed: " & ex.Message)
+            Exit Sub
         End Try
 
         txtPackageEmail.Text = " " & m_packageStringcode & " "

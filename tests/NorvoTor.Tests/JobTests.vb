@@ -260,6 +260,25 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub SharePackageThatCannotBeSharedSaysSoAndGivesNoMessageCode()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = FolderTests.Started("gold-3d-zt1-pc1", root, "site1")
+        ChooseFolder(frm, "site1")
+        ' the folder's 3d_data.xml is not in the working folder
+        File.Delete(Path.Combine(root, "working", "site1", "3dviewer", "xml", "site1", "3d_data.xml"))
+        Dim msg As String = ""
+        WhenShown(Of IxtaVik.frmMessage)(Sub(dlg)
+                                             msg = dlg.Label1.Text
+                                             dlg.Close()
+                                         End Sub)
+        Invoke(frm, "butPackageCreate_Click", frm, EventArgs.Empty)
+        Assert.StartsWith("Sharing the package failed", msg)
+        Assert.Equal("", frm.txtPackageEmail.Text)
+        CloseForm(frm)
+        Directory.Delete(root, True)
+    End Sub
+
+    <Fact>
     Public Sub SaveTabOfScanLocationsBeforeAnyListIsOpenedWritesNothing()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = OpenSignedIn("gold-3d-zt1", root)
