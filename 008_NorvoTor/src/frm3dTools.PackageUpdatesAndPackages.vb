@@ -150,6 +150,7 @@ Partial Public Class frm3dTools
     End Sub
 
     Private Sub Button16_Click(sender As System.Object, e As System.EventArgs) Handles Button16.Click
+        Try
         Dim reader As New ExifLib.ExifReader("C:\Users\demo\Pictures\gpsimage.JPG")
 
         Dim longitude As System.Double()
@@ -168,6 +169,9 @@ Partial Public Class frm3dTools
         Dim img As Image
         img = Image.FromFile("C:\Users\demo\Pictures\FullSizeRender.jpg")
         MsgBox((img.Width / img.Height).ToString)
+        Catch ex As Exception
+            ShowMessage(ex.Message)
+        End Try
     End Sub
 
     Private Sub butBrowseLocal_Click(sender As System.Object, e As System.EventArgs) Handles butBrowseLocal.Click

@@ -279,6 +279,21 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub ImageCheckWhoseSampleImagesAreMissingSaysSo()
+        Dim root As String = NewRoot()
+        Dim frm As frm3dTools = OpenSignedIn("gold-3d-zt1", root)
+        Dim msg As String = ""
+        WhenShown(Of IxtaVik.frmMessage)(Sub(dlg)
+                                             msg = dlg.Label1.Text
+                                             dlg.Close()
+                                         End Sub)
+        Invoke(frm, "Button16_Click", frm, EventArgs.Empty)
+        Assert.Contains("gpsimage.JPG", msg)
+        CloseForm(frm)
+        Directory.Delete(root, True)
+    End Sub
+
+    <Fact>
     Public Sub SaveTabOfScanLocationsBeforeAnyListIsOpenedWritesNothing()
         Dim root As String = NewRoot()
         Dim frm As frm3dTools = OpenSignedIn("gold-3d-zt1", root)
