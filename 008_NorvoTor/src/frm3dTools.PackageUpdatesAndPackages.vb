@@ -300,7 +300,7 @@ Partial Public Class frm3dTools
                 .TransferCode = GenerateRandomNumber().ToString
                 txtOwnershipCode.Text = .TransferCode
             End With
-            g_Blob.UpdateGo3DShare(go3d)
+            If Not g_Blob.UpdateGo3DShare(go3d) Then Throw New Exception("the share record was not saved")
         Catch ex As Exception
             ShowMessage("Sharing the package failed: " & ex.Message)
             Exit Sub
