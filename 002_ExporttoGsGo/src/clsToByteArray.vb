@@ -77,9 +77,8 @@ Public Class clsToByteArray
     End Sub
     Friend Sub WriteByteArraytoFile(ByVal argFile As String, ByVal argBytes As Byte())
         Try
-            ' If the delete fails silently and the file remains, nothing is written and no error
-            ' is raised.
-            DeleteFile(argFile)
+            ' A failed delete or write reaches the caller.
+            File.Delete(argFile)
 
             If Not File.Exists(argFile) Then
                 Using fs As New FileStream(argFile, FileMode.Create)
@@ -94,7 +93,7 @@ Public Class clsToByteArray
             End If
 
         Catch ex As Exception
-            Exit Sub
+            Throw
 
         End Try
 
