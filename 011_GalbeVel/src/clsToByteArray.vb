@@ -33,9 +33,8 @@ Public Class clsToByteArray
         Try
 
 
-            ' The delete error is swallowed, so the check below skips writing when the old file
-            ' could not be removed.
-            DeleteFile(argFile)
+            ' A failed delete or write reaches the caller.
+            System.IO.File.Delete(argFile)
             If System.IO.File.Exists(argFile) = False Then
                 Dim bw As BinaryWriter
                 Using fs As New System.IO.FileStream(argFile, FileMode.Create)
@@ -49,7 +48,7 @@ Public Class clsToByteArray
 
             End If
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 #End Region
