@@ -34,12 +34,11 @@ Public Class clsToByteArray
         End Try
     End Sub
     ''' <summary>
-    ''' Any existing file is deleted first; if the delete fails the file still exists, so nothing is
-    ''' written and no error reaches the caller.
+    ''' Any existing file is deleted first; a failed delete or write reaches the caller.
     ''' </summary>
     Friend Sub WriteByteArraytoFile(ByVal argFile As String, ByVal argBytes As Byte())
         Try
-            DeleteFile(argFile)
+            File.Delete(argFile)
             If Not IO.File.Exists(argFile) Then
                 Using fstream As New FileStream(argFile, FileMode.Create)
                 Dim w As New BinaryWriter(fstream)
@@ -50,7 +49,7 @@ Public Class clsToByteArray
                 End Using
             End If
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
