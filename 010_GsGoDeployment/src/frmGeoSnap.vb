@@ -300,7 +300,7 @@ Public Class frmGeoSnap
                             If dt.Columns(I).Caption.ToLower.StartsWith("geometry") = False Then
                                 If dt.Columns(I).DataType Is GetType(Object) = False Then
                                     If Not IsDBNull(dr.Item(I)) Then
-                                        sCell = """" & dr.Item(I).ToString & ""","
+                                        sCell = """" & dr.Item(I).ToString.Replace("""", """""") & ""","
                                         sb = sb.Append(sCell)
                                     Else
                                         sCell = """"","

@@ -178,6 +178,35 @@ Public Class GeoSnapTests
         Assert.False(Directory.Exists(sMedia & "/" & usr(1)))
     End Sub
 
+    ''' <summary>A snap whose message holds a double quote and a comma exports in its own CSV field, as a CSV reader reads it back.</summary>
+    <Fact>
+    Public Sub ExportCsv_MessageWithQuoteAndComma_StaysInItsField()
+        Dim usr() As String = Storage.AddUser("pw")
+        Dim sPrj As String = "p" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Storage.AddProject(usr(1), sPrj, "Roads")
+        Storage.AddRow("goposts", New GoPostEntity(sPrj, "msg-point") With {.Subject = "Pothole", .Message = "A 2"" crack, deep", .Address = "1 Main St"})
+        Dim sOut As String = "/tmp/gsgo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Directory.CreateDirectory(sOut)
+        Try
+            Using f As New frmGeoSnap
+                f.Show()
+                f.txtWebID.Text = usr(0)
+                f.txtPwd.Text = "pw"
+                f.butConnect.PerformClick()
+                f.ExportCSV(sOut, "snaps", CType(f.DataGridView2.DataSource, DataTable), False)
+            End Using
+            Using p As New FileIO.TextFieldParser(sOut & "/snaps.csv")
+                p.SetDelimiters(",")
+                p.HasFieldsEnclosedInQuotes = True
+                Dim head() As String = p.ReadFields
+                Dim row() As String = p.ReadFields
+                Assert.Equal({"Pothole", "A 2"" crack, deep", "1 Main St"}, {"Subject", "Message", "Address"}.Select(Function(c) row(Array.IndexOf(head, c))))
+            End Using
+        Finally
+            Directory.Delete(sOut, True)
+        End Try
+    End Sub
+
     ''' <summary>An account with no projects signs in: the window reads connected and shows the free space.</summary>
     <Fact>
     Public Sub SignIn_AccountWithoutProjects_Connects()
