@@ -320,7 +320,7 @@ Public Class frmGeoSnap
                 Next
 
                 If bExist = False Then
-                    My.Computer.FileSystem.WriteAllText(argPath & "\" & argNm & ".csv", sb.ToString, False, System.Text.Encoding.ASCII)
+                    My.Computer.FileSystem.WriteAllText(argPath & "\" & argNm & ".csv", sb.ToString, False, System.Text.Encoding.UTF8)
                     If ShowMsg Then
                         ShowMessageGo(False, "File exported." & vbCrLf & argPath & "\" & argNm & ".csv")
                     End If

@@ -178,13 +178,13 @@ Public Class GeoSnapTests
         Assert.False(Directory.Exists(sMedia & "/" & usr(1)))
     End Sub
 
-    ''' <summary>A snap whose message holds a double quote and a comma exports in its own CSV field, as a CSV reader reads it back.</summary>
+    ''' <summary>A snap whose message holds a double quote and a comma, and whose address an accent, exports each in its own CSV field, as a CSV reader reads it back.</summary>
     <Fact>
-    Public Sub ExportCsv_MessageWithQuoteAndComma_StaysInItsField()
+    Public Sub ExportCsv_QuoteCommaAndAccent_StayInTheirFields()
         Dim usr() As String = Storage.AddUser("pw")
         Dim sPrj As String = "p" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Storage.AddProject(usr(1), sPrj, "Roads")
-        Storage.AddRow("goposts", New GoPostEntity(sPrj, "msg-point") With {.Subject = "Pothole", .Message = "A 2"" crack, deep", .Address = "1 Main St"})
+        Storage.AddRow("goposts", New GoPostEntity(sPrj, "msg-point") With {.Subject = "Pothole", .Message = "A 2"" crack, deep", .Address = "1 Rue Café"})
         Dim sOut As String = "/tmp/gsgo010-" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Directory.CreateDirectory(sOut)
         Try
@@ -200,7 +200,7 @@ Public Class GeoSnapTests
                 p.HasFieldsEnclosedInQuotes = True
                 Dim head() As String = p.ReadFields
                 Dim row() As String = p.ReadFields
-                Assert.Equal({"Pothole", "A 2"" crack, deep", "1 Main St"}, {"Subject", "Message", "Address"}.Select(Function(c) row(Array.IndexOf(head, c))))
+                Assert.Equal({"Pothole", "A 2"" crack, deep", "1 Rue Café"}, {"Subject", "Message", "Address"}.Select(Function(c) row(Array.IndexOf(head, c))))
             End Using
         Finally
             Directory.Delete(sOut, True)
